@@ -1,0 +1,54 @@
+Partial Class MainMenu
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents WindowsMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolTip As System.Windows.Forms.ToolTip
+    Friend WithEvents ToolStripStatusLabel As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents StatusStrip As System.Windows.Forms.StatusStrip
+    Friend WithEvents FileMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuStrip As System.Windows.Forms.MenuStrip
+    Friend WithEvents EditMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ViewMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolsMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SendReceiveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents VesselScheduleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CUSREPToolStripMenuItem As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents DocumentSettingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ProfileSettingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ActivityLogToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MessageErrorSchemaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LogImportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TrackingSendReceiveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CallsignToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ShipAgentToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ShipperConsigneeNotifyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ISOPortToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CountryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CurrencyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UnitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ProcessingIndicatorToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MessageFunctionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem7 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OntainerMaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UserManagementToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ChangePasswordToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UpdateDatabaseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ISOTypeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DOToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ใบลากตToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ใบลากตContainerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MainScreenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ConvertToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LogEditDataToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ท่าเรือเอกชนToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ManifestImportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,2 @@
+Partial Class _hman_edi
+End Class

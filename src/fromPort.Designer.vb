@@ -1,0 +1,157 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class fromPort
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(fromPort))
+        Me.lsPort = New System.Windows.Forms.ListView
+        Me.ColumnHeader1 = CType(New System.Windows.Forms.ColumnHeader, System.Windows.Forms.ColumnHeader)
+        Me.ColumnHeader2 = CType(New System.Windows.Forms.ColumnHeader, System.Windows.Forms.ColumnHeader)
+        Me.ColumnHeader3 = CType(New System.Windows.Forms.ColumnHeader, System.Windows.Forms.ColumnHeader)
+        Me.btOk = New System.Windows.Forms.Button
+        Me.btCancel = New System.Windows.Forms.Button
+        Me.txCode = New System.Windows.Forms.TextBox
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.Label2 = New System.Windows.Forms.Label
+        Me.txName = New System.Windows.Forms.TextBox
+        Me.btSearch = New System.Windows.Forms.Button
+        Me.SuspendLayout()
+        '
+        'lsPort
+        '
+        Me.lsPort.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.ColumnHeader1, Me.ColumnHeader2, Me.ColumnHeader3})
+        Me.lsPort.FullRowSelect = True
+        Me.lsPort.GridLines = True
+        Me.lsPort.Location = New System.Drawing.Point(12, 92)
+        Me.lsPort.Name = "lsPort"
+        Me.lsPort.Size = New System.Drawing.Size(458, 380)
+        Me.lsPort.TabIndex = 0
+        Me.lsPort.UseCompatibleStateImageBehavior = False
+        Me.lsPort.View = System.Windows.Forms.View.Details
+        '
+        'ColumnHeader1
+        '
+        Me.ColumnHeader1.Width = 0
+        '
+        'ColumnHeader2
+        '
+        Me.ColumnHeader2.Text = "Port Code"
+        Me.ColumnHeader2.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.ColumnHeader2.Width = 150
+        '
+        'ColumnHeader3
+        '
+        Me.ColumnHeader3.Text = "Port Name"
+        Me.ColumnHeader3.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.ColumnHeader3.Width = 275
+        '
+        'btOk
+        '
+        Me.btOk.Location = New System.Drawing.Point(120, 478)
+        Me.btOk.Name = "btOk"
+        Me.btOk.Size = New System.Drawing.Size(75, 23)
+        Me.btOk.TabIndex = 1
+        Me.btOk.Text = "OK"
+        Me.btOk.UseVisualStyleBackColor = True
+        '
+        'btCancel
+        '
+        Me.btCancel.Location = New System.Drawing.Point(269, 478)
+        Me.btCancel.Name = "btCancel"
+        Me.btCancel.Size = New System.Drawing.Size(75, 23)
+        Me.btCancel.TabIndex = 2
+        Me.btCancel.Text = "Cancel"
+        Me.btCancel.UseVisualStyleBackColor = True
+        '
+        'txCode
+        '
+        Me.txCode.Location = New System.Drawing.Point(86, 37)
+        Me.txCode.Name = "txCode"
+        Me.txCode.Size = New System.Drawing.Size(171, 20)
+        Me.txCode.TabIndex = 3
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Location = New System.Drawing.Point(26, 37)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(54, 13)
+        Me.Label1.TabIndex = 4
+        Me.Label1.Text = "Port Code"
+        '
+        'Label2
+        '
+        Me.Label2.AutoSize = True
+        Me.Label2.Location = New System.Drawing.Point(26, 63)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(57, 13)
+        Me.Label2.TabIndex = 6
+        Me.Label2.Text = "Port Name"
+        '
+        'txName
+        '
+        Me.txName.Location = New System.Drawing.Point(86, 60)
+        Me.txName.Name = "txName"
+        Me.txName.Size = New System.Drawing.Size(350, 20)
+        Me.txName.TabIndex = 5
+        '
+        'btSearch
+        '
+        Me.btSearch.Location = New System.Drawing.Point(361, 31)
+        Me.btSearch.Name = "btSearch"
+        Me.btSearch.Size = New System.Drawing.Size(75, 23)
+        Me.btSearch.TabIndex = 7
+        Me.btSearch.Text = "Search"
+        Me.btSearch.UseVisualStyleBackColor = True
+        '
+        'fromPort
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(482, 503)
+        Me.Controls.Add(Me.btSearch)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.txName)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.txCode)
+        Me.Controls.Add(Me.btCancel)
+        Me.Controls.Add(Me.btOk)
+        Me.Controls.Add(Me.lsPort)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Name = "fromPort"
+        Me.Text = "Port Search"
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents lsPort As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader3 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents btOk As System.Windows.Forms.Button
+    Friend WithEvents btCancel As System.Windows.Forms.Button
+    Friend WithEvents txCode As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents txName As System.Windows.Forms.TextBox
+    Friend WithEvents btSearch As System.Windows.Forms.Button
+End Class
