@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.String
 Imports System.Data.SqlClient
 Imports System.Data
 Imports CrystalDecisions

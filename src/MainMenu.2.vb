@@ -228,6 +228,7 @@ Partial Public Class MainMenu
 
         If Not sFlaglog Then
             Application.Exit()
+            Return
         Else
             Me.Text = "ZenneLin V." & "1.0.0.43" & " By Company = " & sName & " ; " & "Server = " & sServer & " ; " & "Database = " & sDB
         End If

@@ -41,13 +41,13 @@ Partial Public Class SendReceive
         Dim str As String = str_sql & strWhere
 
         ' This replaces the SqlConn, sSQLrec and dt values held outside this method.
-        SqlConn = OpenConnection("")
-        sSQLrec = SelectDataset(str, table_name, SqlConn)
+        SqlConn = Conn.OpenConnection("")
+        sSQLrec = Conn.SelectDataset(str, table_name, SqlConn)
         dt = sSQLrec.Tables(table_name)
         If dt.Rows.Count > 0 Then
             strTemp = dt.Rows(0).Item("Show").ToString
         End If
-        CloseConnection(SqlConn)
+        Conn.CloseConnection(SqlConn)
 
         Return strTemp
     End Function
@@ -58,8 +58,8 @@ Partial Public Class SendReceive
     ''' </summary>
     Private Function Set_Dropdown(ByVal str_sql As String, ByVal table_name As String, ByVal cb_name As ComboBox, ByVal display_name As String, ByVal value_name As String)
         Try
-            SqlConn = OpenConnection("")
-            sSQLrec = SelectDataset(str_sql, table_name, SqlConn)
+            SqlConn = Conn.OpenConnection("")
+            sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
 
             With cb_name
                 .DataSource = sSQLrec.Tables(table_name)
@@ -68,17 +68,17 @@ Partial Public Class SendReceive
                 .DropDownWidth = 300
             End With
 
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
 
     Private Function Set_Dropdown2(ByVal str_sql As String, ByVal table_name As String, ByVal cb_name As ComboBox, ByVal display_name As String)
         Try
             Dim dtT As DataTable = New DataTable
-            SqlConn = OpenConnection("")
-            sSQLrec = SelectDataset(str_sql, table_name, SqlConn)
+            SqlConn = Conn.OpenConnection("")
+            sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
             dtT = sSQLrec.Tables(table_name)
 
             Dim rowInsert As DataRow
@@ -92,17 +92,17 @@ Partial Public Class SendReceive
                 .ValueMember = display_name
             End With
 
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
 
     Private Function Set_Dropdown3(ByVal str_sql As String, ByVal table_name As String, ByVal cb_name As ComboBox, ByVal display_name As String, ByVal txt_name As TextBox, ByVal value_name As String)
         Try
             Dim dtT As DataTable = New DataTable
-            SqlConn = OpenConnection("")
-            sSQLrec = SelectDataset(str_sql, table_name, SqlConn)
+            SqlConn = Conn.OpenConnection("")
+            sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
             dtT = sSQLrec.Tables(table_name)
 
             Dim rowInsert As DataRow
@@ -113,9 +113,9 @@ Partial Public Class SendReceive
                 txt_name.Text = rowInsert.Item(value_name).ToString
             Next
 
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
 

@@ -338,7 +338,7 @@ Label7:
         Private ObjectCompare As CaseInsensitiveComparer
         Public Sub New()
             ColumnToSort = 0
-            OrderOfSort = SortOrder.None
+            OrderOfSort = System.Windows.Forms.SortOrder.None
             ObjectCompare = New CaseInsensitiveComparer()
         End Sub
         ''' <summary>

@@ -88,7 +88,7 @@ Partial Public Class frmCLIS_ex
         Dim sqlstr As String
 
         Try
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
 
             If Port = "" Then
                 ValidatePort = True
@@ -96,7 +96,7 @@ Partial Public Class frmCLIS_ex
                 ' Single quotes are doubled so that a quote inside the code stays within the SQL
                 ' string literal.
                 sqlstr = "Select * From port Where port_code = '" & Port.Replace("'", "''") & "'"
-                nc = SelectData(sqlstr, "cnt", SqlConn)
+                nc = Conn.SelectData(sqlstr, "cnt", SqlConn)
                 ' The code counts as known only when SelectData returns a value above zero.
                 If nc > 0 Then
                     ValidatePort = True
@@ -104,12 +104,12 @@ Partial Public Class frmCLIS_ex
                     ValidatePort = False
                 End If
             End If
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             ValidatePort = False
             ' The connection is closed on the error path too, so a failed lookup does not leave
             ' SqlConn open.
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
 
@@ -122,23 +122,23 @@ Partial Public Class frmCLIS_ex
         Dim sqlstr As String
 
         Try
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
 
             If Port = "" Then
                 ValidateShed = True
             Else
                 sqlstr = "Select * From port_lodgement Where lodgement_code = '" & Port.Replace("'", "''") & "'"
-                nc = SelectData(sqlstr, "cnt", SqlConn)
+                nc = Conn.SelectData(sqlstr, "cnt", SqlConn)
                 If nc > 0 Then
                     ValidateShed = True
                 Else
                     ValidateShed = False
                 End If
             End If
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             ValidateShed = False
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
 

@@ -116,15 +116,15 @@ Partial Public Class frmCusrep
                 If .txRefno.Text = "" Then
                     'gen reference number
                     maxseq = 0
-                    strRefno = GenerateRefno("CUSREP", "")
+                    strRefno = gen.GenerateRefno("CUSREP", "")
                     'Insert to Table Cusrep
-                    SqlConn = OpenConnection("")
+                    SqlConn = Conn.OpenConnection("")
                     strchk = "Select * From cusrep_edi where reference_no = '" & strRefno & "'"
                     chk = 0
-                    chk = SelectData(strchk, "chkRef", SqlConn)
+                    chk = Conn.SelectData(strchk, "chkRef", SqlConn)
                     If chk > 0 Then
                         MessageBox.Show("Reference ถูกใช้งานโดย ผู้ใช้ระบบท่่านอื่นแล้ว กรุณาบันทึกใหม่", "Warning!!!")
-                        CloseConnection(SqlConn)
+                        Conn.CloseConnection(SqlConn)
                         Exit Sub
                     End If
 
@@ -136,12 +136,12 @@ Partial Public Class frmCusrep
                     strSQL += .txUserid.Text.Replace("'", "''") & "','" & .txNational.Text.Replace("'", "''") & "'," & FormatNumber(.txNet.Text, "2") & "," & FormatNumber(.txGross.Text, "2") & "," & FormatNumber(.txDead.Text, "2") & ",'" & .txShipIMO.Text.Replace("'", "''") & "','"
                     strSQL += .txPOD.Text.Replace("'", "''") & "','" & .cbTypeTran.Text.Replace("'", "''") & "','"
                     strSQL += .txShipId.Text.Replace("'", "''") & "','" & .txShipBranch.Text.Replace("'", "''") & "','" & Trim(sLoginUser).Replace("'", "''") & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "','" & "Y" & "','" & .txShipId.Text.Replace("'", "''") & "')"
-                    Success = Update_Insert_Delete_Data(strSQL, SqlConn)
+                    Success = Conn.Update_Insert_Delete_Data(strSQL, SqlConn)
                     If Success = True Then
-                        Updaterefno("CUSREP")
+                        gen.Updaterefno("CUSREP")
                     End If
                     'Insert Detail
-                    SqlConn = OpenConnection("")
+                    SqlConn = Conn.OpenConnection("")
                     strdetSQL = ""
                     maxseq = maxseq + 1
                     strdetSQL = "Insert INTO cusrep_det_edi(seq_no,reference_no,port_of_discharge, last_port, no_mbl, no_hbl, no_container, gwt, unit_of_wt, "
@@ -150,7 +150,7 @@ Partial Public Class frmCusrep
                     strdetSQL += "(" & maxseq.ToString & ",'" & strRefno & "','" & .txPOD.Text.Replace("'", "''") & "','" & .txLastport.Text.Replace("'", "''") & "'," & FormatNumber(.txMBLNo.Text, "2") & "," & FormatNumber(.txHBLNo.Text, "2") & "," & FormatNumber(.txContNo.Text, "2") & ","
                     strdetSQL += FormatNumber(.txGWeight.Text, "2") & ",'" & .cbUnit.Text.Replace("'", "''") & "','" & .cbMessage.SelectedValue.ToString.Replace("'", "''") & "','" & .txVoy.Text.Replace("'", "''") & "','" & .dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','"
                     strdetSQL += .dtpBerth.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','" & .txBerthNo.Text.Replace("'", "''") & "','" & .txNextport.Text.Replace("'", "''") & "','" & sLoginUser.Replace("'", "''") & "',getdate(),'" & "N" & "','" & "Y" & "','" & "Y" & "','" & "N" & "','" & "N" & "','" & "N" & "','" & "N" & "')"
-                    Success = Update_Insert_Delete_Data(strdetSQL, SqlConn)
+                    Success = Conn.Update_Insert_Delete_Data(strdetSQL, SqlConn)
                     If Success = True Then
                         .txRefno.Text = strRefno
                         .txStatus.Text = "New"
@@ -159,20 +159,20 @@ Partial Public Class frmCusrep
                         .txStatus_md.Text = "New"
                         .txStatus_b2b.Text = "New"
                         strSQL = ""
-                        SqlConn = OpenConnection("")
+                        SqlConn = Conn.OpenConnection("")
                         strSQL = "Update vessel_edi Set c_select = 'Y' where voyage = '" & .txVoy.Text.Replace("'", "''") & "' and callsign = '" & .cbCallsign.Text.Replace("'", "''") & "' and arrival_date = '" & .dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "' and processing_indicator = '" & .cbProcess.SelectedValue.ToString.Replace("'", "''") & "'"
-                        Success = Update_Insert_Delete_Data(strSQL, SqlConn)
-                        CloseConnection(SqlConn)
+                        Success = Conn.Update_Insert_Delete_Data(strSQL, SqlConn)
+                        Conn.CloseConnection(SqlConn)
                     End If
                 Else
-                    SqlConn = OpenConnection("")
+                    SqlConn = Conn.OpenConnection("")
 
                     strSQL = "Update cusrep_edi Set type_of_transport = '" & .cbTypeTran.Text.Replace("'", "''") & "',transport_mode = '" & .cbModTran.SelectedValue.ToString.Replace("'", "''") & "',shipIMO_no = '" & .txShipIMO.Text.Replace("'", "''") & "'"
                     strSQL &= ",master_name = '" & .txMaster.Text.Replace("'", "''") & "',arrival_date = '" & .dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "'"
                     strSQL &= ",last_user = '" & Trim(sLoginUser).Replace("'", "''") & "'"
                     strSQL &= ",last_update = getdate() "
                     strSQL &= " Where reference_no = '" & .txRefno.Text.Replace("'", "''") & "'"
-                    Success = Update_Insert_Delete_Data(strSQL, SqlConn)
+                    Success = Conn.Update_Insert_Delete_Data(strSQL, SqlConn)
 
                     strdetSQL = "Update cusrep_det_edi Set voyage = '" & .txVoy.Text.Replace("'", "''") & "',arrival_date = '" & .dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "',next_port = '" & .txNextport.Text.Replace("'", "''") & "'"
                     strdetSQL &= ",ad_date = '" & .dtpBerth.Value.ToString("yyyy-MM-dd HH:mm:ss") & "',last_port = '" & .txLastport.Text.Replace("'", "''") & "',no_mbl = " & FormatNumber(.txMBLNo.Text, "2") & ",no_hbl = " & FormatNumber(.txHBLNo.Text, "2") & ",no_container = " & FormatNumber(.txContNo.Text, "2") & ""
@@ -180,7 +180,7 @@ Partial Public Class frmCusrep
                     strdetSQL &= ",update_by = '" & Trim(sLoginUser).Replace("'", "''") & "'"
                     strdetSQL &= ",update_date = getdate() "
                     strdetSQL &= " Where reference_no = '" & .txRefno.Text.Replace("'", "''") & "'"
-                    Success = Update_Insert_Delete_Data(strdetSQL, SqlConn)
+                    Success = Conn.Update_Insert_Delete_Data(strdetSQL, SqlConn)
 
                     If Success = True Then
                         Dim dSet As New DataSet
@@ -194,12 +194,12 @@ Partial Public Class frmCusrep
                         strSQL = "Update vessel_edi set berth_no = '" & .txBerthNo.Text.Replace("'", "''") & "'"
                         strSQL &= " where callsign = '" & .cbCallsign.Text.Replace("'", "''") & "' and voyage = '" & .txVoy.Text.Replace("'", "''") & "'"
                         strSQL &= " and processing_indicator = '" & .cbProcess.SelectedValue.ToString.Replace("'", "''") & "' and port_of_discharge = '" & .txPOD.Text.Replace("'", "''") & "' and ( year(arrival_date) = " & .dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & .dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & .dtpArrival.Value.ToString("dd") & " )"
-                        Update_Insert_Delete_Data(strSQL, SqlConn)
+                        Conn.Update_Insert_Delete_Data(strSQL, SqlConn)
 
                         modGParam.strsql = " Select * from vessel_edi where callsign = '" & .cbCallsign.Text.Replace("'", "''") & "' and voyage = '" & .txVoy.Text.Replace("'", "''") & "'"
                         modGParam.strsql &= " and processing_indicator = '" & .cbProcess.SelectedValue.ToString.Replace("'", "''") & "' and port_of_discharge = '" & .txPOD.Text.Replace("'", "''") & "' and ( year(arrival_date) = " & .dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & .dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & .dtpArrival.Value.ToString("dd") & " )"
 
-                        dSet = SelectDataset(modGParam.strsql, "vessel_edi1", SqlConn)
+                        dSet = Conn.SelectDataset(modGParam.strsql, "vessel_edi1", SqlConn)
                         dtStaffs = dSet.Tables("vessel_edi1")
                         If dtStaffs.Rows.Count > 0 Then
                             strccsign = dtStaffs.Rows(0).Item("c_select").ToString
@@ -212,21 +212,21 @@ Partial Public Class frmCusrep
                                 strSQL &= " where callsign = '" & .cbCallsign.Text.Replace("'", "''") & "' and voyage = '" & .txVoy.Text.Replace("'", "''") & "'"
                                 strSQL &= " and port_of_discharge = '" & .txPOD.Text.Replace("'", "''") & "' "
                                 strSQL &= " and ( year(arrival_date) = " & .dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & .dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & .dtpArrival.Value.ToString("dd") & " )"
-                                complete = Update_Insert_Delete_Data(strSQL, SqlConn)
+                                complete = Conn.Update_Insert_Delete_Data(strSQL, SqlConn)
                             End If
                             strmsg = ""
                             If UCase(Trim(struser)) = "Y" Then
                                 strSQL = "Update hman_edi set berth_no = '" & .txBerthNo.Text.Replace("'", "''") & "'"
                                 strSQL &= " where callsign = '" & .cbCallsign.Text.Replace("'", "''") & "' and voyage = '" & .txVoy.Text.Replace("'", "''") & "'"
                                 strSQL &= " and ( year(arrival_date) = " & .dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & .dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & .dtpArrival.Value.ToString("dd") & " )"
-                                complete = Update_Insert_Delete_Data(strSQL, SqlConn)
+                                complete = Conn.Update_Insert_Delete_Data(strSQL, SqlConn)
                             End If
                             strmsg = ""
                             If UCase(Trim(strbapa)) = "Y" Then
                                 strSQL = "Update baplie_edi set berth_no = '" & .txBerthNo.Text.Replace("'", "''") & "'"
                                 strSQL &= " where callsign = '" & .cbCallsign.Text.Replace("'", "''") & "' and voyage = '" & .txVoy.Text.Replace("'", "''") & "' "
                                 strSQL &= " and ( year(arrival_date) = " & .dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & .dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & .dtpArrival.Value.ToString("dd") & " )"
-                                complete = Update_Insert_Delete_Data(strSQL, SqlConn)
+                                complete = Conn.Update_Insert_Delete_Data(strSQL, SqlConn)
                             End If
                         End If
                     End If
@@ -236,12 +236,12 @@ Partial Public Class frmCusrep
                 Else
                     MsgBox("Update Unsuccess")
                 End If
-                CloseConnection(SqlConn)
+                Conn.CloseConnection(SqlConn)
                 Exit Sub
 exitsub:
             Catch ex As Exception
                 MsgBox(ex.ToString)
-                CloseConnection(SqlConn)
+                Conn.CloseConnection(SqlConn)
             End Try
         End With
     End Sub
@@ -255,17 +255,17 @@ exitsub:
         Dim newReference_no As String = ""
         Dim i As Integer = 0
 
-        newReference_no = GenerateRefno("CUSREP", "")
-        SqlConn = OpenConnection("")
+        newReference_no = gen.GenerateRefno("CUSREP", "")
+        SqlConn = Conn.OpenConnection("")
         Try
             'Insert to Table Cusrep
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
             Dim strchk As String = "Select * From cusrep_edi where reference_no = '" & newReference_no & "'"
             Dim chk As Integer = 0
-            chk = SelectData(strchk, "chkRef", SqlConn)
+            chk = Conn.SelectData(strchk, "chkRef", SqlConn)
             If chk > 0 Then
                 MessageBox.Show("Reference ถูกใช้งานโดย ผู้ใช้ระบบท่่านอื่นแล้ว กรุณาบันทึกใหม่", "Warning!!!")
-                CloseConnection(SqlConn)
+                Conn.CloseConnection(SqlConn)
                 Exit Sub
             End If
             With Me
@@ -277,7 +277,7 @@ exitsub:
                 strSQL &= "nationality, nrt, grt, dwt, shipIMO_no, port_of_discharge, type_of_transport, "
                 strSQL &= "shipagent_tax_id,shipagent_branch,'" & Trim(sLoginUser).Replace("'", "''") & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "','" & "Y" & "', shipagent_code "
                 strSQL &= "from cusrep_edi Where reference_no = '" & .txRefno.Text.Replace("'", "''") & "'"
-                Success = Update_Insert_Delete_Data(strSQL, SqlConn)
+                Success = Conn.Update_Insert_Delete_Data(strSQL, SqlConn)
 
                 If Success = True Then
                     'Insert Detail
@@ -289,10 +289,10 @@ exitsub:
                     strdetSQL &= "message_function, voyage, arrival_date, ad_date, ad_no, next_port, "
                     strdetSQL &= "'" & sLoginUser.Replace("'", "''") & "',getdate(),'" & "N" & "','" & "Y" & "','" & "Y" & "','" & "N" & "','" & "N" & "','" & "N" & "','" & "N" & "' "
                     strdetSQL &= "from cusrep_det_edi Where reference_no = '" & .txRefno.Text.Replace("'", "''") & "'"
-                    Success = Update_Insert_Delete_Data(strdetSQL, SqlConn)
-                    CloseConnection(SqlConn)
+                    Success = Conn.Update_Insert_Delete_Data(strdetSQL, SqlConn)
+                    Conn.CloseConnection(SqlConn)
                     MsgBox("Copy Reference : " & .txRefno.Text & " To Reference : " & newReference_no & " Completed")
-                    Updaterefno("CUSREP")
+                    gen.Updaterefno("CUSREP")
                     SetDataToUI(sReferenceNo)
                 End If
 
@@ -301,10 +301,10 @@ exitsub:
             Dim strDelDet As String
             Dim strDelHead As String
             strDelHead = "Delete From cusrep_edi where reference_no = '" & newReference_no & "' "
-            Update_Insert_Delete_Data(strDelHead, SqlConn)
+            Conn.Update_Insert_Delete_Data(strDelHead, SqlConn)
             strDelDet = "Delete From cusrep_det_edi where reference_no = '" & newReference_no & "' "
-            Update_Insert_Delete_Data(strDelDet, SqlConn)
-            CloseConnection(SqlConn)
+            Conn.Update_Insert_Delete_Data(strDelDet, SqlConn)
+            Conn.CloseConnection(SqlConn)
             MsgBox("Copy Reference : " & txRefno.Text & " Failed ")
         End Try
     End Sub

@@ -12,10 +12,10 @@ Partial Public Class frmCusrep_ex
         ' Each single quote is doubled so the value stays inside the SQL string literal, e.g. AB'1
         ' becomes 'AB''1'.
         Dim str_sql As String = " Select * from cusrep_edi Where reference_no = '" & Replace(refNo, "'", "''") & "'"
-        SqlConn = OpenConnection()
-        dts = SelectDataset(str_sql, "cusrep_edi", SqlConn)
+        SqlConn = Conn.OpenConnection()
+        dts = Conn.SelectDataset(str_sql, "cusrep_edi", SqlConn)
         dt = dts.Tables("cusrep_edi")
-        CloseConnection(SqlConn)
+        Conn.CloseConnection(SqlConn)
         ' With no matching header row every field keeps its earlier value; with several rows the
         ' last one's values stay on screen.
         For Each dr In dt.Rows
@@ -34,14 +34,14 @@ Partial Public Class frmCusrep_ex
             Dim ds As New DataSet
             Dim dt1 As New DataTable
             Dim str_sql1 As String = " Select * from shipagent where tax_id = '" & Replace(dr("shipagent_tax_id").ToString, "'", "''") & "'"
-            SqlConn = OpenConnection()
-            ds = SelectDataset(str_sql1, "shipagent", SqlConn)
+            SqlConn = Conn.OpenConnection()
+            ds = Conn.SelectDataset(str_sql1, "shipagent", SqlConn)
             dt1 = ds.Tables("shipagent")
             ' Falls back to the agent code when the stored tax id matches no agent.
             If dt1.Rows.Count = 0 Then
                 str_sql1 = " Select * from shipagent where shipagent_code = '" & Replace(dr("shipagent_code").ToString, "'", "''") & "'"
-                SqlConn = OpenConnection()
-                ds = SelectDataset(str_sql1, "shipagent", SqlConn)
+                SqlConn = Conn.OpenConnection()
+                ds = Conn.SelectDataset(str_sql1, "shipagent", SqlConn)
                 dt1 = ds.Tables("shipagent")
             End If
             txShipId.Text = dr("shipagent_tax_id").ToString
@@ -54,7 +54,7 @@ Partial Public Class frmCusrep_ex
                     txShipBranch.Text = dr1("shipagent_branch").ToString
                 End If
             Next
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
 
             ' The query is limited to the stored code, so the dropdown lists just that entry, not
             ' the whole lookup table.
@@ -76,10 +76,10 @@ Partial Public Class frmCusrep_ex
             Dim dt1_1 As New DataTable
             ' This detail query is nested in the header loop, so it runs once per header row.
             Dim Sql1_1 As String = " Select * from cusrep_det_edi Where reference_no = '" & Replace(refNo, "'", "''") & "'"
-            SqlConn = OpenConnection()
-            dts1 = SelectDataset(Sql1_1, "cusrep_det_edi", SqlConn)
+            SqlConn = Conn.OpenConnection()
+            dts1 = Conn.SelectDataset(Sql1_1, "cusrep_det_edi", SqlConn)
             dt1_1 = dts1.Tables("cusrep_det_edi")
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
             For Each dr1_1 As Object In dt1_1.Rows
                 Dim Nextport As String
                 Nextport = ""
@@ -204,9 +204,9 @@ Partial Public Class frmCusrep_ex
                 ' "top 1" with newest created_date first returns only the latest reply, restricted
                 ' to doc_type VSL and DepartID TCD.
                 Dim str_sql2 As String = " Select top 1 msg_desc from response_msg Where reference_no = '" & Replace(refNo, "'", "''") & "' and doc_type = 'VSL' and DepartID = 'TCD' order by created_date desc"
-                dts2 = SelectDataset(str_sql2, "response_msg", SqlConn)
+                dts2 = Conn.SelectDataset(str_sql2, "response_msg", SqlConn)
                 dt2 = dts2.Tables("response_msg")
-                CloseConnection(SqlConn)
+                Conn.CloseConnection(SqlConn)
                 ' Cleared first so a report with no reply shows an empty box, not text left from
                 ' an earlier load.
                 txResponse.Text = ""
@@ -218,7 +218,7 @@ Partial Public Class frmCusrep_ex
 
         txStatus.Select()
 
-        CloseConnection(SqlConn)
+        Conn.CloseConnection(SqlConn)
     End Sub
     Private Function DDLshowlist(ByVal cbo As ComboBox, ByVal e As KeyEventArgs)
         With cbo
@@ -237,8 +237,8 @@ Partial Public Class frmCusrep_ex
         Dim path_implement As String = ""
         ' The two strings are joined as given, so strWhere must supply its own leading space.
         Dim str_sql_cre As String = str_sql & strWhere
-        SqlConn = OpenConnection()
-        sSQLrec = SelectDataset(str_sql_cre, table_name, SqlConn)
+        SqlConn = Conn.OpenConnection()
+        sSQLrec = Conn.SelectDataset(str_sql_cre, table_name, SqlConn)
         dt = sSQLrec.Tables(table_name)
 
         ' Returns the "Show" column of the first row, or an empty string when no row matches.
@@ -246,13 +246,13 @@ Partial Public Class frmCusrep_ex
             path_implement = dt.Rows(0)("Show").ToString
         End If
 
-        CloseConnection(SqlConn)
+        Conn.CloseConnection(SqlConn)
         Return path_implement
     End Function
     Private Function Set_Dropdown(ByVal str_sql As String, ByVal table_name As String, ByVal cb_name As ComboBox, ByVal display_name As String, ByVal value_name As String)
         Try
-            SqlConn = OpenConnection()
-            sSQLrec = SelectDataset(str_sql, table_name, SqlConn)
+            SqlConn = Conn.OpenConnection()
+            sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
             ' When nothing matches, the combobox keeps its current data source and text.
             If sSQLrec.Tables(table_name).Rows.Count > 0 Then
                 With cb_name
@@ -262,34 +262,34 @@ Partial Public Class frmCusrep_ex
                     .DropDownWidth = 300
                 End With
             End If
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
     Private Function Set_Dropdown2(ByVal str_sql As String, ByVal table_name As String, ByVal cb_name As ComboBox, ByVal display_name As String)
         Try
             Dim row As DataRow
             Dim dt As New DataTable
-            SqlConn = OpenConnection()
-            sSQLrec = SelectDataset(str_sql, table_name, SqlConn)
+            SqlConn = Conn.OpenConnection()
+            sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
             dt = sSQLrec.Tables(table_name)
             ' Sets only the text, with no binding; when several rows come back, the last one wins.
             For Each row In dt.Rows
                 cb_name.Text = row(display_name).ToString
 
             Next
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
     Private Function Set_Dropdown3(ByVal str_sql As String, ByVal table_name As String, ByVal cb_name As ComboBox, ByVal display_name As String, ByVal txt_name As TextBox, ByVal value_name As String)
         Try
             Dim row As DataRow
             Dim dt As New DataTable
-            SqlConn = OpenConnection()
-            sSQLrec = SelectDataset(str_sql, table_name, SqlConn)
+            SqlConn = Conn.OpenConnection()
+            sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
             dt = sSQLrec.Tables(table_name)
             ' Sets display_name into the combobox and value_name into the textbox; when several
             ' rows come back, the last one wins.
@@ -298,16 +298,16 @@ Partial Public Class frmCusrep_ex
                 txt_name.Text = row(value_name).ToString
 
             Next
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
     Private Function ValidatePort(ByVal Port As String) As Boolean
         Dim iValue As Integer
         Dim sSql As String
         Try
-            SqlConn = OpenConnection()
+            SqlConn = Conn.OpenConnection()
             ' An empty port counts as valid, so the field is optional. The connection is opened
             ' even in that case.
             If Port = "" Then
@@ -315,23 +315,23 @@ Partial Public Class frmCusrep_ex
             Else
                 sSql = "Select * From port Where port_code = '" & Replace(Port, "'", "''") & "'"
                 ' Any positive result from SelectData counts as a match.
-                iValue = SelectData(sSql, "cnt", SqlConn)
+                iValue = Conn.SelectData(sSql, "cnt", SqlConn)
                 If iValue > 0 Then
                     ValidatePort = True
                 Else
                     ValidatePort = False
                 End If
             End If
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             ' Any exception reports the code as invalid.
             ValidatePort = False
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
     Private Function ValidateWT(ByVal WT As String) As Boolean
         Try
-            SqlConn = OpenConnection()
+            SqlConn = Conn.OpenConnection()
             ' Empty is valid. The check is case-insensitive through UCase, so "kgm" passes. No
             ' database read happens here.
             If WT = "" Then
@@ -345,10 +345,10 @@ Partial Public Class frmCusrep_ex
             Else
                 ValidateWT = False
             End If
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             ValidateWT = False
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
     ''' <summary>
@@ -359,22 +359,22 @@ Partial Public Class frmCusrep_ex
         Dim iValue As Integer
         Dim sSql As String
         Try
-            SqlConn = OpenConnection()
+            SqlConn = Conn.OpenConnection()
             If Port = "" Then
                 ValidateBerth = True
             Else
                 sSql = "Select * From BerthNumber Where BerthNo = '" & Replace(Port, "'", "''") & "'"
-                iValue = SelectData(sSql, "cnt", SqlConn)
+                iValue = Conn.SelectData(sSql, "cnt", SqlConn)
                 If iValue > 0 Then
                     ValidateBerth = True
                 Else
                     ValidateBerth = False
                 End If
             End If
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             ValidateBerth = False
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
 
     End Function

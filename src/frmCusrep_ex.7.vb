@@ -3,7 +3,6 @@ Imports System.Data.SqlClient
 Imports System.Math
 Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Shared
-Imports System.String
 Imports excel = Microsoft.Office.Interop.Excel  ' add .net (Microsoft Excel 14.0 Object Library) reference 
 
 Partial Public Class frmCusrep_ex

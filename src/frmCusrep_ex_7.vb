@@ -130,17 +130,17 @@ Partial Public Class frmCusrep_ex
                 ' user already took it, the save stops and the user has to save again. The counter
                 ' moves on through Updaterefno only after the header insert succeeds, so a failed
                 ' insert leaves the same number to be generated next time.
-                sHead_Reference = GenerateRefno("CUSREP", "")
+                sHead_Reference = gen.GenerateRefno("CUSREP", "")
                 '*** Check Reference ซ้ำ **
-                SqlConn = OpenConnection("")
+                SqlConn = Conn.OpenConnection("")
                 Dim sChkRef As String
                 Dim iCntRef As Integer
                 sChkRef = "Select * From cusrep_edi where reference_no = '" & sHead_Reference & "'"
                 iCntRef = 0
-                iCntRef = SelectData(sChkRef, "chkRef", SqlConn)
+                iCntRef = Conn.SelectData(sChkRef, "chkRef", SqlConn)
                 If iCntRef > 0 Then
                     MessageBox.Show("Reference ถูกใช้งานโดย ผู้ใช้ระบบท่่านอื่นแล้ว กรุณาบันทึกใหม่", "Warning!!!")
-                    CloseConnection(SqlConn)
+                    Conn.CloseConnection(SqlConn)
                     Exit Sub
                 End If
 
@@ -154,13 +154,13 @@ Partial Public Class frmCusrep_ex
                 sHead_sSQL = sHead_sSQL & cbProcess.SelectedValue.ToString().Replace("'", "''") & "','" & txVessel.Text.Replace("'", "''") & "','" & cbModTran.SelectedValue.ToString().Replace("'", "''") & "','" & txMaster.Text.Replace("'", "''") & "','"
                 sHead_sSQL = sHead_sSQL & txUserid.Text.Replace("'", "''") & "','" & txNational.Text.Replace("'", "''") & "','" & CStr(gen.FormatNumber(txNet.Text, "2")).Replace("'", "''") & "','" & CStr(gen.FormatNumber(txGross.Text, "2")).Replace("'", "''") & "','" & CStr(gen.FormatNumber(txDead.Text, "2")).Replace("'", "''") & "','" & txShipIMO.Text.Replace("'", "''") & "','" & txPOD.Text.Replace("'", "''") & "','" & cbTypeTran.Text.Replace("'", "''") & "','"
                 sHead_sSQL = sHead_sSQL & txShipId.Text.Replace("'", "''") & "','" & txShipBranch.Text.Replace("'", "''") & "','" & Trim(sLoginUser).Replace("'", "''") & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "','Y','" & txShipId.Text.Replace("'", "''") & "')"
-                bSSQL = Update_Insert_Delete_Data(sHead_sSQL, SqlConn)
+                bSSQL = Conn.Update_Insert_Delete_Data(sHead_sSQL, SqlConn)
 
                 If bSSQL = True Then
-                    Updaterefno("CUSREP")
+                    gen.Updaterefno("CUSREP")
                 End If
 
-                SqlConn = OpenConnection("")
+                SqlConn = Conn.OpenConnection("")
 
                 sINT_sSQL = ""
                 ' iNum starts at 0, so a new report always gets a single detail row with seq_no 1.
@@ -177,7 +177,7 @@ Partial Public Class frmCusrep_ex
                 ' match.
                 sINT_sSQL = sINT_sSQL & dtpBerth.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','" & txBerthNo.Text.Replace("'", "''") & "','" & txNextport.Text.Replace("'", "''") & "','" & sLoginUser.Replace("'", "''") & "',getdate(),'N','Y','Y','N','N','N','N')"
 
-                bSSQL = Update_Insert_Delete_Data(sINT_sSQL, SqlConn)
+                bSSQL = Conn.Update_Insert_Delete_Data(sINT_sSQL, SqlConn)
 
                 ' Only the detail insert result decides whether the form takes the new reference.
                 ' The header insert result has already been overwritten in bSSQL by this point.
@@ -191,22 +191,22 @@ Partial Public Class frmCusrep_ex
                     txStatus_md.Text = "New"
                     txStatus_b2b.Text = "New"
                     Dim sUpdateBayplan As String = ""
-                    SqlConn = OpenConnection("")
+                    SqlConn = Conn.OpenConnection("")
 
                     ' Marks the vessel_edi row as selected. The match uses the arrival date and
                     ' time to the second, together with voyage, callsign and processing indicator.
                     sUpdateBayplan = "Update vessel_edi Set c_select = 'Y' where voyage = '" & txVoy.Text.Replace("'", "''") & "' and callsign = '" & cbCallsign.Text.Replace("'", "''") & "' and arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "' and processing_indicator = '" & cbProcess.SelectedValue.ToString().Replace("'", "''") & "'"
 
-                    bSSQL = Update_Insert_Delete_Data(sUpdateBayplan, SqlConn)
+                    bSSQL = Conn.Update_Insert_Delete_Data(sUpdateBayplan, SqlConn)
 
-                    CloseConnection(SqlConn)
+                    Conn.CloseConnection(SqlConn)
 
                 End If
 
 
 
             Else '///แก้ไขข้อมูลใน ลายการ Global Vessel Module
-                SqlConn = OpenConnection("")
+                SqlConn = Conn.OpenConnection("")
 
 
                 '*** Update Header TB ***
@@ -216,7 +216,7 @@ Partial Public Class frmCusrep_ex
                 sHead_sSQL = sHead_sSQL & ",last_user = '" & Trim(sLoginUser).Replace("'", "''") & "'"
                 sHead_sSQL = sHead_sSQL & ",last_update = getdate() "
                 sHead_sSQL = sHead_sSQL & " Where reference_no = '" & txRefno.Text.Replace("'", "''") & "'"
-                bSSQL = Update_Insert_Delete_Data(sHead_sSQL, SqlConn)
+                bSSQL = Conn.Update_Insert_Delete_Data(sHead_sSQL, SqlConn)
 
                 '*** Update Detail TB ***
 
@@ -226,7 +226,7 @@ Partial Public Class frmCusrep_ex
                 sINT_sSQL = sINT_sSQL & ",update_by = '" & Trim(sLoginUser).Replace("'", "''") & "'"
                 sINT_sSQL = sINT_sSQL & ",update_date = getdate() "
                 sINT_sSQL = sINT_sSQL & " Where reference_no = '" & txRefno.Text.Replace("'", "''") & "'"
-                bSSQL = Update_Insert_Delete_Data(sINT_sSQL, SqlConn)
+                bSSQL = Conn.Update_Insert_Delete_Data(sINT_sSQL, SqlConn)
 
 
                 ' The berth number is copied to the related records only after the detail update
@@ -253,12 +253,12 @@ Partial Public Class frmCusrep_ex
                     ' The result goes into bSSQL, so the final message reports this vessel_edi
                     ' update. The mman, hman and baplie updates below write to bChk and don't
                     ' affect the message.
-                    bSSQL = Update_Insert_Delete_Data(sHead_sSQL, SqlConn)
+                    bSSQL = Conn.Update_Insert_Delete_Data(sHead_sSQL, SqlConn)
 
                     strsql = " Select * from vessel_edi where callsign = '" & cbCallsign.Text.Replace("'", "''") & "' and voyage = '" & txVoy.Text.Replace("'", "''") & "'"
                     strsql = strsql & " and processing_indicator = '" & cbProcess.SelectedValue.ToString().Replace("'", "''") & "' and port_of_discharge = '" & txPOD.Text.Replace("'", "''") & "' and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & dtpArrival.Value.ToString("dd") & " )"
 
-                    tmpDs = SelectDataset(strsql, "vessel_edi1", SqlConn)
+                    tmpDs = Conn.SelectDataset(strsql, "vessel_edi1", SqlConn)
                     tmpDt = tmpDs.Tables("vessel_edi1")
 
                     ' Only the first matching vessel_edi row's transfer flags decide which tables
@@ -279,7 +279,7 @@ Partial Public Class frmCusrep_ex
                             ' day only.
                             sHead_sSQL = sHead_sSQL & " where callsign = '" & cbCallsign.Text.Replace("'", "''") & "' and voyage = '" & txVoy.Text.Replace("'", "''") & "' and port_of_discharge = '" & txPOD.Text.Replace("'", "''") & "'  and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & dtpArrival.Value.ToString("dd") & " )"
 
-                            bChk = Update_Insert_Delete_Data(sHead_sSQL, SqlConn)
+                            bChk = Conn.Update_Insert_Delete_Data(sHead_sSQL, SqlConn)
                         End If
 
                         ATF = ""
@@ -288,7 +288,7 @@ Partial Public Class frmCusrep_ex
                             sHead_sSQL = "Update hman_edi set berth_no = '" & txBerthNo.Text.Replace("'", "''") & "'"
                             sHead_sSQL = sHead_sSQL & " where callsign = '" & cbCallsign.Text.Replace("'", "''") & "' and voyage = '" & txVoy.Text.Replace("'", "''") & "' and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & dtpArrival.Value.ToString("dd") & " )"
 
-                            bChk = Update_Insert_Delete_Data(sHead_sSQL, SqlConn)
+                            bChk = Conn.Update_Insert_Delete_Data(sHead_sSQL, SqlConn)
                         End If
 
                         ATF = ""
@@ -297,7 +297,7 @@ Partial Public Class frmCusrep_ex
                             sHead_sSQL = "Update baplie_edi set berth_no = '" & txBerthNo.Text.Replace("'", "''") & "'"
                             sHead_sSQL = sHead_sSQL & " where callsign = '" & cbCallsign.Text.Replace("'", "''") & "' and voyage = '" & txVoy.Text.Replace("'", "''") & "'  and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & dtpArrival.Value.ToString("dd") & " )"
 
-                            bChk = Update_Insert_Delete_Data(sHead_sSQL, SqlConn)
+                            bChk = Conn.Update_Insert_Delete_Data(sHead_sSQL, SqlConn)
                         End If
 
 
@@ -317,11 +317,11 @@ Partial Public Class frmCusrep_ex
                 MsgBox("Update Unsuccess")
             End If
 
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             ' Any exception shows its full text and closes the shared connection.
             MsgBox(ex.ToString())
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Sub
 
@@ -339,21 +339,21 @@ Partial Public Class frmCusrep_ex
         Dim sNSQL_lastport As String = ""
         iNum = 0
 
-        sReference = GenerateRefno("CUSREP", "")
-        SqlConn = OpenConnection("")
+        sReference = gen.GenerateRefno("CUSREP", "")
+        SqlConn = Conn.OpenConnection("")
 
         Try
 
             '*** Check Reference ซ้ำ **
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
             Dim sChkRef As String
             Dim iCntRef As Integer
             sChkRef = "Select * From cusrep_edi where reference_no = '" & sReference & "'"
             iCntRef = 0
-            iCntRef = SelectData(sChkRef, "chkRef", SqlConn)
+            iCntRef = Conn.SelectData(sChkRef, "chkRef", SqlConn)
             If iCntRef > 0 Then
                 MessageBox.Show("Reference ถูกใช้งานโดย ผู้ใช้ระบบท่่านอื่นแล้ว กรุณาบันทึกใหม่", "Warning!!!")
-                CloseConnection(SqlConn)
+                Conn.CloseConnection(SqlConn)
                 Exit Sub
             End If
 
@@ -370,7 +370,7 @@ Partial Public Class frmCusrep_ex
             sSQL_head = sSQL_head & "from cusrep_edi Where reference_no = '" & txRefno.Text.Replace("'", "''") & "'"
 
 
-            bSSQL = Update_Insert_Delete_Data(sSQL_head, SqlConn)
+            bSSQL = Conn.Update_Insert_Delete_Data(sSQL_head, SqlConn)
 
             If bSSQL = True Then ' Insert Detail
 
@@ -386,15 +386,15 @@ Partial Public Class frmCusrep_ex
                 sSQL_detail = sSQL_detail & "'" & sLoginUser.Replace("'", "''") & "',getdate(),'N','Y','Y','N','N','N','N' "
                 sSQL_detail = sSQL_detail & "from cusrep_det_edi Where reference_no = '" & txRefno.Text.Replace("'", "''") & "'"
 
-                bSSQL = Update_Insert_Delete_Data(sSQL_detail, SqlConn)
+                bSSQL = Conn.Update_Insert_Delete_Data(sSQL_detail, SqlConn)
 
                 ' The completion message and the counter advance depend only on the header insert.
                 ' The detail insert result in bSSQL is not checked afterwards.
-                CloseConnection(SqlConn)
+                Conn.CloseConnection(SqlConn)
 
                 MsgBox("Copy Reference : " & txRefno.Text & " To Reference : " & sReference & " Completed")
 
-                Updaterefno("CUSREP")
+                gen.Updaterefno("CUSREP")
                 SetDataToUI(sReferenceNo)
             End If
 
@@ -405,12 +405,12 @@ Partial Public Class frmCusrep_ex
             ' If an exception occurs, any header and detail rows already written under the new
             ' reference are deleted, so no partial copy stays behind.
             sCk_IT = "Delete From cusrep_edi where reference_no = '" & sReference & "' "
-            Update_Insert_Delete_Data(sCk_IT, SqlConn)
+            Conn.Update_Insert_Delete_Data(sCk_IT, SqlConn)
 
             sSqlDet = "Delete From cusrep_det_edi where reference_no = '" & sReference & "' "
-            Update_Insert_Delete_Data(sSqlDet, SqlConn)
+            Conn.Update_Insert_Delete_Data(sSqlDet, SqlConn)
 
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
 
             MsgBox("Copy Reference : " & txRefno.Text & " Failed ")
 

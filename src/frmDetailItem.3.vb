@@ -3,7 +3,7 @@ Partial Public Class frmDetailItem
 
     Private Function ValidatePack(ByVal pk As String) As Boolean
         Try
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
             ' An empty code counts as valid, so the field is optional. The connection is opened
             ' before this check and closed on both paths.
             If pk = "" Then
@@ -12,39 +12,39 @@ Partial Public Class frmDetailItem
                 Dim sSQL As String = "Select * From RFPKG Where G_UNITC = '" & Replace(pk, "'", "''") & "'"
                 ' The result is taken as a match count. Any value above 0 means the package code
                 ' exists in RFPKG.
-                Dim cnt As Integer = SelectData(sSQL, "cnt", SqlConn)
+                Dim cnt As Integer = Conn.SelectData(sSQL, "cnt", SqlConn)
                 If cnt > 0 Then
                     ValidatePack = True
                 Else
                     ValidatePack = False
                 End If
             End If
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             ' Any database error reports the code as invalid instead of raising.
             ValidatePack = False
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
     Private Function ValidateUnit(ByVal pk As String) As Boolean
         Try
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
             ' An empty unit code counts as valid, the same rule as ValidatePack.
             If pk = "" Then
                 ValidateUnit = True
             Else
                 Dim sSQL As String = "Select * From unit Where unit_code = '" & Replace(pk, "'", "''") & "'"
-                Dim cnt As Integer = SelectData(sSQL, "cnt", SqlConn)
+                Dim cnt As Integer = Conn.SelectData(sSQL, "cnt", SqlConn)
                 If cnt > 0 Then
                     ValidateUnit = True
                 Else
                     ValidateUnit = False
                 End If
             End If
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             ValidateUnit = False
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
     Private Function DDLshowlist(ByVal cbo As Windows.Forms.ComboBox, ByVal e As System.Windows.Forms.KeyEventArgs)
@@ -68,8 +68,8 @@ Partial Public Class frmDetailItem
 
         ' strWhere is appended as is, so str_sql must not already contain a WHERE clause.
         strSQL2 = str_sql & strWhere
-        SqlConn = OpenConnection("")
-        sSQLrec = SelectDataset(strSQL2, table_name, SqlConn)
+        SqlConn = Conn.OpenConnection("")
+        sSQLrec = Conn.SelectDataset(strSQL2, table_name, SqlConn)
         dt = sSQLrec.Tables(table_name)
         If dt.Rows.Count > 0 Then
             ' Only the first row's "Show" column is returned. No match returns "".
@@ -77,7 +77,7 @@ Partial Public Class frmDetailItem
         Else
 
         End If
-        Call CloseConnection(SqlConn)
+        Call Conn.CloseConnection(SqlConn)
         SetCursorDDL = strData
 
     End Function
@@ -85,19 +85,19 @@ Partial Public Class frmDetailItem
     Private Function Set_Dropdown(ByVal str_sql As String, ByVal table_name As String, ByVal cb_name As Windows.Forms.ComboBox, ByVal display_name As String, ByVal value_name As String)
 
         Try
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
 
             ' Errors are swallowed, and the combo keeps its previous data source.
-            sSQLrec = SelectDataset(str_sql, table_name, SqlConn)     ' call function from module
+            sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)     ' call function from module
             With cb_name
                 .DataSource = sSQLrec.Tables(table_name)    'ตารางใน Ds
                 .DisplayMember = display_name 'set Field Display 
                 .ValueMember = value_name 'set Field ที่จะส่งไป Update 
                 .DropDownWidth = 300
             End With
-            Call CloseConnection(SqlConn)
+            Call Conn.CloseConnection(SqlConn)
         Catch ex As Exception
-            Call CloseConnection(SqlConn)
+            Call Conn.CloseConnection(SqlConn)
         End Try
     End Function
 
@@ -106,9 +106,9 @@ Partial Public Class frmDetailItem
         Try
             Dim row As DataRow
             Dim dt As New DataTable
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
 
-            sSQLrec = SelectDataset(str_sql, table_name, SqlConn)     ' call function from module
+            sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)     ' call function from module
             dt = sSQLrec.Tables(table_name)
             ' Each row overwrites the text, so the last row wins. An empty result leaves the text
             ' unchanged.
@@ -118,9 +118,9 @@ Partial Public Class frmDetailItem
             With cb_name
                 .ValueMember = display_name 'set Field ที่จะส่งไป Update 
             End With
-            Call CloseConnection(SqlConn)
+            Call Conn.CloseConnection(SqlConn)
         Catch ex As Exception
-            Call CloseConnection(SqlConn)
+            Call Conn.CloseConnection(SqlConn)
         End Try
     End Function
     Private Function Set_Dropdown3(ByVal str_sql As String, ByVal table_name As String, ByVal cb_name As Windows.Forms.ComboBox, ByVal display_name As String, ByVal txt_name As Windows.Forms.TextBox, ByVal value_name As String)
@@ -128,18 +128,18 @@ Partial Public Class frmDetailItem
         Try
             Dim row As DataRow
             Dim dt As New DataTable
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
 
-            sSQLrec = SelectDataset(str_sql, table_name, SqlConn)     ' call function from module
+            sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)     ' call function from module
             dt = sSQLrec.Tables(table_name)
             ' As in Set_Dropdown2, the last row sets both controls. No rows leaves both unchanged.
             For Each row In dt.Rows
                 cb_name.Text = row(display_name).ToString
                 txt_name.Text = row(value_name).ToString
             Next
-            Call CloseConnection(SqlConn)
+            Call Conn.CloseConnection(SqlConn)
         Catch ex As Exception
-            Call CloseConnection(SqlConn)
+            Call Conn.CloseConnection(SqlConn)
         End Try
     End Function
 
@@ -152,9 +152,9 @@ Partial Public Class frmDetailItem
             ' showing the previous item.
             emptyDetail()
             'เรียกดูฟอร์มรวมบิล
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
             strSQL1 = "Select * From tship_imp_edi where ReferenceNo = '" & Replace(refNo, "'", "''") & "' and ItemNo = '" & Replace(itemNo, "'", "''") & "' and Seq = " & Val(seq_im)
-            sSQLrec = SelectDataset(strSQL1, "tship_imp_edi", SqlConn)
+            sSQLrec = Conn.SelectDataset(strSQL1, "tship_imp_edi", SqlConn)
             dt = sSQLrec.Tables("tship_imp_edi")
             ' If several rows match, the last one wins.
             For Each dr In dt.Rows
@@ -188,12 +188,12 @@ Partial Public Class frmDetailItem
                 cbConsignment_im.Text = dr("ConsigmentCountry").ToString
 
             Next
-            Call CloseConnection(SqlConn)
+            Call Conn.CloseConnection(SqlConn)
 
             'tship_exp_edi
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
             strSQL2 = "Select * From tship_exp_edi where ReferenceNo = '" & Replace(refNo, "'", "''") & "' and ItemNo = '" & Replace(itemNo, "'", "''") & "' and Seq = " & Val(seq_ex)
-            sSQLrec = SelectDataset(strSQL2, "tship_exp_edi", SqlConn)
+            sSQLrec = Conn.SelectDataset(strSQL2, "tship_exp_edi", SqlConn)
             dt = sSQLrec.Tables("tship_exp_edi")
             For Each dr In dt.Rows
                 txBLNo_ex.Text = dr("bl_no").ToString
@@ -220,9 +220,9 @@ Partial Public Class frmDetailItem
                 cbPurchase_ex.Text = dr("PurchaseCountry").ToString
                 cbDestination_ex.Text = dr("DestinationCountry").ToString
             Next
-            Call CloseConnection(SqlConn)
+            Call Conn.CloseConnection(SqlConn)
         Catch ex As Exception
-            Call CloseConnection(SqlConn)
+            Call Conn.CloseConnection(SqlConn)
         End Try
     End Sub
 #Region "DataGrid"
@@ -237,7 +237,7 @@ Partial Public Class frmDetailItem
         Try
             'เรียกดูฟอร์รวมบิล
 
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
             strBl_im = ""
             strBl_ex = ""
             strModeTran = ""
@@ -249,7 +249,7 @@ Partial Public Class frmDetailItem
 
             ' Rows are ordered by seq, so the list follows the item's Seq order.
             sSQL = sSQL & " From tship_imp_edi where ReferenceNo = '" & Replace(refNo, "'", "''") & "' and ItemNo = '" & Replace(itemNo, "'", "''") & "' order by seq "
-            sSQLrec = SelectDataset(sSQL, "tship_imp_edi", SqlConn)
+            sSQLrec = Conn.SelectDataset(sSQL, "tship_imp_edi", SqlConn)
             dt = sSQLrec.Tables("tship_imp_edi")
 
             lsDetail.Items.Clear()
@@ -276,7 +276,7 @@ Partial Public Class frmDetailItem
                 ' The export row is paired by the import row's Seq, not by bl_no_ex. Val turns a
                 ' non-numeric Seq into 0.
                 sSQL = sSQL & " From tship_exp_edi where ReferenceNo = '" & Replace(refNo, "'", "''") & "' and ItemNo = '" & Replace(itemNo, "'", "''") & "' and Seq = " & Val(strSeq_im)
-                ds = SelectDataset(sSQL, "tship_exp_edi", SqlConn)
+                ds = Conn.SelectDataset(sSQL, "tship_exp_edi", SqlConn)
                 dt = ds.Tables("tship_exp_edi")
                 ' The For Each already holds the import rows' enumerator, so reassigning dt to the
                 ' export table here does not change the outer loop.
@@ -295,12 +295,12 @@ Partial Public Class frmDetailItem
                 wItem = New ListViewItem(AnyData)
                 lsDetail.Items.Add(wItem)
             Next
-            Call CloseConnection(SqlConn)
+            Call Conn.CloseConnection(SqlConn)
             ' The detail fields are cleared after filling, so nothing is shown until a row is
             ' picked.
             emptyDetail()
         Catch ex As Exception
-            Call CloseConnection(SqlConn)
+            Call Conn.CloseConnection(SqlConn)
         End Try
 
     End Sub

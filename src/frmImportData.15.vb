@@ -1,6 +1,5 @@
 Imports System.Data.OleDb
 Imports System.IO
-Imports system.string
 Imports Microsoft.Office.Interop
 Imports System.Runtime.InteropServices
 Imports System.Data.SqlClient

@@ -25,6 +25,7 @@ Partial Public Class frmImportXML
         Dim BSANNO As String
 
         Dim voyage As String
+        Dim ssr As String
         Dim VslCode As String
         Dim Vessel As String
         Dim CNTNO As String

@@ -81,10 +81,10 @@ Partial Public Class frmMMAN
         ' whatever lines were already written.
         Try
             ' Read Config EDI
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
             '-- Read Profile---
             sSql = "select * from Profile "
-            ds = SelectDataset(sSql, "Profile", SqlConn)
+            ds = Conn.SelectDataset(sSql, "Profile", SqlConn)
             dt = ds.Tables("Profile")
 
             ' Every Profile row with a non-empty pathEDIFile overwrites the one before, so the
@@ -95,7 +95,7 @@ Partial Public Class frmMMAN
                 End If
             Next
 
-            Call CloseConnection(SqlConn)
+            Call Conn.CloseConnection(SqlConn)
 
             ' sPathEDI is joined to "HMAN.txt" with no separator in between, so the configured
             ' path has to end with one.
@@ -111,18 +111,18 @@ Partial Public Class frmMMAN
             End If
 
             'Send File Name
-            SqlConn = OpenConnection(StrConn)
-            ds = SelectDataset("Select * from shipagent Where tax_id = '" & Replace(Trim(txShipId.Text), "'", "''") & "'", "ship", SqlConn)
+            SqlConn = Conn.OpenConnection(StrConn)
+            ds = Conn.SelectDataset("Select * from shipagent Where tax_id = '" & Replace(Trim(txShipId.Text), "'", "''") & "'", "ship", SqlConn)
             dt = ds.Tables("ship")
-            Call CloseConnection(SqlConn)
+            Call Conn.CloseConnection(SqlConn)
             ' Rows(0) needs a shipagent row for the tax ID in txShipId; with none, the Catch ends
             ' the export silently. Only the first 13 characters of the code are used.
             st_custom_code = gen.FullSpace(Mid(dt.Rows(0).Item("shipagent_code").ToString, 1, 13), 13) ' Not Mandatory Item
 
-            SqlConn = OpenConnection(StrConn)
-            ds = SelectDataset("Select * from shipagent Where tax_id = '" & Replace(Trim(cbOperator.Text), "'", "''") & "'", "agent", SqlConn)
+            SqlConn = Conn.OpenConnection(StrConn)
+            ds = Conn.SelectDataset("Select * from shipagent Where tax_id = '" & Replace(Trim(cbOperator.Text), "'", "''") & "'", "agent", SqlConn)
             dt = ds.Tables("agent")
-            Call CloseConnection(SqlConn)
+            Call Conn.CloseConnection(SqlConn)
             ' The cbOperator text is also matched against tax_id, so the same one-row rule applies
             ' here.
             st_shiped_id = gen.FullSpace(Mid(dt.Rows(0).Item("shipagent_code").ToString, 1, 13), 13) ' Mandatory Item
@@ -140,9 +140,9 @@ Partial Public Class frmMMAN
             ' The file was just deleted, so the header goes through WriteLog and every later line
             ' through AppendLog.
             If System.IO.File.Exists(sPath) Then
-                AppendLog(sPath, sDet)
+                Wlog.AppendLog(sPath, sDet)
             Else
-                WriteLog(sPath, sDet)
+                Wlog.WriteLog(sPath, sDet)
             End If
 
             'End File Name
@@ -221,12 +221,12 @@ Partial Public Class frmMMAN
                     ' The B/L number is read from the second column and keys every query below.
                     snine_bl = lsMMAN.Items(i).SubItems(1).Text
 
-                    SqlConn = OpenConnection("")
+                    SqlConn = Conn.OpenConnection("")
                     ' Single quotes are doubled because the values sit inside quoted SQL literals.
                     sSelect_temp = "Select * from hman_bl_edi where reference_no = '" & Replace(txRefno.Text, "'", "''") & "' and bl_no = '" & Replace(snine_bl, "'", "''") & "'"
-                    ds = SelectDataset(sSelect_temp, "SelBL", SqlConn)
+                    ds = Conn.SelectDataset(sSelect_temp, "SelBL", SqlConn)
                     dt = ds.Tables("SelBL")
-                    Call CloseConnection(SqlConn)
+                    Call Conn.CloseConnection(SqlConn)
 
                     ' Each matching row writes a full H02 to H10 block, so duplicate rows for one
                     ' reference and B/L give duplicate blocks.
@@ -274,9 +274,9 @@ Partial Public Class frmMMAN
 
                         ' Write Data
                         If System.IO.File.Exists(sPath) Then
-                            AppendLog(sPath, sDet)
+                            Wlog.AppendLog(sPath, sDet)
                         Else
-                            WriteLog(sPath, sDet)
+                            Wlog.WriteLog(sPath, sDet)
                         End If
                         ' End Write
 
@@ -284,7 +284,7 @@ Partial Public Class frmMMAN
                         Dim ds_tem As New DataSet
                         Dim dt_frt As New DataTable
                         sSelect_temp = "Select * from hman_freight_det where reference_no = '" & Replace(txRefno.Text, "'", "''") & "' and bl_no = '" & Replace(snine_bl, "'", "''") & "'"
-                        ds_tem = SelectDataset(sSelect_temp, "SelF", SqlConn)
+                        ds_tem = Conn.SelectDataset(sSelect_temp, "SelF", SqlConn)
                         dt_frt = ds_tem.Tables("SelF")
 
                         If dt_frt.Rows.Count > 0 Then
@@ -391,9 +391,9 @@ Partial Public Class frmMMAN
                         sDet = sDet & s_caf_charge & s_caf_thousand & s_currency_caf & s_thc_charge & s_thc_thousand & s_currency_thc & _
                             s_cy_charge & s_cy_thousand & s_currency_cy & s_cfs_charge & s_cfs_thousand & s_currency_cfs
                         If System.IO.File.Exists(sPath) Then
-                            AppendLog(sPath, sDet)
+                            Wlog.AppendLog(sPath, sDet)
                         Else
-                            WriteLog(sPath, sDet)
+                            Wlog.WriteLog(sPath, sDet)
                         End If
                         ' End Write
 
@@ -415,9 +415,9 @@ Partial Public Class frmMMAN
                         ' record and goes through FullSpace with width 2.
                         If scust_country = "" Then
                             If sshipping_code <> "" Then
-                                SqlConn = OpenConnection("")
+                                SqlConn = Conn.OpenConnection("")
                                 sSQL_Temp = "Select * From customer Where cust_code = '" & sshipping_code & "'"
-                                ds2 = SelectDataset(sSQL_Temp, "shipper", SqlConn)
+                                ds2 = Conn.SelectDataset(sSQL_Temp, "shipper", SqlConn)
                                 dt2 = ds2.Tables("shipper")
                                 For Each dr2 In dt2.Rows
                                     scust_country = gen.FullSpace(Trim(dr2("cust_country").ToString), 2)
@@ -426,15 +426,15 @@ Partial Public Class frmMMAN
                                     Dim sSubProv As String = gen.FullSpace(Mid(Trim(dr2("sub_province").ToString), 1, 35), 35)
                                     scust_cust_address = sAdd1 & sDist & sSubProv & gen.FullSpace(Mid(Trim(dr2("province").ToString), 1, 35), 35)
                                 Next
-                                Call CloseConnection(SqlConn)
+                                Call Conn.CloseConnection(SqlConn)
                             Else
                                 scust_cust_address = gen.FullSpace(Mid(scust_detail, 1, 175), 175)
                             End If
                         Else
                             If sshipping_code <> "" Then
-                                SqlConn = OpenConnection("")
+                                SqlConn = Conn.OpenConnection("")
                                 sSQL_Temp = "Select * From customer Where cust_code = '" & sshipping_code & "'"
-                                ds2 = SelectDataset(sSQL_Temp, "shipper", SqlConn)
+                                ds2 = Conn.SelectDataset(sSQL_Temp, "shipper", SqlConn)
                                 dt2 = ds2.Tables("shipper")
                                 For Each dr2 In dt2.Rows
                                     Dim sAdd1 As String = gen.FullSpace(Mid(Trim(dr2("cust_address").ToString), 1, 70), 70)
@@ -442,7 +442,7 @@ Partial Public Class frmMMAN
                                     Dim sSubProv As String = gen.FullSpace(Mid(Trim(dr2("sub_province").ToString), 1, 35), 35)
                                     scust_cust_address = sAdd1 & sDist & sSubProv & gen.FullSpace(Mid(Trim(dr2("province").ToString), 1, 35), 35)
                                 Next
-                                Call CloseConnection(SqlConn)
+                                Call Conn.CloseConnection(SqlConn)
                             Else
                                 scust_cust_address = gen.FullSpace("", 70) & gen.FullSpace("", 35) & gen.FullSpace("", 35) & gen.FullSpace("", 35)
                             End If
@@ -472,9 +472,9 @@ Partial Public Class frmMMAN
                         End If
 
                         If System.IO.File.Exists(sPath) Then
-                            AppendLog(sPath, sDet)
+                            Wlog.AppendLog(sPath, sDet)
                         Else
-                            WriteLog(sPath, sDet)
+                            Wlog.WriteLog(sPath, sDet)
                         End If
 
                         ' Consignee
@@ -487,9 +487,9 @@ Partial Public Class frmMMAN
 
                         If scnee_country = "" Then
                             If sconsignee_code <> "" Then
-                                SqlConn = OpenConnection("")
+                                SqlConn = Conn.OpenConnection("")
                                 sSQL_Temp = "Select * From customer Where cust_code = '" & sconsignee_code & "'"
-                                ds2 = SelectDataset(sSQL_Temp, "cnee", SqlConn)
+                                ds2 = Conn.SelectDataset(sSQL_Temp, "cnee", SqlConn)
                                 dt2 = ds2.Tables("cnee")
                                 For Each dr2 In dt2.Rows
                                     scnee_country = gen.FullSpace(Trim(dr2("cust_country").ToString), 2)
@@ -498,15 +498,15 @@ Partial Public Class frmMMAN
                                     Dim sSubProv As String = gen.FullSpace(Mid(Trim(dr2("sub_province").ToString), 1, 35), 35)
                                     scnee_address = sAdd1 & sDist & sSubProv & gen.FullSpace(Mid(Trim(dr2("province").ToString), 1, 35), 35)
                                 Next
-                                Call CloseConnection(SqlConn)
+                                Call Conn.CloseConnection(SqlConn)
                             Else
                                 scnee_address = gen.FullSpace(Mid(scnee_detail, 1, 175), 175)
                             End If
                         Else
                             If sconsignee_code <> "" Then
-                                SqlConn = OpenConnection("")
+                                SqlConn = Conn.OpenConnection("")
                                 sSQL_Temp = "Select * From customer Where cust_code = '" & sconsignee_code & "'"
-                                ds2 = SelectDataset(sSQL_Temp, "cnee", SqlConn)
+                                ds2 = Conn.SelectDataset(sSQL_Temp, "cnee", SqlConn)
                                 dt2 = ds2.Tables("cnee")
                                 For Each dr2 In dt2.Rows
                                     Dim sAdd1 As String = gen.FullSpace(Mid(Trim(dr2("cust_address").ToString), 1, 70), 70)
@@ -514,7 +514,7 @@ Partial Public Class frmMMAN
                                     Dim sSubProv As String = gen.FullSpace(Mid(Trim(dr2("sub_province").ToString), 1, 35), 35)
                                     scnee_address = sAdd1 & sDist & sSubProv & gen.FullSpace(Mid(Trim(dr2("province").ToString), 1, 35), 35)
                                 Next
-                                Call CloseConnection(SqlConn)
+                                Call Conn.CloseConnection(SqlConn)
                             Else
                                 scnee_address = gen.FullSpace("", 70) & gen.FullSpace("", 35) & gen.FullSpace("", 35) & gen.FullSpace("", 35)
                             End If
@@ -535,9 +535,9 @@ Partial Public Class frmMMAN
                         End If
 
                         If System.IO.File.Exists(sPath) Then
-                            AppendLog(sPath, sDet)
+                            Wlog.AppendLog(sPath, sDet)
                         Else
-                            WriteLog(sPath, sDet)
+                            Wlog.WriteLog(sPath, sDet)
                         End If
                         ' End Write
 
@@ -551,9 +551,9 @@ Partial Public Class frmMMAN
 
                         If snoti_country = "" Then
                             If snotify_code <> "" Then
-                                SqlConn = OpenConnection("")
+                                SqlConn = Conn.OpenConnection("")
                                 sSQL_Temp = "Select * From customer Where cust_code = '" & snotify_code & "'"
-                                ds2 = SelectDataset(sSQL_Temp, "noti", SqlConn)
+                                ds2 = Conn.SelectDataset(sSQL_Temp, "noti", SqlConn)
                                 dt2 = ds2.Tables("noti")
                                 For Each dr2 In dt2.Rows
                                     snoti_country = gen.FullSpace(Trim(dr2("cust_country").ToString), 2)
@@ -562,15 +562,15 @@ Partial Public Class frmMMAN
                                     Dim sSubProv As String = gen.FullSpace(Mid(Trim(dr2("sub_province").ToString), 1, 35), 35)
                                     snoti_address = sAdd1 & sDist & sSubProv & gen.FullSpace(Mid(Trim(dr2("province").ToString), 1, 35), 35)
                                 Next
-                                Call CloseConnection(SqlConn)
+                                Call Conn.CloseConnection(SqlConn)
                             Else
                                 snoti_address = gen.FullSpace(Mid(snoti_detail, 1, 175), 175)
                             End If
                         Else
                             If snotify_code <> "" Then
-                                SqlConn = OpenConnection("")
+                                SqlConn = Conn.OpenConnection("")
                                 sSQL_Temp = "Select * From customer Where cust_code = '" & snotify_code & "'"
-                                ds2 = SelectDataset(sSQL_Temp, "shipper", SqlConn)
+                                ds2 = Conn.SelectDataset(sSQL_Temp, "shipper", SqlConn)
                                 dt2 = ds2.Tables("shipper")
                                 For Each dr2 In dt2.Rows
                                     Dim sAdd1 As String = gen.FullSpace(Mid(Trim(dr2("cust_address").ToString), 1, 70), 70)
@@ -578,7 +578,7 @@ Partial Public Class frmMMAN
                                     Dim sSubProv As String = gen.FullSpace(Mid(Trim(dr2("sub_province").ToString), 1, 35), 35)
                                     snoti_address = sAdd1 & sDist & sSubProv & gen.FullSpace(Mid(Trim(dr2("province").ToString), 1, 35), 35)
                                 Next
-                                Call CloseConnection(SqlConn)
+                                Call Conn.CloseConnection(SqlConn)
                             Else
                                 snoti_address = gen.FullSpace("", 70) & gen.FullSpace("", 35) & gen.FullSpace("", 35) & gen.FullSpace("", 35)
                             End If
@@ -602,9 +602,9 @@ Partial Public Class frmMMAN
                         End If
 
                         If System.IO.File.Exists(sPath) Then
-                            AppendLog(sPath, sDet)
+                            Wlog.AppendLog(sPath, sDet)
                         Else
-                            WriteLog(sPath, sDet)
+                            Wlog.WriteLog(sPath, sDet)
                         End If
                         ' End Write
 
@@ -615,9 +615,9 @@ Partial Public Class frmMMAN
                         ' characters, then a 3-character unit.
                         sDet = "H07" & s_no_of_pkg & s_pkg_unit
                         If System.IO.File.Exists(sPath) Then
-                            AppendLog(sPath, sDet)
+                            Wlog.AppendLog(sPath, sDet)
                         Else
-                            WriteLog(sPath, sDet)
+                            Wlog.WriteLog(sPath, sDet)
                         End If
 
                         '--Part 4(Description)
@@ -657,26 +657,26 @@ Partial Public Class frmMMAN
                             soodsdesc = gen.FullSpace(Mid(s_goods_desc, 1, 280), 280)
                             sDet = "H08" & soodsdesc
                             If System.IO.File.Exists(sPath) Then
-                                AppendLog(sPath, sDet)
+                                Wlog.AppendLog(sPath, sDet)
                             Else
-                                WriteLog(sPath, sDet)
+                                Wlog.WriteLog(sPath, sDet)
                             End If
                             If Len(s_goods_desc) > 280 Then
                                 soodsdesc = gen.FullSpace(Mid(s_goods_desc, 281, 280), 280)
                                 sDet = "H08" & soodsdesc
                                 If System.IO.File.Exists(sPath) Then
-                                    AppendLog(sPath, sDet)
+                                    Wlog.AppendLog(sPath, sDet)
                                 Else
-                                    WriteLog(sPath, sDet)
+                                    Wlog.WriteLog(sPath, sDet)
                                 End If
                             End If
                             If Len(s_goods_desc) > 560 Then
                                 soodsdesc = gen.FullSpace(Mid(s_goods_desc, 561, 280), 280)
                                 sDet = "H08" & soodsdesc
                                 If System.IO.File.Exists(sPath) Then
-                                    AppendLog(sPath, sDet)
+                                    Wlog.AppendLog(sPath, sDet)
                                 Else
-                                    WriteLog(sPath, sDet)
+                                    Wlog.WriteLog(sPath, sDet)
                                 End If
                             End If
                         End If
@@ -685,7 +685,7 @@ Partial Public Class frmMMAN
                         Dim ds_cont As New DataSet
                         Dim dt_cont As New DataTable
                         sSelect_temp = "Select * from hman_cont_det where reference_no = '" & Replace(txRefno.Text, "'", "''") & "' and bl_no = '" & Replace(snine_bl, "'", "''") & "'"
-                        ds_cont = SelectDataset(sSelect_temp, "Selcont", SqlConn)
+                        ds_cont = Conn.SelectDataset(sSelect_temp, "Selcont", SqlConn)
                         dt_cont = ds_cont.Tables("Selcont")
 
                         s_container_no = gen.FullSpace("", 12) ' Container Dataset
@@ -702,9 +702,9 @@ Partial Public Class frmMMAN
                             s_un_no = gen.FullSpace(drtem("un_no").ToString, 4)
                             sDet = "H09" & s_container_no & s_imo_class & s_un_no
                             If System.IO.File.Exists(sPath) Then
-                                AppendLog(sPath, sDet)
+                                Wlog.AppendLog(sPath, sDet)
                             Else
-                                WriteLog(sPath, sDet)
+                                Wlog.WriteLog(sPath, sDet)
                             End If
                         Next
 
@@ -739,26 +739,26 @@ Partial Public Class frmMMAN
                             sMarkNo = gen.FullSpace(Mid(s_marks_no, 1, 210), 210)
                             sDet = "H10" & sMarkNo
                             If System.IO.File.Exists(sPath) Then
-                                AppendLog(sPath, sDet)
+                                Wlog.AppendLog(sPath, sDet)
                             Else
-                                WriteLog(sPath, sDet)
+                                Wlog.WriteLog(sPath, sDet)
                             End If
                             If Len(Trim(s_marks_no)) > 210 Then
                                 sMarkNo = gen.FullSpace(Mid(s_marks_no, 211, 210), 210)
                                 sDet = "H10" & sMarkNo
                                 If System.IO.File.Exists(sPath) Then
-                                    AppendLog(sPath, sDet)
+                                    Wlog.AppendLog(sPath, sDet)
                                 Else
-                                    WriteLog(sPath, sDet)
+                                    Wlog.WriteLog(sPath, sDet)
                                 End If
                             End If
                             If Len(Trim(s_marks_no)) > 420 Then
                                 sMarkNo = gen.FullSpace(Mid(s_marks_no, 421, 210), 210)
                                 sDet = "H10" & sMarkNo
                                 If System.IO.File.Exists(sPath) Then
-                                    AppendLog(sPath, sDet)
+                                    Wlog.AppendLog(sPath, sDet)
                                 Else
-                                    WriteLog(sPath, sDet)
+                                    Wlog.WriteLog(sPath, sDet)
                                 End If
                             End If
                         End If

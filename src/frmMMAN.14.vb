@@ -22,6 +22,7 @@ Partial Public Class frmMMAN
         Dim sProcessInd As String = ""
         Dim SpecialChar As String = ""
         Dim Field As String = ""
+        Dim sQuery As String
         Try
 
             SqlConn = Conn.OpenConnection("")

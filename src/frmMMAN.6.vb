@@ -368,8 +368,4 @@ Partial Public Class frmMMAN
 
     End Sub
 
-    Private Function SqlStr(ByVal value As String) As String
-        Return Replace(value, "'", "''")
-    End Function
-
 End Class

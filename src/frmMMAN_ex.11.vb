@@ -26,9 +26,9 @@ Partial Public Class frmMMAN_ex
         HData = ""
         HVSL = "" : HOPERATOR = "" : HCALLSIGN = "" : HSPARE = "" : HETA = "" : HCARGOTYPE = "" : HSTUFF = ""
         Try
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
             Dim SelProfile As String = "select * from Profile "
-            ds = SelectDataset(SelProfile, "Profile", SqlConn)
+            ds = Conn.SelectDataset(SelProfile, "Profile", SqlConn)
             dt = ds.Tables("Profile")
             ' When several Profile rows have a pathEDIFile, the last non-empty one wins. The file
             ' name is appended straight onto it, so the path must end with a separator: "C:\EDI\"
@@ -36,7 +36,7 @@ Partial Public Class frmMMAN_ex
             For Each dr In dt.Rows
                 If dr("pathEDIFile").ToString <> "" Then sPathEDI = dr("pathEDIFile").ToString
             Next
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
 
             If Directory.Exists(sPathEDI) = False Then
                 MkDir(sPathEDI)
@@ -54,18 +54,18 @@ Partial Public Class frmMMAN_ex
 
             '------------- Head ------------------
             '=== Get Ship Operator ===
-            SqlConn = OpenConnection(StrConn)
+            SqlConn = Conn.OpenConnection(StrConn)
             ' The tax id is trimmed and its quotes are doubled because it is placed inside the SQL
             ' text. When no shipagent row matches, Rows(0) throws. The empty Catch then stops the
             ' export silently, after HMAN.txt has already been deleted.
-            ds = SelectDataset("Select * from shipagent Where tax_id = '" & Replace(Trim(txShipId.Text), "'", "''") & "'", "ship", SqlConn)
+            ds = Conn.SelectDataset("Select * from shipagent Where tax_id = '" & Replace(Trim(txShipId.Text), "'", "''") & "'", "ship", SqlConn)
             dt = ds.Tables("ship")
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
             HSTUFF = gen.FullSpace(Mid(dt.Rows(0)("shipagent_code").ToString, 1, 13), 13)
-            SqlConn = OpenConnection(StrConn)
-            ds = SelectDataset("Select * from shipagent Where tax_id = '" & Replace(Trim(cbOperator.Text), "'", "''") & "'", "agent", SqlConn)
+            SqlConn = Conn.OpenConnection(StrConn)
+            ds = Conn.SelectDataset("Select * from shipagent Where tax_id = '" & Replace(Trim(cbOperator.Text), "'", "''") & "'", "agent", SqlConn)
             dt = ds.Tables("agent")
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
             HOPERATOR = gen.FullSpace(Mid(dt.Rows(0)("shipagent_code").ToString, 1, 13), 13)
 
             HVSL = gen.FullSpace(Mid(txVoy.Text, 1, 10), 10)
@@ -85,9 +85,9 @@ Partial Public Class frmMMAN_ex
             HData = "HOU" & HSTUFF & HVSL & HOPERATOR & HCALLSIGN & HSPARE & HETA & HCARGOTYPE
 
             If File.Exists(mFile) = True Then
-                AppendLog(mFile, HData)
+                Wlog.AppendLog(mFile, HData)
             Else
-                WriteLog(mFile, HData)
+                Wlog.WriteLog(mFile, HData)
             End If
 
             Dim cnt As Integer = 0
@@ -146,11 +146,11 @@ Partial Public Class frmMMAN_ex
                     '------------ Where BL No
                     WHERE_BL = lsMMAN.Items(i).SubItems(1).Text
 
-                    SqlConn = OpenConnection("")
+                    SqlConn = Conn.OpenConnection("")
                     Qrys = "Select * from hman_bl_edi where reference_no = '" & Replace(txRefno.Text, "'", "''") & "' and bl_no = '" & Replace(WHERE_BL, "'", "''") & "'"
-                    ds = SelectDataset(Qrys, "SelBL", SqlConn)
+                    ds = Conn.SelectDataset(Qrys, "SelBL", SqlConn)
                     dt = ds.Tables("SelBL")
-                    CloseConnection(SqlConn)
+                    Conn.CloseConnection(SqlConn)
                     ' Every matching BL row writes a full H02 to H10 block. Zero rows write
                     ' nothing for this bill.
                     For Each dr In dt.Rows
@@ -189,9 +189,9 @@ Partial Public Class frmMMAN_ex
                         HData = "H02" & B02 & LN_GWT & LC_GWT & s_wt_unit & LN_MEAS & LC_MEAS & s_meas_unit & break & s_cargo_type & s_cargo_move
 
                         If File.Exists(mFile) = True Then
-                            AppendLog(mFile, HData)
+                            Wlog.AppendLog(mFile, HData)
                         Else
-                            WriteLog(mFile, HData)
+                            Wlog.WriteLog(mFile, HData)
                         End If
                         ' ---------- BL Detail ---------------------
                         Dim ds2 As DataSet
@@ -200,7 +200,7 @@ Partial Public Class frmMMAN_ex
                         ds2 = New DataSet
                         dt2 = New DataTable
                         Qrys = "Select * from hman_freight_det where reference_no = '" & Replace(txRefno.Text, "'", "''") & "' and bl_no = '" & Replace(WHERE_BL, "'", "''") & "'"
-                        ds2 = SelectDataset(Qrys, "SelF", SqlConn)
+                        ds2 = Conn.SelectDataset(Qrys, "SelF", SqlConn)
                         dt2 = ds2.Tables("SelF")
 
                         'ร ายการค่าใช้จ่ายทั้งหมด
@@ -310,9 +310,9 @@ Partial Public Class frmMMAN_ex
                         HData = "H03" & LN_TOTAL_FREIGHT & LC_TOTAL_FREIGHT & cur_sum_freight & LN_BASICFREIGHT & LC_BASICFREIGHT & cur_basic_freight & LN_BAF & LC_BAF & cur_baf
                         HData &= LN_CAF & LC_CAF & cur_caf & LN_THC & LC_THC & cur_thc & LN_CY & LC_CY & cur_cy & LN_CFS & LC_CFS & cur_cfs
                         If File.Exists(mFile) = True Then
-                            AppendLog(mFile, HData)
+                            Wlog.AppendLog(mFile, HData)
                         Else
-                            WriteLog(mFile, HData)
+                            Wlog.WriteLog(mFile, HData)
                         End If
 
                         ' ---------- End of BL Detail -------------
@@ -339,15 +339,15 @@ Partial Public Class frmMMAN_ex
                         If shipper_country = "" Then
 
                             If shipper_code <> "" Then
-                                SqlConn = OpenConnection("")
+                                SqlConn = Conn.OpenConnection("")
                                 strCust = "Select * From customer Where cust_code = '" & shipper_code & "'"
-                                ds3 = SelectDataset(strCust, "shipper", SqlConn)
+                                ds3 = Conn.SelectDataset(strCust, "shipper", SqlConn)
                                 dt3 = ds3.Tables("shipper")
                                 For Each drc2 As Object In dt3.Rows
                                     shipper_country = gen.FullSpace(Trim(drc2("cust_country").ToString), 2)
                                     shipper_alldesc = gen.FullSpace(Mid(Trim(drc2("cust_address").ToString), 1, 70), 70) & gen.FullSpace(Mid(Trim(drc2("district").ToString), 1, 35), 35) & gen.FullSpace(Mid(Trim(drc2("sub_province").ToString), 1, 35), 35) & gen.FullSpace(Mid(Trim(drc2("province").ToString), 1, 35), 35)
                                 Next
-                                CloseConnection(SqlConn)
+                                Conn.CloseConnection(SqlConn)
                             Else
                                 shipper_alldesc = gen.FullSpace(Mid(shipper_address, 1, 175), 175)
                             End If
@@ -358,14 +358,14 @@ Partial Public Class frmMMAN_ex
                             ' in the address. The H04 record is built from shipper_all_desc in
                             ' either case.
                             If shipper_code <> "" Then
-                                SqlConn = OpenConnection("")
+                                SqlConn = Conn.OpenConnection("")
                                 strCust = "Select * From customer Where cust_code = '" & shipper_code & "'"
-                                ds3 = SelectDataset(strCust, "shipper", SqlConn)
+                                ds3 = Conn.SelectDataset(strCust, "shipper", SqlConn)
                                 dt3 = ds3.Tables("shipper")
                                 For Each drc2 As Object In dt3.Rows
                                     shipper_alldesc = gen.FullSpace(Mid(Trim(drc2("cust_address").ToString), 1, 70), 70) & gen.FullSpace(Mid(Trim(drc2("district").ToString), 1, 35), 35) & gen.FullSpace(Mid(Trim(drc2("sub_province").ToString), 1, 35), 35) & gen.FullSpace(Mid(Trim(drc2("province").ToString), 1, 35), 35)
                                 Next
-                                CloseConnection(SqlConn)
+                                Conn.CloseConnection(SqlConn)
                             Else
                                 shipper_alldesc = gen.FullSpace("", 70) & gen.FullSpace("", 35) & gen.FullSpace("", 35) & gen.FullSpace("", 35)
                             End If
@@ -379,9 +379,9 @@ Partial Public Class frmMMAN_ex
                         HData = "H04" & shipper_country & Mid(strSort, 1, Len(Trim(strSort)) - 2)
 
                         If File.Exists(mFile) = True Then
-                            AppendLog(mFile, HData)
+                            Wlog.AppendLog(mFile, HData)
                         Else
-                            WriteLog(mFile, HData)
+                            Wlog.WriteLog(mFile, HData)
                         End If
                         '--- End of Shipper
 
@@ -399,9 +399,9 @@ Partial Public Class frmMMAN_ex
                         If consignee_country = "" Then
 
                             If consignee_code <> "" Then
-                                SqlConn = OpenConnection("")
+                                SqlConn = Conn.OpenConnection("")
                                 strCust = "Select * From customer Where cust_code = '" & consignee_code & "'"
-                                ds3 = SelectDataset(strCust, "cnee", SqlConn)
+                                ds3 = Conn.SelectDataset(strCust, "cnee", SqlConn)
                                 dt3 = ds3.Tables("cnee")
                                 For Each drc2 As Object In dt3.Rows
 
@@ -409,23 +409,23 @@ Partial Public Class frmMMAN_ex
                                     consignee_alldesc = gen.FullSpace(Mid(Trim(drc2("cust_address").ToString), 1, 70), 70) & gen.FullSpace(Mid(Trim(drc2("district").ToString), 1, 35), 35) & gen.FullSpace(Mid(Trim(drc2("sub_province").ToString), 1, 35), 35) & gen.FullSpace(Mid(Trim(drc2("province").ToString), 1, 35), 35)
 
                                 Next
-                                CloseConnection(SqlConn)
+                                Conn.CloseConnection(SqlConn)
                             Else
                                 consignee_alldesc = gen.FullSpace(Mid(consignee_address, 1, 175), 175)
                             End If
 
                         Else
                             If consignee_code <> "" Then
-                                SqlConn = OpenConnection("")
+                                SqlConn = Conn.OpenConnection("")
                                 strCust = "Select * From customer Where cust_code = '" & consignee_code & "'"
-                                ds3 = SelectDataset(strCust, "cnee", SqlConn)
+                                ds3 = Conn.SelectDataset(strCust, "cnee", SqlConn)
                                 dt3 = ds3.Tables("cnee")
                                 For Each drc2 As Object In dt3.Rows
 
                                     consignee_alldesc = gen.FullSpace(Mid(Trim(drc2("cust_address").ToString), 1, 70), 70) & gen.FullSpace(Mid(Trim(drc2("district").ToString), 1, 35), 35) & gen.FullSpace(Mid(Trim(drc2("sub_province").ToString), 1, 35), 35) & gen.FullSpace(Mid(Trim(drc2("province").ToString), 1, 35), 35)
 
                                 Next
-                                CloseConnection(SqlConn)
+                                Conn.CloseConnection(SqlConn)
                             Else
                                 consignee_alldesc = gen.FullSpace("", 70) & gen.FullSpace("", 35) & gen.FullSpace("", 35) & gen.FullSpace("", 35)
                             End If
@@ -438,9 +438,9 @@ Partial Public Class frmMMAN_ex
                         HData = "H05" & consignee_country & Mid([cstr], 1, Len(Trim([cstr])) - 2)
 
                         If File.Exists(mFile) = True Then
-                            AppendLog(mFile, HData)
+                            Wlog.AppendLog(mFile, HData)
                         Else
-                            WriteLog(mFile, HData)
+                            Wlog.WriteLog(mFile, HData)
                         End If
 
                         '--- End of Consignee
@@ -457,9 +457,9 @@ Partial Public Class frmMMAN_ex
                         ' above.
                         If Notification_country = "" Then
                             If Notification_code <> "" Then
-                                SqlConn = OpenConnection("")
+                                SqlConn = Conn.OpenConnection("")
                                 strCust = "Select * From customer Where cust_code = '" & Notification_code & "'"
-                                ds3 = SelectDataset(strCust, "noti", SqlConn)
+                                ds3 = Conn.SelectDataset(strCust, "noti", SqlConn)
                                 dt3 = ds3.Tables("noti")
                                 For Each drc2 As Object In dt3.Rows
 
@@ -467,21 +467,21 @@ Partial Public Class frmMMAN_ex
                                     Notification_alldesc = gen.FullSpace(Mid(Trim(drc2("cust_address").ToString), 1, 70), 70) & gen.FullSpace(Mid(Trim(drc2("district").ToString), 1, 35), 35) & gen.FullSpace(Mid(Trim(drc2("sub_province").ToString), 1, 35), 35) & gen.FullSpace(Mid(Trim(drc2("province").ToString), 1, 35), 35)
 
                                 Next
-                                CloseConnection(SqlConn)
+                                Conn.CloseConnection(SqlConn)
                             Else
                                 Notification_alldesc = gen.FullSpace(Mid(Notification_address, 1, 175), 175)
                             End If
                         Else
                             If Notification_code <> "" Then
-                                SqlConn = OpenConnection("")
+                                SqlConn = Conn.OpenConnection("")
                                 strCust = "Select * From customer Where cust_code = '" & Notification_code & "'"
-                                ds3 = SelectDataset(strCust, "shipper", SqlConn)
+                                ds3 = Conn.SelectDataset(strCust, "shipper", SqlConn)
                                 dt3 = ds3.Tables("shipper")
                                 For Each drc2 As Object In dt3.Rows
                                     Notification_alldesc = gen.FullSpace(Mid(Trim(drc2("cust_address").ToString), 1, 70), 70) & gen.FullSpace(Mid(Trim(drc2("district").ToString), 1, 35), 35) & gen.FullSpace(Mid(Trim(drc2("sub_province").ToString), 1, 35), 35) & gen.FullSpace(Mid(Trim(drc2("province").ToString), 1, 35), 35)
 
                                 Next
-                                CloseConnection(SqlConn)
+                                Conn.CloseConnection(SqlConn)
                             Else
                                 Notification_alldesc = gen.FullSpace("", 70) & gen.FullSpace("", 35) & gen.FullSpace("", 35) & gen.FullSpace("", 35)
                             End If
@@ -494,9 +494,9 @@ Partial Public Class frmMMAN_ex
                         HData = "H06" & Notification_country & Mid(notii, 1, Len(notii) - 2)
 
                         If File.Exists(mFile) = True Then
-                            AppendLog(mFile, HData)
+                            Wlog.AppendLog(mFile, HData)
                         Else
-                            WriteLog(mFile, HData)
+                            Wlog.WriteLog(mFile, HData)
                         End If
 
                         '------------- End of Notify
@@ -507,9 +507,9 @@ Partial Public Class frmMMAN_ex
                         HData = "H07" & Pkgs_ & Pkgs_Unit
 
                         If File.Exists(mFile) = True Then
-                            AppendLog(mFile, HData)
+                            Wlog.AppendLog(mFile, HData)
                         Else
-                            WriteLog(mFile, HData)
+                            Wlog.WriteLog(mFile, HData)
                         End If
 
                         ' This check runs after H02 to H07 of this bill, and all earlier bills,
@@ -535,9 +535,9 @@ Partial Public Class frmMMAN_ex
                         'Cargo Desc
                         HData = "H08" & descCargo
                         If File.Exists(mFile) = True Then
-                            AppendLog(mFile, HData)
+                            Wlog.AppendLog(mFile, HData)
                         Else
-                            WriteLog(mFile, HData)
+                            Wlog.WriteLog(mFile, HData)
                         End If
                         ' The description is cut into up to three H08 records of 280 characters
                         ' each, so at most 840 characters are exported. For example, 600
@@ -547,18 +547,18 @@ Partial Public Class frmMMAN_ex
                             descCargo = gen.FullSpace(Mid(goods_desc, 281, 280), 280)
                             HData = "H08" & descCargo
                             If File.Exists(mFile) = True Then
-                                AppendLog(mFile, HData)
+                                Wlog.AppendLog(mFile, HData)
                             Else
-                                WriteLog(mFile, HData)
+                                Wlog.WriteLog(mFile, HData)
                             End If
                         End If
                         If Len(goods_desc) > 560 Then
                             descCargo = gen.FullSpace(Mid(goods_desc, 561, 280), 280)
                             HData = "H08" & descCargo
                             If File.Exists(mFile) = True Then
-                                AppendLog(mFile, HData)
+                                Wlog.AppendLog(mFile, HData)
                             Else
-                                WriteLog(mFile, HData)
+                                Wlog.WriteLog(mFile, HData)
                             End If
                         End If
                         '------- End of head 08
@@ -574,7 +574,7 @@ Partial Public Class frmMMAN_ex
                         Dim nRow As Integer
 
                         Qrys = "Select * from hman_cont_det where reference_no = '" & Replace(txRefno.Text, "'", "''") & "' and bl_no = '" & Replace(WHERE_BL, "'", "''") & "'"
-                        ds6 = SelectDataset(Qrys, "Selcont", SqlConn)
+                        ds6 = Conn.SelectDataset(Qrys, "Selcont", SqlConn)
                         dt6 = ds6.Tables("Selcont")
                         ' When a bill has no container rows, no H09 record is written; these
                         ' defaults never reach the file.
@@ -592,9 +592,9 @@ Partial Public Class frmMMAN_ex
                             UN_no = gen.FullSpace(drc2("un_no").ToString, 4)
                             HData = "H09" & Container_No & IMO_class & UN_no
                             If File.Exists(mFile) = True Then
-                                AppendLog(mFile, HData)
+                                Wlog.AppendLog(mFile, HData)
                             Else
-                                WriteLog(mFile, HData)
+                                Wlog.WriteLog(mFile, HData)
                             End If
                         Next
 
@@ -617,9 +617,9 @@ Partial Public Class frmMMAN_ex
 
                         HData = "H10" & Mark_Detail
                         If File.Exists(mFile) = True Then
-                            AppendLog(mFile, HData)
+                            Wlog.AppendLog(mFile, HData)
                         Else
-                            WriteLog(mFile, HData)
+                            Wlog.WriteLog(mFile, HData)
                         End If
 
 
@@ -633,9 +633,9 @@ Partial Public Class frmMMAN_ex
 
                             HData = "H10" & Mark_Detail
                             If File.Exists(mFile) = True Then
-                                AppendLog(mFile, HData)
+                                Wlog.AppendLog(mFile, HData)
                             Else
-                                WriteLog(mFile, HData)
+                                Wlog.WriteLog(mFile, HData)
                             End If
                         End If
 
@@ -646,9 +646,9 @@ Partial Public Class frmMMAN_ex
 
                             HData = "H10" & Mark_Detail
                             If File.Exists(mFile) = True Then
-                                AppendLog(mFile, HData)
+                                Wlog.AppendLog(mFile, HData)
                             Else
-                                WriteLog(mFile, HData)
+                                Wlog.WriteLog(mFile, HData)
                             End If
                         End If
                         '------------- End of head 10

@@ -10,7 +10,6 @@ Partial Public Class frmMMAN_ex
     ''' </summary>
     Private Sub btHSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btHSave.Click
         Dim nRtn As Boolean
-        Dim sbl As String
         Dim sSql As String = ""
         Dim nCount As Integer
         Dim nSeq As Integer
@@ -38,14 +37,14 @@ Partial Public Class frmMMAN_ex
                 nCount = 0
 
                 ' The new row gets one more than the value getSeqNo returns for hman_edi.
-                nSeq = getSeqNo("hman_edi")
+                nSeq = gen.getSeqNo("hman_edi")
 
                 'Get Seq
                 nSeq = nSeq + 1
 
-                sRefNo = GenerateRefno("MMAN", "")
+                sRefNo = gen.GenerateRefno("MMAN", "")
 
-                SqlConn = OpenConnection("")
+                SqlConn = Conn.OpenConnection("")
 
                 Try
                     Dim strSQLCheckRef As String
@@ -54,11 +53,11 @@ Partial Public Class frmMMAN_ex
                     ' warning and nothing is written, so the user must save again.
                     strSQLCheckRef = "Select * From hman_edi where reference_no = '" & Replace(sRefNo, "'", "''") & "'"
                     iRecordCount = 0
-                    iRecordCount = SelectData(strSQLCheckRef, "chkRef", SqlConn)
+                    iRecordCount = Conn.SelectData(strSQLCheckRef, "chkRef", SqlConn)
 
                     If iRecordCount > 0 Then
                         MessageBox.Show("Reference ถูกใช้งานโดย ผู้ใช้ระบบท่่านอื่นแล้ว กรุณาบันทึกใหม่", "Warning!!!")
-                        CloseConnection(SqlConn)
+                        Conn.CloseConnection(SqlConn)
                         Exit Sub
                     End If
 
@@ -92,25 +91,25 @@ Partial Public Class frmMMAN_ex
                     sSql = sSql & Replace(txUserId.Text, "'", "''") & "','" & Replace(Trim(sLoginUser), "'", "''") & "','" & String.Format("{0:yyyy-MM-dd HH:mm:ss}", Now()) & "','Y','" & Replace(txRCVNo.Text, "'", "''") & "','" & Replace(txOptBranch.Text, "'", "''") & "','" & Replace(txShipBranch.Text, "'", "''") & "','" & Replace(txBerthNo.Text, "'", "''") & "')"
 
 
-                    nRtn = Update_Insert_Delete_Data(sSql, SqlConn)
+                    nRtn = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
 
                     If nRtn = True Then
                         txRefno.Text = sRefNo
                         ' The reference counter is advanced only after the insert succeeds.
-                        Updaterefno("MMAN")
+                        gen.Updaterefno("MMAN")
 
                         Dim IStrSQL As String = ""
 
-                        SqlConn = OpenConnection("")
+                        SqlConn = Conn.OpenConnection("")
 
                         ' Matches the vessel row on the same voyage, callsign, arrival date text
                         ' and processing indicator just inserted, so the date must be formatted
                         ' exactly as in the insert.
                         IStrSQL = "Update vessel_edi Set hman_tran = 'Y' where voyage = '" + Replace(txVoy.Text, "'", "''") + "' and callsign = '" + Replace(txCallsign.Text, "'", "''") + "' and arrival_date = '" + String.Format("{0:yyyy-MM-dd HH:mm:ss}", dtpArrival.Value) + "' and processing_indicator = '" & Replace(sBL, "'", "''") & "'"
-                        SqlConn = OpenConnection("")
-                        nRtn = Update_Insert_Delete_Data(IStrSQL, SqlConn)
+                        SqlConn = Conn.OpenConnection("")
+                        nRtn = Conn.Update_Insert_Delete_Data(IStrSQL, SqlConn)
 
-                        CloseConnection(SqlConn)
+                        Conn.CloseConnection(SqlConn)
 
                     End If
 
@@ -123,25 +122,25 @@ Partial Public Class frmMMAN_ex
                         MsgBox("Save Header Unsuccess")
                     End If
 
-                    CloseConnection(SqlConn)
+                    Conn.CloseConnection(SqlConn)
 
                 Catch ex As Exception
 
                     MsgBox("Save Header Unsuccess")
-                    CloseConnection(SqlConn)
+                    Conn.CloseConnection(SqlConn)
 
                 End Try
 
             Else
 
-                SqlConn = OpenConnection("")
+                SqlConn = Conn.OpenConnection("")
 
                 ' Only these four columns change on later saves; voyage, callsign, agent and the
                 ' other insert-only values keep what the first save wrote.
                 sSql = "Update hman_edi Set received_ctrn_no = '" + Replace(txRCVNo.Text, "'", "''") + "',container_opt_tax_id = '" + Replace(cbOperator.Text, "'", "''") + "',container_opt_branch = '" + Replace(txOptBranch.Text, "'", "''") + "',arrival_date = '" + String.Format("{0:yyyy-MM-dd HH:mm:ss}", dtpArrival.Value) + "'"
                 sSql = sSql & " Where reference_no = '" + Replace(txRefno.Text, "'", "''") + "'"
 
-                nRtn = Update_Insert_Delete_Data(sSql, SqlConn)
+                nRtn = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
 
 
                 ' Every BL row under this reference takes the header's new arrival date, so header
@@ -150,7 +149,7 @@ Partial Public Class frmMMAN_ex
                 sbl = sbl & " Where reference_no = '" + Replace(txRefno.Text, "'", "''") + "'"
                 ' nRtn is replaced by this statement's result, so the message reports the
                 ' hman_bl_edi update only.
-                nRtn = Update_Insert_Delete_Data(sbl, SqlConn)
+                nRtn = Conn.Update_Insert_Delete_Data(sbl, SqlConn)
 
                 If nRtn = True Then
                     MsgBox("Save Header Success")
@@ -158,14 +157,14 @@ Partial Public Class frmMMAN_ex
                     MsgBox("Save Header Unsuccess")
                 End If
 
-                CloseConnection(SqlConn)
+                Conn.CloseConnection(SqlConn)
 
             End If
         Catch ex As Exception
 
             ' Failures outside the inner Try, including the whole update branch, close the
             ' connection without any message.
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
 
         End Try
 
@@ -376,7 +375,7 @@ Partial Public Class frmMMAN_ex
 
         If lsMMAN.SelectedItems.Count > 0 Then
 
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
 
             ' Column 1 of the selected row holds the BL number used by every query below.
             sbl = lsMMAN.SelectedItems(0).SubItems(1).Text
@@ -402,7 +401,7 @@ Partial Public Class frmMMAN_ex
                 ds2 = Conn.SelectDataset(strSQLResponse, "response_msg", SqlConn)
                 dt2 = ds2.Tables("response_msg")
 
-                CloseConnection(SqlConn)
+                Conn.CloseConnection(SqlConn)
 
                 txResponse.Text = ""
                 For Each dr2 In dt2.Rows
@@ -640,7 +639,7 @@ Partial Public Class frmMMAN_ex
                 txFSeq.Text = dr("seq_no").ToString
             Next
 
-            Call CloseConnection(SqlConn)
+            Call Conn.CloseConnection(SqlConn)
             ' Freight is enabled only once a BL and its charges are loaded.
             btFreight.Enabled = True
 

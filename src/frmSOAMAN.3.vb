@@ -5,11 +5,12 @@ Partial Public Class frmSOAMAN
 #Region "Reference SOAMAN"
     Private Sub Set_DataGrid(ByVal refNo As String)
         Try
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
             Dim seq_no, opt_name, op_code, op_branch, label_sta, label_sta_bkk, label_sta_lcb, label_sta_md, label_sta_b2b As String
             Dim ck_resend As Boolean
             Dim no_hbl, no_cont, gwt, wt_unit, tpkg, pkg_unit As String
             Dim agent_code As String
+            Dim str_Sql As String
             opt_name = ""
             gwt = ""
             wt_unit = ""
@@ -29,7 +30,7 @@ Partial Public Class frmSOAMAN
 
             ' Doubling single quotes keeps the reference number inside the SQL string literal.
             str_Sql = "Select * From mman_bl_edi where reference_no = '" & Replace(refNo, "'", "''") & "'"
-            sSQLrec = SelectDataset(str_Sql, "mman_bl_edi", SqlConn)
+            sSQLrec = Conn.SelectDataset(str_Sql, "mman_bl_edi", SqlConn)
             dt = sSQLrec.Tables("mman_bl_edi")
             lsSAOMAN.Items.Clear()
             ck_resend = False
@@ -48,22 +49,22 @@ Partial Public Class frmSOAMAN
                 Dim dtGetName As New DataTable()
                 Dim str_SqlGetName As String
                 str_SqlGetName = " Select * from shipagent where tax_id = '" & Replace(op_code, "'", "''") & "'"
-                SqlConn = OpenConnection("")
-                dsGetName = SelectDataset(str_SqlGetName, "shipagent", SqlConn)
+                SqlConn = Conn.OpenConnection("")
+                dsGetName = Conn.SelectDataset(str_SqlGetName, "shipagent", SqlConn)
                 dtGetName = dsGetName.Tables("shipagent")
                 ' When no ship agent has the operator's tax id, the lookup falls back to the
                 ' record's agent code.
                 If dtGetName.Rows.Count <= 0 Then
                     str_SqlGetName = " Select * from shipagent where shipagent_code = '" & Replace(agent_code, "'", "''") & "'"
-                    SqlConn = OpenConnection("")
-                    dsGetName = SelectDataset(str_SqlGetName, "shipagent", SqlConn)
+                    SqlConn = Conn.OpenConnection("")
+                    dsGetName = Conn.SelectDataset(str_SqlGetName, "shipagent", SqlConn)
                     dtGetName = dsGetName.Tables("shipagent")
                 End If
                 ' If several ship agents match, the last row's name is used.
                 For Each dr1 In dtGetName.Rows
                     opt_name = dr1("shipagent_name").ToString()
                 Next
-                CloseConnection(SqlConn)
+                Conn.CloseConnection(SqlConn)
                 label_sta = dr("label_status").ToString()
                 ' Any office status other than N, including a blank or unrecognised code, marks
                 ' the record as already processed; unrecognised codes are listed as stored and do
@@ -179,9 +180,9 @@ Partial Public Class frmSOAMAN
                 txRCVNo.ReadOnly = False
                 btRCV.Enabled = True
             End If
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Sub
 #End Region
@@ -235,15 +236,15 @@ Partial Public Class frmSOAMAN
         Dim result As String = ""
 
         Dim sqlStr1 As String = str_sql & strWhere
-        SqlConn = OpenConnection("")
-        sSQLrec = SelectDataset(sqlStr1, table_name, SqlConn)
+        SqlConn = Conn.OpenConnection("")
+        sSQLrec = Conn.SelectDataset(sqlStr1, table_name, SqlConn)
         dt = sSQLrec.Tables(table_name)
 
         If dt.Rows.Count > 0 Then
             result = dt.Rows(0).Item("Show").ToString
         Else
         End If
-        CloseConnection(SqlConn)
+        Conn.CloseConnection(SqlConn)
         Return result
     End Function
 #End Region
@@ -254,17 +255,17 @@ Partial Public Class frmSOAMAN
     ''' </summary>
     Private Function Set_Dropdown(ByVal str_sql As String, ByVal table_name As String, ByVal cb_name As ComboBox, ByVal display_name As String, ByVal value_name As String)
         Try
-            SqlConn = OpenConnection("")
-            sSQLrec = SelectDataset(str_sql, table_name, SqlConn)
+            SqlConn = Conn.OpenConnection("")
+            sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
             With cb_name
                 .DataSource = sSQLrec.Tables(table_name)
                 .DisplayMember = display_name
                 .ValueMember = value_name
                 .DropDownWidth = 350
             End With
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
     ''' <summary>
@@ -274,15 +275,15 @@ Partial Public Class frmSOAMAN
     Private Function Set_Dropdown2(ByVal str_sql As String, ByVal table_name As String, ByVal cb_name As ComboBox, ByVal display_name As String)
         Try
             Dim dt_ As New DataTable
-            SqlConn = OpenConnection("")
-            sSQLrec = SelectDataset(str_sql, table_name, SqlConn)
+            SqlConn = Conn.OpenConnection("")
+            sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
             dt_ = sSQLrec.Tables(table_name)
             For Each dr As DataRow In dt_.Rows
                 cb_name.Text = dr(display_name).ToString
             Next
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
     ''' <summary>
@@ -292,16 +293,16 @@ Partial Public Class frmSOAMAN
     Private Function Set_Dropdown3(ByVal str_sql As String, ByVal table_name As String, ByVal cb_name As ComboBox, ByVal display_name As String, ByVal txt_name As TextBox, ByVal value_name As String)
         Try
             Dim dt_ As New DataTable
-            SqlConn = OpenConnection("")
-            sSQLrec = SelectDataset(str_sql, table_name, SqlConn)
+            SqlConn = Conn.OpenConnection("")
+            sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
             dt_ = sSQLrec.Tables(table_name)
             For Each dr As DataRow In dt_.Rows
                 cb_name.Text = dr(display_name).ToString
                 txt_name.Text = dr(value_name).ToString
             Next
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
 #End Region
@@ -316,10 +317,10 @@ Partial Public Class frmSOAMAN
             Dim str_Sql As String
             ' sSeq is inserted without quotes, so it must hold a numeric seq_no.
             str_Sql = " Select * from vessel_edi Where seq_no = " & sSeq
-            SqlConn = OpenConnection("")
-            ds = SelectDataset(str_Sql, "vessel_edi", SqlConn)
+            SqlConn = Conn.OpenConnection("")
+            ds = Conn.SelectDataset(str_Sql, "vessel_edi", SqlConn)
             dt = ds.Tables("vessel_edi")
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
             For Each dr As Object In dt.Rows
                 Dim str_chk As String = ""
                 txCallsign.Text = dr("callsign").ToString
@@ -332,13 +333,13 @@ Partial Public Class frmSOAMAN
 
                 Dim str_Sql6 As String
                 str_Sql7 = " Select * from shipagent where shipagent_code = '" & Replace(dr("shipagent_code").ToString, "'", "''") & "'"
-                SqlConn = OpenConnection("")
-                ds7 = SelectDataset(str_Sql7, "shipagent", SqlConn)
+                SqlConn = Conn.OpenConnection("")
+                ds7 = Conn.SelectDataset(str_Sql7, "shipagent", SqlConn)
                 dt7 = ds7.Tables("shipagent")
                 For Each dr7 In dt7.Rows
                     txShipName.Text = dr7("shipagent_name").ToString
                 Next
-                CloseConnection(SqlConn)
+                Conn.CloseConnection(SqlConn)
                 txShipId.Text = dr("shipagent_tax_id").ToString
                 txShipBranch.Text = dr("shipagent_branch").ToString
                 txUserId.Text = dr("user_id").ToString
@@ -355,8 +356,8 @@ Partial Public Class frmSOAMAN
                 Dim dt2 As New DataTable
 
                 str_Sql6 = " Select * from profile "
-                SqlConn = OpenConnection("")
-                ds6_ = SelectDataset(str_Sql6, "profile", SqlConn)
+                SqlConn = Conn.OpenConnection("")
+                ds6_ = Conn.SelectDataset(str_Sql6, "profile", SqlConn)
                 dt6_ = ds6_.Tables("profile")
                 ' An empty company tax number in a profile row means the company is found by its
                 ' ship agent code and the tax id comes from shipagent. Otherwise the profile's own
@@ -366,7 +367,7 @@ Partial Public Class frmSOAMAN
                         str_Sql7 = " Select * from shipagent where shipagent_code = '" & Replace(dr2("shipagent_code").ToString, "'", "''") & "'"
                         ' This reuses the connection opened for the profile query, so it must stay
                         ' open until the loop ends.
-                        ds2 = SelectDataset(str_Sql7, "shipagent_code", SqlConn)
+                        ds2 = Conn.SelectDataset(str_Sql7, "shipagent_code", SqlConn)
                         dt2 = ds2.Tables("shipagent_code")
                         For Each dr3 In dt2.Rows
                             txComName.Text = dr3("shipagent_name").ToString
@@ -375,7 +376,7 @@ Partial Public Class frmSOAMAN
                         Next
                     Else
                         str_Sql7 = " Select * from shipagent where tax_id = '" & Replace(dr2("company_tax_no").ToString, "'", "''") & "'"
-                        ds2 = SelectDataset(str_Sql7, "shipagent", SqlConn)
+                        ds2 = Conn.SelectDataset(str_Sql7, "shipagent", SqlConn)
                         dt2 = ds2.Tables("shipagent")
                         For Each dr3 In dt2.Rows
                             txComName.Text = dr3("shipagent_name").ToString
@@ -384,9 +385,9 @@ Partial Public Class frmSOAMAN
                         Next
                     End If
                 Next
-                CloseConnection(SqlConn)
+                Conn.CloseConnection(SqlConn)
             Next
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End If
         ' The reset stops a later dialog that is closed without a choice from reloading this
         ' vessel.
@@ -453,15 +454,15 @@ Partial Public Class frmSOAMAN
             Else
                 ' If several agents share the tax id, the last row fills the fields.
                 str_Sql = " Select shipagent_code,shipagent_name ,shipagent_branch  from shipagent Where tax_id = '" & Replace(cbOperator.SelectedValue.ToString, "'", "''") & "'"
-                SqlConn = OpenConnection("")
-                ds = SelectDataset(str_Sql, "Type", SqlConn)
+                SqlConn = Conn.OpenConnection("")
+                ds = Conn.SelectDataset(str_Sql, "Type", SqlConn)
                 dt = ds.Tables("Type")
                 For Each dr As Object In dt.Rows
                     txOpname.Text = dr("shipagent_name").ToString
                     txOpBranch.Text = dr("shipagent_branch").ToString
                     txAgent.Text = dr("shipagent_code").ToString
                 Next
-                CloseConnection(SqlConn)
+                Conn.CloseConnection(SqlConn)
             End If
         End If
 

@@ -56,7 +56,7 @@ Partial Public Class frmSOAMAN_ex
             ColumnToSort = 0
 
             ' Initialize the sort order to 'none'.
-            OrderOfSort = SortOrder.None
+            OrderOfSort = System.Windows.Forms.SortOrder.None
 
             ' Initialize the CaseInsensitiveComparer object.
             ObjectCompare = New CaseInsensitiveComparer()
@@ -123,15 +123,6 @@ Partial Public Class frmSOAMAN_ex
     End Class
 
 #End Region
-
-    ''' <summary>
-    ''' Doubles each single quote so the value can sit inside a quoted SQL literal. For example,
-    ''' O'Neil becomes O''Neil. Every user value concatenated into SQL in this form goes through
-    ''' this.
-    ''' </summary>
-    Private Function SqlText(ByVal value As String) As String
-        Return Replace(value, "'", "''")
-    End Function
 
     ''' <summary>
     ''' Reads the stored header, writes one tblLogEditField row per changed field, then updates

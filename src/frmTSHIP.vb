@@ -42,7 +42,7 @@ Partial Public Class frmTSHIP
 
     Private Function ValidatePort(ByVal Port As String) As Boolean
         Try
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
             ' An empty code counts as valid, so a blank field passes. Only a non-empty code is
             ' checked against master data.
             If Port = "" Then
@@ -50,7 +50,7 @@ Partial Public Class frmTSHIP
             Else
                 ' Quotes are doubled so that a code containing ' stays inside the string literal.
                 Dim sqltxt As String = "Select * From port Where port_code = '" & Port.Replace("'", "''") & "'"
-                Dim cnt As Integer = SelectData(sqltxt, "cnt", SqlConn)
+                Dim cnt As Integer = Conn.SelectData(sqltxt, "cnt", SqlConn)
                 If cnt > 0 Then
                     ValidatePort = True
                 Else
@@ -58,38 +58,38 @@ Partial Public Class frmTSHIP
                 End If
             End If
 
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             ValidatePort = False
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
 
     Private Function ValidateShed(ByVal Port As String) As Boolean
         Try
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
             ' An empty lodgement code is accepted without a lookup.
             If Port = "" Then
                 ValidateShed = True
             Else
                 Dim sqltxt As String = "Select * From port_lodgement Where lodgement_code = '" & Port.Replace("'", "''") & "'"
-                Dim cnt As Integer = SelectData(sqltxt, "cnt", SqlConn)
+                Dim cnt As Integer = Conn.SelectData(sqltxt, "cnt", SqlConn)
                 If cnt > 0 Then
                     ValidateShed = True
                 Else
                     ValidateShed = False
                 End If
             End If
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             ValidateShed = False
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
 
     Private Function ValidateWT(ByVal WT As String) As Boolean
         Try
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
             If WT = "" Then
                 ValidateWT = True
             Else
@@ -102,32 +102,32 @@ Partial Public Class frmTSHIP
                 End If
             End If
 
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             ValidateWT = False
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
 
     Private Function ValidatePack(ByVal pk As String) As Boolean
         Try
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
             ' An empty package code is accepted. Otherwise the code must exist in unit.
             If pk = "" Then
                 ValidatePack = True
             Else
                 Dim sqltxt As String = "Select * From unit Where unit_code = '" & pk.Replace("'", "''") & "'"
-                Dim cnt As Integer = SelectData(sqltxt, "cnt", SqlConn)
+                Dim cnt As Integer = Conn.SelectData(sqltxt, "cnt", SqlConn)
                 If cnt > 0 Then
                     ValidatePack = True
                 Else
                     ValidatePack = False
                 End If
             End If
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             ValidatePack = False
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
 
@@ -156,20 +156,20 @@ Partial Public Class frmTSHIP
     Private Function SetCursorDDL(ByVal str_sql As String, ByVal table_name As String, ByVal strWhere As String)
         Dim tmpstr As String = ""
         Dim tmpSQL As String = str_sql & strWhere
-        SqlConn = OpenConnection("")
-        sSQLrec = SelectDataset(tmpSQL, table_name, SqlConn)
+        SqlConn = Conn.OpenConnection("")
+        sSQLrec = Conn.SelectDataset(tmpSQL, table_name, SqlConn)
         dt = sSQLrec.Tables(table_name)
         If dt.Rows.Count > 0 Then
             tmpstr = dt.Rows(0).Item("Show").ToString
         End If
-        CloseConnection(SqlConn)
+        Conn.CloseConnection(SqlConn)
         Return tmpstr
     End Function
 
     Private Function Set_Dropdown(ByVal str_sql As String, ByVal table_name As String, ByVal cb_name As System.Windows.Forms.ComboBox, ByVal display_name As String, ByVal value_name As String)
         Try
-            SqlConn = OpenConnection("")
-            sSQLrec = SelectDataset(str_sql, table_name, SqlConn)
+            SqlConn = Conn.OpenConnection("")
+            sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
 
             ' DisplayMember and ValueMember are set after the data is bound. On error the
             ' exception is swallowed and the combo box keeps its old contents.
@@ -178,9 +178,9 @@ Partial Public Class frmTSHIP
             cb_name.ValueMember = value_name
             ' The drop-down is 300 pixels wide, whatever the control's own width.
             cb_name.DropDownWidth = 300
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
     Private Function Set_Dropdown2(ByVal str_sql As String, ByVal table_name As String, ByVal cb_name As System.Windows.Forms.ComboBox, ByVal display_name As String)
@@ -188,8 +188,8 @@ Partial Public Class frmTSHIP
             Dim dtb As New DataTable
             Dim dta As DataRow
 
-            SqlConn = OpenConnection("")
-            sSQLrec = SelectDataset(str_sql, table_name, SqlConn)
+            SqlConn = Conn.OpenConnection("")
+            sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
             dtb = sSQLrec.Tables(table_name)
             For Each dta In dtb.Rows
 
@@ -202,9 +202,9 @@ Partial Public Class frmTSHIP
                 .ValueMember = display_name
             End With
 
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
 
@@ -213,8 +213,8 @@ Partial Public Class frmTSHIP
             Dim dtb As New DataTable
             Dim dta As DataRow
 
-            SqlConn = OpenConnection("")
-            sSQLrec = SelectDataset(str_sql, table_name, SqlConn)
+            SqlConn = Conn.OpenConnection("")
+            sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
             dtb = sSQLrec.Tables(table_name)
             For Each dta In dtb.Rows
 
@@ -224,9 +224,9 @@ Partial Public Class frmTSHIP
                 txt_name.Text = dta.Item(value_name).ToString
             Next
 
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
 

@@ -33,7 +33,7 @@ Partial Public Class frmTranContBLDetail
         Dim sql As String
 
         Try
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
             ' A blank code is accepted as valid. In VB, Nothing also equals "", so a null code
             ' passes too, though the connection has already been opened.
             If CN = "" Then
@@ -42,7 +42,7 @@ Partial Public Class frmTranContBLDetail
                 ' Single quotes are doubled so that a code containing an apostrophe, such as O'X,
                 ' stays one SQL string literal ('O''X').
                 sql = "Select * From country Where country_code = '" & CN.Replace("'", "''") & "'"
-                cnt = SelectData(sql, "cnt", SqlConn)
+                cnt = Conn.SelectData(sql, "cnt", SqlConn)
 
                 ' Any result above zero counts as found, so duplicate country rows still validate.
                 If cnt > 0 Then
@@ -53,12 +53,12 @@ Partial Public Class frmTranContBLDetail
             End If
             ' The connection is closed on both the success and error paths because the Try block
             ' has no Finally.
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             ' Any exception, including a failure to open the connection, rejects the code instead
             ' of letting it through.
             Validatecountry = False
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
 End Class

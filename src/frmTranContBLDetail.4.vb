@@ -6,7 +6,7 @@ Partial Public Class frmTranContBLDetail
 
     Private Function ValidatePort(ByVal Port As String) As Boolean
         Try
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
             ' An empty port counts as valid, so the field is optional.
             If Port = "" Then
                 ValidatePort = True
@@ -14,7 +14,7 @@ Partial Public Class frmTranContBLDetail
                 Dim cnt As Integer
                 ' Single quotes are doubled so the value stays a string literal inside the SQL.
                 Dim sql As String = "Select * From port Where port_code = '" & Replace(Port, "'", "''") & "'"
-                cnt = SelectData(sql, "cnt", SqlConn)
+                cnt = Conn.SelectData(sql, "cnt", SqlConn)
                 ' Only a count above zero from SelectData counts as found.
                 If cnt > 0 Then
                     ValidatePort = True
@@ -22,38 +22,38 @@ Partial Public Class frmTranContBLDetail
                     ValidatePort = False
                 End If
             End If
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             ValidatePort = False
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
 
     Private Function ValidateShed(ByVal Port As String) As Boolean
         Try
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
             If Port = "" Then
                 ValidateShed = True
             Else
                 Dim cnt As Integer
                 Dim sql As String = "Select * From port_lodgement Where lodgement_code = '" & Replace(Port, "'", "''") & "'"
-                cnt = SelectData(sql, "cnt", SqlConn)
+                cnt = Conn.SelectData(sql, "cnt", SqlConn)
                 If cnt > 0 Then
                     ValidateShed = True
                 Else
                     ValidateShed = False
                 End If
             End If
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             ValidateShed = False
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
 
     Private Function ValidateWT(ByVal WT As String) As Boolean
         Try
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
             If WT = "" Then
                 ValidateWT = True
             Else
@@ -65,53 +65,53 @@ Partial Public Class frmTranContBLDetail
                     ValidateWT = False
                 End If
             End If
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             ValidateWT = False
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
     Private Function ValidatePack(ByVal pk As String) As Boolean
         Try
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
             If pk = "" Then
                 ValidatePack = True
             Else
                 Dim cnt As Integer
                 Dim sql As String = "Select * From RFPKG Where G_UNITC = '" & Replace(pk, "'", "''") & "'"
-                cnt = SelectData(sql, "cnt", SqlConn)
+                cnt = Conn.SelectData(sql, "cnt", SqlConn)
                 If cnt > 0 Then
                     ValidatePack = True
                 Else
                     ValidatePack = False
                 End If
             End If
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             ValidatePack = False
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
 
     Private Function ValidateUnit(ByVal pk As String) As Boolean
         Try
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
             If pk = "" Then
                 ValidateUnit = True
             Else
                 Dim cnt As Integer
                 Dim sql As String = "Select * From unit Where unit_code = '" & Replace(pk, "'", "''") & "'"
-                cnt = SelectData(sql, "cnt", SqlConn)
+                cnt = Conn.SelectData(sql, "cnt", SqlConn)
                 If cnt > 0 Then
                     ValidateUnit = True
                 Else
                     ValidateUnit = False
                 End If
             End If
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             ValidateUnit = False
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
 #Region "Dropdown with Keyword"
@@ -135,8 +135,8 @@ Partial Public Class frmTranContBLDetail
         ' strWhere is appended directly, so it must begin with a space and its own Where keyword.
         sSql = str_sql & strWhere
 
-        SqlConn = OpenConnection("")
-        sSQLrec = SelectDataset(sSql, table_name, SqlConn)
+        SqlConn = Conn.OpenConnection("")
+        sSQLrec = Conn.SelectDataset(sSql, table_name, SqlConn)
         dt = sSQLrec.Tables(table_name)
 
         ' Returns the Show column of the first row, or "" when nothing matches.
@@ -146,14 +146,14 @@ Partial Public Class frmTranContBLDetail
 
         End If
 
-        CloseConnection(SqlConn)
+        Conn.CloseConnection(SqlConn)
         Return txSet
     End Function
 
     Private Function Set_Dropdown(ByVal str_sql As String, ByVal table_name As String, ByVal cb_name As System.Windows.Forms.ComboBox, ByVal display_name As String, ByVal value_name As String)
         Try
-            SqlConn = OpenConnection("")
-            sSQLrec = SelectDataset(str_sql, table_name, SqlConn)
+            SqlConn = Conn.OpenConnection("")
+            sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
             With cb_name
                 .DataSource = sSQLrec.Tables(table_name)
                 .DisplayMember = display_name
@@ -162,9 +162,9 @@ Partial Public Class frmTranContBLDetail
                 .DropDownWidth = 300
             End With
 
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
 
 
@@ -173,8 +173,8 @@ Partial Public Class frmTranContBLDetail
         Try
             Dim dr As DataRow
             Dim dt1 As New DataTable
-            SqlConn = OpenConnection("")
-            sSQLrec = SelectDataset(str_sql, table_name, SqlConn)
+            SqlConn = Conn.OpenConnection("")
+            sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
             dt1 = sSQLrec.Tables(table_name)
             ' The loop leaves the text of the last row. An empty result leaves the text unchanged.
             For Each dr In dt1.Rows
@@ -185,17 +185,17 @@ Partial Public Class frmTranContBLDetail
                 .ValueMember = display_name
             End With
 
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
     Private Function Set_Dropdown3(ByVal str_sql As String, ByVal table_name As String, ByVal cb_name As System.Windows.Forms.ComboBox, ByVal display_name As String, ByVal txt_name As System.Windows.Forms.TextBox, ByVal value_name As String)
         Try
             Dim dr As DataRow
             Dim dt1 As New DataTable
-            SqlConn = OpenConnection("")
-            sSQLrec = SelectDataset(str_sql, table_name, SqlConn)
+            SqlConn = Conn.OpenConnection("")
+            sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
             dt1 = sSQLrec.Tables(table_name)
             ' Both controls end up holding the last row's values. With no rows both stay as they
             ' were.
@@ -204,9 +204,9 @@ Partial Public Class frmTranContBLDetail
                 txt_name.Text = dr(value_name).ToString
             Next
 
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Function
 #End Region
@@ -218,9 +218,9 @@ Partial Public Class frmTranContBLDetail
             emptyDetail()
             Dim strsql, strsql_ex As String
 
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
             strsql = "Select * From tgds_imp_edi where ReferenceNo = '" & Replace(refNo, "'", "''") & "' and tship_dec_no = '" & Replace(itemNo, "'", "''") & "' and Seq = '" & Replace(blNo, "'", "''") & "'"
-            sSQLrec = SelectDataset(strsql, "tgds_imp_edi", SqlConn)
+            sSQLrec = Conn.SelectDataset(strsql, "tgds_imp_edi", SqlConn)
             dt = sSQLrec.Tables("tgds_imp_edi")
             ' If several rows share the same Seq, the last row's values stay on screen.
             For Each dr In dt.Rows
@@ -266,11 +266,11 @@ Partial Public Class frmTranContBLDetail
 
 
             Next
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
 
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
             strsql_ex = "Select * From tgds_exp_edi where ReferenceNo = '" & Replace(refNo, "'", "''") & "' and tship_dec_no = '" & Replace(itemNo, "'", "''") & "' and Seq = '" & Replace(blNo, "'", "''") & "'"
-            sSQLrec = SelectDataset(strsql_ex, "tgds_exp_edi", SqlConn)
+            sSQLrec = Conn.SelectDataset(strsql_ex, "tgds_exp_edi", SqlConn)
             dt = sSQLrec.Tables("tgds_exp_edi")
 
             For Each dr In dt.Rows
@@ -300,17 +300,17 @@ Partial Public Class frmTranContBLDetail
                 cbDestination_ex.Text = dr("DestinationCountry").ToString
                 cbShed_ex.Text = dr("ShedNo").ToString
             Next
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
 
 
         Catch ex As Exception
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Sub
 
     Private Sub Set_DataGrid(ByVal refNo As String, ByVal itemNo As String)
         Try
-            SqlConn = OpenConnection("")
+            SqlConn = Conn.OpenConnection("")
 
             Dim strsql As String
             Dim mbl_imp, mod_imp, vel_imp, pod_imp, seq_imp As String
@@ -322,7 +322,7 @@ Partial Public Class frmTranContBLDetail
             seq_imp = ""
             strsql = "Select bl_no as bl_im,ModeofTransport as mode_im,VesselName as vessel_im,DischargePort as POD_im,Seq "
             strsql &= " From tgds_imp_edi where ReferenceNo = '" & Replace(refNo, "'", "''") & "' and tship_dec_no = '" & Replace(itemNo, "'", "''") & "' order by Seq "
-            sSQLrec = SelectDataset(strsql, "tgds_imp_edi", SqlConn)
+            sSQLrec = Conn.SelectDataset(strsql, "tgds_imp_edi", SqlConn)
             dt = sSQLrec.Tables("tgds_imp_edi")
             lsDetail.Items.Clear()
 
@@ -348,7 +348,7 @@ Partial Public Class frmTranContBLDetail
                 ' row the export columns stay blank, and with several rows the last one wins.
                 Dim strsql_ex As String = "Select bl_no as bl_ex,ModeofTransport as mode_ex,VesselName as vessel_ex,Voyage as voy_ex,LoadPort as POL_ex,Seq "
                 strsql_ex &= " From tgds_exp_edi where ReferenceNo = '" & Replace(refNo, "'", "''") & "' and tship_dec_no = '" & Replace(itemNo, "'", "''") & "' and Seq = '" & Replace(seq_imp, "'", "''") & "'"
-                ds = SelectDataset(strsql_ex, "tgds_exp_edi", SqlConn)
+                ds = Conn.SelectDataset(strsql_ex, "tgds_exp_edi", SqlConn)
                 dt = ds.Tables("tgds_exp_edi")
                 For Each dataField As Object In dt.Rows
                     blno_ex = dataField("bl_ex").ToString
@@ -382,14 +382,14 @@ Partial Public Class frmTranContBLDetail
 
 
 
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
 
             ' Clears the detail fields after the list is rebuilt, so no bill appears selected.
             emptyDetail()
 
 
         Catch ex As Exception
-            CloseConnection(SqlConn)
+            Conn.CloseConnection(SqlConn)
         End Try
     End Sub
 

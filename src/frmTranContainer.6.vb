@@ -2,7 +2,6 @@ Imports System.DateTime
 Imports System.Data
 Imports System.DBNull
 Imports System.Data.SqlClient
-Imports System.String
 Imports System.Exception
 Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.ReportSource

@@ -12,6 +12,7 @@ Partial Public Class frmTshipXML
     Private dr As DataRow
     Private AnyData() As String
     Private wItem As ListViewItem
+    Dim sCaseSelect As String = ""
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
     Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
     Friend WithEvents txPathSource As System.Windows.Forms.TextBox

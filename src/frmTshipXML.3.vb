@@ -60,8 +60,8 @@ Partial Public Class frmTshipXML
                 dtparameter = New DataTable
 
                 sconbla = " Select * from profile "
-                SqlConn = OpenConnection("")
-                ds1 = SelectDataset(sconbla, "profile", SqlConn)
+                SqlConn = Conn.OpenConnection("")
+                ds1 = Conn.SelectDataset(sconbla, "profile", SqlConn)
                 dt1 = ds1.Tables("profile")
                 ProcessingIndicator = "24"
 
@@ -79,7 +79,7 @@ Partial Public Class frmTshipXML
                 TranshipmentType = lsTransit.Items(0).SubItems(18).Text
                 sconapp = " Select * from profile_applicant"
                 broker_flag = ""
-                dsa = SelectDataset(sconapp, "profile_applicant", SqlConn)
+                dsa = Conn.SelectDataset(sconapp, "profile_applicant", SqlConn)
                 dta = dsa.Tables("profile_applicant")
 
                 For Each drow As Object In dta.Rows
@@ -91,7 +91,7 @@ Partial Public Class frmTshipXML
                         End If
                         sconbl = " Select top 1 * from tblBroker_Applicant Where BrokerTaxno = '" & EscapeSql(BrokerTaxno) & "' and BrokerBranch = '" & EscapeSql(BrokerBranch) & "' "
 
-                        dsa = SelectDataset(sconbl, "tblBroker_Applicant", SqlConn)
+                        dsa = Conn.SelectDataset(sconbl, "tblBroker_Applicant", SqlConn)
                         dta = dsa.Tables("tblBroker_Applicant")
                         For Each drowb As Object In dta.Rows
                             ApplicantCode = ""
@@ -127,8 +127,8 @@ Partial Public Class frmTshipXML
 
                 last_user = "1"
 
-                sRefX = GenerateRefnoApp("TSHIP", "")
-                SqlConn = OpenConnection("")
+                sRefX = gen.GenerateRefnoApp("TSHIP", "")
+                SqlConn = Conn.OpenConnection("")
                 sSQLTS2 = ""
 
 
@@ -142,22 +142,22 @@ Partial Public Class frmTshipXML
 
                 sSQLTS2 = sSQLTS2 & ",'" & EscapeSql(xml_user_id_appli) & "','" & "1" & "','" & EscapeSql(sLoginUser) & "',getdate(),'" & EscapeSql(BrokerTaxno) & "','" & EscapeSql(BrokerBranch) & "')"
 
-                result = Update_Insert_Delete_Data(sSQLTS2, SqlConn)
+                result = Conn.Update_Insert_Delete_Data(sSQLTS2, SqlConn)
                 If result = True Then
                     sReferenceNo = sRefX
-                    UpdaterefnoApp("TSHIP")
+                    gen.UpdaterefnoApp("TSHIP")
                     sSQLTS3 = ""
-                    SqlConn = OpenConnection("")
+                    SqlConn = Conn.OpenConnection("")
                     sSQLTS3 = "Insert INTO tship_bl_edi(ReferenceNo,ItemNo,TariffCode,TariffSequence,StatisticalCode,GoodsDescEN,GoodsDescTH "
                     sSQLTS3 = sSQLTS3 & ",LastEntry,label_status,last_user,last_update,active_status)values"
                     sSQLTS3 = sSQLTS3 & "('" & sRefX & "','" & "1" & "','" & "" & "','" & "" & "','" & "" & "','" & EscapeSql(TranshipmentType) & "'" & ",'" & "" & "'"
                     sSQLTS3 = sSQLTS3 & ",'" & "N" & "','" & "N" & "','" & EscapeSql(sLoginUser) & "',getdate(),'" & "1" & "')"
 
-                    result = Update_Insert_Delete_Data(sSQLTS3, SqlConn)
+                    result = Conn.Update_Insert_Delete_Data(sSQLTS3, SqlConn)
 
 
                 End If
-                CloseConnection(SqlConn)
+                Conn.CloseConnection(SqlConn)
 
                 For y = 0 To lsTransit.Items.Count - 1
                     If lsTransit.Items(y).Checked Then
@@ -221,7 +221,7 @@ Partial Public Class frmTshipXML
                         ShippingMarks = lsTransit.Items(y).SubItems(19).Text
                         last_user = lsTransit.Items(y).SubItems(20).Text
                         sconbl = " Select * from customer where cust_code = '" & EscapeSql(lsTransit.Items(y).SubItems(6).Text) & "'"
-                        dsa = SelectDataset(sconbl, "customer", SqlConn)
+                        dsa = Conn.SelectDataset(sconbl, "customer", SqlConn)
                         dtparameter = dsa.Tables("customer")
                         For Each row_cus As Object In dtparameter.Rows
                             ImporterCode = row_cus("cust_code").ToString
@@ -238,7 +238,7 @@ Partial Public Class frmTshipXML
                         Next
 
                         sconbl = " Select * from customer where cust_code = '" & EscapeSql(lsTransit.Items(y).SubItems(10).Text) & "'"
-                        dsa = SelectDataset(sconbl, "customer", SqlConn)
+                        dsa = Conn.SelectDataset(sconbl, "customer", SqlConn)
                         dtparameter = dsa.Tables("customer")
                         For Each row_cus As Object In dtparameter.Rows
                             ImporterCodeEx = row_cus("cust_code").ToString
@@ -256,12 +256,12 @@ Partial Public Class frmTshipXML
 
                         'seqno
 
-                        SqlConn = OpenConnection("")
+                        SqlConn = Conn.OpenConnection("")
                         Dim seqno, sSQLSeq As String
                         seqno = ""
 
                         sSQLSeq = "Select max(Seq) as seqno from tship_imp_edi Where ReferenceNo = '" & sReferenceNo & "' and ItemNo = '" & "1" & "' "
-                        seqno = getSeqNoApp(sSQLSeq, "tship_imp_edi")
+                        seqno = gen.getSeqNoApp(sSQLSeq, "tship_imp_edi")
 
                         sSQLIMP = "Insert INTO tship_imp_edi(ReferenceNo, ItemNo, bl_no,mbl_no, ModeofTransport, VesselName, POD, ArrivalDate"
                         sSQLIMP = sSQLIMP & ", ConsigneeCode, ConsineeName, ConsineeAddress, ConsineeDistrict, ConsineeSubprovince, ConsineeProvince, ConsineePostcode, ConsineeTel, ConsineeCountry"
@@ -276,11 +276,11 @@ Partial Public Class frmTshipXML
 
                         sSQLIMP = sSQLIMP & ",'" & EscapeSql(ShippingMarks) & "','" & EscapeSql(Replace(Package, ",", "")) & "','" & EscapeSql(PackageUnit) & "','" & EscapeSql(Replace(GrossWeight, ",", "")) & "','" & EscapeSql(GrossUnit) & "','" & EscapeSql(POL) & "','" & EscapeSql(ShedNo) & "','" & EscapeSql(Mid(POL, 1, 2)) & "','" & EscapeSql(Mid(POL, 1, 2)) & "','" & "N" & "','" & "dummy" & "'," & seqno & ")"
 
-                        result = Update_Insert_Delete_Data(sSQLIMP, SqlConn)
+                        result = Conn.Update_Insert_Delete_Data(sSQLIMP, SqlConn)
 
                     End If
                 Next
-                CloseConnection(SqlConn)
+                Conn.CloseConnection(SqlConn)
             Else
 
                 Dim ProcessingIndicator, sSQLDP, last_user, AppBranch, VesselName, ProcessDate, sconcus, ArrivalDate, sconbl As String ' Processing indicator
@@ -310,7 +310,7 @@ Partial Public Class frmTshipXML
                 sSQLTS2 = ""
 
 
-                SqlConn = OpenConnection("")
+                SqlConn = Conn.OpenConnection("")
 
                 sconstring = "Select max(CAST(ItemNo as int)) as maxs From tship_bl_edi Where ReferenceNo = '" & (sReferenceNo) & "' "
                 Dim ds3 As DataSet
@@ -319,7 +319,7 @@ Partial Public Class frmTshipXML
                 ds3 = New DataSet
                 dt3 = New DataTable
                 Dim iMax As Integer = 0
-                ds3 = SelectDataset(sconstring, "max", SqlConn)
+                ds3 = Conn.SelectDataset(sconstring, "max", SqlConn)
                 dt3 = ds3.Tables("max")
                 If dt3.Rows.Count > 0 Then
                     For Each rmax As Object In dt3.Rows
@@ -344,9 +344,9 @@ Partial Public Class frmTshipXML
 
                 sSQLTS2 = sSQLTS2 & ",'" & "N" & "','" & "N" & "','" & EscapeSql(sLoginUser) & "',getdate(),'" & "1" & "')"
 
-                result = Update_Insert_Delete_Data(sSQLTS2, SqlConn)
+                result = Conn.Update_Insert_Delete_Data(sSQLTS2, SqlConn)
 
-                CloseConnection(SqlConn)
+                Conn.CloseConnection(SqlConn)
 
                 For y = 0 To lsTransit.Items.Count - 1
                     If lsTransit.Items(y).Checked Then
@@ -414,7 +414,7 @@ Partial Public Class frmTshipXML
                         ShippingMarks = lsTransit.Items(y).SubItems(19).Text
                         last_user = lsTransit.Items(y).SubItems(20).Text
                         sconcus = " Select * from customer where cust_code = '" & EscapeSql(lsTransit.Items(y).SubItems(6).Text) & "'"
-                        ds = SelectDataset(sconcus, "customer", SqlConn)
+                        ds = Conn.SelectDataset(sconcus, "customer", SqlConn)
                         dt2 = ds.Tables("customer")
                         For Each row_cus As Object In dt2.Rows
                             ImporterCode = row_cus("cust_code").ToString
@@ -431,7 +431,7 @@ Partial Public Class frmTshipXML
                         Next
 
                         sconcus = " Select * from customer where cust_code = '" & EscapeSql(lsTransit.Items(y).SubItems(10).Text) & "'"
-                        ds = SelectDataset(sconcus, "customer", SqlConn)
+                        ds = Conn.SelectDataset(sconcus, "customer", SqlConn)
                         dt2 = ds.Tables("customer")
                         For Each row_cus As Object In dt2.Rows
                             ImporterCodeEx = row_cus("cust_code").ToString
@@ -449,12 +449,12 @@ Partial Public Class frmTshipXML
 
                         'seqno
 
-                        SqlConn = OpenConnection("")
+                        SqlConn = Conn.OpenConnection("")
                         Dim seqno, sSQLSeq As String
                         seqno = ""
 
                         sSQLSeq = "Select max(Seq) as seqno from tship_imp_edi Where ReferenceNo = '" & sReferenceNo & "' and ItemNo = '" & iMax.ToString & "' "
-                        seqno = getSeqNoApp(sSQLSeq, "tship_imp_edi")
+                        seqno = gen.getSeqNoApp(sSQLSeq, "tship_imp_edi")
 
                         sSQLIMP = "Insert INTO tship_imp_edi(ReferenceNo, ItemNo, bl_no,mbl_no, ModeofTransport, VesselName, POD, ArrivalDate"
                         sSQLIMP = sSQLIMP & ", ConsigneeCode, ConsineeName, ConsineeAddress, ConsineeDistrict, ConsineeSubprovince, ConsineeProvince, ConsineePostcode, ConsineeTel, ConsineeCountry"
@@ -469,11 +469,11 @@ Partial Public Class frmTshipXML
 
                         sSQLIMP = sSQLIMP & ",'" & EscapeSql(ShippingMarks) & "','" & EscapeSql(Replace(Package, ",", "")) & "','" & EscapeSql(PackageUnit) & "','" & EscapeSql(Replace(GrossWeight, ",", "")) & "','" & EscapeSql(GrossUnit) & "','" & EscapeSql(POL) & "','" & EscapeSql(ShedNo) & "','" & "N" & "','" & "dummy" & "'," & seqno & ")"
 
-                        result = Update_Insert_Delete_Data(sSQLIMP, SqlConn)
+                        result = Conn.Update_Insert_Delete_Data(sSQLIMP, SqlConn)
 
                     End If
                 Next
-                CloseConnection(SqlConn)
+                Conn.CloseConnection(SqlConn)
 
             End If
             sCaseSelect = ""

@@ -520,7 +520,7 @@ Public Class frmUpdateBL
 
             ColumnToSort = 0
 
-            OrderOfSort = SortOrder.None
+            OrderOfSort = System.Windows.Forms.SortOrder.None
 
             ObjectCompare = New CaseInsensitiveComparer()
 

@@ -260,6 +260,9 @@ Partial Public Class hman_bl_edi
         Return type
     End Function
     
+    <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+    Public Delegate Sub hman_bl_ediRowChangeEventHandler(ByVal sender As Object, ByVal e As hman_bl_ediRowChangeEvent)
+    
     '''<summary>
     '''Represents the strongly named DataTable class.
     '''</summary>
@@ -730,6 +733,482 @@ Partial Public Class hman_bl_edi
             End Get
         End Property
         
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property notify_detailColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnnotify_detail
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property goods_descColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columngoods_desc
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property marks_noColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnmarks_no
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property msg_statusColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnmsg_status
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property polColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnpol
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property priority_noColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnpriority_no
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property reference_noColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnreference_no
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property last_updateColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnlast_update
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property last_userColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnlast_user
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property port_of_dischargeColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnport_of_discharge
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property shed_noColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnshed_no
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property un_numberColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnun_number
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property voyageColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnvoyage
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property last_entryColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnlast_entry
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property cancel_statusColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columncancel_status
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property imo_classColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnimo_class
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property tax_registration_noColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntax_registration_no
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property message_functionColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnmessage_function
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property active_statusColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnactive_status
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property cnee_or_notify_partyColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columncnee_or_notify_party
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property c_select_exportColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnc_select_export
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property reference_no_detColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnreference_no_det
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property received_ctrn_noColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnreceived_ctrn_no
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property cancel_descColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columncancel_desc
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property label_statusColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnlabel_status
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property agent_codeColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnagent_code
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property mbl_noColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnmbl_no
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property shipper_comtaxnoColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnshipper_comtaxno
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property consignee_comtaxnoColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnconsignee_comtaxno
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property notify_comtaxnoColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnnotify_comtaxno
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property shipper_all_descColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnshipper_all_desc
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property consignee_all_descColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnconsignee_all_desc
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property notify_all_descColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnnotify_all_desc
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property shipper_branchColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnshipper_branch
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property consignee_branchColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnconsignee_branch
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property notify_branchColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnnotify_branch
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property UCRColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnUCR
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property applicant_comtaxnoColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnapplicant_comtaxno
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property applicant_branchColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnapplicant_branch
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property container_opt_branchColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columncontainer_opt_branch
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property applicant_all_descColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnapplicant_all_desc
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property applicant_codeColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnapplicant_code
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property shipping_codeColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnshipping_code
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property consignee_codeColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnconsignee_code
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property notify_codeColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnnotify_code
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property label_status_bkkColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnlabel_status_bkk
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property label_status_lcbColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnlabel_status_lcb
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property label_status_mdColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnlabel_status_md
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public Overridable Function GetEnumerator() As Global.System.Collections.IEnumerator Implements Global.System.Collections.IEnumerable.GetEnumerator
+            Return Me.Rows.GetEnumerator
+        End Function
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Friend Sub InitVars()
+            Me.columnbl_no = MyBase.Columns("bl_no")
+            Me.columncallsign = MyBase.Columns("callsign")
+            Me.columngwt = MyBase.Columns("gwt")
+            Me.columnwt_unit = MyBase.Columns("wt_unit")
+            Me.columnarrival_date = MyBase.Columns("arrival_date")
+            Me.columnmeasurement = MyBase.Columns("measurement")
+            Me.columnmeasurement_unit = MyBase.Columns("measurement_unit")
+            Me.columndelivery_place = MyBase.Columns("delivery_place")
+            Me.columncargo_type = MyBase.Columns("cargo_type")
+            Me.columncargo_movment = MyBase.Columns("cargo_movment")
+            Me.columnshipper_country = MyBase.Columns("shipper_country")
+            Me.columncnee_country = MyBase.Columns("cnee_country")
+            Me.columnnotify_country = MyBase.Columns("notify_country")
+            Me.columnno_of_pkg = MyBase.Columns("no_of_pkg")
+            Me.columnpkg_unit = MyBase.Columns("pkg_unit")
+            Me.columnshipagent_code = MyBase.Columns("shipagent_code")
+            Me.columnseq_no = MyBase.Columns("seq_no")
+            Me.columntotal_freight = MyBase.Columns("total_freight")
+            Me.columncurrency_total_freight = MyBase.Columns("currency_total_freight")
+            Me.columnbasic_freight = MyBase.Columns("basic_freight")
+            Me.columncurrency_basic_freight = MyBase.Columns("currency_basic_freight")
+            Me.columnbaf = MyBase.Columns("baf")
+            Me.columncurrency_baf = MyBase.Columns("currency_baf")
+            Me.columncaf = MyBase.Columns("caf")
+            Me.columncurrency_caf = MyBase.Columns("currency_caf")
+            Me.columnthc_charge = MyBase.Columns("thc_charge")
+            Me.columncurrency_thc = MyBase.Columns("currency_thc")
+            Me.columncy_charge = MyBase.Columns("cy_charge")
+            Me.columncurrency_cy = MyBase.Columns("currency_cy")
+            Me.columncfs_charge = MyBase.Columns("cfs_charge")
+            Me.columncurrency_cfs = MyBase.Columns("currency_cfs")
+            Me.columnshipper_detail = MyBase.Columns("shipper_detail")
+            Me.columncnee_detail = MyBase.Columns("cnee_detail")
+            Me.columnnotify_detail = MyBase.Columns("notify_detail")
+            Me.columngoods_desc = MyBase.Columns("goods_desc")
+            Me.columnmarks_no = MyBase.Columns("marks_no")
+            Me.columnmsg_status = MyBase.Columns("msg_status")
+            Me.columnpol = MyBase.Columns("pol")
+            Me.columnpriority_no = MyBase.Columns("priority_no")
+            Me.columnreference_no = MyBase.Columns("reference_no")
+            Me.columnlast_update = MyBase.Columns("last_update")
+            Me.columnlast_user = MyBase.Columns("last_user")
+            Me.columnport_of_discharge = MyBase.Columns("port_of_discharge")
+            Me.columnshed_no = MyBase.Columns("shed_no")
+            Me.columnun_number = MyBase.Columns("un_number")
+            Me.columnvoyage = MyBase.Columns("voyage")
+            Me.columnlast_entry = MyBase.Columns("last_entry")
+            Me.columncancel_status = MyBase.Columns("cancel_status")
+            Me.columnimo_class = MyBase.Columns("imo_class")
+            Me.columntax_registration_no = MyBase.Columns("tax_registration_no")
+            Me.columnmessage_function = MyBase.Columns("message_function")
+            Me.columnactive_status = MyBase.Columns("active_status")
+            Me.columncnee_or_notify_party = MyBase.Columns("cnee_or_notify_party")
+            Me.columnc_select_export = MyBase.Columns("c_select_export")
+            Me.columnreference_no_det = MyBase.Columns("reference_no_det")
+            Me.columnreceived_ctrn_no = MyBase.Columns("received_ctrn_no")
+            Me.columncancel_desc = MyBase.Columns("cancel_desc")
+            Me.columnlabel_status = MyBase.Columns("label_status")
+            Me.columnagent_code = MyBase.Columns("agent_code")
+            Me.columnmbl_no = MyBase.Columns("mbl_no")
+            Me.columnshipper_comtaxno = MyBase.Columns("shipper_comtaxno")
+            Me.columnconsignee_comtaxno = MyBase.Columns("consignee_comtaxno")
+            Me.columnnotify_comtaxno = MyBase.Columns("notify_comtaxno")
+            Me.columnshipper_all_desc = MyBase.Columns("shipper_all_desc")
+            Me.columnconsignee_all_desc = MyBase.Columns("consignee_all_desc")
+            Me.columnnotify_all_desc = MyBase.Columns("notify_all_desc")
+            Me.columnshipper_branch = MyBase.Columns("shipper_branch")
+            Me.columnconsignee_branch = MyBase.Columns("consignee_branch")
+            Me.columnnotify_branch = MyBase.Columns("notify_branch")
+            Me.columnUCR = MyBase.Columns("UCR")
+            Me.columnapplicant_comtaxno = MyBase.Columns("applicant_comtaxno")
+            Me.columnapplicant_branch = MyBase.Columns("applicant_branch")
+            Me.columncontainer_opt_branch = MyBase.Columns("container_opt_branch")
+            Me.columnapplicant_all_desc = MyBase.Columns("applicant_all_desc")
+            Me.columnapplicant_code = MyBase.Columns("applicant_code")
+            Me.columnshipping_code = MyBase.Columns("shipping_code")
+            Me.columnconsignee_code = MyBase.Columns("consignee_code")
+            Me.columnnotify_code = MyBase.Columns("notify_code")
+            Me.columnlabel_status_bkk = MyBase.Columns("label_status_bkk")
+            Me.columnlabel_status_lcb = MyBase.Columns("label_status_lcb")
+            Me.columnlabel_status_md = MyBase.Columns("label_status_md")
+        End Sub
+        
         <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Public Event hman_bl_ediRowChanging As hman_bl_ediRowChangeEventHandler
         
@@ -744,4 +1223,39 @@ Partial Public Class hman_bl_edi
         
     End Class
     
+    '''<summary>
+    '''Row event argument class
+    '''</summary>
+    <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+    Public Class hman_bl_ediRowChangeEvent
+        Inherits Global.System.EventArgs
+        
+        Private eventRow As hman_bl_ediRow
+        
+        Private eventAction As Global.System.Data.DataRowAction
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public Sub New(ByVal row As hman_bl_ediRow, ByVal action As Global.System.Data.DataRowAction)
+            MyBase.New
+            Me.eventRow = row
+            Me.eventAction = action
+        End Sub
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property Row() As hman_bl_ediRow
+            Get
+                Return Me.eventRow
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
+        Public ReadOnly Property Action() As Global.System.Data.DataRowAction
+            Get
+                Return Me.eventAction
+            End Get
+        End Property
+    End Class
 End Class

@@ -1,5 +1,209 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class mainscreen
     Inherits System.Windows.Forms.Form
+
+    Public Sub New()
+        Conn = New Cls_connection(StrConn)
+        lvwColumnSorter = New ListViewColumnSorter()
+        InitializeComponent()
+    End Sub
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents ColumnHeader26 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader27 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader28 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader29 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader30 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader32 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader33 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader34 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader39 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader49 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader11 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader15 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader16 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader17 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader18 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader19 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader21 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader22 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader23 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader25 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader6 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader7 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader8 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader9 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader10 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader12 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader13 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader14 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader37 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader38 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader46 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader47 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader48 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader42 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader43 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader44 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader45 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents btn_list As System.Windows.Forms.Button
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents ColumnHeader35 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader36 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader3 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader81 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader4 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader40 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader5 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents ColumnHeader20 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader24 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader31 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader41 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader50 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader51 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader52 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents ColumnHeader53 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader54 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader55 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader56 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader57 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader58 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader59 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
+    Friend WithEvents ColumnHeader60 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader61 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader62 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader63 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader64 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader65 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader66 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents TabPage4 As System.Windows.Forms.TabPage
+    Friend WithEvents ColumnHeader67 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader68 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader69 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader70 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader71 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader72 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader73 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents TabPage5 As System.Windows.Forms.TabPage
+    Friend WithEvents ColumnHeader74 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader75 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader76 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader77 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader78 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader79 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader80 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents TabControl2 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage6 As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents btn_list_im As System.Windows.Forms.Button
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents TabControl3 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage8 As System.Windows.Forms.TabPage
+    Friend WithEvents ColumnHeader82 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader83 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader84 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader85 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader86 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader87 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader88 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents TabPage9 As System.Windows.Forms.TabPage
+    Friend WithEvents ColumnHeader89 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader90 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader91 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader92 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader93 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader94 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader95 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents TabPage10 As System.Windows.Forms.TabPage
+    Friend WithEvents ColumnHeader96 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader97 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader98 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader99 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader100 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader101 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader102 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents TabPage11 As System.Windows.Forms.TabPage
+    Friend WithEvents ColumnHeader103 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader104 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader105 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader106 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader107 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader108 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader109 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents TabPage12 As System.Windows.Forms.TabPage
+    Friend WithEvents ColumnHeader110 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader111 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader112 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader113 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader114 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader115 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader116 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader117 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader118 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader119 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader120 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader121 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader122 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader123 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader124 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader125 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents ColumnHeader126 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader127 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader128 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader129 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader130 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader131 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader132 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader133 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader134 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader135 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader136 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader137 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader138 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader139 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader140 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader141 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader142 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader143 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader144 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader145 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader146 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader147 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader148 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader149 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader150 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader151 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader152 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader153 As System.Windows.Forms.ColumnHeader
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  

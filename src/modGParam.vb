@@ -8,7 +8,8 @@ Module modGParam
     Public MyStrConn As String
     Public SqlConn As New SqlClient.SqlConnection
     Public SqlConn2 As New SqlClient.SqlConnection
-    Public OleConn As New OleDb.OleDbConnection
+    ' Declared only: nothing uses it, and Mono's OleDbConnection throws when created.
+    Public OleConn As OleDb.OleDbConnection
     ''' <summary>
     ''' Both names are String; in declarations like these the As clause applies to every name
     ''' listed.

@@ -1,0 +1,104 @@
+Imports System.Data.SqlClient
+
+''' <summary>
+''' Tariff Code master over REFTRC: one row per tariff code and start date (the table key), with its
+''' Thai and English descriptions. Edits in the grid are written on Save.
+''' </summary>
+Public Class Master_Tariff
+    Private Conn As New Cls_connection(StrConn)
+    Private sSQLrec As New DataSet
+    Private sSQLda As New SqlDataAdapter
+    Private changes As DataSet
+
+    ''' <summary>
+    ''' Fill appends to sSQLrec, so it must be cleared before a reload.
+    ''' </summary>
+    Private Sub Set_DataGrid()
+        Try
+            SqlConn = Conn.OpenConnection("")
+            strsql = " Select * from REFTRC order by TAR_CL, STR_DATE "
+            sSQLda = Conn.SelectDataAdapter(strsql, "REFTRC", SqlConn)
+            sSQLda.Fill(sSQLrec, "REFTRC")
+            DG_Tariff.DataSource = sSQLrec.Tables("REFTRC")
+            Conn.CloseConnection(SqlConn)
+
+            ' Columns follow the column order of the table.
+            With DG_Tariff
+                .Columns(0).Width = 100
+                .Columns(1).Width = 200
+                .Columns(2).Width = 200
+                .Columns(3).Width = 120
+                .Columns(4).Width = 120
+                .Columns(5).Width = 80
+            End With
+        Catch ex As Exception
+            Conn.CloseConnection(SqlConn)
+        End Try
+    End Sub
+
+    Private Sub Master_Tariff_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Call Set_DataGrid()
+    End Sub
+
+    Private Sub btn_close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_close.Click
+        Me.Close()
+    End Sub
+
+    Private Sub btAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btAdd.Click
+        ' The last row is the grid's new-row entry.
+        Dim row As Integer = Me.DG_Tariff.Rows.Count - 1
+        Me.DG_Tariff.CurrentCell = Me.DG_Tariff.Rows(row).Cells(0)
+    End Sub
+
+    Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
+        ' Delete Row from dataGrid; the database changes only on Save.
+        If DG_Tariff.CurrentRow IsNot Nothing AndAlso Not DG_Tariff.CurrentRow.IsNewRow Then
+            Me.DG_Tariff.Rows.Remove(DG_Tariff.CurrentRow)
+        End If
+    End Sub
+
+    Private Sub btn_Csave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Csave.Click
+        ' The builder generates the adapter's insert, update and delete commands from the select
+        ' query.
+        Dim cb As New SqlCommandBuilder(sSQLda)
+
+        changes = sSQLrec.GetChanges
+        If Not changes Is Nothing Then
+            Try
+                sSQLda.Update(changes.Tables("REFTRC"))
+                MsgBox("Update Success")
+            Catch ex As SqlException
+                Dim msg_str = ""
+                If InStr(UCase(ex.Message), "DUPLICATE", CompareMethod.Text) > 0 Then
+                    msg_str = "มีข้อมูล Duplicate ไม่สามารถบันทึกได้"
+                ElseIf InStr(UCase(ex.Message), "CANNOT INSERT THE VALUE NULL", CompareMethod.Text) > 0 Then
+                    msg_str = "ป้อนข้อมูลไม่ครบ ไม่สามารถบันทึกได้"
+                ElseIf InStr(UCase(ex.Message), "TRUNCATED", CompareMethod.Text) > 0 Then
+                    msg_str = "Field ข้อมูลที่่ป้อน มีขนาดเกินกว่า ฐานข้อมูลกำหนด ไม่สามารถบันทึกได้"
+                Else
+                    msg_str = "Other Error is Not Save"
+                End If
+                MessageBox.Show(msg_str, "ZenneLin")
+                Exit Sub
+            End Try
+        End If
+        sSQLrec.Clear()
+        Call Set_DataGrid()
+    End Sub
+
+    Private Sub btSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btSearch.Click
+        ' Moves to the next row after the current one whose code starts with the search text,
+        ' going round to the top, so each click finds the next match.
+        Dim iStart As Integer = 0
+        Dim idx As Integer
+        If DG_Tariff.CurrentRow IsNot Nothing Then iStart = DG_Tariff.CurrentRow.Index + 1
+        For i As Integer = 0 To DG_Tariff.Rows.Count - 1
+            idx = (iStart + i) Mod DG_Tariff.Rows.Count
+            If Not DG_Tariff.Rows(idx).IsNewRow AndAlso UCase(DG_Tariff.Rows(idx).Cells(0).Value.ToString).StartsWith(UCase(Trim(txSearch.Text))) Then
+                DG_Tariff.CurrentCell = DG_Tariff.Rows(idx).Cells(0)
+                Exit Sub
+            End If
+        Next
+        MessageBox.Show("ไม่พบข้อมูล", "ZenneLin")
+    End Sub
+End Class

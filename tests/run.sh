@@ -1,0 +1,45 @@
+#!/usr/bin/env bash
+# Builds ZenneLin, its stand-ins and the tests, starts what the tests need (Xvfb, the SQL Server and
+# reference-data stand-ins, with a fresh database), runs every test under Mono, then stops them.
+set -uo pipefail
+cd "$(dirname "$0")/.."
+root=$(pwd)
+dotnet build ZenneLin.slnx -nologo -v q || exit 1
+
+out="$root/tests/bin/Debug/net48"
+work="$root/tests/bin/run"
+rm -rf "$work" && mkdir -p "$work/sqldata"
+export MONO_IOMAP=all
+# Thai ANSI code page (874) for the program's flat files, as on its home system; culture stays neutral.
+export LC_CTYPE=th_TH.TIS-620
+
+pids=()
+cleanup() { for p in "${pids[@]}"; do kill "$p" 2>/dev/null; done; }
+trap cleanup EXIT
+
+if [ -z "${DISPLAY:-}" ]; then
+  for n in $(seq 90 120); do [ -e "/tmp/.X11-unix/X$n" ] || break; done
+  Xvfb ":$n" -screen 0 1280x1024x24 -nolisten tcp >"$work/xvfb.log" 2>&1 & pids+=($!)
+  export DISPLAY=":$n"
+fi
+
+# ZL_SQL_PORT lets several copies run side by side: the test folder's Config.csv then points at that port.
+port=${ZL_SQL_PORT:-1433}
+cp src/Config.csv src/DOReport.ini "$out/"
+if [ "$port" != 1433 ]; then
+  sed -i "s/|127\.0\.0\.1|/|127.0.0.1,$port|/" "$out/Config.csv"
+  sed -i "s/^SERVER=127\.0\.0\.1\r\?\$/SERVER=127.0.0.1,$port/" "$out/DOReport.ini"
+fi
+mono stubs/SqlServer/bin/Debug/net48/SqlServer.exe --port "$port" --data "$work/sqldata" --schema "$root/src/Database" \
+  --login sa --password ZenneLin-sa-1 >"$work/sqlserver.log" 2>&1 & pids+=($!)
+for i in $(seq 1 100); do grep -q "listening" "$work/sqlserver.log" && break; sleep 0.2; done
+
+runner=$(find "$(dotnet nuget locals global-packages -l | sed 's/^[^:]*: *//')/xunit.runner.console/2.9.3/tools/net48" -name xunit.console.exe | head -1)
+(cd "$out" && mono "$runner" ZenneLin.Tests.dll -parallel none -noshadow -xml "$work/results.xml" "$@")
+rc=$?
+python3 - "$work/results.xml" <<'PY' || true
+import sys, xml.etree.ElementTree as ET
+a = ET.parse(sys.argv[1]).getroot().find("assembly")
+print(f"tests: {a.get('passed')} passed, {int(a.get('failed')) + int(a.get('errors', 0))} failed, {a.get('skipped')} skipped")
+PY
+exit $rc
