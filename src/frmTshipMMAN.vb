@@ -1005,6 +1005,31 @@ Public Class frmTshipMMAN
     End Sub
 
     ''' <summary>
+    ''' The same select-all and clear-all for the transit list.
+    ''' </summary>
+    Private Sub Button3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button3.Click
+        For ItemLine = 0 To lsTransit.Items.Count - 1
+            lsTransit.Items(ItemLine).Checked = True
+        Next
+    End Sub
+
+    Private Sub Button4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button4.Click
+        For ItemLine = 0 To lsTransit.Items.Count - 1
+            lsTransit.Items(ItemLine).Checked = False
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Clears the lists and the chosen reference, as frmChg1's Clear does.
+    ''' </summary>
+    Private Sub btClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btClear.Click
+        lsSelect.Items.Clear()
+        lsTranship.Items.Clear()
+        lsTransit.Items.Clear()
+        cbRefno.Text = ""
+    End Sub
+
+    ''' <summary>
     ''' Follows the same flow as the transshipment import, but for the transit list. It uses
     ''' reference code "24" and TranshipmentType '2', and creates the goods item with empty tariff
     ''' code, tariff sequence and statistical code.

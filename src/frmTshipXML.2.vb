@@ -150,7 +150,7 @@ Partial Public Class frmTshipXML
         Rename(txtNew, strfile)
     End Sub
 
-    Private Sub frmChg1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmChg1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         lsSelect.Items.Clear()
         lsTranship.Items.Clear()
         lsTransit.Items.Clear()
@@ -201,17 +201,34 @@ Partial Public Class frmTshipXML
     ''' <summary>
     ''' Select-all and clear-all act on lsTranship only.
     ''' </summary>
-    Private Sub btSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btSelect.Click
         Dim i As Integer
         For i = 0 To lsTranship.Items.Count - 1
             lsTranship.Items(i).Checked = True
         Next
     End Sub
 
-    Private Sub btDesel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btDesel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btDesel.Click
         Dim i As Integer
         For i = 0 To lsTranship.Items.Count - 1
             lsTranship.Items(i).Checked = False
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The same select-all and clear-all for the Transit list.
+    ''' </summary>
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+        Dim i As Integer
+        For i = 0 To lsTransit.Items.Count - 1
+            lsTransit.Items(i).Checked = True
+        Next
+    End Sub
+
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+        Dim i As Integer
+        For i = 0 To lsTransit.Items.Count - 1
+            lsTransit.Items(i).Checked = False
         Next
     End Sub
 End Class

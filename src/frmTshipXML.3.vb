@@ -1,7 +1,7 @@
 Partial Public Class frmTshipXML
     Inherits System.Windows.Forms.Form
 
-    Private Sub btImTransit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btImTransit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btImTransit.Click
         If lsTransit.CheckedItems.Count > 0 Then
 
             Dim foldername, sRefX As String

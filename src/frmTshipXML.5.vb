@@ -344,7 +344,7 @@ Partial Public Class frmTshipXML
         End If
 
     End Sub
-    Private Sub btBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btBrowse.Click
         ' RestoreDirectory puts the current directory back after the dialog closes, so the next
         ' browse opens in the same starting folder.
         OPFile.InitialDirectory = Environment.CurrentDirectory
