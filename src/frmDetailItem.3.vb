@@ -423,6 +423,21 @@ Partial Public Class frmDetailItem
         sPort = ""
     End Sub
 
+    ''' <summary>
+    ''' The F3 buttons beside the POD and POL boxes do what the F3 key does in them.
+    ''' </summary>
+    Private Sub btF3_im_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btF3_im.Click
+        txPOD_im_KeyDown(txPOD_im, New System.Windows.Forms.KeyEventArgs(Keys.F3))
+    End Sub
+
+    Private Sub btF31_im_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btF31_im.Click
+        txPOL_im_KeyDown(txPOL_im, New System.Windows.Forms.KeyEventArgs(Keys.F3))
+    End Sub
+
+    Private Sub btF3_ex_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btF3_ex.Click
+        txPOL_ex_KeyDown(txPOL_ex, New System.Windows.Forms.KeyEventArgs(Keys.F3))
+    End Sub
+
     Private Sub btShipper_ex_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btShipper_ex.Click
         'shipper
         ReDim con_array(3)

@@ -783,6 +783,15 @@ Public Class frmImportTSHIP
         Next i
     End Sub
 
+    ''' <summary>
+    ''' Clears both lists and the chosen reference, as frmChg1's Clear does.
+    ''' </summary>
+    Private Sub btClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btClear.Click
+        lsSelect.Items.Clear()
+        lsTransit.Items.Clear()
+        cbRefno.Text = ""
+    End Sub
+
     Private Function SqlText(ByVal value As String) As String
         ' Doubles each single quote so the value can sit inside a '...' literal: AB'C becomes
         ' AB''C. It only covers quoted strings; numbers go through SqlNumber.

@@ -462,7 +462,7 @@ Partial Public Class frmTranContBLDetail
     End Sub
 
 
-    Private Sub btConsignee_im_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btConsignee_im_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btConsignee_im.Click
         ' Current country and name are handed to the lookup dialog through con_array, which the
         ' dialog fills with its choice.
         ReDim con_array(3)
@@ -491,7 +491,11 @@ Partial Public Class frmTranContBLDetail
         ' Cleared after every key, so a later F3 cannot reuse an earlier pick.
         sPort = ""
     End Sub
-    Private Sub btShipper_ex_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btF31_im_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btF31_im.Click
+        ' The F3 button beside the POL box does what the F3 key does in it.
+        txPOL_im_KeyDown(txPOL_im, New System.Windows.Forms.KeyEventArgs(Keys.F3))
+    End Sub
+    Private Sub btShipper_ex_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btShipper_ex.Click
         ReDim con_array(3)
         con_array(0) = ""
         con_array(1) = ""

@@ -526,6 +526,21 @@ Partial Public Class frmTranContainer
     End Sub
 
     ''' <summary>
+    ''' Ticks every line in the detail list, as frmTSHIP's Select All does. btDesel does the reverse.
+    ''' </summary>
+    Private Sub btSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btSelect.Click
+        For i As Integer = 0 To lsDetail.Items.Count - 1
+            lsDetail.Items(i).Checked = True
+        Next
+    End Sub
+
+    Private Sub btDesel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btDesel.Click
+        For i As Integer = 0 To lsDetail.Items.Count - 1
+            lsDetail.Items(i).Checked = False
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Saves one transit declaration line under the header in txRefno. The header must be saved
     ''' first, and both the declaration number and the BL count must be filled.
     ''' </summary>

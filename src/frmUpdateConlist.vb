@@ -503,6 +503,18 @@ Public Class frmUpdateConlist
         End If
         modGParam.sPort = ""
     End Sub
+    ''' <summary>
+    ''' The F3 buttons beside POD, POL and the delivery place do what the F3 key does in each box.
+    ''' </summary>
+    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
+        txPOD_KeyDown(txPOD, New System.Windows.Forms.KeyEventArgs(Keys.F3))
+    End Sub
+    Private Sub Button8_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button8.Click
+        txPOL_KeyDown(txPOL, New System.Windows.Forms.KeyEventArgs(Keys.F3))
+    End Sub
+    Private Sub Button9_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button9.Click
+        txDel_KeyDown(txDel, New System.Windows.Forms.KeyEventArgs(Keys.F3))
+    End Sub
     Private Sub cbContStatus_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbContStatus.DropDown
         Dim sSql As String = ""
         ' With nothing chosen, the list is simply rebound.
