@@ -1,0 +1,20 @@
+#!/usr/bin/env bash
+# Starts ZenneLin with the stand-ins it needs: builds it, starts the SQL Server stand-in (database files in
+# run/data) and the reference-data server, runs the program, and stops the stand-ins when it closes.
+set -uo pipefail
+cd "$(dirname "$0")"
+root=$(pwd)
+dotnet build ZenneLin.slnx -nologo -v q || exit 1
+mkdir -p run/data
+export MONO_IOMAP=all
+# Thai ANSI code page (874) for the program's flat files, as on its home system; culture stays neutral.
+export LC_CTYPE=th_TH.TIS-620
+
+pids=()
+cleanup() { for p in "${pids[@]}"; do kill "$p" 2>/dev/null; done; }
+trap cleanup EXIT
+mono stubs/SqlServer/bin/Debug/net48/SqlServer.exe --port 1433 --data "$root/run/data" --schema "$root/src/Database" \
+  --login sa --password ZenneLin-sa-1 >run/sqlserver.log 2>&1 & pids+=($!)
+for i in $(seq 1 100); do grep -q "listening" run/sqlserver.log && break; sleep 0.2; done
+
+cd src/bin/Debug/net48 && mono ZenneLin.exe
