@@ -7,6 +7,8 @@ Public Module App
     Public Const User As String = "admin"
     Public Const Password As String = "admin"
     Private mainForm As MainMenu
+    ' The MDI children the start left open (later tests close them when they open other forms).
+    Public ReadOnly ChildrenAtStart As New List(Of Form)
 
     Public ReadOnly Property Main As MainMenu
         Get
@@ -22,6 +24,7 @@ Public Module App
         UI.Run(Sub()
                    mainForm = Global.ZenneLin.My.MyProject.Forms.MainMenu
                    mainForm.Show()
+                   ChildrenAtStart.AddRange(mainForm.MdiChildren)
                End Sub, 600)
     End Sub
 

@@ -9,6 +9,6 @@ Public Class StartTests
         Dim title = UI.RunGet(Function() App.Main.Text)
         Assert.Contains("ZenneLin", title)
         Assert.Contains("Database = ZenneLin", title)
-        Assert.True(UI.RunGet(Function() App.Main.MdiChildren.Any(Function(f) TypeOf f Is mainscreen)))
+        Assert.True(App.ChildrenAtStart.Any(Function(f) TypeOf f Is mainscreen))
     End Sub
 End Class
