@@ -34,6 +34,12 @@ mono stubs/SqlServer/bin/Debug/net48/SqlServer.exe --port "$port" --data "$work/
   --login sa --password ZenneLin-sa-1 >"$work/sqlserver.log" 2>&1 & pids+=($!)
 for i in $(seq 1 100); do grep -q "listening" "$work/sqlserver.log" && break; sleep 0.2; done
 
+# The reference-data stand-in is the HTTP proxy the masters' downloads go through (Mono honours http_proxy).
+refport=${ZL_REF_PORT:-8080}
+mono stubs/RefData/bin/Debug/net48/RefData.exe --port "$refport" >"$work/refdata.log" 2>&1 & pids+=($!)
+for i in $(seq 1 50); do grep -q "listening" "$work/refdata.log" && break; sleep 0.2; done
+export http_proxy="http://127.0.0.1:$refport/" HTTP_PROXY="http://127.0.0.1:$refport/"
+
 runner=$(find "$(dotnet nuget locals global-packages -l | sed 's/^[^:]*: *//')/xunit.runner.console/2.9.3/tools/net48" -name xunit.console.exe | head -1)
 (cd "$out" && mono "$runner" ZenneLin.Tests.dll -parallel none -noshadow -xml "$work/results.xml" "$@")
 rc=$?
