@@ -140,6 +140,8 @@ Public Class Master_ContSizeType
             Me.DG_Country.DataSource = sSQLrec.Tables("Customer")
 
             Me.flagImport = True
+        Else
+            PopupWait.Close()
         End If
     End Sub
 

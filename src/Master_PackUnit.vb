@@ -135,6 +135,8 @@ Public Class Master_PackUnit
             sSQLrec.Tables.Add(dt)
             Me.DG_Unit.DataSource = sSQLrec.Tables("Customer")
             flagImport = True
+        Else
+            PopupWait.Close()
         End If
     End Sub
 

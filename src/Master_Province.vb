@@ -76,7 +76,7 @@ Public Class Master_Province
         fileName = txt_filename.Text
         ' Also reached when a download fails, because Download_File reports errors itself and does
         ' not rethrow them.
-        If Not File.Exists(fileName) Then Exit Sub
+        If Not File.Exists(fileName) Then PopupWait.Close() : Exit Sub
 
         iFile = FreeFile()
         dt = New DataTable("Customer")

@@ -343,6 +343,8 @@ Public Class Master_SeqTariff
             Call Set_DataGrid()
             PopupWait.Close()
 
+        Else
+            PopupWait.Close()
         End If
 
     End Sub

@@ -142,6 +142,8 @@ Public Class Master_Shedno
             ' Set_DataGrid clears this again.
             flagImport = True
 
+        Else
+            PopupWait.Close()
         End If
 
     End Sub

@@ -291,6 +291,8 @@ Public Class Master_StateCode
             Set_DataGrid()
             PopupWait.Close()
             flagImport = True
+        Else
+            PopupWait.Close()
         End If
     End Sub
 

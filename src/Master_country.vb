@@ -112,6 +112,8 @@ Public Class Master_country
             sSQLrec.Tables.Add(dt)
             DG_Country.DataSource = sSQLrec.Tables("Customer")
             flagImport = True
+        Else
+            PopupWait.Close()
         End If
     End Sub
 
