@@ -187,7 +187,8 @@ Public Class Master_PrivatePort
             SqlConn = Conn.OpenConnection("")
             Dim I As Integer = Conn.SelectData(Chkcusname, "tblCustomer_cnt", SqlConn)
             If fAdd = True Then
-                If I = 0 Then
+                ' An existing short name is refused; a new one is inserted.
+                If I > 0 Then
                     Dim ssql As String
                     Dim sDS As DataSet
                     Dim sDT As DataTable
