@@ -1,8 +1,8 @@
 Imports System.Data.SqlClient
 
 ''' <summary>
-''' Tariff Code master over REFTRC: one row per tariff code (the table key), with its Thai and
-''' English descriptions and its start and end dates. Edits in the grid are written on Save.
+''' Tariff Code master over REFTRC: one row per tariff code and start date (the table key), with its
+''' Thai and English descriptions. Edits in the grid are written on Save.
 ''' </summary>
 Public Class Master_Tariff
     Private Conn As New Cls_connection(StrConn)
