@@ -187,7 +187,7 @@ Public Class Master_SeqTariff
             obj1 = txt_filename.Text
         End If
         If File.Exists(obj1) Then
-            getstr = Split(obj1, "\")
+            getstr = Split(Replace(obj1, "/", "\"), "\")
             getfile = getstr(getstr.Length - 1)
             ext = Mid(getfile, getfile.LastIndexOf(".") + 2)
             filnname_dlyy = Replace(UCase(obj1), getfile, "")

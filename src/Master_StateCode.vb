@@ -159,7 +159,7 @@ Public Class Master_StateCode
             strFilename = txt_filename.Text
         End If
         If File.Exists(strFilename) Then
-            delimited = Split(strFilename, "\")
+            delimited = Split(Replace(strFilename, "/", "\"), "\")
             shortFilename = delimited(delimited.Length - 1)
             extFilen = Mid(shortFilename, shortFilename.LastIndexOf(".") + 2)
             Line2 = Replace(UCase(strFilename), shortFilename, "")
