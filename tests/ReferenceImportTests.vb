@@ -1,0 +1,192 @@
+Imports System.IO
+Imports ZenneLin
+
+' Jobs 7 and 4: the reference-file imports of the master forms, by download (through the RefData
+' stand-in, the HTTP proxy that run.sh sets) and from a chosen file, with PopupWait shown and closed.
+Public Class ReferenceImportTests
+    ' The program runs (logged in) before a test arranges or reads its data.
+    Public Sub New()
+        App.Start()
+    End Sub
+
+    ' The folder RefData serves (its build puts the text files and the two ZIPs there).
+    Private Shared ReadOnly RefFiles As String = Path.GetFullPath(Path.Combine(UI.AppDir, "..", "..", "..", "..", "stubs", "RefData", "bin", "Debug", "net48", "files"))
+
+    ' Opens form T from its menu item and imports: chosen Nothing downloads (the copy the program
+    ' keeps in its download folder is removed first, so a stale one cannot pass); otherwise chosen is
+    ' what the file dialog would set. Save writes the grid (the text imports); the ZIP imports write
+    ' at once. Returns the message texts. PopupWait must have shown (where the form uses it) and be
+    ' closed afterwards.
+    Private Function Import(Of T As Form)(ByVal item As ToolStripMenuItem, ByVal downloadAs As String, ByVal chosen As String, Optional ByVal save As Boolean = True, Optional ByVal popup As Boolean = True) As String
+        For Each name In downloadAs.Split({"|"c}, StringSplitOptions.RemoveEmptyEntries)
+            File.Delete(Path.Combine(UI.AppDir, "download", name))
+        Next
+        Dim frm = App.OpenFromMenu(Of T)(item)
+        Dim shown As Boolean = False
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   Dim wait = Global.ZenneLin.My.MyProject.Forms.PopupWait
+                   AddHandler wait.VisibleChanged, Sub() If wait.Visible Then shown = True
+                   UI.Field(Of TextBox)(frm, "txt_filename").Text = If(chosen, "")
+                   UI.Field(Of Button)(frm, "btn_Import").PerformClick()
+                   If save Then UI.Field(Of Button)(frm, "btn_Csave").PerformClick()
+               End Sub)
+        Assert.Equal(popup, shown)
+        Assert.False(UI.RunGet(Function() Application.OpenForms.OfType(Of PopupWait)().Any(Function(p) p.Visible)), "PopupWait still open")
+        UI.Run(Sub() frm.Close())
+        Return UI.AllMessages()
+    End Function
+
+    Private Shared Function Rows(ByVal sql As String) As String()
+        Return App.Query(sql).Rows.Cast(Of DataRow)().Select(Function(r) String.Join("|", r.ItemArray.Select(Function(v) If(TypeOf v Is Date, CDate(v).ToString("yyyy-MM-dd"), v.ToString())))).ToArray()
+    End Function
+
+    ' A copy of a served file in a folder of its own, as a person would pick it.
+    Private Shared Function Chosen(ByVal name As String) As String
+        Dim dir = Path.Combine(Path.GetTempPath(), "zl-p7-chosen")
+        Directory.CreateDirectory(dir)
+        File.Copy(Path.Combine(RefFiles, name), Path.Combine(dir, name), True)
+        Return Path.Combine(dir, name)
+    End Function
+
+    <Fact>
+    Public Sub CountryDownloadsAndSearches()
+        Dim msgs = Import(Of Master_country)(App.Main.CountryToolStripMenuItem, "REFICC.txt", Nothing)
+        Assert.Contains("Update Success", msgs)
+        Assert.Equal({"CN|CHINA", "JP|JAPAN", "MY|MALAYSIA", "SG|SINGAPORE", "TH|THAILAND", "US|UNITED STATES"},
+                     Rows("select country_code, country_name from country order by country_code"))
+        ' Search by name moves the grid to the matching row.
+        Dim frm = App.OpenFromMenu(Of Master_country)(App.Main.CountryToolStripMenuItem)
+        Dim found = UI.RunGet(Function()
+                                  frm.btSearch.PerformClick()
+                                  frm.cbSearch.Text = "Name"
+                                  frm.txSearch.Text = "singa"
+                                  frm.btSearchGB.PerformClick()
+                                  Dim code = frm.DG_Country.CurrentRow.Cells(0).Value.ToString()
+                                  frm.Close()
+                                  Return code
+                              End Function)
+        Assert.Equal("SG", found)
+    End Sub
+
+    <Fact>
+    Public Sub UnitDownloads()
+        Import(Of Master_Unit)(App.Main.UnitToolStripMenuItem, "RFUNT.TXT", Nothing)
+        Assert.Equal({"C62|ONE (UNIT)", "KGM|KILOGRAM", "LTR|LITRE", "MTQ|CUBIC METRE", "TNE|METRIC TON"},
+                     Rows("select unit_code, unit_name from unit order by unit_code"))
+    End Sub
+
+    <Fact>
+    Public Sub ProvinceDownloads()
+        Import(Of Master_Province)(App.Main.ProvinceToolStripMenuItem, "REFPRVDWL.TXT", Nothing)
+        Assert.Equal({"10|KRUNG THEP MAHA NAKHON", "11|SAMUT PRAKAN", "20|CHON BURI", "50|CHIANG MAI", "90|SONGKHLA"},
+                     Rows("select PROVINCE, DESCR from RFPROVINCE order by PROVINCE"))
+    End Sub
+
+    <Fact>
+    Public Sub PackUnitDownloadsWithDates()
+        Import(Of Master_PackUnit)(App.Main.PackUnitToolStripMenuItem, "REFPKG.txt", Nothing)
+        ' 99999999 as the end date means open-ended: 9999-12-31.
+        Assert.Equal({"BG|BAG|BAG|2005-01-01|2018-12-31", "BX|BOX|BOX|2005-01-01|9999-12-31", "CT|CARTON|CTN|2005-01-01|9999-12-31",
+                      "PK|PACKAGE|PKG|2005-01-01|9999-12-31", "PL|PALLET|PLT|2006-03-15|9999-12-31"},
+                     Rows("select G_UNITC, G_UNITN, G_UNITN_S, STR_DATE, FIN_DATE from RFPKG order by G_UNITC"))
+    End Sub
+
+    <Fact>
+    Public Sub ContainerSizeTypeDownloads()
+        Import(Of Master_ContSizeType)(App.Main.ContainerSizeTypeToolStripMenuItem, "REFCTC.txt", Nothing)
+        Assert.Equal({"22G1|GENERAL PURPOSE CONTAINER|20 FEET|20050101|99999999", "22R1|REEFER CONTAINER|20 FEET|20070301|99999999",
+                      "22T1|TANK CONTAINER|20 FEET|20070301|20191231", "42G1|GENERAL PURPOSE CONTAINER|40 FEET|20050101|99999999",
+                      "45G1|HIGH CUBE CONTAINER|40 FEET HIGH CUBE|20050101|99999999"},
+                     Rows("select CTRCDE, CTRDSC, CTRSIZ, DTESTR, DTEFIN from REFCTC order by CTRCDE"))
+    End Sub
+
+    <Fact>
+    Public Sub CarTypeDownloads()
+        Import(Of Master_CarType)(App.Main.CarTypeToolStripMenuItem, "REFCAR.txt", Nothing)
+        Assert.Equal({"01|01|TRUCK 6 WHEELS|20100101|99999999|A", "01|02|TRUCK 10 WHEELS|20100101|99999999|A",
+                      "02|01|TRAILER|20120615|99999999|A", "03|01|PICK-UP|20100101|20201231|D"},
+                     Rows("select MANCDE, SUBCDE, TYPDSC, DTESTR, DTEFIN, MNT from CarType order by MANCDE, SUBCDE"))
+    End Sub
+
+    <Fact>
+    Public Sub CurrencyCodeDownloads()
+        Import(Of Master_CurrencyCode)(App.Main.CurrencyCodeToolStripMenuItem, "Currency.txt", Nothing)
+        Assert.Equal({"EUR|EURO", "JPY|YEN", "SGD|SINGAPORE DOLLAR", "THB|BAHT", "USD|US DOLLAR"},
+                     Rows("select CURRENCY_CODE, CURRENCY_DESC from CURRENCY order by CURRENCY_CODE"))
+        Assert.Equal(Today, CDate(App.Query("select LAST_UPDATED from CURRENCY where CURRENCY_CODE = 'THB'").Rows(0)(0)))
+    End Sub
+
+    <Fact>
+    Public Sub IsoPortDownloadsAndSkipsESCCu()
+        Dim msgs = Import(Of Master_RTCPort)(App.Main.ISOPortToolStripMenuItem1, "REFIPC.txt", Nothing)
+        Assert.Contains("Import Record : 5", msgs)
+        Assert.Equal({"JPTYO|JP|TOKYO", "SGSIN|SG|SINGAPORE", "THBKK|TH|BANGKOK", "THLCH|TH|LAEM CHABANG", "USLAX|US|LOS ANGELES"},
+                     Rows("select port_code, country_code, port_name from port order by port_code"))
+    End Sub
+
+    <Fact>
+    Public Sub ShedNoDownloads()
+        Import(Of Master_Shedno)(App.Main.ShedNoToolStripMenuItem, "REFARS.txt", Nothing)
+        Assert.Equal({"2801|BANGKOK PORT", "2805|PAT WAREHOUSE 5", "2810|SAHATHAI TERMINAL", "2901|LAEM CHABANG PORT"},
+                     Rows("select lodgement_code, lodgement_name from port_lodgement order by lodgement_code"))
+    End Sub
+
+    <Fact>
+    Public Sub TariffSeqDownloadsZip()
+        ' The ZIP import writes REFDRT itself; Save is not needed.
+        Import(Of Master_SeqTariff)(App.Main.TariffSeqToolStripMenuItem, "REFDRT.ZIP|REFDRT.txt", Nothing, False)
+        Assert.Equal({"01012100|00001|000|A|0.000|0.000|KGM|12/2560|2017-01-01|2017-01-01|9999-12-31|ม้าพันธุ์แท้สำหรับผสมพันธุ์",
+                      "03028100|00001|000|A|5.000|0.000|KGM|12/2560|2017-01-01|2017-01-01|9999-12-31|ปลาฉลาม สดหรือแช่เย็น",
+                      "03028100|00002|FTA|A|0.000|0.000|KGM|3/2561|2018-01-01|2018-01-01|9999-12-31|ปลาฉลาม สดหรือแช่เย็น (อัตราอาเซียน)",
+                      "85171200|00001|000|C|0.000|2.500|C62|7/2562|2019-06-01|2019-06-01|9999-12-31|โทรศัพท์สำหรับเครือข่ายเซลลูลาร์"},
+                     Rows("select rtrim(TAR_CL), TAR_SE, PRIVILEGE, DUTY_CODE, AD_V, SPEC_DUTY, SPEC_CODE, rtrim(ANN_NO), ANN_DATE, STR_DATE, FIN_DATE, DESCR from REFDRT order by TAR_CL, TAR_SE"))
+    End Sub
+
+    <Fact>
+    Public Sub TariffStatDownloadsZip()
+        Import(Of Master_StateCode)(App.Main.TariffStatToolStripMenuItem, "REFTRS.ZIP|REFTRS.txt", Nothing, False)
+        Assert.Equal({"01012100|000|ม้าพันธุ์แท้สำหรับผสมพันธุ์|PURE-BRED BREEDING HORSES|C62|12/2560|2017-01-01|9999-12-31",
+                      "03028100|000|ปลาฉลาม สดหรือแช่เย็น|DOGFISH AND OTHER SHARKS|KGM|12/2560|2017-01-01|9999-12-31",
+                      "85171200|000|โทรศัพท์สำหรับเครือข่ายเซลลูลาร์|TELEPHONES FOR CELLULAR NETWORKS|C62|7/2562|2019-06-01|9999-12-31",
+                      "85171200|001|โทรศัพท์มือถือแบบสมาร์ทโฟน|SMARTPHONES|C62|7/2562|2019-06-01|2029-12-31"},
+                     Rows("select rtrim(TAR_CL), TAR_ST, THAIDESCR, rtrim(ENGDESCR), G_UNIT, rtrim(ANN_NO), STR_DATE, FIN_DATE from REFTRS order by TAR_CL, TAR_ST"))
+    End Sub
+
+    <Fact>
+    Public Sub ChosenTextAndZipFilesImport()
+        ' A chosen text file: the download is not touched.
+        Import(Of Master_Unit)(App.Main.UnitToolStripMenuItem, "RFUNT.TXT", Chosen("RFUNT.TXT"))
+        Assert.False(File.Exists(Path.Combine(UI.AppDir, "download", "RFUNT.TXT")))
+        Assert.Equal(5, App.Query("select * from unit").Rows.Count)
+        ' A chosen ZIP is unzipped beside itself and its text file read.
+        App.Exec("delete from REFTRS")
+        Import(Of Master_StateCode)(App.Main.TariffStatToolStripMenuItem, "REFTRS.ZIP|REFTRS.txt", Chosen("REFTRS.ZIP"), False)
+        Assert.Equal({"01012100|000", "03028100|000", "85171200|000", "85171200|001"}, Rows("select rtrim(TAR_CL), TAR_ST from REFTRS order by TAR_CL, TAR_ST"))
+    End Sub
+
+    <Fact>
+    Public Sub IsoTypeFromChosenFileKeepsFirstOfEachCode()
+        Import(Of Master_ISOType)(App.Main.ISOTypeToolStripMenuItem, "", Chosen("ISOTYPE.TXT"), popup:=False)
+        Assert.Equal({"G0|GENERAL - OPENINGS AT ONE OR BOTH ENDS", "G1|GENERAL - PASSIVE VENTS AT UPPER PART",
+                      "R0|THERMAL - MECHANICALLY REFRIGERATED", "U1|OPEN TOP - REMOVABLE TOP MEMBERS"},
+                     Rows("select ISOType_Code, ISOType_Desc from ISOType order by ISOType_Code"))
+    End Sub
+
+    <Fact>
+    Public Sub BerthNumberFromChosenFileSkipsHeader()
+        Import(Of Master_BerthNumber)(App.Main.BerthNumberToolStripMenuItem1, "", Chosen("BERTH.TXT"), popup:=False)
+        Assert.Equal({"B0001|ท่าเทียบเรือ A1|LAEM CHABANG PORT|THLCH|ชลบุรี|HUTCHISON LAEM CHABANG",
+                      "B0002|ท่าเทียบเรือ B5|LAEM CHABANG PORT|THLCH|ชลบุรี|LCMT",
+                      "B0003|ท่าเรือกรุงเทพ 22|BANGKOK PORT|THBKK|กรุงเทพมหานคร|PORT AUTHORITY OF THAILAND"},
+                     Rows("select BerthNo, BerthName, BerthPortNm, BerthPortCode, Province, Owner from BerthNumber order by BerthNo"))
+    End Sub
+
+    <Fact>
+    Public Sub MissingChosenFileClosesPopupAndKeepsTable()
+        App.Exec("delete from RFPROVINCE")
+        App.Exec("insert into RFPROVINCE (PROVINCE, DESCR) values ('77', 'P7 KEEP')")
+        Import(Of Master_Province)(App.Main.ProvinceToolStripMenuItem, "", Path.Combine(Path.GetTempPath(), "zl-p7-none", "REFPRVDWL.TXT"), False)
+        Assert.Equal({"77|P7 KEEP"}, Rows("select PROVINCE, DESCR from RFPROVINCE"))
+    End Sub
+End Class
