@@ -254,8 +254,14 @@ Public Class Database
             sb.Append(")")
         End If
         sb.Append(")")
+        ' a clustered primary key keeps the rows in key order, as SQL Server stores them
+        If td.PkColumns.Count > 0 AndAlso rowid Is Nothing AndAlso td.PkClustered Then sb.Append(" WITHOUT ROWID")
         Exec(sb.ToString())
     End Sub
+
+    Public Shared Function HasRowid(td As TableDef) As Boolean
+        Return Not (td.PkColumns.Count > 0 AndAlso td.RowidIdentity() Is Nothing AndAlso td.PkClustered)
+    End Function
 
     Public Sub CreateIndexPhysical(td As TableDef, ix As IndexDef)
         Dim sb As New StringBuilder
@@ -343,6 +349,10 @@ Public Class Catalogs
             Dim db As Database = Nothing
             If Dbs.TryGetValue(name, db) Then Return db
             Dim path = IO.Path.Combine(DataDir, name & ".db")
+            ' catalog names are case-insensitive, file names may not be
+            For Each f In Directory.GetFiles(DataDir, "*.db")
+                If String.Equals(IO.Path.GetFileNameWithoutExtension(f), name, StringComparison.OrdinalIgnoreCase) Then path = f
+            Next
             Dim isNew = Not File.Exists(path)
             db = New Database(name, path)
             Dbs(name) = db

@@ -570,7 +570,7 @@ Public Class Parser
         End If
         Select Case ts.Name
             Case "char", "varchar", "nchar", "nvarchar", "binary", "varbinary"
-                ts.Length = If(args.Count > 0, CInt(args(0)), If(ts.Name.EndsWith("char") AndAlso False, 30, 1))
+                ts.Length = If(args.Count > 0, CInt(args(0)), 1)
             Case "decimal", "numeric"
                 ts.Precision = If(args.Count > 0, CInt(args(0)), 18)
                 ts.Scale = If(args.Count > 1, CInt(args(1)), 0)
@@ -696,12 +696,8 @@ Public Class Parser
     ' Parses an expression and returns its original text (used for DEFAULT definitions).
     Private Function ParseExprText() As String
         Dim startTok = p
-        Dim e = ParseUnaryOrParenForDefault()
+        ParseAdditive()
         Return TextBetween(startTok, p)
-    End Function
-
-    Private Function ParseUnaryOrParenForDefault() As Expr
-        Return ParseAdditive()
     End Function
 
     Private Function TextBetween(a As Integer, b As Integer) As String
@@ -1228,7 +1224,7 @@ Public Class Parser
         Dim ps As New Parser(decl)
         While ps.Cur.Kind = TokKind.Param
             Dim nm = ps.Nxt().Text
-            AcceptAs(ps)
+            ps.AcceptKw("AS")
             Dim ts As TypeSpec
             Try
                 ts = ps.ParseTypeSpec()
@@ -1246,7 +1242,4 @@ Public Class Parser
         Return d
     End Function
 
-    Private Shared Sub AcceptAs(ps As Parser)
-        ps.AcceptKw("AS")
-    End Sub
 End Class

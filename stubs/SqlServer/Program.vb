@@ -31,13 +31,17 @@ Module Program
                 Case "--schema" : schemaDir = nextArg()
                 Case "--login" : TdsConnection.LoginName = nextArg()
                 Case "--password" : TdsConnection.LoginPassword = nextArg()
-                Case "--verbose" : TdsConnection.Verbose = True
+                Case "--verbose"
+                    TdsConnection.Verbose = True
+                    Session.Verbose = True
                 Case Else
                     Console.Error.WriteLine("usage: SqlServer.exe --port N --data DIR --schema DIR --login NAME --password PW [--verbose]")
                     Return 2
             End Select
             i += 1
         End While
+        ' logs in UTF-8 whatever the locale's code page
+        Console.SetError(New StreamWriter(Console.OpenStandardError(), New Text.UTF8Encoding(False)) With {.AutoFlush = True})
         Directory.CreateDirectory(dataDir)
         Catalogs.DataDir = Path.GetFullPath(dataDir)
         Catalogs.SchemaDir = If(schemaDir Is Nothing, Nothing, Path.GetFullPath(schemaDir))

@@ -63,10 +63,13 @@ Public Class Session
         End Try
         For Each st In stmts
             Try
+                ' each statement's answer is built apart, so a failure leaves no partial tokens
+                Dim sw As New TdsWriter
                 SyncLock Db.Lock
                     Values.FuncErr = Nothing
-                    ExecStmt(st, params, ptypes, w, tok)
+                    ExecStmt(st, params, ptypes, sw, tok)
                 End SyncLock
+                w.Append(sw)
             Catch e As TsqlError
                 Report(e, w, tok)
                 If e.AbortsBatch Then Exit For
@@ -79,6 +82,7 @@ Public Class Session
 
     Private Sub Report(e As TsqlError, w As TdsWriter, tok As Integer)
         If Errors IsNot Nothing Then Errors.Add(e)
+        If Verbose Then Console.Error.WriteLine("  error " & e.Number & ": " & e.Message)
         w.ErrorTok(e)
         w.Done(tok, TdsWriter.DONE_ERROR Or TdsWriter.DONE_MORE, 0, 0)
     End Sub
@@ -111,7 +115,10 @@ Public Class Session
         Next
     End Sub
 
+    Public Shared Verbose As Boolean
+
     Private Function NewCommand(sql As String, used As HashSet(Of String), params As Dictionary(Of String, Object)) As SqliteCommand
+        If Verbose Then Console.Error.WriteLine("  sqlite: " & sql)
         Dim cmd = Db.Conn.CreateCommand()
         cmd.CommandText = sql
         If used IsNot Nothing Then
@@ -735,7 +742,7 @@ Public Class Session
             End If
             nt.Columns.Add(c)
             If c.Identity Then
-                sources(c.Name) = "rowid"
+                sources(c.Name) = "(row_number() OVER () * " & c.IdentIncr & " + " & (c.IdentSeed - c.IdentIncr) & ")"
                 needRebuild = True
             ElseIf Not c.Nullable AndAlso c.DefaultExpr IsNot Nothing Then
                 sources(c.Name) = New Translator(Db, Nothing).DefaultValueSql(c)
@@ -745,7 +752,6 @@ Public Class Session
             End If
         Next
         For Each cons In s.AddConstraints
-            Dim hadPk = nt.PkColumns.Count > 0
             ApplyConstraint(nt, cons, pending, s.AddColumns, False)
             If cons.Kind = "PK" Then needRebuild = True
         Next

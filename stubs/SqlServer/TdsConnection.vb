@@ -52,7 +52,14 @@ Public Class TdsConnection
                         If type = &H1 Then
                             HandleBatch(data, w)
                         Else
-                            HandleRpc(data, w)
+                            Try
+                                HandleRpc(data, w)
+                            Catch ex As Exception When TypeOf ex Is InvalidDataException OrElse TypeOf ex Is IndexOutOfRangeException OrElse TypeOf ex Is ArgumentException
+                                Log("bad RPC: " & ex.Message)
+                                w = New TdsWriter
+                                w.ErrorTok(New TsqlError(8009, 16, 1, "The incoming tabular data stream (TDS) remote procedure call (RPC) protocol stream is incorrect. " & ex.Message))
+                                w.Done(&HFD, TdsWriter.DONE_ERROR, 0, 0)
+                            End Try
                         End If
                         Send(w)
                     Case &H6
@@ -70,10 +77,13 @@ Public Class TdsConnection
                 End Select
             End While
         Catch ex As IOException
+            Log("closed: " & ex.Message)
         Catch ex As ObjectDisposedException
+            Log("closed: " & ex.Message)
         Catch ex As Exception
             Console.Error.WriteLine("[" & spid & "] connection error: " & ex.ToString())
         Finally
+            Log("connection ends")
             Try
                 client.Close()
             Catch
@@ -82,6 +92,10 @@ Public Class TdsConnection
     End Sub
 
     Private Sub Send(w As TdsWriter)
+        If Verbose Then
+            Dim hex = BitConverter.ToString(w.Buf.ToArray()).Replace("-", "")
+            Console.Error.WriteLine("[" & spid & "] response " & If(hex.Length > 2000, hex.Substring(0, 2000) & "...", hex))
+        End If
         TdsWriter.SendPackets(stream, 4, w.Buf.ToArray(), packetSize, spid)
     End Sub
 

@@ -41,6 +41,13 @@ Public Class TdsWriter
         Buf.Write(b, 0, b.Length)
     End Sub
 
+    ' Appends what another writer holds (a statement's complete answer).
+    Public Sub Append(other As TdsWriter)
+        Dim off = Buf.Position
+        other.Buf.WriteTo(Buf)
+        If other.lastDonePos >= 0 Then lastDonePos = off + other.lastDonePos
+    End Sub
+
     Public Sub UStr(s As String)
         Bytes(Encoding.Unicode.GetBytes(s))
     End Sub
@@ -191,6 +198,10 @@ Public Class TdsWriter
         End Select
     End Function
 
+    Private Shared Function IsFixed(c As OutColumn, w As Wire) As Boolean
+        Return Not c.Nullable AndAlso (w = Wire.IntN OrElse w = Wire.BitN OrElse w = Wire.FltN OrElse w = Wire.DateN)
+    End Function
+
     Public Sub ColMetadata(cols As List(Of OutColumn))
         B(&H81)
         U16(cols.Count)
@@ -199,16 +210,25 @@ Public Class TdsWriter
             Dim flags = 0
             If c.Nullable Then flags = flags Or &H1
             If c.Identity Then flags = flags Or &H10
-            If c.BaseColumn IsNot Nothing AndAlso Not c.Identity Then
-                flags = flags Or (1 << 2)
-            ElseIf c.BaseColumn Is Nothing Then
-                flags = flags Or (2 << 2)
-            End If
+            ' updatable columns carry usUpdateable = 2 (bit 3), the bit SqlClient reads; identity and
+            ' computed columns are read-only (0)
+            If c.BaseColumn IsNot Nothing AndAlso Not c.Identity Then flags = flags Or &H8
             If c.Hidden Then flags = flags Or &H2000
-            If c.IsKey Then flags = flags Or &H4000
             U16(flags)
             Dim len As Integer
-            Select Case WireOf(c.Type, len)
+            Dim wt = WireOf(c.Type, len)
+            If IsFixed(c, wt) Then
+                ' NOT NULL columns go out with SQL Server's fixed-length types
+                Select Case wt
+                    Case Wire.IntN : B(If(len = 1, &H30, If(len = 2, &H34, If(len = 4, &H38, &H7F))))
+                    Case Wire.BitN : B(&H32)
+                    Case Wire.FltN : B(If(len = 4, &H3B, &H3E))
+                    Case Wire.DateN : B(If(len = 4, &H3A, &H3D))
+                End Select
+                BVarchar(c.Name)
+                Continue For
+            End If
+            Select Case wt
                 Case Wire.IntN : B(&H26) : B(len)
                 Case Wire.BitN : B(&H68) : B(1)
                 Case Wire.DecN
@@ -258,6 +278,8 @@ Public Class TdsWriter
             Dim v = vals(i)
             Dim len As Integer
             Dim w = WireOf(c.Type, len)
+            Dim fixedLen = IsFixed(c, w)
+            If fixedLen AndAlso v Is Nothing Then v = If(w = Wire.FltN, CObj(0.0), If(w = Wire.DateN, CObj(Epoch), CObj(0L)))
             If v Is Nothing Then
                 Select Case w
                     Case Wire.NVarChar : U16(&HFFFF)
@@ -269,12 +291,13 @@ Public Class TdsWriter
             Select Case w
                 Case Wire.IntN
                     Dim l = DirectCast(v, Long)
-                    B(len)
+                    If Not fixedLen Then B(len)
                     For k = 0 To len - 1
                         B(CInt((l >> (8 * k)) And &HFF))
                     Next
                 Case Wire.BitN
-                    B(1) : B(If(DirectCast(v, Long) <> 0, 1, 0))
+                    If Not fixedLen Then B(1)
+                    B(If(DirectCast(v, Long) <> 0, 1, 0))
                 Case Wire.DecN
                     Dim d = DirectCast(v, Decimal)
                     Dim scale = Math.Min(38, c.Type.Scale)
@@ -287,7 +310,7 @@ Public Class TdsWriter
                     Next
                 Case Wire.FltN
                     Dim d = DirectCast(v, Double)
-                    B(len)
+                    If Not fixedLen Then B(len)
                     If len = 4 Then
                         Bytes(BitConverter.GetBytes(CSng(d)))
                     Else
@@ -295,7 +318,7 @@ Public Class TdsWriter
                     End If
                 Case Wire.DateN
                     Dim dt = DirectCast(v, DateTime)
-                    B(len)
+                    If Not fixedLen Then B(len)
                     If len = 4 Then
                         Dim days = CInt((dt.Date - Epoch).TotalDays)
                         U16(days)
@@ -333,7 +356,7 @@ Public Class TdsWriter
         ' d * 10^scale as an integer, rounded
         Dim s = Decimal.Round(d, Math.Min(scale, 28), MidpointRounding.AwayFromZero)
         Dim bits = Decimal.GetBits(s)
-        Dim lo = CUInt(bits(0)), mid = CUInt(bits(1)), hi = CUInt(bits(2))
+        Dim lo = CUInt(CLng(bits(0)) And &HFFFFFFFFL), mid = CUInt(CLng(bits(1)) And &HFFFFFFFFL), hi = CUInt(CLng(bits(2)) And &HFFFFFFFFL)
         Dim dscale = (bits(3) >> 16) And &HFF
         Dim mant = (New Numerics.BigInteger(hi) << 64) + (New Numerics.BigInteger(mid) << 32) + New Numerics.BigInteger(lo)
         Dim diff = scale - dscale

@@ -27,6 +27,7 @@ Public Class Typed
     Public SrcTable As TableDef
     Public IsLit As Boolean
     Public LitValue As Object
+    Public Chain As String      ' "||" or "+" when Sql is a parenthesised flat chain of that operator
 End Class
 
 Public Class Source
@@ -54,7 +55,6 @@ Public Class Translator
     Private ReadOnly ParamTypes As Dictionary(Of String, TypeSpec)
     Public ReadOnly UsedParams As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
     Public Browse As Boolean
-    Private aliasCounter As Integer
 
     Public Sub New(db As Database, paramTypes As Dictionary(Of String, TypeSpec))
         Me.Db = db
@@ -427,7 +427,10 @@ Public Class Translator
             Case ExprKind.LikeE
                 Dim a = EmitExpr(e.Left, sc)
                 Dim b = EmitExpr(e.Right, sc)
-                Dim sql = "(" & a.Sql & If(e.Negated, " NOT", "") & " LIKE " & b.Sql
+                Dim left = a.Sql
+                ' char(n) values are blank-padded; trailing blanks do not count in a non-Unicode LIKE
+                If a.T IsNot Nothing AndAlso a.T.Name = "char" Then left = "rtrim(" & left & ", ' ')"
+                Dim sql = "(" & left & If(e.Negated, " NOT", "") & " LIKE " & b.Sql
                 If e.Third IsNot Nothing Then sql &= " ESCAPE " & EmitExpr(e.Third, sc).Sql
                 Return New Typed With {.Sql = sql & ")"}
             Case ExprKind.InList
@@ -487,7 +490,14 @@ Public Class Translator
                 Dim a = EmitExpr(e.Left, sc)
                 Dim ct = e.CastType
                 Dim style = "NULL"
-                If e.Style IsNot Nothing Then style = EmitExpr(e.Style, sc).Sql
+                If e.Style IsNot Nothing AndAlso Not IsTextType(a.T) Then
+                    style = EmitExpr(e.Style, sc).Sql
+                ElseIf IsDateType(a.T) AndAlso IsTextType(ct) Then
+                    style = "0"
+                End If
+                If (a.T IsNot Nothing AndAlso (a.T.Name = "decimal" OrElse a.T.Name = "numeric") AndAlso a.T.Scale > 0) AndAlso IsTextType(ct) Then
+                    a = New Typed With {.Sql = "tsql_fn('dectext', " & a.Sql & ", " & a.T.Scale & ")", .T = TS("varchar", 40)}
+                End If
                 Return New Typed With {.Sql = "tsql_fn('cast', " & a.Sql & ", '" & ct.Name & "', " & ct.Length & ", " & ct.Precision & ", " & ct.Scale & ", " & style & ")", .T = ct}
             Case ExprKind.CaseE
                 Dim sb As New StringBuilder("(CASE")
@@ -563,10 +573,54 @@ Public Class Translator
     Private Function EmitBinary(e As Expr, sc As Scope) As Typed
         Dim op = e.Op
         If op = "AND" OrElse op = "OR" Then
-            Return New Typed With {.Sql = "(" & EmitExpr(e.Left, sc).Sql & " " & op & " " & EmitExpr(e.Right, sc).Sql & ")"}
+            ' a chain of the same operator is emitted flat (deep nesting overflows SQLite's parser)
+            Dim terms As New List(Of Expr)
+            Dim stack As New Stack(Of Expr)
+            stack.Push(e)
+            While stack.Count > 0
+                Dim x = stack.Pop()
+                If x.Kind = ExprKind.Binary AndAlso x.Op = op Then
+                    stack.Push(x.Right)
+                    stack.Push(x.Left)
+                Else
+                    terms.Add(x)
+                End If
+            End While
+            Return New Typed With {.Sql = "(" & String.Join(" " & op & " ", terms.Select(Function(x) EmitExpr(x, sc).Sql)) & ")"}
         End If
+        If op = "+" AndAlso e.Left.Kind = ExprKind.Binary AndAlso e.Left.Op = "+" Then Return EmitPlusChain(e, sc)
         Dim a = EmitExpr(e.Left, sc)
         Dim b = EmitExpr(e.Right, sc)
+        Return Combine(op, a, b)
+    End Function
+
+    ' a + b + c + ...: concatenations and additions of the same kind are emitted flat
+    ' (deep nesting overflows SQLite's parser).
+    Private Function EmitPlusChain(e As Expr, sc As Scope) As Typed
+        Dim terms As New List(Of Expr)
+        Dim x = e
+        While x.Kind = ExprKind.Binary AndAlso x.Op = "+"
+            terms.Add(x.Right)
+            x = x.Left
+        End While
+        terms.Add(x)
+        terms.Reverse()
+        Dim acc = EmitExpr(terms(0), sc)
+        acc.Chain = Nothing
+        For i = 1 To terms.Count - 1
+            Dim nx = EmitExpr(terms(i), sc)
+            Dim r = Combine("+", acc, nx)
+            If r.Chain IsNot Nothing AndAlso r.Chain = acc.Chain Then
+                ' extend the flat chain: drop the closing paren of acc
+                acc = New Typed With {.Sql = acc.Sql.Substring(0, acc.Sql.Length - 1) & " " & r.Chain & " " & nx.Sql & ")", .T = r.T, .Chain = r.Chain}
+            Else
+                acc = r
+            End If
+        Next
+        Return acc
+    End Function
+
+    Private Function Combine(op As String, a As Typed, b As Typed) As Typed
         Select Case op
             Case "=", "<>", "<", ">", "<=", ">="
                 Dim coll As Boolean
@@ -577,10 +631,10 @@ Public Class Translator
                     Dim uni = IsUnicodeType(a.T) OrElse IsUnicodeType(b.T)
                     Dim ln = If(a.T IsNot Nothing, Math.Max(a.T.Length, 0), 0) + If(b.T IsNot Nothing, Math.Max(b.T.Length, 0), 0)
                     If (a.T IsNot Nothing AndAlso a.T.Length < 0) OrElse (b.T IsNot Nothing AndAlso b.T.Length < 0) Then ln = -1
-                    Return New Typed With {.Sql = "(" & a.Sql & " || " & b.Sql & ")", .T = TS(If(uni, "nvarchar", "varchar"), If(ln = 0, 8000, Math.Min(ln, 8000)))}
+                    Return New Typed With {.Sql = "(" & a.Sql & " || " & b.Sql & ")", .T = TS(If(uni, "nvarchar", "varchar"), If(ln = 0, 8000, Math.Min(ln, 8000))), .Chain = "||"}
                 End If
                 If IsNumType(a.T) AndAlso IsNumType(b.T) Then
-                    Return New Typed With {.Sql = "(" & a.Sql & " + " & b.Sql & ")", .T = ArithType(a.T, b.T)}
+                    Return New Typed With {.Sql = "(" & a.Sql & " + " & b.Sql & ")", .T = ArithType(a.T, b.T), .Chain = "+"}
                 End If
                 If IsDateType(a.T) AndAlso IsNumType(b.T) Then
                     Return New Typed With {.Sql = "tsql_fn('dateadd', 'day', " & b.Sql & ", " & a.Sql & ")", .T = a.T}
@@ -778,6 +832,20 @@ Public Class Translator
     End Sub
 
     ' ------------------------------------------------------------------ INSERT / UPDATE / DELETE
+    ' The value converted to a column's type; datetime and decimal sources become text the way
+    ' SQL Server writes them (style 0 'Dec 14 2026  9:05PM', decimals with their scale).
+    Public Shared Function ConvTo(t As Typed, target As TypeSpec) As String
+        Dim sql = t.Sql
+        If IsTextType(target) AndAlso t.T IsNot Nothing Then
+            If IsDateType(t.T) Then
+                sql = "tsql_fn('cast', " & sql & ", 'varchar', 30, 0, 0, 0)"
+            ElseIf (t.T.Name = "decimal" OrElse t.T.Name = "numeric") AndAlso t.T.Scale > 0 Then
+                sql = "tsql_fn('dectext', " & sql & ", " & t.T.Scale & ")"
+            End If
+        End If
+        Return Database.ConvCall(sql, target)
+    End Function
+
     Public Function DefaultValueSql(c As ColumnDef) As String
         If c.DefaultExpr Is Nothing Then Return "NULL"
         Dim ps As New Parser(c.DefaultExpr)
@@ -800,7 +868,7 @@ Public Class Translator
                 End If
                 cols.Add(c)
             Next
-        Else
+        ElseIf Not s.DefaultValues Then
             For Each c In td.Columns
                 If c.Identity AndAlso Not identityInsert Then Continue For
                 cols.Add(c)
@@ -854,7 +922,7 @@ Public Class Translator
                     If row(i).Kind = ExprKind.Func AndAlso row(i).Name = "__DEFAULT__" Then
                         sb.Append(DefaultValueSql(cols(i)))
                     Else
-                        sb.Append(Database.ConvCall(EmitExpr(row(i), sc).Sql, cols(i).Type))
+                        sb.Append(ConvTo(EmitExpr(row(i), sc), cols(i).Type))
                     End If
                 Next
                 For Each x In extraSql
@@ -872,7 +940,7 @@ Public Class Translator
             sb.Append(" SELECT ")
             For i = 0 To cols.Count - 1
                 If i > 0 Then sb.Append(", ")
-                sb.Append(Database.ConvCall("""__q"".""c" & i & """", cols(i).Type))
+                sb.Append(ConvTo(New Typed With {.Sql = """__q"".""c" & i & """", .T = inner.Cols(i).Type}, cols(i).Type))
             Next
             For Each x In extraSql
                 sb.Append(", ").Append(x)
@@ -933,7 +1001,7 @@ Public Class Translator
             If ve.Kind = ExprKind.Func AndAlso ve.Name = "__DEFAULT__" Then
                 v = DefaultValueSql(c)
             Else
-                v = Database.ConvCall(EmitExpr(ve, sc).Sql, c.Type)
+                v = ConvTo(EmitExpr(ve, sc), c.Type)
             End If
             sb.Append(Database.Q(c.Name)).Append(" = ").Append(v)
         Next
@@ -966,6 +1034,16 @@ Public Class Translator
         td = TableOf(tref.Parts)
         Dim refName = If(tref.AliasName, td.Name)
         Dim w = If(s.Where IsNot Nothing, " WHERE " & EmitExpr(s.Where, sc2).Sql, "")
-        Return "DELETE FROM " & Database.Q(td.Name) & " WHERE rowid IN (SELECT " & Database.Q(refName) & ".rowid FROM " & fromSql.ToString() & w & ")"
+        Dim keyCols As New List(Of String)
+        If Database.HasRowid(td) Then
+            keyCols.Add("rowid")
+        Else
+            For Each k In td.PkColumns
+                keyCols.Add(Database.Q(k))
+            Next
+        End If
+        Dim outer = "(" & String.Join(", ", keyCols) & ")"
+        Dim inner = String.Join(", ", keyCols.Select(Function(k) Database.Q(refName) & "." & k))
+        Return "DELETE FROM " & Database.Q(td.Name) & " WHERE " & outer & " IN (SELECT " & inner & " FROM " & fromSql.ToString() & w & ")"
     End Function
 End Class

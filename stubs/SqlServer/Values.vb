@@ -72,15 +72,6 @@ Public Module Values
         Return t IsNot Nothing AndAlso (t.Name = "nchar" OrElse t.Name = "nvarchar" OrElse t.Name = "ntext")
     End Function
 
-    Public Function TypeDesc(t As TypeSpec) As String
-        Select Case t.Name
-            Case "decimal", "numeric", "int", "bigint", "smallint", "tinyint", "bit", "float", "real", "datetime", "smalldatetime", "date"
-                Return t.Name
-            Case Else
-                Return t.Name
-        End Select
-    End Function
-
     ' ------------------------------------------------------------------ datetime
     Private ReadOnly ReIso As New Regex("^(\d{4})-(\d{1,2})-(\d{1,2})(?:[ T]+(.*))?$", RegexOptions.Compiled)
     Private ReadOnly ReSlashY As New Regex("^(\d{4})[/.](\d{1,2})[/.](\d{1,2})(?:\s+(.*))?$", RegexOptions.Compiled)
@@ -423,8 +414,10 @@ Public Module Values
             Case 20, 120 : Return dt.ToString("yyyy-MM-dd HH:mm:ss", Inv)
             Case 21, 121, 23 : Return If(style = 23, dt.ToString("yyyy-MM-dd", Inv), dt.ToString("yyyy-MM-dd HH:mm:ss.fff", Inv))
             Case 126 : Return dt.ToString("yyyy-MM-ddTHH:mm:ss.fff", Inv)
+            Case 9, 109
+                Return dt.ToString("MMM ", Inv) & dt.Day.ToString(Inv).PadLeft(2) & dt.ToString(" yyyy ", Inv) & dt.ToString("%h", Inv).PadLeft(2) & dt.ToString(":mm:ss:ffftt", Inv)
             Case Else
-                Return dt.ToString("MMM dd yyyy h:mmtt", Inv).Replace(" 0", "  ")
+                Return dt.ToString("MMM ", Inv) & dt.Day.ToString(Inv).PadLeft(2) & dt.ToString(" yyyy ", Inv) & dt.ToString("%h", Inv).PadLeft(2) & dt.ToString(":mmtt", Inv)
         End Select
     End Function
 
@@ -607,6 +600,17 @@ Public Module Values
                 Return If(TypeOf a(0) Is String AndAlso CStr(a(0)).Trim() <> "" AndAlso TryParseDate(CStr(a(0)), d), 1L, 0L)
             Case "newid"
                 Return Guid.NewGuid().ToString().ToUpperInvariant()
+            Case "dectext"
+                If a(0) Is Nothing Then Return Nothing
+                If TypeOf a(0) Is String Then Return a(0)
+                Dim dv As Decimal
+                Try
+                    dv = Convert.ToDecimal(a(0), Inv)
+                Catch
+                    Return NumberText(a(0))
+                End Try
+                Dim sc = CInt(ArgLong(a(1)))
+                Return Math.Round(dv, sc, MidpointRounding.AwayFromZero).ToString("F" & sc, Inv)
             Case "avgint"
                 If a(0) Is Nothing Then Return Nothing
                 Return CLng(Math.Truncate(Convert.ToDouble(a(0), Inv)))
