@@ -190,14 +190,14 @@ Public Class Master_SeqTariff
             getstr = Split(Replace(obj1, "/", "\"), "\")
             getfile = getstr(getstr.Length - 1)
             ext = Mid(getfile, getfile.LastIndexOf(".") + 2)
-            filnname_dlyy = Replace(UCase(obj1), getfile, "")
+            filnname_dlyy = Replace(obj1, getfile, "")
             If UCase(Trim(ext)) = "ZIP" Then
                 Dim fl_nameun As String = ""
                 fl_nameun = Replace(UCase(obj1), ".ZIP", "")
                 If Trim(UCase(getfile.Substring(getfile.Length - 3))) = "ZIP" Then
                     Call UnZip(obj1, filnname_dlyy)
                 End If
-                filename = Replace(UCase(obj1), "ZIP", "txt")
+                filename = Replace(obj1, "ZIP", "txt", Compare:=CompareMethod.Text)
             Else
                 filename = obj1
             End If

@@ -162,14 +162,14 @@ Public Class Master_StateCode
             delimited = Split(Replace(strFilename, "/", "\"), "\")
             shortFilename = delimited(delimited.Length - 1)
             extFilen = Mid(shortFilename, shortFilename.LastIndexOf(".") + 2)
-            Line2 = Replace(UCase(strFilename), shortFilename, "")
+            Line2 = Replace(strFilename, shortFilename, "")
             If UCase(Trim(extFilen)) = "ZIP" Then
                 Dim st As String = ""
                 st = Replace(UCase(strFilename), ".ZIP", "")
                 If Trim(UCase(shortFilename.Substring(shortFilename.Length - 3))) = "ZIP" Then
                     UnZip(strFilename, Line2)
                 End If
-                filePath = Replace(UCase(strFilename), "ZIP", "txt")
+                filePath = Replace(strFilename, "ZIP", "txt", Compare:=CompareMethod.Text)
             Else
                 filePath = strFilename
             End If
