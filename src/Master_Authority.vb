@@ -80,7 +80,7 @@ Public Class Master_Authority
     Private Sub btn_Cdel_Click(sender As System.Object, e As System.EventArgs) Handles btn_Cdel.Click
         ' Removes the row from the bound table. The database changes only when Save runs, and this
         ' throws when there is no current row.
-        DG_Transpot.Rows.Remove(DG_Transpot.CurrentRow)
+        CType(DG_Transpot.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
     Private Sub btn_Csave_Click(sender As System.Object, e As System.EventArgs) Handles btn_Csave.Click

@@ -140,7 +140,7 @@ Public Class Master_Car
         ' The removed row is saved at once, so a confirmed delete reaches the database without
         ' pressing Save.
         If MessageBox.Show("ต้องการลบทะเบียน : " + DG_Unit.Rows(DG_Unit.CurrentRow.Index).Cells(0).Value + " ใช่หรือไม่", "Warning!!!", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
-            Me.DG_Unit.Rows.Remove(DG_Unit.CurrentRow)
+            CType(DG_Unit.CurrentRow.DataBoundItem, DataRowView).Delete()
             btn_Csave_Click(sender, e)
         End If
     End Sub

@@ -45,7 +45,7 @@ Public Class Master_CargoMovement
     End Sub
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
-        DG_Transpot.Rows.Remove(DG_Transpot.CurrentRow)
+        CType(DG_Transpot.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
     Private Sub btn_Csave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Csave.Click

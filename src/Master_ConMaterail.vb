@@ -56,7 +56,7 @@ Public Class Master_ConMaterail
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
 
         ' Delete Row from dataGrid
-        Me.DG_Transpot.Rows.Remove(DG_Transpot.CurrentRow)
+        CType(DG_Transpot.CurrentRow.DataBoundItem, DataRowView).Delete()
 
     End Sub
 

@@ -52,7 +52,7 @@ Public Class Master_Currency
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
         ' Delete Row from dataGrid; the database changes only on Save.
         If DG_Currency.CurrentRow IsNot Nothing AndAlso Not DG_Currency.CurrentRow.IsNewRow Then
-            Me.DG_Currency.Rows.Remove(DG_Currency.CurrentRow)
+            CType(DG_Currency.CurrentRow.DataBoundItem, DataRowView).Delete()
         End If
     End Sub
 

@@ -178,7 +178,7 @@ Public Class Master_CurrencyCode
 
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
-        DG_Currency.Rows.Remove(DG_Currency.CurrentRow)
+        CType(DG_Currency.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
     Private Sub btn_Csave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Csave.Click

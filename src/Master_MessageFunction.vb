@@ -48,7 +48,7 @@ Public Class Master_MessageFunction
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
         If DG_MessageFunc.CurrentRow IsNot Nothing AndAlso Not DG_MessageFunc.CurrentRow.IsNewRow Then
             ' The row is marked deleted in the bound table and only leaves the database on Save.
-            DG_MessageFunc.Rows.Remove(DG_MessageFunc.CurrentRow)
+            CType(DG_MessageFunc.CurrentRow.DataBoundItem, DataRowView).Delete()
         End If
     End Sub
     Private Sub btn_Csave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Csave.Click

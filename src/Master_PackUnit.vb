@@ -146,7 +146,7 @@ Public Class Master_PackUnit
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
         'ลบ grid
-        Me.DG_Unit.Rows.Remove(Me.DG_Unit.CurrentRow)
+        CType(DG_Unit.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
     Private Sub btn_Csave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Csave.Click

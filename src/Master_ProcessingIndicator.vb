@@ -41,7 +41,7 @@ Public Class Master_ProcessingIndicator
 
     Private Sub btn_Cdel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
         ' The row is only marked for deletion until Save.
-        Me.DG_Processing.Rows.Remove(DG_Processing.CurrentRow)
+        CType(DG_Processing.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
     Private Sub btn_Csave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_Csave.Click

@@ -163,7 +163,7 @@ Public Class Master_RTCPort
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
         ' On a bound grid, removing the row marks it Deleted, so the next Save issues a DELETE.
-        DG_RTCPort.Rows.Remove(DG_RTCPort.CurrentRow)
+        CType(DG_RTCPort.CurrentRow.DataBoundItem, DataRowView).Delete()
 
 
     End Sub

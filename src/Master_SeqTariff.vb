@@ -367,7 +367,7 @@ Public Class Master_SeqTariff
     End Sub
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
-        DG_ISOType.Rows.Remove(DG_ISOType.CurrentRow)
+        CType(DG_ISOType.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
     Private Sub btn_Csave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Csave.Click

@@ -155,7 +155,7 @@ Public Class Master_Shedno
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
         ' Removing a bound row marks its record deleted. The database changes only when Save is
         ' clicked.
-        DG_RTCShed.Rows.Remove(DG_RTCShed.CurrentRow)
+        CType(DG_RTCShed.CurrentRow.DataBoundItem, DataRowView).Delete()
 
     End Sub
 

@@ -86,7 +86,7 @@ Public Class Master_Shipagent
         If MessageBox.Show("Do you want delete Callsign = " + Me.DG_Shipagent.Rows(DG_Shipagent.CurrentRow.Index).Cells(0).Value + " ? ", "Warning !!! ", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
             ' Removing a bound row only marks its DataRow as deleted. The database delete happens
             ' on Save.
-            Me.DG_Shipagent.Rows.Remove(DG_Shipagent.CurrentRow)
+            CType(DG_Shipagent.CurrentRow.DataBoundItem, DataRowView).Delete()
         End If
     End Sub
 

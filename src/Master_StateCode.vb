@@ -302,7 +302,7 @@ Public Class Master_StateCode
     End Sub
 
     Private Sub btn_Cdel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_Cdel.Click
-        DG_ISOType.Rows.Remove(DG_ISOType.CurrentRow)
+        CType(DG_ISOType.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
     Private Sub btn_Csave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_Csave.Click

@@ -53,7 +53,7 @@ Public Class Master_Tariff
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
         ' Delete Row from dataGrid; the database changes only on Save.
         If DG_Tariff.CurrentRow IsNot Nothing AndAlso Not DG_Tariff.CurrentRow.IsNewRow Then
-            Me.DG_Tariff.Rows.Remove(DG_Tariff.CurrentRow)
+            CType(DG_Tariff.CurrentRow.DataBoundItem, DataRowView).Delete()
         End If
     End Sub
 

@@ -56,7 +56,7 @@ Public Class Master_TypeTramsport
         ' The blank new-entry row has no DataRow behind it and cannot be removed. Other rows are
         ' only marked deleted until Save.
         If DG_Transpot.CurrentRow IsNot Nothing AndAlso Not DG_Transpot.CurrentRow.IsNewRow Then
-            DG_Transpot.Rows.Remove(DG_Transpot.CurrentRow)
+            CType(DG_Transpot.CurrentRow.DataBoundItem, DataRowView).Delete()
         End If
     End Sub
 

@@ -42,7 +42,7 @@ Public Class Master_UNNo
     End Sub
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
-        Me.DG_Transpot.Rows.Remove((Me.DG_Transpot.CurrentRow))
+        CType(DG_Transpot.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
     Private Sub btn_Csave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Csave.Click

@@ -140,7 +140,7 @@ Public Class Master_Unit
     End Sub
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
-        DG_Unit.Rows.Remove(DG_Unit.CurrentRow)
+        CType(DG_Unit.CurrentRow.DataBoundItem, DataRowView).Delete()
 
     End Sub
 

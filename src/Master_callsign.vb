@@ -136,7 +136,7 @@ Public Class Master_callsign
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
         If MessageBox.Show("Do you want delete Callsign = " + DG_Callsign.Rows(DG_Callsign.CurrentRow.Index).Cells(0).Value + " ? ", "Warning !!! ", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
             ' Only marks the row deleted; the database changes on Save.
-            DG_Callsign.Rows.Remove(DG_Callsign.CurrentRow)
+            CType(DG_Callsign.CurrentRow.DataBoundItem, DataRowView).Delete()
         End If
     End Sub
 

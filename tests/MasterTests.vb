@@ -18,17 +18,16 @@ Public Class MasterTests
         CType(grid.DataSource, DataTable).Rows.Add(values)
     End Sub
 
-    ' Clicks the grid row whose first column is key (found through the grid's bound view).
+    ' Clicks the grid row whose first column is key.
     Private Shared Sub SelectGridRow(ByVal grid As DataGridView, ByVal key As String)
-        Dim view = CType(grid.DataSource, DataTable).DefaultView
-        For i = 0 To view.Count - 1
-            If Trim(view(i)(0).ToString()) = key Then grid.CurrentCell = grid.Rows(i).Cells(0) : Return
+        For Each r As DataGridViewRow In grid.Rows
+            If Not r.IsNewRow AndAlso Trim(r.Cells(0).Value.ToString()) = key Then grid.CurrentCell = r.Cells(0) : Return
         Next
         Throw New InvalidOperationException("no grid row " & key)
     End Sub
 
     <Fact>
-    Public Sub GridSaveAddsAndEdits()
+    Public Sub GridSaveAddsEditsAndDeletes()
         App.Exec("delete from processing_indicator where processing_indicator = 'Z7'")
         Dim frm = App.OpenFromMenu(Of Master_ProcessingIndicator)(App.Main.ProcessingIndicatorToolStripMenuItem)
         UI.ClearMessages()
@@ -45,9 +44,16 @@ Public Class MasterTests
                    frm.btn_Csave.PerformClick()
                End Sub)
         Assert.Equal("P7 EDITED", App.Query("select processing_desc from processing_indicator where processing_indicator = 'Z7'").Rows(0)(0))
-        ' Delete (btn_Cdel: Rows.Remove of the current row) is left out: under Mono's DataGridView it
-        ' saves a blank new row instead of deleting the bound one.
+        ' Delete in the form as opened again (Mono's grid leaves out the last row of a refill).
         UI.Run(Sub() frm.Close())
+        frm = App.OpenFromMenu(Of Master_ProcessingIndicator)(App.Main.ProcessingIndicatorToolStripMenuItem)
+        UI.Run(Sub()
+                   SelectGridRow(frm.DG_Processing, "Z7")
+                   frm.btn_Cdel.PerformClick()
+                   frm.btn_Csave.PerformClick()
+                   frm.Close()
+               End Sub)
+        Assert.Equal(0, Count("select * from processing_indicator where processing_indicator = 'Z7'"))
     End Sub
 
     <Fact>
