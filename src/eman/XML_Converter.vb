@@ -12,8 +12,9 @@ Namespace Global.eman
         ''' Reads the flat file sInPath of sDocType (CUSREP, SAOPER, MMAN, CLIS, CANCEL or RMMAN), the record kind
         ''' known by its length as in writeGrid, and writes the same XML once for each department passed (TCD,
         ''' PATBKK, THPATLCB, MD, OPS, private port) into the folder sOutPath, named
-        ''' ebxml_&lt;VSED|SAOPER|MMAN|CLIS|CANMAN|RMMAN&gt;_&lt;reference&gt;_&lt;yyyyMMddHHmmss&gt;_&lt;details&gt;_0000_M_&lt;department&gt;.XML.
+        ''' ebxml_&lt;VSED|SAOPER|MMAN|CLIS|CANMAN|RMMAN&gt;_&lt;reference&gt;_&lt;yyyyMMddHHmmss&gt;_&lt;details&gt;_0000_M_&lt;department&gt;.xml (lower case, as Send &amp; Receive's "*.xml" clean-ups look for it).
         ''' With no department passed, as from the document forms' Export XML, the file is written for TCD.
+        ''' A missing output folder is made.
         ''' A missing flat file writes nothing.
         ''' </summary>
         Public Sub GenFlateToXML(ByVal sDocType As String, ByVal sInPath As String, ByVal sOutPath As String, ByVal sTCD As String, ByVal sPAT As String, ByVal sLCB As String, ByVal sMD As String, ByVal sOPS As String, ByVal sPPort As String)
@@ -353,11 +354,12 @@ Namespace Global.eman
             Dim sFolder As String = sOutPath
             If InStr(sFolder, "*") > 0 Then sFolder = Left(sFolder, InStrRev(Replace(sFolder, "/", "\"), "\"))
             If sFolder <> "" And Not sFolder.EndsWith("\") And Not sFolder.EndsWith("/") Then sFolder = sFolder & Path.DirectorySeparatorChar
+            If sFolder <> "" Then Directory.CreateDirectory(sFolder)
             Dim sFile As String = sFolder & "ebxml_" & sName & "_" & sRef & "_" & Format(Now, "yyyyMMddHHmmss") & "_" & Format(iCount, "0000") & "_0000_M_"
             Dim aDept() As String = {sTCD, sPAT, sLCB, sMD, sOPS, sPPort}
             If Trim(Join(aDept, "")) = "" Then aDept = New String() {"TCD"}
             For Each sDept As String In aDept
-                If Trim(sDept) <> "" Then File.WriteAllBytes(sFile & Trim(sDept) & ".XML", ms.ToArray())
+                If Trim(sDept) <> "" Then File.WriteAllBytes(sFile & Trim(sDept) & ".xml", ms.ToArray())
             Next
         End Sub
 
