@@ -1,5 +1,7 @@
 -- ZenneLin seed rows: only what a first start and the jobs need and no form or start step
 -- fills. Paths are relative to the program's working folder (the exe folder).
+-- They begin with .\ as Windows allows: Mono takes the backslashes of such a path (and of an
+-- absolute one) as separators in every file and folder call, but not those of a bare relative path.
 
 -- Login admin / admin. The password is stored as Select_company.encrypt("admin") scrambles it;
 -- role '1' is the admin role.
@@ -11,20 +13,20 @@ GO
 -- cusrep_xml_file (the text "CUSREP95.TXT" removed), and a blank CARoom lets
 -- UpdateStructure19 run once. The other files share that folder, which SendReceive scans.
 INSERT INTO [dbo].[profile] ([cusrep_xml_file], [mman_xml_file], [hman_xml_file], [baplie_xml_file], [cancel_xml_file], [CARoom])
-VALUES ('Txt\CUSREP95.TXT', 'Txt\SAOPER95.TXT', 'Txt\MMAN95.TXT', 'Txt\BAPLIE95.TXT', 'Txt\CANCEL95.TXT', '')
+VALUES ('.\Txt\CUSREP95.TXT', '.\Txt\SAOPER95.TXT', '.\Txt\MMAN95.TXT', '.\Txt\BAPLIE95.TXT', '.\Txt\CANCEL95.TXT', '')
 GO
 
 -- The one xml_doc_path row; UpdateProfile rewrites it from the default backup_gateway row on
 -- every start and fills auditlog_path once AlterField has added it. AudiFg stays empty, which
 -- every reader takes as file mode, like 'F'.
 INSERT INTO [dbo].[xml_doc_path] ([gateway], [sent_path], [receive_path], [send_received_xml], [path_receive_text_file])
-VALUES ('CAT', 'XML\Out\*.xml', 'XML\In\', 'Gateway.exe', 'XML\In\*.txt')
+VALUES ('CAT', '.\XML\Out\*.xml', '.\XML\In\', 'Gateway.exe', '.\XML\In\*.txt')
 GO
 
 -- The default gateway. cls_generate.Updaterefno reads the flag_default '1' row, and AlterField
 -- copies the CAT mailbox into the RMMAN row it adds to running_cat.
 INSERT INTO [dbo].[backup_gateway] ([Seq], [gateway], [mailbox], [xml_userid], [Company_tax_id], [shipagent_code], [sent_path], [receive_path], [send_receive_xml], [path_receive_text_file], [flag_default], [auditlog_path])
-VALUES (1, 'CAT', 'AAAA', '', '', '', 'XML\Out\*.xml', 'XML\In\', 'Gateway.exe', 'XML\In\*.txt', '1', 'XML\Audit\')
+VALUES (1, 'CAT', 'AAAA', '', '', '', '.\XML\Out\*.xml', '.\XML\In\', 'Gateway.exe', '.\XML\In\*.txt', '1', '.\XML\Audit\')
 GO
 
 -- Reference numbers for the documents cls_generate.GenerateRefno numbers (prefix AAAA plus a
