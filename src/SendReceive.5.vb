@@ -53,7 +53,8 @@ Partial Public Class SendReceive
                     ' with no dot yields the whole path, which matches neither branch, so the file
                     ' is left alone.
                     Dim chtype As String = Mid(adr, adr.LastIndexOf(".") + 2)
-                    Dim fileName As String = Mid(adr, adr.LastIndexOf("\") + 2)
+                    ' The bare name, whichever separator the folder listing put before it.
+                    Dim fileName As String = System.IO.Path.GetFileName(adr)
 
                     filereceive = fileNameBack & fileName
 
