@@ -8,7 +8,8 @@ Partial Public Class frmImportData
         Dim blankline As Integer = 0
         Dim ubounlines As Integer = 0
         Dim newfilename As String = ""
-        Dim arrayname() As String = Split(strfile, "\")
+        ' The file name is what follows the last "\" or "/", so Test.xml is made in the file's own folder.
+        Dim arrayname() As String = Split(strfile.Replace("/", "\"), "\")
         ubounlines = UBound(arrayname)
         newfilename = arrayname(ubounlines)
         Dim filenamenew As String = strfile.Replace(newfilename, "")

@@ -255,13 +255,12 @@ Partial Public Class frmImportData
                     End If
                 End If
                 ' Replace ".XLSX" before ".XLS". In the other order "LIST.XLSX" would become
-                ' "LIST.txtX". UCase is applied to the whole path, and again on the next line, so
-                ' the final path is all upper case, e.g. "C:\DATA\LIST.TXT". Windows file names
-                ' ignore case, so the file is still found. The rewrite runs for every extension,
-                ' so the text box is upper-cased even for non-spreadsheet input, and it now shows
-                ' the converted path.
-                txPathSource.Text = UCase(txPathSource.Text).Replace(".XLSX", ".txt")
-                txPathSource.Text = UCase(txPathSource.Text).Replace(".XLS", ".txt")
+                ' "LIST.TXTX". The extension is matched in any case and only it is rewritten, so
+                ' "C:\Data\list.xlsx" becomes "C:\Data\list.TXT", the file the tool writes; the
+                ' rest of the path keeps its case, which file systems that tell case apart need.
+                ' The text box now shows the converted path.
+                txPathSource.Text = Replace(txPathSource.Text, ".XLSX", ".TXT", , , CompareMethod.Text)
+                txPathSource.Text = Replace(txPathSource.Text, ".XLS", ".TXT", , , CompareMethod.Text)
 
                 SetgridHeaderStyle(dghead)
                 SetgridDetailStyle(dgdetail)

@@ -162,7 +162,7 @@ Partial Public Class frmImportData
                 ddr(5) = Trim(Mid(ln, 46, 3))
                 ddr(6) = gen.FormatNumber(Trim(Mid(ln, 49, 8)), "3")
                 ddr(7) = Trim(Mid(ln, 57, 2))
-                ddr(8) = Trim(Mid(ln, 60, 1))
+                ddr(8) = Trim(Mid(ln, 59, 1))
                 dtshippingD.Rows.Add(ddr)
             ElseIf Len(ln) = 162 Then
                 SqlConn = Conn.OpenConnection(StrConn)
