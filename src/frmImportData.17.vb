@@ -35,13 +35,13 @@ Partial Public Class frmImportData
                     Dim d0 As DataRow = tDet.Rows(0)
                     SqlConn = Conn.OpenConnection("")
                     Success = SaveData("Insert INTO cusrep_edi(reference_no,voyage, callsign, arrival_date, processing_indicator, vessel, transport_mode, master_name, user_id, " _
-                        & "nationality, nrt, grt, dwt, shipIMO_no, port_of_discharge, type_of_transport, shipagent_tax_id,shipagent_branch,last_user, last_update, active_status,shipagent_code)values" & SaveParams(22),
+                        & "nationality, nrt, grt, dwt, shipIMO_no, port_of_discharge, type_of_transport, shipagent_tax_id,shipagent_branch,last_user, last_update, active_status,shipagent_code)values",
                         strRefno, GridText(d0, 0), GridText(h, 0), DateParam(GridText(d0, 2)), GridText(h, 1), GridText(h, 6), GridText(h, 4), GridText(h, 7), GridText(h, 13),
                         GridText(h, 8), NumParam(GridText(h, 10)), NumParam(GridText(h, 11)), NumParam(GridText(h, 9)), GridText(h, 12), GridText(d0, 1), GridText(h, 5), GridText(h, 2), GridText(h, 3), Trim(sLoginUser), Now, "Y", GridText(h, 2))
                     For Each d As DataRow In tDet.Rows
                         i = i + 1
                         SaveData("Insert INTO cusrep_det_edi(seq_no,reference_no,port_of_discharge, last_port, no_mbl, no_hbl, no_container, gwt, unit_of_wt, " _
-                            & "message_function, voyage, arrival_date, ad_date, ad_no, next_port,update_by, update_date, flag_accept, last_entry, active_status, flag_accept_bkk, flag_accept_lcb, flag_accept_md, flag_accept_b2b)values" & SaveParams(24),
+                            & "message_function, voyage, arrival_date, ad_date, ad_no, next_port,update_by, update_date, flag_accept, last_entry, active_status, flag_accept_bkk, flag_accept_lcb, flag_accept_md, flag_accept_b2b)values",
                             i, strRefno, GridText(d, 1), GridText(d, 4), NumParam(GridText(d, 6)), NumParam(GridText(d, 7)), NumParam(GridText(d, 8)), NumParam(GridText(d, 9)), GridText(d, 10),
                             GridText(d, 11), GridText(d, 0), DateParam(GridText(d, 2)), DateParam(GridText(d, 2)), GridText(d, 3), GridText(d, 5), Trim(sLoginUser), Now, "N", GridText(d, 12), "Y", "N", "N", "N", "N")
                     Next
@@ -51,13 +51,13 @@ Partial Public Class frmImportData
                     strRefno = gen.GenerateRefno("SAOPER", "")
                     SqlConn = Conn.OpenConnection("")
                     Success = SaveData("Insert INTO mman_edi(seq_no,reference_no,voyage, callsign, arrival_date, shipagent_code, company_tax_no, shipagent_tax_id, port_of_discharge, " _
-                        & "edi_user_id, last_user, last_update, active_status,received_ctrn_no,processing_indicator,berth_no)values" & SaveParams(16),
+                        & "edi_user_id, last_user, last_update, active_status,received_ctrn_no,processing_indicator,berth_no)values",
                         iSeq, strRefno, GridText(h, 0), GridText(h, 1), DateParam(GridText(h, 8)), AgentCode(GridText(h, 6)), GridText(h, 4), GridText(h, 6), GridText(h, 9),
                         GridText(h, 10), Trim(sLoginUser), Now, "Y", GridText(h, 2), GridText(h, 3), "")
                     For Each d As DataRow In tDet.Rows
                         i = i + 1
                         SaveData("Insert INTO mman_bl_edi(seq_no,reference_no,voyage,callsign,arrival_date,priority_no, gwt,wt_unit ,total_pkg , pkg_unit, no_hbl, no_container,agent_code, container_opt_tax_id, container_opt_branch," _
-                            & " last_user, last_update, label_status, last_entry, active_status, label_status_bkk, label_status_lcb, label_status_md, label_status_b2b)values" & SaveParams(24),
+                            & " last_user, last_update, label_status, last_entry, active_status, label_status_bkk, label_status_lcb, label_status_md, label_status_b2b)values",
                             i, strRefno, GridText(h, 0), GridText(h, 1), DateParam(GridText(h, 8)), i, NumParam(GridText(d, 4)), GridText(d, 5), NumParam(GridText(d, 6)), GridText(d, 7), NumParam(GridText(d, 2)), NumParam(GridText(d, 3)),
                             AgentCode(GridText(d, 0)), GridText(d, 0), GridText(d, 1), Trim(sLoginUser), Now, "N", GridText(d, 8), "Y", "N", "N", "N", "N")
                     Next
@@ -67,7 +67,7 @@ Partial Public Class frmImportData
                     strRefno = gen.GenerateRefno("MMAN", "")
                     SqlConn = Conn.OpenConnection("")
                     Success = SaveData("Insert INTO hman_edi(seq_no,reference_no,voyage, callsign, arrival_date, berth_date, shipagent_code, container_opt_tax_id, company_tax_no,processing_indicator,  " _
-                        & "user_id, last_user, last_update, active_status,received_ctrn_no,container_opt_branch,company_branch,berth_no)values" & SaveParams(18),
+                        & "user_id, last_user, last_update, active_status,received_ctrn_no,container_opt_branch,company_branch,berth_no)values",
                         iSeq, strRefno, GridText(h, 0), GridText(h, 1), DateParam(GridText(h, 8)), DateParam(GridText(h, 8)), GridText(h, 11), GridText(h, 6), GridText(h, 4), GridText(h, 3),
                         GridText(h, 9), Trim(sLoginUser), Now, "Y", GridText(h, 2), GridText(h, 7), GridText(h, 5), "")
                     For Each d As DataRow In tDet.Rows
@@ -78,25 +78,26 @@ Partial Public Class frmImportData
                             & "gwt, wt_unit, measurement, measurement_unit, no_of_pkg, pkg_unit, UCR, " _
                             & "port_of_discharge, shed_no, pol, delivery_place, cargo_type, imo_class, un_number, cargo_movment," _
                             & "goods_desc, marks_no, shipping_code, consignee_code, notify_code, applicant_code,shipper_detail, cnee_detail, notify_detail, applicant_detail,shipper_all_desc, consignee_all_desc, notify_all_desc, applicant_all_desc, " _
-                            & "last_user, last_update, last_entry, label_status, active_status, label_status_bkk, label_status_lcb, label_status_md,label_status_b2b,shipper_country,cnee_country,notify_country,container_opt_branch)values" & SaveParams(49),
+                            & "last_user, last_update, last_entry, label_status, active_status, label_status_bkk, label_status_lcb, label_status_md,label_status_b2b,shipper_country,cnee_country,notify_country,container_opt_branch)values",
                             i, i, strRefno, GridText(d, 0), GridText(h, 1), GridText(h, 0), DateParam(GridText(h, 8)),
                             NumParam(GridText(d, 1)), GridText(d, 2), NumParam(GridText(d, 3)), GridText(d, 4), NumParam(GridText(d, 5)), GridText(d, 6), GridText(d, 47),
                             GridText(d, 8), GridText(d, 10), GridText(d, 7), GridText(d, 9), GridText(d, 51), GridText(d, 53), GridText(d, 52), GridText(d, 50),
                             GridText(d, 49), GridText(d, 48), "", "", "", "", GridText(d, 11), GridText(d, 20), GridText(d, 29), GridText(d, 38), GridText(d, 69), GridText(d, 70), GridText(d, 71), GridText(d, 72),
                             Trim(sLoginUser), Now, GridText(d, 68), "N", "Y", "N", "N", "N", "N", GridText(d, 19), GridText(d, 28), GridText(d, 37), GridText(h, 7))
                         ' Columns 55-68 hold the seven charges and their currencies, which the entry form keeps in
-                        ' hman_freight_det.
-                        If GridText(d, 54) & GridText(d, 56) & GridText(d, 58) & GridText(d, 60) & GridText(d, 62) & GridText(d, 64) & GridText(d, 66) <> "" Then
+                        ' hman_freight_det; a bill with no charge has no freight row.
+                        Dim aCharge As Object() = {NumParam(GridText(d, 54)), NumParam(GridText(d, 56)), NumParam(GridText(d, 58)), NumParam(GridText(d, 60)), NumParam(GridText(d, 62)), NumParam(GridText(d, 64)), NumParam(GridText(d, 66))}
+                        If Not aCharge.All(Function(o) IsDBNull(o)) Then
                             SaveData("Insert INTO hman_freight_det(reference_no, voyage, callsign, arrival_date, bl_no, seq_no, item_no, total_freight, currency_total_freight, basic_freight, currency_basic_freight, baf, " _
-                                & " currency_baf, caf, currency_caf, thc_charge, currency_thc, cy_charge, currency_cy, cfs_charge, currency_cfs, last_user, last_update, active_status)values" & SaveParams(24),
-                                strRefno, GridText(h, 0), GridText(h, 1), DateParam(GridText(h, 8)), GridText(d, 0), 1, 1, NumParam(GridText(d, 54)), GridText(d, 55), NumParam(GridText(d, 56)), GridText(d, 57), NumParam(GridText(d, 58)),
-                                GridText(d, 59), NumParam(GridText(d, 60)), GridText(d, 61), NumParam(GridText(d, 62)), GridText(d, 63), NumParam(GridText(d, 64)), GridText(d, 65), NumParam(GridText(d, 66)), GridText(d, 67), Trim(sLoginUser), Now, "Y")
+                                & " currency_baf, caf, currency_caf, thc_charge, currency_thc, cy_charge, currency_cy, cfs_charge, currency_cfs, last_user, last_update, active_status)values",
+                                strRefno, GridText(h, 0), GridText(h, 1), DateParam(GridText(h, 8)), GridText(d, 0), 1, 1, aCharge(0), GridText(d, 55), aCharge(1), GridText(d, 57), aCharge(2),
+                                GridText(d, 59), aCharge(3), GridText(d, 61), aCharge(4), GridText(d, 63), aCharge(5), GridText(d, 65), aCharge(6), GridText(d, 67), Trim(sLoginUser), Now, "Y")
                         End If
                     Next
                     If tSub IsNot Nothing Then
                         For Each s As DataRow In tSub.Rows
                             SaveData("Insert INTO hman_cont_det( reference_no,shipagent_code, voyage, callsign, arrival_date, item_no, seq_no, priority_no, bl_no, " _
-                                & "container_no, container_status, rack_indicator, cargo_type,  imo_class, un_no, last_user, last_update, last_entry, active_status)values" & SaveParams(19),
+                                & "container_no, container_status, rack_indicator, cargo_type,  imo_class, un_no, last_user, last_update, last_entry, active_status)values",
                                 strRefno, GridText(h, 11), GridText(h, 0), GridText(h, 1), DateParam(GridText(h, 8)), NumParam(GridText(s, 8)), NumParam(GridText(s, 8)), NumParam(GridText(s, 8)), GridText(s, 7),
                                 GridText(s, 0), GridText(s, 1), GridText(s, 2), GridText(s, 3), GridText(s, 5), GridText(s, 4), Trim(sLoginUser), Now, GridText(s, 6), "Y")
                         Next
@@ -107,7 +108,7 @@ Partial Public Class frmImportData
                     strRefno = gen.GenerateRefno("CLIS", "")
                     SqlConn = Conn.OpenConnection("")
                     Success = SaveData("Insert INTO baplie_edi( seq_no, reference_no,received_ctrn_no, shipagent_code, voyage, arrival_date, callsign, processing_indicator," _
-                        & "shipagent_tax_id, shipagent_branch,  edi_user_id,   last_user,  last_update, active_status,berth_no)values" & SaveParams(15),
+                        & "shipagent_tax_id, shipagent_branch,  edi_user_id,   last_user,  last_update, active_status,berth_no)values",
                         iSeq, strRefno, GridText(h, 2), GridText(h, 9), GridText(h, 0), DateParam(GridText(h, 6)), GridText(h, 1), GridText(h, 3),
                         GridText(h, 4), GridText(h, 5), GridText(h, 7), Trim(sLoginUser), Now, "Y", "")
                     For Each d As DataRow In tDet.Rows
@@ -118,7 +119,7 @@ Partial Public Class frmImportData
                             & "shed_number, transit_pod, final_port, stowage_position, second_vessel_callsign, second_voyage_no, container_sizetype, container_action, status, container_type," _
                             & "container_material, reefer_temperature, msg_status, overheight, overlength_fore, overlength_after, overwidth_right, overwidth_left, seal_no, un_number, imo_class, commodity_name, " _
                             & "gwt, wt_unit, freetext_remark, last_user, last_update, last_entry, label_status, active_status,container_length,container_height,container_weight,container_size, label_status_bkk, label_status_lcb, label_status_md,label_status_b2b,container_status_seq,cnee_name" _
-                            & ")values" & SaveParams(56),
+                            & ")values",
                             i, i, strRefno, GridText(h, 0), GridText(h, 1), DateParam(GridText(h, 6)),
                             "1", GridText(d, 0), GridText(d, 1), GridText(d, 2), GridText(d, 3), GridText(d, 4), GridText(d, 5), GridText(d, 6),
                             GridText(d, 7), GridText(d, 8), GridText(d, 9), GridText(d, 10), GridText(d, 11), GridText(d, 12), GridText(d, 13), GridText(d, 14), GridText(d, 15), GridText(d, 16),
@@ -128,7 +129,7 @@ Partial Public Class frmImportData
                     ' Racks: number, description, container weight, last entry, container, sequence.
                     If tSub IsNot Nothing Then
                         For Each s As DataRow In tSub.Rows
-                            SaveData("Insert INTO baplie_rack_det(reference_no,seq_no, bl_no, container_no, rack_no, rack_description, container_wt, last_entry)values" & SaveParams(8),
+                            SaveData("Insert INTO baplie_rack_det(reference_no,seq_no, bl_no, container_no, rack_no, rack_description, container_wt, last_entry)values",
                                 strRefno, NumParam(GridText(s, 5)), "1", GridText(s, 4), GridText(s, 0), GridText(s, 1), NumParam(GridText(s, 2)), GridText(s, 3))
                         Next
                     End If
@@ -162,9 +163,11 @@ Partial Public Class frmImportData
     End Sub
 
     ''' <summary>
-    ''' Runs one statement on SqlConn with the values as its parameters @p0, @p1, ... in order.
+    ''' Runs one statement on SqlConn with the values as its parameters @p0, @p1, ... in order. An INSERT
+    ''' given up to its "values" gets the list of those parameters.
     ''' </summary>
     Private Function SaveData(ByVal strSQL As String, ByVal ParamArray aValue() As Object) As Boolean
+        If strSQL.EndsWith("values") Then strSQL = strSQL & SaveParams(aValue.Length)
         Dim cmd As New SqlCommand(strSQL, SqlConn)
         For i As Integer = 0 To aValue.Length - 1
             cmd.Parameters.AddWithValue("@p" & i.ToString, aValue(i))

@@ -48,7 +48,9 @@ Partial Public Class frmImportData
         With dgtext
             .DataPropertyName = grid_name
             .HeaderText = htext
-            .Width = wid
+            ' Width refuses a value below MinimumWidth, so a width of 0 hides the column instead; it
+            ' stays bound and carries its value with the row.
+            If wid > 0 Then .Width = wid Else .Visible = False
             ' Passing True makes the column read-only. Every call in this form passes True, so
             ' only the combo columns can be edited.
             .ReadOnly = enab

@@ -480,23 +480,24 @@ Partial Public Class frmImportData
                 End If
                 myrow(53) = Trim(Mid(str1, 4323, 4))  ' us+sercharge
                 ' Each charge is a 14-character integer part plus 2 decimals, joined and shown
-                ' with one decimal. For example, "00000000001234" and "50" give 1234.50, displayed
-                ' as 1,234.5. The seven charge slots follow at a 19-character stride (amount 16,
-                ' rate code 3), and the sign is the last character of the record.
-                myrow(54) = FormatNumber(Trim(Mid(str1, 4327, 14)) & "." & Trim(Mid(str1, 4341, 2)), "1")  ' chargeAmount
+                ' with three decimals. For example, "00000000001234" and "50" give 1234.50,
+                ' displayed as 1,234.500; a blank charge (a bill with no freight) stays ".". The
+                ' seven charge slots follow at a 19-character stride (amount 16, rate code 3), and
+                ' the sign is the last character of the record.
+                myrow(54) = gen.FormatNumber(Trim(Mid(str1, 4327, 14)) & "." & Trim(Mid(str1, 4341, 2)), "1")  ' chargeAmount
                 myrow(55) = Trim(Mid(str1, 4343, 3))  'chargeRTCode
 
-                myrow(56) = FormatNumber(Trim(Mid(str1, 4346, 14)) & "." & Trim(Mid(str1, 4360, 2)), "1")  ' chargeAmount
+                myrow(56) = gen.FormatNumber(Trim(Mid(str1, 4346, 14)) & "." & Trim(Mid(str1, 4360, 2)), "1")  ' chargeAmount
                 myrow(57) = Trim(Mid(str1, 4362, 3))  'chargeRTCode
-                myrow(58) = FormatNumber(Trim(Mid(str1, 4365, 14)) & "." & Trim(Mid(str1, 4379, 2)), "1")  ' chargeAmount
+                myrow(58) = gen.FormatNumber(Trim(Mid(str1, 4365, 14)) & "." & Trim(Mid(str1, 4379, 2)), "1")  ' chargeAmount
                 myrow(59) = Trim(Mid(str1, 4381, 3))  'chargeRTCode
-                myrow(60) = FormatNumber(Trim(Mid(str1, 4384, 14)) & "." & Trim(Mid(str1, 4398, 2)), "1")  ' chargeAmount
+                myrow(60) = gen.FormatNumber(Trim(Mid(str1, 4384, 14)) & "." & Trim(Mid(str1, 4398, 2)), "1")  ' chargeAmount
                 myrow(61) = Trim(Mid(str1, 4400, 3))  'chargeRTCode
-                myrow(62) = FormatNumber(Trim(Mid(str1, 4403, 14)) & "." & Trim(Mid(str1, 4417, 2)), "1")  ' chargeAmount
+                myrow(62) = gen.FormatNumber(Trim(Mid(str1, 4403, 14)) & "." & Trim(Mid(str1, 4417, 2)), "1")  ' chargeAmount
                 myrow(63) = Trim(Mid(str1, 4419, 3))  'chargeRTCode
-                myrow(64) = FormatNumber(Trim(Mid(str1, 4422, 14)) & "." & Trim(Mid(str1, 4436, 2)), "1")  ' chargeAmount
+                myrow(64) = gen.FormatNumber(Trim(Mid(str1, 4422, 14)) & "." & Trim(Mid(str1, 4436, 2)), "1")  ' chargeAmount
                 myrow(65) = Trim(Mid(str1, 4438, 3))  'chargeRTCode
-                myrow(66) = FormatNumber(Trim(Mid(str1, 4441, 14)) & "." & Trim(Mid(str1, 4455, 2)), "1")  ' chargeAmount
+                myrow(66) = gen.FormatNumber(Trim(Mid(str1, 4441, 14)) & "." & Trim(Mid(str1, 4455, 2)), "1")  ' chargeAmount
                 myrow(67) = Trim(Mid(str1, 4457, 3))  'chargeRTCode
                 myrow(68) = Trim(Mid(str1, 4460, 1))  'amtchargeSign
 
