@@ -22,6 +22,20 @@ Imports NPOI.SS.UserModel
 Module Program
 
     Function Main(ByVal args As String()) As Integer
+        ' The program is started as "<exe folder>\ConvertYMCLIS.exe"; Mono then takes the folder before the last
+        ' "/" for the program's folder, so NPOI is looked for beside the exe file itself.
+        AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf FindBeside
+        Return ConvertBook(args)
+    End Function
+
+    Private Function FindBeside(ByVal sender As Object, ByVal e As ResolveEventArgs) As Reflection.Assembly
+        Dim sDir As String = Path.GetDirectoryName(GetType(Program).Assembly.Location.Replace("\", "/"))
+        Dim sFile As String = Path.Combine(sDir, New Reflection.AssemblyName(e.Name).Name & ".dll")
+        If File.Exists(sFile) Then Return Reflection.Assembly.LoadFrom(sFile)
+        Return Nothing
+    End Function
+
+    Private Function ConvertBook(ByVal args As String()) As Integer
         If args.Length = 0 Then
             Console.Error.WriteLine("usage: ConvertYMCLIS <workbook.xls|workbook.xlsx>")
             Return 1
