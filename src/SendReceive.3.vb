@@ -278,8 +278,9 @@ Partial Public Class SendReceive
         ' Removing the cancel file name leaves only the folder to scan.
         in_path = in_path.Replace("CANCEL95.TXT", "")
         Dim dirinfo As New DirectoryInfo(in_path)
-        ' The file list is read once and shared by every message-type block below.
-        Dim file As FileInfo() = dirinfo.GetFiles("*.txt")
+        ' The file list is read once and shared by every message-type block below. The pattern is
+        ' written as the profile names the files (CUSREP95.TXT, ...), for file systems that tell case apart.
+        Dim file As FileInfo() = dirinfo.GetFiles("*.TXT")
 
         If chkVSED.Checked = True Then
             For Each mfile In file
@@ -364,7 +365,7 @@ Partial Public Class SendReceive
         ' tship_xml_file holds a file path. Removing the file name leaves the folder to scan.
         in_path = in_path.Replace("TSHIP95.TXT", "")
         Dim dirinfo As New DirectoryInfo(in_path)
-        Dim txtFiles As FileInfo() = dirinfo.GetFiles("*.txt")
+        Dim txtFiles As FileInfo() = dirinfo.GetFiles("*.TXT")
 
         If chkTSHIP.Checked = True Then
             For Each mfile In txtFiles
