@@ -20,8 +20,10 @@ CREATE TABLE [dbo].[users] (
 GO
 
 -- One row. Read by MainMenu_Load (cusrep_xml_file, CARoom) before AlterField runs.
--- AlterField adds flag, gateway, pathEDIFile, pathXMLFile, rmman_xml_file, tship_xml_file,
--- tgds_xml_file and xml_user_id_appli.
+-- AlterField adds gateway, pathEDIFile, pathXMLFile, rmman_xml_file, tship_xml_file,
+-- tgds_xml_file and xml_user_id_appli. flag is declared here, so its ADD fails harmlessly: the seed row
+-- carries flag '1', which the Import File readers select the profile by (Where flag = '1') and which
+-- nothing else sets on a new database (Update Database sets it only in the step that adds the column).
 CREATE TABLE [dbo].[profile] (
     [company_tax_no] varchar(17) NULL,
     [shipagent_code] varchar(17) NULL,
@@ -33,7 +35,8 @@ CREATE TABLE [dbo].[profile] (
     [hman_xml_file] varchar(255) NULL,
     [baplie_xml_file] varchar(255) NULL,
     [cancel_xml_file] varchar(255) NULL,
-    [CARoom] varchar(35) NULL
+    [CARoom] varchar(35) NULL,
+    [flag] varchar(1) NULL
 )
 GO
 

@@ -12,8 +12,9 @@ GO
 -- The profile row MainMenu_Load reads before AlterField: it creates the folder of
 -- cusrep_xml_file (the text "CUSREP95.TXT" removed), and a blank CARoom lets
 -- UpdateStructure19 run once. The other files share that folder, which SendReceive scans.
-INSERT INTO [dbo].[profile] ([cusrep_xml_file], [mman_xml_file], [hman_xml_file], [baplie_xml_file], [cancel_xml_file], [CARoom])
-VALUES ('.\Txt\CUSREP95.TXT', '.\Txt\SAOPER95.TXT', '.\Txt\MMAN95.TXT', '.\Txt\BAPLIE95.TXT', '.\Txt\CANCEL95.TXT', '')
+-- flag '1' marks it as the profile Import File reads.
+INSERT INTO [dbo].[profile] ([cusrep_xml_file], [mman_xml_file], [hman_xml_file], [baplie_xml_file], [cancel_xml_file], [CARoom], [flag])
+VALUES ('.\Txt\CUSREP95.TXT', '.\Txt\SAOPER95.TXT', '.\Txt\MMAN95.TXT', '.\Txt\BAPLIE95.TXT', '.\Txt\CANCEL95.TXT', '', '1')
 GO
 
 -- The one xml_doc_path row; UpdateProfile rewrites it from the default backup_gateway row on
