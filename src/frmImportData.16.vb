@@ -29,8 +29,10 @@ Partial Public Class frmImportData
             Loop
             FileClose(filebk)
         End If
-        ' Every output line is written to Test.xml in the file's folder. WriteLog is used only
-        ' while that file does not exist yet, so it must not exist before the call.
+        ' Every output line is written to Test.xml in the file's folder, created by the first line
+        ' (WriteAllText) while that file does not exist yet, so it must not exist before the call.
+        ' The lines are written in UTF-8, the encoding FileOpen reads them in under Mono, so the
+        ' XML keeps its bytes (Cls_WriteFile writes in the ANSI code page, for the flat files).
         Dim tempfilename As String = filenamenew & "\Test.xml"
         If blankline > 1 Then
             If File.Exists(strfile) = True Then
@@ -59,9 +61,9 @@ Partial Public Class frmImportData
                     End If
 
                     If File.Exists(tempfilename) = True Then
-                        varWriteNad.AppendLog(tempfilename, linetext)
+                        File.AppendAllText(tempfilename, linetext & vbNewLine, New System.Text.UTF8Encoding(False))
                     Else
-                        varWriteNad.WriteLog(tempfilename, linetext)
+                        File.WriteAllText(tempfilename, linetext & vbNewLine, New System.Text.UTF8Encoding(False))
                     End If
                 Loop
                 FileClose(filebk)
@@ -96,9 +98,9 @@ Partial Public Class frmImportData
                     End If
 
                     If File.Exists(tempfilename) = True Then
-                        varWriteNad.AppendLog(tempfilename, linetext)
+                        File.AppendAllText(tempfilename, linetext & vbNewLine, New System.Text.UTF8Encoding(False))
                     Else
-                        varWriteNad.WriteLog(tempfilename, linetext)
+                        File.WriteAllText(tempfilename, linetext & vbNewLine, New System.Text.UTF8Encoding(False))
                     End If
                 Loop
                 FileClose(filebk)
