@@ -37,7 +37,7 @@ Public Class ReportTests
             "INSERT INTO tblContainerTypeCustomsRelease (ConSizeType, ContainerType) VALUES ('R5G1', 'RPT HIGH CUBE')",
             "INSERT INTO country (country_code, country_name) VALUES ('QZ', 'RPT ORIGIN LAND')",
             "INSERT INTO country (country_code, country_name) VALUES ('QY', 'RPT DESTINATION LAND')",
-            "INSERT INTO REFTRS (TAR_CL, TAR_ST, ENGDESCR, G_UNIT) VALUES ('84713000', '000', 'RPT LAPTOP', 'C62')",
+            "INSERT INTO REFTRS (TAR_CL, TAR_ST, ENGDESCR, G_UNIT, STR_DATE) VALUES ('84713000', '000', 'RPT LAPTOP', 'C62', '2020-01-01')",
             "INSERT INTO CarType (MANCDE, SUBCDE, TYPDSC) VALUES ('R1', '01', 'RPT TRAILER TRUCK')",
             "INSERT INTO RFPROVINCE (PROVINCE, DESCR) VALUES ('R1', 'RPT CAR PROVINCE')"}
             App.Exec(stmt)
@@ -46,7 +46,7 @@ Public Class ReportTests
 
     ' A cargo manifest (hman) under ref: bill B1 (shed RS01, delivery RPDEL, consignee from the
     ' customer master, 10 packages) and B2 (shed RS02, delivery THLCH, own consignee text, 20
-    ' packages); containers C1 on B1, C2 and C3 on B2; the SAOPER total of 30 packages; and the
+    ' packages); containers C1 on B1, C2 and C3 (on a rack) on B2; the SAOPER total of 30 packages; and the
     ' container list rows of C1 (20') and C2 (40') that the DO and open-container reports read.
     Private Shared Sub Manifest(ByVal ref As String)
         Masters()
@@ -62,10 +62,10 @@ Public Class ReportTests
                  "measurement_unit, pol, port_of_discharge, delivery_place, shed_no, cargo_type, cargo_movment) " &
                  "VALUES ('" & ref & "', 2, '" & ref & "B2', 'MARK TWO', 'GOODS TWO', 'SHIPPER TWO', '', 'CONSIGNEE TWO ALL', 'CNEE TWO', 'NOTIFY TWO', 'APPLICANT TWO', " &
                  "'SHIPPER TWO ALL', 'NOTIFY TWO ALL', 'APPLICANT TWO ALL', 2.25, 'TNE', 20, 'RPK', 4, 'MTQ', 'RPPOL', 'RPPOD', 'THLCH', 'RS02', 'GEN', 'FC')")
-        For Each c In {"1|B1|3|1203", "2|B2||", "3|B2||"}
+        For Each c In {"1|B1|3|1203|N", "2|B2|||N", "3|B2|||Y"}
             Dim p = c.Split("|"c)
-            App.Exec("INSERT INTO hman_cont_det (reference_no, bl_no, seq_no, container_no, imo_class, un_no) " &
-                     "VALUES ('" & ref & "', '" & ref & p(1) & "', " & p(0) & ", '" & ref & "C" & p(0) & "', '" & p(2) & "', '" & p(3) & "')")
+            App.Exec("INSERT INTO hman_cont_det (reference_no, bl_no, seq_no, container_no, imo_class, un_no, rack_indicator) " &
+                     "VALUES ('" & ref & "', '" & ref & p(1) & "', " & p(0) & ", '" & ref & "C" & p(0) & "', '" & p(2) & "', '" & p(3) & "', '" & p(4) & "')")
         Next
         App.Exec("INSERT INTO mman_edi (reference_no, received_ctrn_no, callsign, voyage) VALUES ('" & ref & "M', '" & ref & "R', 'RPCS1', 'V01')")
         App.Exec("INSERT INTO mman_bl_edi (reference_no, seq_no, container_opt_tax_id, total_pkg) VALUES ('" & ref & "M', 1, 'RPTAX2', 30)")
@@ -408,17 +408,19 @@ Public Class ReportTests
         Return frm
     End Function
 
-    Private Shared Sub AssertTHLCHBill(ByVal frm As Form, ByVal ref As String, ByVal subreport As String)
-        Dim bill = Rows(Of OpenReport_Row)(frm, "ZenneLin_OpenReport_Row").Single()   ' only the THLCH bill
+    ' Only the THLCH bill (B2) is listed, with its containers C2 (a 40' high cube) and C3.
+    Private Shared Function THLCHBill(ByVal frm As Form, ByVal ref As String, ByVal subreport As String) As OpenReport_Row
+        Dim bill = Rows(Of OpenReport_Row)(frm, "ZenneLin_OpenReport_Row").Single()
         Assert.Equal(ref & "B2", bill.bl_no)
-        Assert.Equal({"RPT VESSEL ONE", "05/03/2024", "20", "RPT PACKAGE", "RPT SHED TWO", "2"},
-                     {bill.vessel_name, bill.arrival_date, bill.no_of_pkg, bill.pkg_unit, bill.ShedName, bill.Cont_cnt})
+        Assert.Equal({"RPT VESSEL ONE", "05/03/2024", "20", "RPT PACKAGE", "RPT SHED TWO"},
+                     {bill.vessel_name, bill.arrival_date, CStr(CDec(bill.no_of_pkg)), bill.pkg_unit, bill.ShedName})
         Assert.Equal(2.25D, CDec(bill.gwt))
         Dim conts = Rows(Of OpenSubReport_Row)(frm, subreport & " / ZenneLin_OpenSubReport_Row")
         Assert.Equal({ref & "C2", ref & "C3"}, conts.Select(Function(c) c.container_no).ToArray())
         Assert.Equal({"1", "40", "RPT HIGH CUBE"}, {conts(0).seq_no, conts(0).container_size, conts(0).container_type})
         Assert.Equal("2", conts(1).seq_no)
-    End Sub
+        Return bill
+    End Function
 
     <Fact>
     Public Sub OpenReportShowsTHLCHBillsAndContainers()
@@ -429,7 +431,7 @@ Public Class ReportTests
         Try
             frm = PreviewAll(Of Frm_OpenReport)(ref)
             Assert.Equal("OpenContainer_MCC.rpt", Layout(frm))
-            AssertTHLCHBill(frm, ref, "SubOpenReport.rpt")
+            Assert.Equal("2", THLCHBill(frm, ref, "SubOpenReport.rpt").Cont_cnt)        ' every container of the bill
         Finally
             UI.Run(Sub()
                        doCompany = company
@@ -447,7 +449,8 @@ Public Class ReportTests
         Try
             frm = PreviewAll(Of Frm_TranshipReport)(ref)
             Assert.Equal("TranshipContainer_MCC.rpt", Layout(frm))
-            AssertTHLCHBill(frm, ref, "SubTranshipReport.rpt")
+            Dim bill = THLCHBill(frm, ref, "SubTranshipReport.rpt")
+            Assert.Equal({"1", "1", "CNEE TWO"}, {bill.Cont_cnt, bill.Rack_cnt, bill.Consignee_name})   ' off and on a rack
         Finally
             UI.Run(Sub()
                        doCompany = company
@@ -468,8 +471,8 @@ Public Class ReportTests
                  "'SEAL9', 'R101', 'R1', '70-1234', '71-5678', 'GPS9', 'JOB9')")
         For Each d In {"RPTS00000002|BLT2|2024-05-08", "RPTS00000001|BLT1|2024-05-07"}
             Dim p = d.Split("|"c)
-            App.Exec("INSERT INTO tgds_imp_edi (ReferenceNo, tship_dec_no, bl_no, VesselName, ArrivalDate, Package, PackageUnit, GrossWeight, GrossWeightUnit) " &
-                     "VALUES ('" & ref & "', '" & p(0) & "', '" & p(1) & "', 'RPT FEEDER', '" & p(2) & "', 5, 'RPK', 100, 'KGM')")
+            App.Exec("INSERT INTO tgds_imp_edi (ReferenceNo, tship_dec_no, Seq, bl_no, bl_no_ex, VesselName, ArrivalDate, Package, PackageUnit, GrossWeight, GrossWeightUnit) " &
+                     "VALUES ('" & ref & "', '" & p(0) & "', 1, '" & p(1) & "', '" & p(1) & "X', 'RPT FEEDER', '" & p(2) & "', 5, 'PK', 100, 'KGM')")
         Next
         Dim frm As Frm_TGDSReport = Nothing
         Try
@@ -488,7 +491,7 @@ Public Class ReportTests
             Assert.Equal("RPT FEEDER", head.VesselName)
             Dim lines = Rows(Of tgds_bl_ediRow)(frm, "ZenneLin_tgds_bl_ediRow")
             Assert.Equal({"RPTS00000001", "RPTS00000002"}, lines.Select(Function(l) l.Transit_Dec_no).ToArray())
-            Assert.Equal({"BLT1", "5", "RPK"}, {lines(0).bl_no_im, CStr(lines(0).pack_im), lines(0).packU_im})
+            Assert.Equal({"BLT1", "5", "PK"}, {lines(0).bl_no_im, CStr(lines(0).pack_im), lines(0).packU_im})
 
             Dim export = ExcelFile(ref & "_TranContainer_Manifest.xls")
             UI.Run(Sub() frm.btExcel.PerformClick())
@@ -505,14 +508,14 @@ Public Class ReportTests
         App.Exec("INSERT INTO tship_edi (ReferenceNo, tship_dec_no, TranshipmentType, ProcessingIndicator, ApplicantTaxno, ApplicantNameTH, ApplicantAddress, " &
                  "ApplicantDistrict, ApplicantSubprovince, ApplicantProvince, ApplicantPostcode, JOBNO) " &
                  "VALUES ('" & ref & "', '" & decNo & "', '" & type & "', '28', 'RPTAX9', 'RPT APPLICANT', '1 RPT LANE', 'RPT DISTRICT', 'RPT SUB', 'RPT PROV', '10500', 'JOB7')")
-        App.Exec("INSERT INTO tship_imp_edi (ReferenceNo, ItemNo, Seq, bl_no, mbl_no, ModeofTransport, VesselName, POD, ArrivalDate, Package, PackageUnit, " &
+        App.Exec("INSERT INTO tship_imp_edi (ReferenceNo, ItemNo, Seq, bl_no, bl_no_ex, mbl_no, ModeofTransport, VesselName, POD, ArrivalDate, Package, PackageUnit, " &
                  "GrossWeight, GrossWeightUnit, ShippingMarks, OriginCountry, ShedNo) " &
-                 "VALUES ('" & ref & "', '1', 1, 'HBL7', '', '1', 'RPT MOTHER', 'RPPOD', '2024-06-09', 7, 'RPK', 70, 'KGM', 'MARKS7', 'QZ', 'RS01')")
-        App.Exec("INSERT INTO tship_exp_edi (ReferenceNo, ItemNo, Seq, bl_no, mbl_no, VesselName, POL, DepartureDate, Package, PackageUnit, GrossWeight, " &
+                 "VALUES ('" & ref & "', '1', 1, 'HBL7', 'HBL8', '', '1', 'RPT MOTHER', 'RPPOD', '2024-06-09', 7, 'PK', 70, 'KGM', 'MARKS7', 'QZ', 'RS01')")
+        App.Exec("INSERT INTO tship_exp_edi (ReferenceNo, ItemNo, Seq, bl_no, bl_no_im, mbl_no, VesselName, POL, DepartureDate, Package, PackageUnit, GrossWeight, " &
                  "DestinationCountry, ShedNo) " &
-                 "VALUES ('" & ref & "', '1', 1, 'HBL8', 'MBL8', 'RPT FEEDER', 'RPPOL', '2024-06-12', 7, 'RPK', 70, 'QY', 'RS02')")
-        App.Exec("INSERT INTO tship_bl_edi (ReferenceNo, ItemNo, TariffCode, StatisticalCode, GoodsDescEN, GoodsDescTH, InvoiceValueForeign, InvoiceCurrencyCode, Remark) " &
-                 "VALUES ('" & ref & "', '1', '84713000', '000', 'LAPTOP', 'RPT TH DESC', 1234.5, 'USD', 'REMARK7')")
+                 "VALUES ('" & ref & "', '1', 1, 'HBL8', 'HBL7', 'MBL8', 'RPT FEEDER', 'RPPOL', '2024-06-12', 7, 'PK', 70, 'QY', 'RS02')")
+        App.Exec("INSERT INTO tship_bl_edi (ReferenceNo, ItemNo, TariffCode, StatisticalCode, GoodsDescEN, GoodsDescTH, InvoiceValueForeign, InvoiceCurrencyCode, Remark, active_status) " &
+                 "VALUES ('" & ref & "', '1', '84713000', '000', 'LAPTOP', 'RPT TH DESC', 1234.5, 'USD', 'REMARK7', '1')")
         For Each permit In {"PERMIT1", "PERMIT2"}
             App.Exec("INSERT INTO tship_permit_edi (ReferenceNo, ItemNo, PermitNo) VALUES ('" & ref & "', '1', '" & permit & "')")
         Next
