@@ -76,7 +76,7 @@ Public Class Master_Province
         fileName = txt_filename.Text
         ' Also reached when a download fails, because Download_File reports errors itself and does
         ' not rethrow them.
-        If Not File.Exists(fileName) Then Exit Sub
+        If Not File.Exists(fileName) Then PopupWait.Close() : Exit Sub
 
         iFile = FreeFile()
         dt = New DataTable("Customer")
@@ -121,7 +121,7 @@ Public Class Master_Province
     End Sub
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
-        DG_Country.Rows.Remove(DG_Country.CurrentRow)
+        CType(DG_Country.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
     Private Sub btn_Csave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Csave.Click

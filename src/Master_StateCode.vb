@@ -159,17 +159,17 @@ Public Class Master_StateCode
             strFilename = txt_filename.Text
         End If
         If File.Exists(strFilename) Then
-            delimited = Split(strFilename, "\")
+            delimited = Split(Replace(strFilename, "/", "\"), "\")
             shortFilename = delimited(delimited.Length - 1)
             extFilen = Mid(shortFilename, shortFilename.LastIndexOf(".") + 2)
-            Line2 = Replace(UCase(strFilename), shortFilename, "")
+            Line2 = Replace(strFilename, shortFilename, "")
             If UCase(Trim(extFilen)) = "ZIP" Then
                 Dim st As String = ""
                 st = Replace(UCase(strFilename), ".ZIP", "")
                 If Trim(UCase(shortFilename.Substring(shortFilename.Length - 3))) = "ZIP" Then
                     UnZip(strFilename, Line2)
                 End If
-                filePath = Replace(UCase(strFilename), "ZIP", "txt")
+                filePath = Replace(strFilename, "ZIP", "txt", Compare:=CompareMethod.Text)
             Else
                 filePath = strFilename
             End If
@@ -291,6 +291,8 @@ Public Class Master_StateCode
             Set_DataGrid()
             PopupWait.Close()
             flagImport = True
+        Else
+            PopupWait.Close()
         End If
     End Sub
 
@@ -300,7 +302,7 @@ Public Class Master_StateCode
     End Sub
 
     Private Sub btn_Cdel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_Cdel.Click
-        DG_ISOType.Rows.Remove(DG_ISOType.CurrentRow)
+        CType(DG_ISOType.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
     Private Sub btn_Csave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_Csave.Click
