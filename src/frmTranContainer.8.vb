@@ -162,8 +162,8 @@ Partial Public Class frmTranContainer
             End If
         End While
         ' These footers are appended even when no 19-character line was read.
-        sXMLmsgBody.Append(GenXML.FooterTSHIPControlItemXML())
-        sXMLmsgBody.Append(GenXML.FooterTSHIPXML())
+        sXMLmsgBody.Append(GenXML.FooterTGDSControlItemXML())
+        sXMLmsgBody.Append(GenXML.FooterTGDSXML())
 
         'gen xml
 
