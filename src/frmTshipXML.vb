@@ -286,7 +286,8 @@ Partial Public Class frmTshipXML
                 Dim r As String = ""
                 Dim arr_date As String = ""
                 Dim reference_no As String = ""
-                reference_no = dr("reference_no").ToString
+                ' The manifest's reference, as the new-declaration branch reads it (dr is never filled here).
+                reference_no = lsSelect.Items(0).SubItems(1).Text
 
                 '---------------------get profile----------------------
 
@@ -328,6 +329,8 @@ Partial Public Class frmTshipXML
                 sSqlst2 &= ",LastEntry,label_status,last_user,last_update,active_status)values"
                 sSqlst2 &= "('" & sReferenceNo & "','" & max.ToString & "','0','00000','0','" & goodDesc & "',''"
                 sSqlst2 &= ",'N','N','" & sLoginUser & "',getdate(),'1')"
+                ' The max query above closed the connection again, so it is opened for the insert as in the new-declaration branch.
+                SqlConn = Conn.OpenConnection("")
                 lbF = Conn.Update_Insert_Delete_Data(sSqlst2, SqlConn)
                 Conn.CloseConnection(SqlConn)
 
