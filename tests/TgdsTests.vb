@@ -1,0 +1,168 @@
+Imports Xunit
+Imports ZenneLin
+
+' Jobs 15-16 (issue 9), part 2: Transition Control (frmTranContainer with frmImportTSHIP,
+' frmTranContBLDetail): the TGDS declaration from the lines of an accepted TSHIP declaration.
+Public Class TgdsTests
+
+    <Fact>
+    Public Sub TgdsFromTshipLinesReopenedExportedPrintedAndCancelled()
+        Tship.Arrange()
+        Dim tshipRef = Tship.EnterTship("ZLTBL2")
+        ' Customs accepted the TSHIP declaration (the accept reply sets tship_dec_no).
+        App.Exec("Update tship_edi Set tship_dec_no = 'A0280ZLT00002' Where ReferenceNo = '" & tshipRef & "'")
+
+        ' Data Entry > Transition Control Message, Import TSHIP: List the accepted declaration,
+        ' click it, Select All, Import.
+        Dim frm = App.OpenFromMenu(Of frmTranContainer)(App.Main.TransToolStripMenuItem)
+        Dim listed As Integer = 0
+        Tship.Dialog("frmImportTSHIP", Sub(f)
+                                           Dim imp = CType(f, frmImportTSHIP)
+                                           imp.cbRefno.Text = tshipRef
+                                           imp.btList.PerformClick()
+                                           imp.lsSelect.Items(0).Selected = True
+                                           Tship.Raise(imp.lsSelect, "OnClick")
+                                           listed = imp.lsTransit.Items.Count
+                                           imp.btSel.PerformClick()
+                                           imp.btImTransit.PerformClick()
+                                       End Sub)
+        UI.ClearMessages()
+        UI.Run(Sub() Tship.Ctl(Of Button)(frm, "btImport").PerformClick())
+        Tship.CheckDialogs()
+        Assert.Equal(1, listed)
+        Dim ref = UI.RunGet(Function() frm.txRefno.Text)
+        Assert.NotEqual("", ref)
+        Assert.Equal(1, UI.RunGet(Function() frm.lsDetail.Items.Count))
+        Assert.Equal("A0280ZLT00002", UI.RunGet(Function() frm.lsDetail.Items(0).SubItems(1).Text))
+        Dim h = App.Query("Select * from tgds_edi Where ReferenceNo = '" & ref & "'").Rows(0)
+        Assert.Equal("28", h("ProcessingIndicator").ToString)
+        Assert.Equal(Tship.ApplicantTax, h("ApplicantTaxno").ToString)
+        Dim imRow = App.Query("Select * from tgds_imp_edi Where ReferenceNo = '" & ref & "'").Rows(0)
+        Assert.Equal("ZLTBL2-IN", imRow("bl_no").ToString)
+        Assert.Equal("ZLT CONSIGNEE CO", imRow("ConsineeName").ToString)
+        Dim exRow = App.Query("Select * from tgds_exp_edi Where ReferenceNo = '" & ref & "'").Rows(0)
+        Assert.Equal("ZLTBL2-OUT", exRow("bl_no").ToString)
+        Assert.Equal("ZLT SHIPPER PTE", exRow("ShipperName").ToString)
+
+        ' The header's movement, vessel and ports, then Save Header.
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   App.Pick(frm.txMovement, 0)
+                   Tship.Raise(frm.txMovement, "OnLeave")
+                   frm.cbVessel.Text = "ZLT OUTBOUND"
+                   frm.txVoy.Text = "V0502"
+                   frm.cbShed_im.Text = "ZL01"
+                   frm.txPOD_im.Text = "ZL01"
+                   frm.cbShed_ex.Text = "ZL02"
+                   frm.txPOL_ex.Text = "ZL02"
+                   Tship.Ctl(Of Button)(frm, "btHSave").PerformClick()
+               End Sub)
+        Assert.Equal("Update Header Completed", UI.AllMessages())
+        h = App.Query("Select * from tgds_edi Where ReferenceNo = '" & ref & "'").Rows(0)
+        Assert.Equal("1", h("ModeofMovement").ToString)
+        Assert.Equal("V0502", h("Voyage").ToString)
+        Assert.Equal("ZL01", App.Query("Select DischargePort from tgds_imp_edi Where ReferenceNo = '" & ref & "'").Rows(0)(0).ToString)
+
+        ' Detail: the line's B/L pair in frmTranContBLDetail.
+        Dim pair As String = ""
+        Tship.Dialog("frmTranContBLDetail", Sub(f)
+                                                Dim ls = Tship.Ctl(Of ListView)(f, "lsDetail")
+                                                pair = ls.Items(0).SubItems(1).Text & "/" & ls.Items(0).SubItems(5).Text
+                                                ' The F3 button beside the inbound POL opens the port picker.
+                                                Tship.Ctl(Of TextBox)(f, "txPOL_im").Text = "SGZ"
+                                                Tship.PickPort()
+                                                Tship.Ctl(Of Button)(f, "btF31_im").PerformClick()
+                                                pair &= "/" & Tship.Ctl(Of TextBox)(f, "txPOL_im").Text
+                                                Tship.Ctl(Of Button)(f, "btClose").PerformClick()
+                                            End Sub)
+        UI.Run(Sub()
+                   frm.lsDetail.Items(0).Selected = True
+                   Tship.Raise(frm.lsDetail, "OnClick")
+                   frm.btFDA.PerformClick()
+               End Sub)
+        Tship.CheckDialogs()
+        Assert.Equal("ZLTBL2-IN/ZLTBL2-OUT/SGZLS", pair)
+        UI.Run(Sub() frm.Close())
+
+        ' Reopened from mainscreen's Transshipment tab, Export XML, Print.
+        frm = CType(Tship.OpenFromMainscreen("TGDS", ref), frmTranContainer)
+        Assert.Equal(ref, UI.RunGet(Function() frm.txRefno.Text))
+        Assert.Equal("V0502", UI.RunGet(Function() frm.txVoy.Text))
+        UI.ClearMessages()
+        UI.Run(Sub() frm.btXML.PerformClick())
+        Assert.Contains("Export XML File To", UI.AllMessages())
+        Dim xml = Tship.ReadXml("TGDS", ref)
+        Assert.Contains(ref, xml)
+        Assert.Contains("A0280ZLT00002", xml)
+        Assert.Contains("ZLTBL2-IN", xml)
+        Assert.Contains("ZLTBL2-OUT", xml)
+        Assert.Contains("ZLT OUTBOUND", xml)
+        Assert.Contains("V0502", xml)
+        Assert.Contains("ZLT CONSIGNEE CO", xml)
+        UI.Run(Sub() frm.btPrint.PerformClick())
+        Assert.True(Tship.CloseOpenForm("Frm_TGDSReport"))
+        UI.Run(Sub() frm.Close())
+
+        ' Customs accepted it (TGDS_NO set by the accept reply), then it is cancelled.
+        App.Exec("Update tgds_edi Set TGDS_NO = 'G0280ZLT00002' Where ReferenceNo = '" & ref & "'")
+        Dim cancelRef = Tship.Cancel("TGDS", ref, "G0280ZLT00002")
+        Dim c = App.Query("Select * from cancel_edi Where reference_no = '" & cancelRef & "'").Rows(0)
+        Assert.Equal("TGDS", c("document_type").ToString)
+        Assert.Equal(ref, c("reference_m").ToString)
+        Assert.Equal("THZLC", c("port_of_discharge").ToString)
+    End Sub
+
+    <Fact>
+    Public Sub HeaderAndLineRulesRefuseBeforeSaving()
+        Tship.Arrange()
+        Dim before = App.Query("Select * from tgds_edi").Rows.Count
+        Dim frm = App.OpenFromMenu(Of frmTranContainer)(App.Main.TransToolStripMenuItem)
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   Dim hsave = Tship.Ctl(Of Button)(frm, "btHSave")
+                   ' A line before the header.
+                   Tship.Ctl(Of Button)(frm, "btSave").PerformClick()
+                   hsave.PerformClick()
+                   frm.cbTranshipType.Text = "1"
+                   frm.cbIndicator.Text = "28"
+                   ' A container number needs its size type.
+                   Tship.Ctl(Of TextBox)(frm, "txContainerNo").Text = "ZLTU1234567"
+                   hsave.PerformClick()
+                   Tship.Ctl(Of TextBox)(frm, "txContainerNo").Text = ""
+                   ' A car type needs the car license.
+                   frm.txCarType.Text = "0101"
+                   hsave.PerformClick()
+                   frm.txCarType.Text = ""
+                   ' Mode of movement is required, and modes 1 and 2 need the voyage.
+                   hsave.PerformClick()
+                   frm.txMovement.Text = "2"
+                   hsave.PerformClick()
+               End Sub)
+        Dim msgs = UI.Messages.ToArray()
+        Assert.Equal(6, msgs.Length)
+        Assert.Equal("ยังไม่บันทึกส่วนของ Header กรุณาบันทึกก่อน", msgs(0))
+        Assert.Equal("กรุณาใส่ค่า Transhipment Type ก่อน Save ", msgs(1))
+        Assert.Equal("กรุณาใส่ค่า Container Size Type ก่อน Save ", msgs(2))
+        Assert.Equal("กรณีมีข้อมูล Car Type กรุณาใส่ค่า Car License ก่อน Save ", msgs(3))
+        Assert.Equal("กรุณาใส่ค่า Mode of Movement ก่อน Save  ", msgs(4))
+        Assert.Equal("กรณี Mode of Movement = 1,2 กรุณาใส่ค่า Voyage ก่อน Save ", msgs(5))
+        Assert.Equal(before, App.Query("Select * from tgds_edi").Rows.Count)
+
+        ' After the header is saved, a line needs its Transit Dec No. and its No. of BL.
+        UI.ClearMessages()
+        Dim ref = UI.RunGet(Function()
+                                frm.txMovement.Text = "3"
+                                Tship.Ctl(Of Button)(frm, "btHSave").PerformClick()
+                                Tship.Ctl(Of Button)(frm, "btSave").PerformClick()
+                                Tship.Ctl(Of TextBox)(frm, "txTranDecNo").Text = "A0280ZLT09999"
+                                Tship.Ctl(Of Button)(frm, "btSave").PerformClick()
+                                Return frm.txRefno.Text
+                            End Function)
+        msgs = UI.Messages.ToArray()
+        Assert.Equal("Save Header Completed To Reference No : " & ref, msgs(0))
+        Assert.Equal("กรุณาใส่ค่า Transit Dec No. ก่อน Save ", msgs(1))
+        Assert.Equal("กรุณาใส่ค่า No. of BL ก่อน Save ", msgs(2))
+        Assert.Equal(0, App.Query("Select * from tgds_bl_edi Where ReferenceNo = '" & ref & "'").Rows.Count)
+        UI.Run(Sub() frm.Close())
+    End Sub
+End Class
