@@ -16,8 +16,14 @@ Public Class TgdsTests
         ' click it, Select All, Import.
         Dim frm = App.OpenFromMenu(Of frmTranContainer)(App.Main.TransToolStripMenuItem)
         Dim listed As Integer = 0
+        Dim cleared As String = ""
         Tship.Dialog("frmImportTSHIP", Sub(f)
                                            Dim imp = CType(f, frmImportTSHIP)
+                                           ' Clear empties the lists and the reference before the real pick.
+                                           imp.cbRefno.Text = tshipRef
+                                           imp.btList.PerformClick()
+                                           imp.btClear.PerformClick()
+                                           cleared = imp.lsSelect.Items.Count & "/" & imp.cbRefno.Text
                                            imp.cbRefno.Text = tshipRef
                                            imp.btList.PerformClick()
                                            imp.lsSelect.Items(0).Selected = True
@@ -29,6 +35,7 @@ Public Class TgdsTests
         UI.ClearMessages()
         UI.Run(Sub() Tship.Ctl(Of Button)(frm, "btImport").PerformClick())
         Tship.CheckDialogs()
+        Assert.Equal("0/", cleared)
         Assert.Equal(1, listed)
         Dim ref = UI.RunGet(Function() frm.txRefno.Text)
         Assert.NotEqual("", ref)
@@ -110,6 +117,28 @@ Public Class TgdsTests
         Assert.Equal("TGDS", c("document_type").ToString)
         Assert.Equal(ref, c("reference_m").ToString)
         Assert.Equal("THZLC", c("port_of_discharge").ToString)
+    End Sub
+
+    <Fact>
+    Public Sub UpdateConlistF3ButtonsPickPortsLikeTheF3Key()
+        Tship.Arrange()
+        ' Manifest - Import > Container List, "Set Auto Data Cont." opens frmUpdateConlist.
+        Dim clis = App.OpenFromMenu(Of frmCLIS)(App.Main.ContainerListToolStripMenuItem1)
+        Dim picked As String = ""
+        Tship.Dialog("frmUpdateConlist", Sub(f)
+                                             For Each p In {"txPOD|THZ|Button1", "txPOL|SGZ|Button8", "txDel|THZ|Button9"}
+                                                 Dim a = p.Split("|"c)
+                                                 Tship.Ctl(Of TextBox)(f, a(0)).Text = a(1)
+                                                 Tship.PickPort()
+                                                 Tship.Ctl(Of Button)(f, a(2)).PerformClick()
+                                                 picked &= Tship.Ctl(Of TextBox)(f, a(0)).Text & "/"
+                                             Next
+                                             Tship.Ctl(Of Button)(f, "Button2").PerformClick()
+                                         End Sub)
+        UI.Run(Sub() clis.btSetAuto.PerformClick())
+        Tship.CheckDialogs()
+        Assert.Equal("THZLC/SGZLS/THZLC/", picked)
+        UI.Run(Sub() clis.Close())
     End Sub
 
     <Fact>

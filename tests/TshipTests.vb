@@ -372,7 +372,7 @@ Friend Module Tship
     Public Sub CheckDialogs()
         UI.Run(Sub()
                    Dim forms = Global.ZenneLin.My.MyProject.Forms
-                   For Each name In {"FrmTSHIP_S_C_Pre", "frmSelectdata", "frmDetailItem", "frmPermitDetail", "frmImportTSHIP", "frmTranContBLDetail", "frmTshipXML", "fromPort"}
+                   For Each name In {"FrmTSHIP_S_C_Pre", "frmSelectdata", "frmDetailItem", "frmPermitDetail", "frmImportTSHIP", "frmTranContBLDetail", "frmTshipXML", "frmTshipMMAN", "frmUpdateConlist", "fromPort"}
                        Dim fld = forms.GetType().GetField("m_" & name, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance)
                        Dim f = CType(fld.GetValue(forms), Form)
                        If f IsNot Nothing AndAlso Not f.Visible Then forms.GetType().GetProperty(name).SetValue(forms, Nothing, Nothing)
