@@ -242,10 +242,10 @@ Public Class TshipTests
                    ' No transhipment type.
                    hsave.PerformClick()
                    ' Type without processing indicator.
-                   frm.cbTranshipType.Text = "1"
+                   frm.cbTranshipType.Text = "2"
                    hsave.PerformClick()
                    ' Guarantee method A takes only C, B or M; method H only C, E or O.
-                   frm.cbIndicator.Text = "28"
+                   frm.cbIndicator.Text = "24"
                    frm.txGMethod.Text = "A"
                    frm.txGType.Text = "E"
                    hsave.PerformClick()
@@ -267,31 +267,43 @@ Public Class TshipTests
         Assert.Equal(before, App.Query("Select * from tship_edi").Rows.Count)
 
         ' A transit line (indicator 24) needs tariff, sequence, stat code, both descriptions and a
-        ' remark; a transhipment line (28) needs only the descriptions.
+        ' remark; the product picker (Master_Product) fills all but the remark. A transhipment line
+        ' (28) needs only the descriptions.
         UI.ClearMessages()
+        Tship.Dialog("Master_Product", Sub(p)
+                                           Tship.Ctl(Of TextBox)(p, "txt_carCode").Text = "ZLTPD01"
+                                           Tship.Ctl(Of Button)(p, "btn_list").PerformClick()
+                                           Dim ls = Tship.Ctl(Of ListView)(p, "lst_Customer")
+                                           ls.Items(0).Selected = True
+                                           Tship.Raise(ls, "OnClick")
+                                           Tship.Ctl(Of Button)(p, "btn_select").PerformClick()
+                                       End Sub)
         Dim ref = UI.RunGet(Function()
                                 frm.txGMethod.Text = ""
                                 frm.txGType.Text = ""
                                 Tship.Ctl(Of Button)(frm, "btHSave").PerformClick()
-                                frm.cbIndicator.Text = "24"
                                 Tship.Ctl(Of Button)(frm, "btSave").PerformClick()
-                                Tship.Ctl(Of TextBox)(frm, "txTariff").Text = "500720"
-                                Tship.Ctl(Of TextBox)(frm, "txTariffSeq").Text = "00000"
-                                Tship.Ctl(Of TextBox)(frm, "txStatCode").Text = "000"
-                                Tship.Ctl(Of TextBox)(frm, "txtGoodsDescTH").Text = Tship.GoodsTH
-                                Tship.Ctl(Of TextBox)(frm, "txGoodsDescEN").Text = "SILK"
+                                frm.btPD.PerformClick()
+                                Tship.Ctl(Of Button)(frm, "btSave").PerformClick()
+                                Tship.Ctl(Of TextBox)(frm, "txRemark").Text = "ZLT TRANSIT"
                                 Tship.Ctl(Of Button)(frm, "btSave").PerformClick()
                                 frm.cbIndicator.Text = "28"
-                                Tship.Ctl(Of TextBox)(frm, "txGoodsDescEN").Text = ""
+                                Tship.Ctl(Of Button)(frm, "btAdd").PerformClick()
+                                Tship.Ctl(Of TextBox)(frm, "txtGoodsDescTH").Text = Tship.GoodsTH
                                 Tship.Ctl(Of Button)(frm, "btSave").PerformClick()
                                 Return frm.txRefno.Text
                             End Function)
+        Tship.CheckDialogs()
         msgs = UI.Messages.ToArray()
+        Assert.Equal(5, msgs.Length)
         Assert.StartsWith("Save Header Completed To Reference No : ", msgs(0))
         Assert.Equal("กรุณาใส่ค่า รหัสพิกัดศุลกากร ก่อน Save ", msgs(1))
         Assert.Equal("กรุณาใส่ค่า Remark ก่อน Save ", msgs(2))
-        Assert.Equal("กรุณาใส่ค่า Goods Desc.(E) ก่อน Save ", msgs(3))
-        Assert.Equal(0, App.Query("Select * from tship_bl_edi Where ReferenceNo = '" & ref & "'").Rows.Count)
+        Assert.Equal("Update Detail Completed", msgs(3))
+        Assert.Equal("กรุณาใส่ค่า Goods Desc.(E) ก่อน Save ", msgs(4))
+        Dim lines = App.Query("Select * from tship_bl_edi Where ReferenceNo = '" & ref & "'")
+        Assert.Equal(1, lines.Rows.Count)
+        Assert.Equal("ZLTPD01|500720|00000|000|SILK YARN|ZLT TRANSIT", String.Join("|", {"ProductCode", "TariffCode", "TariffSequence", "StatisticalCode", "GoodsDescEN", "Remark"}.Select(Function(c) lines.Rows(0)(c).ToString)))
         UI.Run(Sub() frm.Close())
     End Sub
 
@@ -372,7 +384,7 @@ Friend Module Tship
     Public Sub CheckDialogs()
         UI.Run(Sub()
                    Dim forms = Global.ZenneLin.My.MyProject.Forms
-                   For Each name In {"FrmTSHIP_S_C_Pre", "frmSelectdata", "frmDetailItem", "frmPermitDetail", "frmImportTSHIP", "frmTranContBLDetail", "frmTshipXML", "frmTshipMMAN", "frmUpdateConlist", "fromPort"}
+                   For Each name In {"FrmTSHIP_S_C_Pre", "frmSelectdata", "frmDetailItem", "frmPermitDetail", "frmImportTSHIP", "frmTranContBLDetail", "frmTshipXML", "frmTshipMMAN", "Master_Product", "frmUpdateConlist", "fromPort"}
                        Dim fld = forms.GetType().GetField("m_" & name, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance)
                        Dim f = CType(fld.GetValue(forms), Form)
                        If f IsNot Nothing AndAlso Not f.Visible Then forms.GetType().GetProperty(name).SetValue(forms, Nothing, Nothing)
@@ -406,6 +418,7 @@ Friend Module Tship
         Exec("callsign", "callsign", "ZLTOUT01", "Insert INTO callsign(callsign,vessel) values('ZLTOUT01','ZLT OUTBOUND')")
         Exec("customer", "cust_code", "ZLTCNEE01", "Insert INTO customer(cust_code,cust_type,cust_name,cust_address,district,sub_province,province,post_code,cust_country,company_tax_no) values('ZLTCNEE01','C','ZLT CONSIGNEE CO','1 ZLT ROAD','BANGRAK','SILOM','BANGKOK','10500','TH','0105511111111')")
         Exec("customer", "cust_code", "ZLTSHPR01", "Insert INTO customer(cust_code,cust_type,cust_name,cust_address,district,sub_province,province,post_code,cust_country,company_tax_no) values('ZLTSHPR01','S','ZLT SHIPPER PTE','2 ZLT STREET','','','SINGAPORE','018956','SG','')")
+        Exec("tblProduct", "ProductID", "ZLTPD01", "Insert INTO tblProduct(ProductID,TariffCode,StatisticalCode,TariffSeq,DescTH,DescEN) values('ZLTPD01','500720','000','00000','" & GoodsTH & "','SILK YARN')")
         Exec("tblAuthority", "AuthorityTaxNo", "0994000165501", "Insert INTO tblAuthority(AuthorityTaxNo,AuthorityName) values('0994000165501','ZLT AUTHORITY')")
         IO.Directory.CreateDirectory(Folder(""))
         App.Exec("Delete from profile_applicant ")
