@@ -51,7 +51,8 @@ Public Class TgdsTests
         Assert.Equal("ZLTBL2-OUT", exRow("bl_no").ToString)
         Assert.Equal("ZLT SHIPPER PTE", exRow("ShipperName").ToString)
 
-        ' The header's movement, vessel and ports, then Save Header.
+        ' The header's movement, vessel, ports and container, then Save Header.
+        Dim status As String = ""
         UI.ClearMessages()
         UI.Run(Sub()
                    App.Pick(frm.txMovement, 0)
@@ -62,12 +63,19 @@ Public Class TgdsTests
                    frm.txPOD_im.Text = "ZL01"
                    frm.cbShed_ex.Text = "ZL02"
                    frm.txPOL_ex.Text = "ZL02"
+                   ' The container: number, size type and a status picked from its list.
+                   Tship.Ctl(Of TextBox)(frm, "txContainerNo").Text = "ZLTU1234567"
+                   frm.txContSizeType.Text = "22G1"
+                   Tship.Raise(frm.cbContStatus, "OnDropDown")
+                   App.Pick(frm.cbContStatus, 0)
+                   status = frm.cbContStatus.SelectedValue.ToString
                    Tship.Ctl(Of Button)(frm, "btHSave").PerformClick()
                End Sub)
         Assert.Equal("Update Header Completed", UI.AllMessages())
         h = App.Query("Select * from tgds_edi Where ReferenceNo = '" & ref & "'").Rows(0)
         Assert.Equal("1", h("ModeofMovement").ToString)
         Assert.Equal("V0502", h("Voyage").ToString)
+        Assert.Equal("ZLTU1234567|22G1|" & status, h("ContNo").ToString & "|" & h("ContSizeType").ToString & "|" & h("ContStatusCode").ToString)
         Assert.Equal("ZL01", App.Query("Select DischargePort from tgds_imp_edi Where ReferenceNo = '" & ref & "'").Rows(0)(0).ToString)
 
         ' Detail: the line's B/L pair in frmTranContBLDetail.
@@ -105,6 +113,7 @@ Public Class TgdsTests
         Assert.Contains("ZLTBL2-OUT", xml)
         Assert.Contains("ZLT OUTBOUND", xml)
         Assert.Contains("V0502", xml)
+        Assert.Contains("ZLTU1234567", xml)
         Assert.Contains("ZLT CONSIGNEE CO", xml)
         UI.Run(Sub() frm.btPrint.PerformClick())
         Assert.True(Tship.CloseOpenForm("Frm_TGDSReport"))

@@ -356,9 +356,9 @@ Friend Module Tship
         Return UI.Field(Of T)(owner, name)
     End Function
 
-    ' Raises a control's event the way the mouse or the keyboard does (OnClick, OnDoubleClick, OnLeave).
+    ' Raises a control's event the way the mouse or the keyboard does (OnClick, OnDoubleClick, OnLeave, OnDropDown).
     Public Sub Raise(ByVal c As Control, ByVal method As String)
-        GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {EventArgs.Empty})
+        c.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {EventArgs.Empty})
     End Sub
 
     ' A modal dialog's steps; a failure closes the dialog and is reported by CheckDialogs. The
