@@ -538,6 +538,15 @@ Public Class frmChgMMAN
         Next
     End Sub
 
+    ''' <summary>
+    ''' Clears the lists and the reference, as Clear does in the other pickers.
+    ''' </summary>
+    Private Sub btClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btClear.Click
+        lsSelect.Items.Clear()
+        lsUpdate.Items.Clear()
+        cbRefno.Text = ""
+    End Sub
+
     Private Sub btSelect_Click(sender As System.Object, e As System.EventArgs) Handles btSelect.Click
         For i = 0 To lsUpdate.Items.Count - 1
             lsUpdate.Items(i).Checked = True

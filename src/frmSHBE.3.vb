@@ -49,11 +49,13 @@ Partial Public Class frmSHBE
                 ElseIf dr("processing_indicator").ToString = "28" Then
                     sProcess = "TRANSHIPMENT"
                 End If
-                If dr("processing_indicator").ToString = "1" Then
+                ' The mode of transport comes from its own column (the processing indicator never holds
+                ' 1, 3 or 4), so a reloaded amendment exports it again.
+                If dr("mod_of_transport").ToString = "1" Then
                     cbModTran.Text = "MARITIME"
-                ElseIf dr("processing_indicator").ToString = "3" Then
+                ElseIf dr("mod_of_transport").ToString = "3" Then
                     cbModTran.Text = "TRAIN"
-                ElseIf dr("processing_indicator").ToString = "4" Then
+                ElseIf dr("mod_of_transport").ToString = "4" Then
                     cbModTran.Text = "AIR"
                 End If
                 ' Indicator values other than 22, 23, 24 or 28 leave cbProcess empty.

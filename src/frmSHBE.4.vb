@@ -164,6 +164,8 @@ Partial Public Class frmSHBE
                                 ' inserted before it. Item_no iSeq ties the reasons to the line
                                 ' inserted above.
                                 iDseqs = gen.getSeqNoSDetail("rmman_rea_det", txRefNo.Text, "Item_no", iSeq) + 1
+                                ' getSeqNoSDetail closes the shared SqlConn, so it is opened again for the insert.
+                                SqlConn = Conn.OpenConnection("")
 
                                 sValue = ""
                                 If Trim(cbDoctype.Text) = "VSED" Then

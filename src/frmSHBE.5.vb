@@ -164,9 +164,12 @@ Partial Public Class frmSHBE
             MsgBox("Documnet Type = VSED ไม่สามารถ Import XML ได้")
             Exit Sub
         End If
-        ' The flag is "DATA" only while the import dialog is open and is reset after it closes.
+        ' The flag is "DATA" only while the import dialog is open and is reset after it closes. The
+        ' saved reference is handed over in sReferenceNo, as btSelect hands it to the pickers, so the
+        ' dialog's Save adds the imported lines to this amendment.
         sRMMANImportFG = "DATA"
         sDoctypeRef = cbDoctype.Text
+        sReferenceNo = txRefNo.Text
         frmImportXML.ShowDialog()
         sRMMANImportFG = ""
 
@@ -326,6 +329,10 @@ Partial Public Class frmSHBE
         End If
         ' sPort is cleared after every key so an old pick is not reused on the next F3.
         sPort = ""
+    End Sub
+    ' The "F3" button beside the port does what F3 in the field does.
+    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
+        txPOD_KeyDown(txPOD, New KeyEventArgs(Keys.F3))
     End Sub
     Private Sub txPOD_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txPOD.Leave
         ' Focus returns to the field until ValidatePort accepts the text.

@@ -115,7 +115,7 @@ Partial Public Class frmSHBE
 
     End Class
 
-    Private Sub Button3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btExXMLData.Click
+    Private Sub Button3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btExXMLData.Click, btExResData.Click
         If txRefNo.Text = "" Then
             MsgBox("กรุณาเลือก Reference ก่อนทำการ Export XML File ")
             Exit Sub
@@ -175,8 +175,11 @@ Partial Public Class frmSHBE
     End Sub
 
     Private Sub btImResData_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btImResData.Click
-        ' The flag is set only while the dialog is open and cleared once it closes.
+        ' The flag is set only while the dialog is open and cleared once it closes. The dialog takes
+        ' its document type from sDoctypeRef and stores under sReferenceNo, as for Import XML Data.
         sRMMANImportFG = "RESPONSE"
+        sDoctypeRef = cbDoctype.Text
+        sReferenceNo = txRefNo.Text
         frmImportXML.ShowDialog()
         sRMMANImportFG = ""
 
