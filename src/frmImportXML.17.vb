@@ -21,8 +21,8 @@ Partial Public Class frmImportXML
         strPath = ""
         intLast = 0
         strFileName = ""
-        ' The last backslash-separated segment is the file name; the rest is the folder.
-        arrPath = Split(strfile, "\")
+        ' The last segment after a "\" or "/" is the file name; the rest is the folder.
+        arrPath = Split(strfile.Replace("/", "\"), "\")
         intLast = UBound(arrPath, 1)
         strFileName = arrPath(intLast)
         strPath = strfile.Replace(strFileName, "")
@@ -61,11 +61,13 @@ Partial Public Class frmImportXML
                     If InStr(strLine, "<CustomsShipAgentOperator", CompareMethod.Text) > 0 Then strLine = strLine.Replace(strLine, "<CustomsShipAgentOperator>")
                     If InStr(strLine, "<CustomsMasterSeaCargoManifest", CompareMethod.Text) > 0 Then strLine = strLine.Replace(strLine, "<CustomsMasterSeaCargoManifest>")
                     If InStr(strLine, "<CustomsContainerList", CompareMethod.Text) > 0 Then strLine = strLine.Replace(strLine, "<CustomsContainerList>")
-                    ' The first line creates the scratch file; later lines are appended.
+                    ' The first line creates the scratch file; later lines are appended, in UTF-8, the
+                    ' encoding FileOpen reads them in under Mono, so the XML keeps its bytes
+                    ' (Cls_WriteFile writes in the ANSI code page, for the flat files).
                     If File.Exists(strTempFile) Then
-                        objWriteFile.AppendLog(strTempFile, strLine)
+                        File.AppendAllText(strTempFile, strLine & vbNewLine, New System.Text.UTF8Encoding(False))
                     Else
-                        objWriteFile.WriteLog(strTempFile, strLine)
+                        File.WriteAllText(strTempFile, strLine & vbNewLine, New System.Text.UTF8Encoding(False))
                     End If
                 Loop
                 FileClose(intFile)
@@ -88,9 +90,9 @@ Partial Public Class frmImportXML
                         If InStr(strHead, "<CustomsContainerList", CompareMethod.Text) > 0 Then strLine = Replace(strLine, strHead, "<CustomsContainerList>")
                     End If
                     If File.Exists(strTempFile) Then
-                        objWriteFile.AppendLog(strTempFile, strLine)
+                        File.AppendAllText(strTempFile, strLine & vbNewLine, New System.Text.UTF8Encoding(False))
                     Else
-                        objWriteFile.WriteLog(strTempFile, strLine)
+                        File.WriteAllText(strTempFile, strLine & vbNewLine, New System.Text.UTF8Encoding(False))
                     End If
                 Loop
                 FileClose(intFile)

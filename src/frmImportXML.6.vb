@@ -171,7 +171,7 @@ Partial Public Class frmImportXML
                 rowX(5) = Trim(Mid(row, 46, 3))
                 rowX(6) = gen.FormatNumber(Trim(Mid(row, 49, 8)), "3")
                 rowX(7) = Trim(Mid(row, 57, 2))
-                rowX(8) = Trim(Mid(row, 60, 1))
+                rowX(8) = Trim(Mid(row, 59, 1))
                 DSAOPER.Rows.Add(rowX)
             ElseIf Len(row) = 162 Then
 

@@ -371,7 +371,9 @@ Partial Public Class frmImportXML
         With StrText
             .DataPropertyName = grid_name
             .HeaderText = htext
-            .Width = wid
+            ' Width refuses a value below MinimumWidth, so a width of 0 hides the column instead; it
+            ' stays bound and carries its value with the row.
+            If wid > 0 Then .Width = wid Else .Visible = False
             ' Passing True for enab makes the column read-only.
             .ReadOnly = enab
         End With
