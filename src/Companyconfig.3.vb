@@ -227,8 +227,51 @@ Partial Public Class Companyconfig
         Set_DataList()
     End Sub
 
-    Private Sub btn_close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btn_close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click, btn_close_nb.Click
         Me.Close()
+    End Sub
+
+    Private Sub btn_del_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_del.Click
+        If DG_Detail.CurrentRow IsNot Nothing AndAlso Not DG_Detail.CurrentRow.IsNewRow Then
+            DG_Detail.Rows.Remove(DG_Detail.CurrentRow())
+        End If
+    End Sub
+
+    Private Sub btn_del_nb_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_del_nb.Click
+        If DG_Detail_nb.CurrentRow IsNot Nothing AndAlso Not DG_Detail_nb.CurrentRow.IsNewRow Then
+            DG_Detail_nb.Rows.Remove(DG_Detail_nb.CurrentRow())
+        End If
+    End Sub
+
+    Private Sub btn_del_ts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_del_ts.Click
+        If DG_Detail_ts.CurrentRow IsNot Nothing AndAlso Not DG_Detail_ts.CurrentRow.IsNewRow Then
+            DG_Detail_ts.Rows.Remove(DG_Detail_ts.CurrentRow())
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The applicant list belongs to the broker in the broker fields; FrmBrokerApplicant reads it
+    ''' from sBroker and sBrokerBn.
+    ''' </summary>
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+        sBroker = txBrokerno.Text : sBrokerBn = txBrokerbranch.Text
+        Dim frm As New FrmBrokerApplicant
+        frm.ShowDialog()
+    End Sub
+
+    ' The two profiles exclude each other, as Set_DataList sets them from brokerFlag.
+    Private Sub chkApplicant_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkApplicant.CheckedChanged
+        If chkApplicant.Checked Then
+            gbBroker.Enabled = False : gbApplicant.Enabled = True
+            chkBroker.Checked = False
+        End If
+    End Sub
+
+    Private Sub chkBroker_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkBroker.CheckedChanged
+        If chkBroker.Checked Then
+            gbBroker.Enabled = True : gbApplicant.Enabled = False
+            chkApplicant.Checked = False
+        End If
     End Sub
 
     ''' <summary>

@@ -313,22 +313,22 @@ Partial Public Class Companyconfig
             changes = sSQLrec_ts.GetChanges
 
             If Not changes Is Nothing Then
-                For i = 0 To DG_Detail.RowCount() - 1
-                    If IsDBNull(DG_Detail.Rows(i).Cells(1).Value) = True Or DG_Detail.Rows(i).Cells(1).Value = Nothing Then
+                For i = 0 To DG_Detail_ts.RowCount() - 1
+                    If IsDBNull(DG_Detail_ts.Rows(i).Cells(1).Value) = True Or DG_Detail_ts.Rows(i).Cells(1).Value = Nothing Then
                     Else
-                        If IsDBNull(DG_Detail.Rows(i).Cells(0).Value) = True Then
-                            DG_Detail.Rows(i).Cells(0).Value = "1"
+                        If IsDBNull(DG_Detail_ts.Rows(i).Cells(0).Value) = True Then
+                            DG_Detail_ts.Rows(i).Cells(0).Value = "1"
                         End If
-                        If IsDBNull(DG_Detail.Rows(i).Cells(5).Value) = True Then
-                            If Trim(DG_Detail.Rows(i).Cells(1).Value) = "TSHIP" Then
-                                DG_Detail.Rows(i).Cells(5).Value = "TSH"
-                            ElseIf Trim(DG_Detail.Rows(i).Cells(1).Value) = "TGDS" Then
-                                DG_Detail.Rows(i).Cells(5).Value = "TCN"
-                            ElseIf Trim(DG_Detail.Rows(i).Cells(1).Value) = "CANCEL" Then
-                                DG_Detail.Rows(i).Cells(5).Value = "CCL"
+                        If IsDBNull(DG_Detail_ts.Rows(i).Cells(5).Value) = True Then
+                            If Trim(DG_Detail_ts.Rows(i).Cells(1).Value) = "TSHIP" Then
+                                DG_Detail_ts.Rows(i).Cells(5).Value = "TSH"
+                            ElseIf Trim(DG_Detail_ts.Rows(i).Cells(1).Value) = "TGDS" Then
+                                DG_Detail_ts.Rows(i).Cells(5).Value = "TCN"
+                            ElseIf Trim(DG_Detail_ts.Rows(i).Cells(1).Value) = "CANCEL" Then
+                                DG_Detail_ts.Rows(i).Cells(5).Value = "CCL"
                             End If
                         End If
-                        DG_Detail.Rows(i).Cells(6).Value = "Y"
+                        DG_Detail_ts.Rows(i).Cells(6).Value = "Y"
                     End If
                 Next i
                 ' Writes the grid edits through the adapter to the table named "tblRunningTS".

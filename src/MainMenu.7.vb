@@ -183,7 +183,7 @@ Partial Public Class MainMenu
             MessageBox.Show(ex.Message)
         End Try
     End Sub
-    Private Sub ท่าเรือเอกชนToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ท่าเรือเอกชนToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ท่าเรือเอกชนToolStripMenuItem.Click
         Dim child As New Master_PrivatePort
         Try
 

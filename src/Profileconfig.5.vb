@@ -165,6 +165,11 @@ Partial Public Class Profileconfig
             txCANMAN.Text = FBDFile.SelectedPath & "\"
         End If
     End Sub
+    Private Sub btRMman_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btRMman.Click
+        If FBDFile.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            txRMMAN.Text = FBDFile.SelectedPath & "\"
+        End If
+    End Sub
     Private Sub cbCompany_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbCompany.DropDown
         Dim sSQL As String
         sSQL = " Select shipagent_code,shipagent_name from shipagent order by shipagent_code"

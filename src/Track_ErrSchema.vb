@@ -33,7 +33,7 @@ Public Class Track_ErrSchema
                 Ref_no = dr.Item("reference_no").ToString
                 errdate = Format(CDate(dr.Item("errordate").ToString), "dd/MM/yyyy")
                 ErrType = dr.Item("error_type").ToString
-                ItemErr = dr.Item("error_items").ToString
+                ItemErr = dr.Item("error_item").ToString
                 ErrDesc = dr.Item("error_description").ToString
 
                 ' The first cell fills the zero-width first column. This order must match the

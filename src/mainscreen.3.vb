@@ -337,7 +337,7 @@ Partial Public Class mainscreen
     ''' These defaults set the initial document types and make Setdata_byRefT read tship_dec_no
     ''' until cbTypeT is changed.
     ''' </summary>
-    Private Sub mainscreen_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mainscreen_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         cbDoctype.Text = "CUSREP"
         cbDoctype_im.Text = "CUSREP"
         cbTypeT.Text = "TSHIP"

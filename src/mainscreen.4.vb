@@ -17,7 +17,7 @@ Partial Public Class mainscreen
     Friend WithEvents lst_detail_ops As System.Windows.Forms.ListView
     Friend WithEvents cbVessel As System.Windows.Forms.ComboBox
 
-    Private Sub lst_header_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub lst_header_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lst_header.Click
         ' Assumes a row is selected, because SelectedItems(0) throws on an empty selection. The
         ' raw reference goes to Setdata_Detail; only the SQL copy below has its quotes doubled.
         sReferenceNo = lst_header.SelectedItems(0).SubItems(2).Text
@@ -236,7 +236,7 @@ Partial Public Class mainscreen
             Conn.CloseConnection(SqlConn)
         End Try
     End Function
-    Private Sub lst_header_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub lst_header_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lst_header.ColumnClick
         ' The sorter must be attached before Sort() so the list uses it.
         lst_header.ListViewItemSorter = lvwColumnSorter
 
@@ -254,7 +254,7 @@ Partial Public Class mainscreen
         End If
         lst_header.Sort()
     End Sub
-    Private Sub lst_header_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub lst_header_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lst_header.DoubleClick
         ' Both globals are set before the detail form is created and shown. Processing code 22
         ' matches the processing_indicator filter used by the list query.
         sProcessing = "22"
@@ -300,7 +300,7 @@ Partial Public Class mainscreen
             End Try
         End If
     End Sub
-    Private Sub btn_list_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btn_list_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_list.Click
         lst_header.Items.Clear()
         lst_detail.Items.Clear()
         lst_detail_bkk.Items.Clear()
@@ -372,7 +372,7 @@ Partial Public Class mainscreen
 
     End Sub
 
-    Private Sub cbDoctype_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cbDoctype_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbDoctype.SelectedIndexChanged
         ' Exactly one of the four type lists is shown. CANCEL or any other text leaves the current
         ' visibility unchanged.
         If cbDoctype.Text = "CUSREP" Then
@@ -397,7 +397,7 @@ Partial Public Class mainscreen
             lsCLIS.Visible = True
         End If
     End Sub
-    Private Sub lsMMAN_ColumnClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub lsMMAN_ColumnClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lsMMAN.ColumnClick
         lsMMAN.ListViewItemSorter = lvwColumnSorter
 
         If (e.Column = lvwColumnSorter.SortColumn) Then
@@ -412,7 +412,7 @@ Partial Public Class mainscreen
         End If
         lsMMAN.Sort()
     End Sub
-    Private Sub lsSAOPER_ColumnClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub lsSAOPER_ColumnClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lsSAOPER.ColumnClick
         lsSAOPER.ListViewItemSorter = lvwColumnSorter
 
         If (e.Column = lvwColumnSorter.SortColumn) Then
@@ -427,7 +427,7 @@ Partial Public Class mainscreen
         End If
         lsSAOPER.Sort()
     End Sub
-    Private Sub lsCLIS_ColumnClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub lsCLIS_ColumnClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lsCLIS.ColumnClick
         lsCLIS.ListViewItemSorter = lvwColumnSorter
 
         If (e.Column = lvwColumnSorter.SortColumn) Then
@@ -442,7 +442,7 @@ Partial Public Class mainscreen
         End If
         lsCLIS.Sort()
     End Sub
-    Private Sub lsCUSREP_ColumnClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub lsCUSREP_ColumnClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lsCUSREP.ColumnClick
         lsCUSREP.ListViewItemSorter = lvwColumnSorter
 
         If (e.Column = lvwColumnSorter.SortColumn) Then
@@ -457,7 +457,7 @@ Partial Public Class mainscreen
         End If
         lsCUSREP.Sort()
     End Sub
-    Private Sub lst_detail_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub lst_detail_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lst_detail.ColumnClick
         lst_detail.ListViewItemSorter = lvwColumnSorter
 
         If (e.Column = lvwColumnSorter.SortColumn) Then
@@ -472,7 +472,7 @@ Partial Public Class mainscreen
         End If
         lst_detail.Sort()
     End Sub
-    Private Sub lst_detail_bkk_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub lst_detail_bkk_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lst_detail_bkk.ColumnClick
         lst_detail_bkk.ListViewItemSorter = lvwColumnSorter
 
         If (e.Column = lvwColumnSorter.SortColumn) Then
@@ -487,7 +487,7 @@ Partial Public Class mainscreen
         End If
         lst_detail_bkk.Sort()
     End Sub
-    Private Sub lst_detail_lcb_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub lst_detail_lcb_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lst_detail_lcb.ColumnClick
         lst_detail_lcb.ListViewItemSorter = lvwColumnSorter
 
         If (e.Column = lvwColumnSorter.SortColumn) Then
@@ -502,7 +502,7 @@ Partial Public Class mainscreen
         End If
         lst_detail_lcb.Sort()
     End Sub
-    Private Sub lst_detail_md_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub lst_detail_md_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lst_detail_md.ColumnClick
         lst_detail_md.ListViewItemSorter = lvwColumnSorter
 
         If (e.Column = lvwColumnSorter.SortColumn) Then
@@ -517,7 +517,7 @@ Partial Public Class mainscreen
         End If
         lst_detail_md.Sort()
     End Sub
-    Private Sub lst_detail_ops_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub lst_detail_ops_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lst_detail_ops.ColumnClick
         lst_detail_ops.ListViewItemSorter = lvwColumnSorter
 
         If (e.Column = lvwColumnSorter.SortColumn) Then
@@ -533,7 +533,7 @@ Partial Public Class mainscreen
         lst_detail_ops.Sort()
     End Sub
 #Region "Set Combobox"
-    Private Sub cbVessel_DropDown(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cbVessel_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbVessel.DropDown
         Dim Qu As String = ""
         Dim nIndex As Integer
         Dim Text_H As String

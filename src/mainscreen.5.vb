@@ -31,7 +31,7 @@ Partial Public Class mainscreen
         Conn.CloseConnection(modGParam.SqlConn)
         Return strDefault
     End Function
-    Private Sub cbVessel_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cbVessel_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbVessel.Leave
         Dim strArr() As String
         Dim xx As Integer
         Dim sSql As String = ""
@@ -64,7 +64,7 @@ Partial Public Class mainscreen
             Conn.CloseConnection(modGParam.SqlConn)
         End Try
     End Function
-    Private Sub cbVessel_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cbVessel_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbVessel.LostFocus
         Dim strArr() As String
         Dim xx As Integer
         Dim sSql As String = ""
@@ -77,7 +77,7 @@ Partial Public Class mainscreen
             txCallsign.Text = Trim(strArr(1))
         End If
     End Sub
-    Private Sub btn_list_im_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btn_list_im_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_list_im.Click
         Dim QueryStr As String
 
         lst_header_im.Items.Clear()

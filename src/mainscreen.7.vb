@@ -16,7 +16,7 @@ Partial Public Class mainscreen
 
     Friend WithEvents cbVessel_im As System.Windows.Forms.ComboBox
 
-    Private Sub lst_header_im_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub lst_header_im_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lst_header_im.Click
 
         ' A row must be selected; with no selection SelectedItems(0) throws. The reference number
         ' is taken from column index 2.
@@ -268,7 +268,7 @@ Partial Public Class mainscreen
         End Try
 
     End Function
-    Private Sub lst_header_im_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub lst_header_im_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lst_header_im.ColumnClick
         ' Set the ListViewItemSorter property to a new ListViewItemComparer 
         ' object. Setting this property immediately sorts the 
         ' ListView using the ListViewItemComparer object.
@@ -292,7 +292,7 @@ Partial Public Class mainscreen
         lst_header_im.Sort()
     End Sub
 
-    Private Sub lst_header_im_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub lst_header_im_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lst_header_im.DoubleClick
         ' Both values are set before the child form is created.
         sProcessing = "23"
         sReferenceNo = lst_header_im.SelectedItems(0).SubItems(2).Text
@@ -345,7 +345,7 @@ Partial Public Class mainscreen
     ''' Only one of the four header lists is visible at a time. CANCEL or any other text leaves the
     ''' current visibility as it is.
     ''' </summary>
-    Private Sub cbDoctype_im_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cbDoctype_im_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbDoctype_im.SelectedIndexChanged
         If cbDoctype_im.Text = "CUSREP" Then
             lsCUSREP_im.Visible = True
             lsSAOPER_im.Visible = False
@@ -369,7 +369,7 @@ Partial Public Class mainscreen
         End If
 
     End Sub
-    Private Sub lsMMAN_im_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub lsMMAN_im_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lsMMAN_im.ColumnClick
         ' Set the ListViewItemSorter property to a new ListViewItemComparer 
         ' object. Setting this property immediately sorts the 
         ' ListView using the ListViewItemComparer object.
@@ -390,7 +390,7 @@ Partial Public Class mainscreen
         ' Perform the sort with these new sort options.
         lsMMAN_im.Sort()
     End Sub
-    Private Sub lsSAOPER_im_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub lsSAOPER_im_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lsSAOPER_im.ColumnClick
         ' Set the ListViewItemSorter property to a new ListViewItemComparer 
         ' object. Setting this property immediately sorts the 
         ' ListView using the ListViewItemComparer object.
@@ -411,7 +411,7 @@ Partial Public Class mainscreen
         ' Perform the sort with these new sort options.
         lsSAOPER_im.Sort()
     End Sub
-    Private Sub lsCLIS_im_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub lsCLIS_im_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lsCLIS_im.ColumnClick
         ' Set the ListViewItemSorter property to a new ListViewItemComparer 
         ' object. Setting this property immediately sorts the 
         ' ListView using the ListViewItemComparer object.
@@ -453,7 +453,7 @@ Partial Public Class mainscreen
         ' Perform the sort with these new sort options.
         lsCUSREP_im.Sort()
     End Sub
-    Private Sub lst_detail_im_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub lst_detail_im_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lst_detail_im.ColumnClick
         ' Set the ListViewItemSorter property to a new ListViewItemComparer 
         ' object. Setting this property immediately sorts the 
         ' ListView using the ListViewItemComparer object.
@@ -474,7 +474,7 @@ Partial Public Class mainscreen
         ' Perform the sort with these new sort options.
         lst_detail_im.Sort()
     End Sub
-    Private Sub lst_detail_bkk_im_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub lst_detail_bkk_im_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lst_detail_bkk_im.ColumnClick
         ' Set the ListViewItemSorter property to a new ListViewItemComparer 
         ' object. Setting this property immediately sorts the 
         ' ListView using the ListViewItemComparer object.
@@ -495,7 +495,7 @@ Partial Public Class mainscreen
         ' Perform the sort with these new sort options.
         lst_detail_bkk_im.Sort()
     End Sub
-    Private Sub lst_detail_lcb_im_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub lst_detail_lcb_im_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lst_detail_lcb_im.ColumnClick
         ' Set the ListViewItemSorter property to a new ListViewItemComparer 
         ' object. Setting this property immediately sorts the 
         ' ListView using the ListViewItemComparer object.
@@ -516,7 +516,7 @@ Partial Public Class mainscreen
         ' Perform the sort with these new sort options.
         lst_detail_lcb_im.Sort()
     End Sub
-    Private Sub lst_detail_md_im_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub lst_detail_md_im_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lst_detail_md_im.ColumnClick
         ' Set the ListViewItemSorter property to a new ListViewItemComparer 
         ' object. Setting this property immediately sorts the 
         ' ListView using the ListViewItemComparer object.
@@ -537,7 +537,7 @@ Partial Public Class mainscreen
         ' Perform the sort with these new sort options.
         lst_detail_md_im.Sort()
     End Sub
-    Private Sub lst_detail_ops_im_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub lst_detail_ops_im_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lst_detail_ops_im.ColumnClick
         ' Set the ListViewItemSorter property to a new ListViewItemComparer 
         ' object. Setting this property immediately sorts the 
         ' ListView using the ListViewItemComparer object.
@@ -559,7 +559,7 @@ Partial Public Class mainscreen
         lst_detail_ops_im.Sort()
     End Sub
 
-    Private Sub cbVessel_im_DropDown(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cbVessel_im_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbVessel_im.DropDown
         Dim ssql, s As String
         Dim i As Integer
 
@@ -588,7 +588,7 @@ Partial Public Class mainscreen
 
     End Sub
 
-    Private Sub cbVessel_im_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cbVessel_im_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbVessel_im.Leave
         Dim ssql, stmp As String
         Dim Arr_Port() As String
         ssql = ""
@@ -608,7 +608,7 @@ Partial Public Class mainscreen
         End If
 
     End Sub
-    Private Sub cbVessel_im_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cbVessel_im_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbVessel_im.LostFocus
         Dim ssql, stmp As String
         Dim Arr_Port() As String
         ssql = ""

@@ -1,14 +1,103 @@
 Imports Xunit
 Imports ZenneLin
 
-' Job 1: the start, from MainMenu through the login to mainscreen.
+' Job 1: the start, from MainMenu through the login to mainscreen; job 6: the Private Port menu item.
 Public Class StartTests
     <Fact>
     Public Sub LoginOpensMainscreen()
         App.Start()
         Dim title = UI.RunGet(Function() App.Main.Text)
-        Assert.Contains("ZenneLin", title)
-        Assert.Contains("Database = ZenneLin", title)
+        Assert.Equal("ZenneLin V.1.0.0.43 By Company = ZenneLin ; Server = " & modGParam.sServer & " ; Database = ZenneLin", title)
         Assert.True(UI.RunGet(Function() App.Main.MdiChildren.Any(Function(f) TypeOf f Is mainscreen)))
+        Assert.Equal("Administrator", modGParam.sLoginUser)
+        Assert.Equal("admin", modGParam.sLoginRole)
+        ' DOReport.ini has no COMPANY, so Report and Convert are hidden.
+        Assert.False(UI.RunGet(Function() App.Main.ReportToolStripMenuItem.Available))
+        Assert.False(UI.RunGet(Function() App.Main.ConvertToolStripMenuItem.Available))
+    End Sub
+
+    ' The start's schema and master-data steps on the new database.
+    <Fact>
+    Public Sub StartStepsBuildTheNewDatabase()
+        App.Start()
+        Assert.Equal("Update19", App.Query("select CARoom from profile").Rows(0)(0).ToString.Trim)
+        Dim departs = App.Query("select DepartID from department").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString.Trim).ToList()
+        For Each d In {"TCD", "BKK", "LCB", "MD", "OPS"}
+            Assert.Contains(d, departs)
+        Next
+        ' Tables and columns AlterField creates.
+        Assert.True(App.Query("select TaxNo, FULLNAME, ExportFlg from tblPrivatePort").Rows.Count > 0)
+        Assert.NotNull(App.Query("select ApplicantTaxno, brokerFlag, tship_xml_file from profile_applicant"))
+        Assert.NotNull(App.Query("select BrokerTaxno, ApplicantTaxno from tblBroker_Applicant"))
+        Assert.NotNull(App.Query("select DocType, RefNo, FieldNameEdit from tblLogEditField"))
+        Assert.NotNull(App.Query("select AudiFg, auditlog_path from xml_doc_path"))
+        Assert.NotNull(App.Query("select container_opt_branch from hman_bl_edi"))
+        Assert.True(App.Query("select * from running_cat where doc_code = 'RMMAN'").Rows.Count > 0)
+        ' UpdateProfile copied the default gateway into xml_doc_path.
+        Assert.Equal("XML\Audit\", App.Query("select auditlog_path from xml_doc_path").Rows(0)(0).ToString)
+        Assert.True(IO.Directory.Exists(IO.Path.Combine(UI.AppDir, "Txt")))
+    End Sub
+
+    ' Select_company refuses a missing company, an empty user or password and a wrong password with
+    ' the code's messages and stays open; Cancel closes it with the login flag cleared.
+    <Fact>
+    Public Sub LoginRefusalsKeepTheDialogOpen()
+        App.Start()
+        UI.ClearMessages()
+        Dim stillOpen As New List(Of Boolean)
+        UI.OnDialog("Select_company", Sub(f)
+                                          Dim dlg = CType(f, Select_company)
+                                          dlg.btOk.PerformClick()
+                                          stillOpen.Add(dlg.Visible)
+                                          App.Pick(dlg.cbCompany, 0)
+                                          dlg.txUser.Text = "admin" : dlg.txPassword.Text = ""
+                                          dlg.btOk.PerformClick()
+                                          stillOpen.Add(dlg.Visible)
+                                          dlg.txPassword.Text = "wrongpw"
+                                          dlg.btOk.PerformClick()
+                                          stillOpen.Add(dlg.Visible)
+                                          dlg.btCancel.PerformClick()
+                                      End Sub)
+        Dim flag = UI.RunGet(Function()
+                                 Using d As New Select_company
+                                     d.ShowDialog()
+                                 End Using
+                                 Return modGParam.sFlaglog
+                             End Function)
+        modGParam.sFlaglog = True
+        Assert.Equal({True, True, True}, stillOpen.ToArray())
+        Assert.False(flag)
+        Assert.Equal({"กรุณาเลือก Company ก่อน Login เข้าระบบ", "กรุณาป้อนค่า User ID หรือ Password ก่อน Login เข้าระบบ", "ไม่พบ User ID หรือ Password นี้ในระบบ"}, UI.Messages.ToArray())
+    End Sub
+
+    ' Without DOReport.ini the program ends before the login dialog.
+    <Fact>
+    Public Sub MissingDOReportIniEndsTheProgram()
+        Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "zl-noini-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(dir)
+        Try
+            For Each f In IO.Directory.GetFiles(UI.AppDir)
+                If Not IO.Path.GetFileName(f).Equals("DOReport.ini", StringComparison.OrdinalIgnoreCase) Then IO.File.Copy(f, IO.Path.Combine(dir, IO.Path.GetFileName(f)))
+            Next
+            Dim psi As New ProcessStartInfo("mono", """" & IO.Path.Combine(dir, "ZenneLin.exe") & """") With {.UseShellExecute = False, .WorkingDirectory = dir}
+            Using p = Process.Start(psi)
+                Dim ended = p.WaitForExit(90000)
+                If Not ended Then p.Kill()
+                Assert.True(ended, "ZenneLin kept running without DOReport.ini")
+            End Using
+        Finally
+            Try
+                IO.Directory.Delete(dir, True)
+            Catch
+            End Try
+        End Try
+    End Sub
+
+    ' Job 6: Master Setup > ท่าเรือเอกชน opens Master_PrivatePort.
+    <Fact>
+    Public Sub PrivatePortMenuOpensItsForm()
+        Dim frm = App.OpenFromMenu(Of Master_PrivatePort)(App.Main.ท่าเรือเอกชนToolStripMenuItem)
+        Assert.NotNull(frm)
+        UI.Run(Sub() frm.Close())
     End Sub
 End Class

@@ -1,0 +1,105 @@
+Imports System.Reflection
+Imports Xunit
+Imports ZenneLin
+
+' Job 3: Management: User Management (FrmUser), Re-Build Index Response, Update Database.
+Public Class ManagementTests
+    Private Shared Sub Fire(ByVal ctl As Control, ByVal name As String)
+        ctl.GetType().GetMethod("On" & name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, New Object() {EventArgs.Empty})
+    End Sub
+
+    Private Shared Sub PickUser(ByVal frm As FrmUser, ByVal userId As String)
+        Dim item = frm.lst_user.Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(1).Text = userId)
+        item.Selected = True
+        Fire(frm.lst_user, "Click")
+    End Sub
+
+    <Fact>
+    Public Sub UserAddEditDelete()
+        Dim frm = App.OpenFromMenu(Of FrmUser)(App.Main.UserManagementToolStripMenuItem)
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   frm.btn_add.PerformClick()
+                   frm.txt_user.Text = "p6clerk" : frm.txt_password.Text = "clerk61"
+                   frm.txt_name.Text = "P6 Clerk" : frm.cb_role.Text = "user"
+                   frm.btn_save.PerformClick()
+               End Sub)
+        Assert.Equal("Update Success", UI.AllMessages())
+        Dim row = App.Query("select * from users where user_id = 'p6clerk'").Rows(0)
+        Dim scrambled = row("password").ToString
+        Assert.Equal(10, scrambled.Length)
+        Assert.NotEqual("clerk61", scrambled)
+        Assert.Equal({"P6 Clerk", "2"}, {row("user_name").ToString, row("role").ToString})
+
+        ' The scrambled password is the one the login dialog checks.
+        Dim role = modGParam.sLoginRole, user = modGParam.sLoginUser
+        UI.OnDialog("Select_company", Sub(f) App.Login(CType(f, Select_company), "p6clerk", "clerk61"))
+        UI.Run(Sub()
+                   Using d As New Select_company
+                       d.ShowDialog()
+                   End Using
+               End Sub)
+        Assert.True(modGParam.sFlaglog)
+        Assert.Equal({"P6 Clerk", ""}, {modGParam.sLoginUser, modGParam.sLoginRole})
+        modGParam.sLoginRole = role : modGParam.sLoginUser = user
+
+        ' Edit: the list shows the password unscrambled; a blank password keeps the stored one.
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   PickUser(frm, "p6clerk")
+                   Assert.Equal("clerk61", frm.txt_password.Text)
+                   Assert.Equal("p6clerk", frm.txt_id.Text)
+                   frm.txt_name.Text = "P6 Clerk Two" : frm.cb_role.Text = "admin" : frm.txt_password.Text = ""
+                   frm.btn_save.PerformClick()
+               End Sub)
+        row = App.Query("select * from users where user_id = 'p6clerk'").Rows(0)
+        Assert.Equal({"P6 Clerk Two", "1", scrambled}, {row("user_name").ToString, row("role").ToString, row("password").ToString})
+
+        UI.Run(Sub()
+                   PickUser(frm, "p6clerk")
+                   frm.btn_del.PerformClick()
+               End Sub)
+        Assert.Equal("Update Success | Update Success", UI.AllMessages())
+        Assert.Equal(0, App.Query("select * from users where user_id = 'p6clerk'").Rows.Count)
+        Assert.False(UI.RunGet(Function() frm.lst_user.Items.Cast(Of ListViewItem).Any(Function(i) i.SubItems(1).Text = "p6clerk")))
+        UI.Run(Sub() frm.Close())
+    End Sub
+
+    ' Delete with no user picked deletes nothing and says so.
+    <Fact>
+    Public Sub UserDeleteWithoutPickIsUnsuccessful()
+        Dim frm = App.OpenFromMenu(Of FrmUser)(App.Main.UserManagementToolStripMenuItem)
+        Dim before = App.Query("select * from users").Rows.Count
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   frm.btn_add.PerformClick()
+                   frm.btn_del.PerformClick()
+                   frm.Close()
+               End Sub)
+        Assert.Equal("Update Unsuccess", UI.AllMessages())
+        Assert.Equal(before, App.Query("select * from users").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub RebuildIndexResponseCompletes()
+        App.Start()
+        UI.ClearMessages()
+        UI.Run(Sub() App.Main.ReBuildIndexResponseToolStripMenuItem.PerformClick())
+        Assert.Equal("Re - Build Index Response Completed", UI.AllMessages())
+    End Sub
+
+    ' The Update Database item is hidden; the form works when its handler opens it.
+    <Fact>
+    Public Sub UpdateVersionRunsAndCloses()
+        Dim frm = App.OpenFromMenu(Of FrmUpdateVersion)(App.Main.UpdateDatabaseToolStripMenuItem)
+        Assert.NotNull(frm)
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   Assert.Equal(35, frm.ProgressBar1.Maximum)
+                   frm.btNewUpdate.PerformClick()
+               End Sub)
+        Assert.Equal("Database had been updated to ZenneLin version 1.0.0.1 successfully", UI.AllMessages())
+        Assert.True(UI.RunGet(Function() frm.IsDisposed OrElse Not frm.Visible))
+        Assert.True(IO.Directory.Exists(modGParam.sPathLog))
+    End Sub
+End Class
