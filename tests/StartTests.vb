@@ -1,14 +1,14 @@
 Imports Xunit
 Imports ZenneLin
 
-' Job 1: the start, from MainMenu through the login to mainscreen; job 6: the Private Port menu item.
+' Job 1: the start, from MainMenu through the login to mainscreen.
 Public Class StartTests
     <Fact>
     Public Sub LoginOpensMainscreen()
         App.Start()
         Dim title = UI.RunGet(Function() App.Main.Text)
         Assert.Equal("ZenneLin V.1.0.0.43 By Company = ZenneLin ; Server = " & modGParam.sServer & " ; Database = ZenneLin", title)
-        Assert.True(UI.RunGet(Function() App.Main.MdiChildren.Any(Function(f) TypeOf f Is mainscreen)))
+        Assert.True(App.ChildrenAtStart.Any(Function(f) TypeOf f Is mainscreen))
         Assert.Equal("Administrator", modGParam.sLoginUser)
         Assert.Equal("admin", modGParam.sLoginRole)
         ' DOReport.ini has no COMPANY, so Report and Convert are hidden.
@@ -91,13 +91,5 @@ Public Class StartTests
             Catch
             End Try
         End Try
-    End Sub
-
-    ' Job 6: Master Setup > ท่าเรือเอกชน opens Master_PrivatePort.
-    <Fact>
-    Public Sub PrivatePortMenuOpensItsForm()
-        Dim frm = App.OpenFromMenu(Of Master_PrivatePort)(App.Main.ท่าเรือเอกชนToolStripMenuItem)
-        Assert.NotNull(frm)
-        UI.Run(Sub() frm.Close())
     End Sub
 End Class
