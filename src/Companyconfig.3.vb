@@ -470,7 +470,7 @@ Partial Public Class Companyconfig
                 ' RowCount can include the grid's blank new-row line. Its doc_code is empty, so it
                 ' is skipped like any row without a doc_code.
                 For i As Integer = 0 To DG_Detail.RowCount - 1
-                    If IsDBNull(DG_Detail.Rows(i).Cells(1).Value) Or DG_Detail.Rows(i).Cells(1).Value = Nothing Then
+                    If IsDBNull(DG_Detail.Rows(i).Cells(1).Value) OrElse DG_Detail.Rows(i).Cells(1).Value = Nothing Then
                     Else
                         ' New rows get seq_no "1" when none was entered.
                         If IsDBNull(DG_Detail.Rows(i).Cells(0).Value) Then DG_Detail.Rows(i).Cells(0).Value = "1"

@@ -162,7 +162,7 @@ Partial Public Class Companyconfig
             If Not changes Is Nothing Then
                 For i = 0 To DG_Detail_nb.RowCount() - 1
                     ' Rows without a doc code in column 1 are skipped and left untouched.
-                    If IsDBNull(DG_Detail_nb.Rows(i).Cells(1).Value) = True Or DG_Detail_nb.Rows(i).Cells(1).Value = Nothing Then
+                    If IsDBNull(DG_Detail_nb.Rows(i).Cells(1).Value) = True OrElse DG_Detail_nb.Rows(i).Cells(1).Value = Nothing Then
                     Else
                         ' A missing sequence number defaults to "1".
                         If IsDBNull(DG_Detail_nb.Rows(i).Cells(0).Value) = True Then
@@ -314,7 +314,7 @@ Partial Public Class Companyconfig
 
             If Not changes Is Nothing Then
                 For i = 0 To DG_Detail_ts.RowCount() - 1
-                    If IsDBNull(DG_Detail_ts.Rows(i).Cells(1).Value) = True Or DG_Detail_ts.Rows(i).Cells(1).Value = Nothing Then
+                    If IsDBNull(DG_Detail_ts.Rows(i).Cells(1).Value) = True OrElse DG_Detail_ts.Rows(i).Cells(1).Value = Nothing Then
                     Else
                         If IsDBNull(DG_Detail_ts.Rows(i).Cells(0).Value) = True Then
                             DG_Detail_ts.Rows(i).Cells(0).Value = "1"

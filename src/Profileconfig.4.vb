@@ -322,9 +322,10 @@ Partial Public Class Profileconfig
             ByVal display_name As String, ByVal value_name As String)
         Try
             SqlConn = Conn.OpenConnection("")
-            sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
+            ' A DataSet of its own: sSQLrec holds the CAT grid's table, which btn_save writes back.
+            Dim ds_list As DataSet = Conn.SelectDataset(str_sql, table_name, SqlConn)
             With cb_name
-                .DataSource = sSQLrec.Tables(table_name)
+                .DataSource = ds_list.Tables(table_name)
                 .DisplayMember = display_name
                 .ValueMember = value_name
             End With

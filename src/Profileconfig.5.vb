@@ -95,7 +95,7 @@ Partial Public Class Profileconfig
             For j = 0 To DG_Detail.RowCount - 1
                 ' Rows with no document type in column 1, such as a blank trailing row, are left
                 ' untouched.
-                If IsDBNull(DG_Detail.Item(1, j).Value) Or DG_Detail.Item(1, j).Value = Nothing Then
+                If IsDBNull(DG_Detail.Item(1, j).Value) OrElse DG_Detail.Item(1, j).Value = Nothing Then
                 Else
                     If IsDBNull(DG_Detail.Item(0, j).Value) Then DG_Detail.Item(0, j).Value = "1"
                     ' Column 5 gets a running-number code derived from the document type only when
@@ -328,7 +328,8 @@ Partial Public Class Profileconfig
 
         If Not changes Is Nothing Then
             For j = 0 To DG_Detail_nb.RowCount - 1
-                If IsDBNull(DG_Detail_nb.Item(1, j).Value) Then
+                ' As in the CAT grid, a row with no doc code, the grid's own new row included, is skipped.
+                If IsDBNull(DG_Detail_nb.Item(1, j).Value) OrElse DG_Detail_nb.Item(1, j).Value = Nothing Then
                 Else
                     If IsDBNull(DG_Detail_nb.Item(0, j).Value) Then DG_Detail_nb.Item(0, j).Value = "1"
                     ' Same type-to-code mapping as the CAT grid: for example, "TSHIP" gives "TSH".

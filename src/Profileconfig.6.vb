@@ -115,9 +115,9 @@ Partial Public Class Profileconfig
 
             For i = 0 To DG_Detail_ts.RowCount - 1 Step 1
 
-                ' Rows with no doc code in column 1 get no defaults and keep their values as they
-                ' are.
-                If IsDBNull(DG_Detail_ts.Rows(i).Cells(1).Value) Then Continue For
+                ' Rows with no doc code in column 1, and the grid's own new row, get no defaults and
+                ' keep their values as they are.
+                If IsDBNull(DG_Detail_ts.Rows(i).Cells(1).Value) OrElse DG_Detail_ts.Rows(i).Cells(1).Value = Nothing Then Continue For
                 ' A row with no value in column 0 gets "1" there. Column 0 is the seq_no column in
                 ' the reference_no inserts further down.
                 If IsDBNull(DG_Detail_ts.Rows(i).Cells(0).Value) Then

@@ -12,7 +12,7 @@ Public Class MainscreenTests
 
     ' A response file name whose 7th "_" part, which is also characters 41-54, is the stamp.
     Private Shared Function ResponseFile(ByVal ref As String, ByVal stamp As String) As String
-        Dim head = "RESP_" & ref & "_A_B_C_"
+        Dim head = "RESP_" & ref & "_A_B_C_D_"
         Return head.Insert(0, New String("X"c, 40 - head.Length)) & stamp & "_1.xml"
     End Function
 
@@ -22,6 +22,7 @@ Public Class MainscreenTests
     End Sub
 
     Private Shared Sub AddVesselAndAgent(ByVal callsign As String, ByVal vessel As String, ByVal code As String, ByVal name As String, ByVal tax As String)
+        App.Start()
         App.Exec("Insert Into callsign (callsign, vessel, shipagent_code) Values ('" & callsign & "', '" & vessel & "', '" & code & "')")
         App.Exec("Insert Into shipagent (shipagent_code, shipagent_name, tax_id) Values ('" & code & "', '" & name & "', '" & tax & "')")
     End Sub
@@ -35,7 +36,7 @@ Public Class MainscreenTests
         AddVesselAndAgent("P6CSIM", "P6 IMPORT VESSEL", "P6AGIM", "P6 IMPORT AGENT", "0105500000061")
         For Each ref In {"P6IM000000001", "P6IM000000002"}
             App.Exec("Insert Into cusrep_edi (reference_no, processing_indicator, callsign, shipagent_tax_id, arrival_date) Values ('" & ref & "', '23', 'P6CSIM', '0105500000061', '2026-12-14 10:00:00')")
-            App.Exec("Insert Into cusrep_det_edi (reference_no, voyage, arrival_date, flag_accept) Values ('" & ref & "', 'V61', '2026-12-14 10:00:00', 'C')")
+            App.Exec("Insert Into cusrep_det_edi (reference_no, voyage, arrival_date, ad_date, flag_accept) Values ('" & ref & "', 'V61', '2026-12-14 10:00:00', '2026-12-14 12:00:00', 'C')")
         Next
         AddResponse("P6IM000000001", "VSL", "TCD", "ACCEPTED BY CUSTOMS", "A")
         AddResponse("P6IM000000001", "VSL", "BKK", "REJECTED BY PORT", "R")
@@ -73,13 +74,13 @@ Public Class MainscreenTests
 
                    frm.cbDoctype_im.Text = "CUSREP"
                    frm.btn_list_im.PerformClick()
-                   frm.lst_header_im.Items(0).Selected = True
+                   frm.lst_header_im.Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(2).Text = "P6IM000000002").Selected = True
                    Fire(frm.lst_header_im, "DoubleClick")
                End Sub)
         Dim doc = UI.RunGet(Function() App.Main.MdiChildren.OfType(Of frmCusrep).FirstOrDefault())
         Assert.NotNull(doc)
         Assert.Equal("23", modGParam.sProcessing)
-        Assert.Equal("P6IM000000002", modGParam.sReferenceNo)
+        Assert.Equal("P6IM000000002", UI.RunGet(Function() doc.txRefno.Text))
         UI.Run(Sub() doc.Close())
     End Sub
 
@@ -93,6 +94,7 @@ Public Class MainscreenTests
 
         Dim frm = OpenMainscreen()
         UI.Run(Sub()
+                   frm.TabControl2.SelectedTab = frm.TabPage7
                    frm.cbDoctype.SelectedIndex = frm.cbDoctype.Items.IndexOf("SAOPER")
                    Assert.True(frm.lsSAOPER.Visible)
                    Assert.False(frm.lsCUSREP.Visible)
@@ -114,7 +116,7 @@ Public Class MainscreenTests
         Dim doc = UI.RunGet(Function() App.Main.MdiChildren.OfType(Of frmSOAMAN_ex).FirstOrDefault())
         Assert.NotNull(doc)
         Assert.Equal("22", modGParam.sProcessing)
-        Assert.Equal("P6EX000000001", modGParam.sReferenceNo)
+        Assert.Equal("P6EX000000001", UI.RunGet(Function() doc.txRefNo.Text))
         UI.Run(Sub() doc.Close())
     End Sub
 

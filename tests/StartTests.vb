@@ -26,16 +26,16 @@ Public Class StartTests
             Assert.Contains(d, departs)
         Next
         ' Tables and columns AlterField creates.
-        Assert.True(App.Query("select TaxNo, FULLNAME, ExportFlg from tblPrivatePort").Rows.Count > 0)
+        Assert.True(App.Query("select TaxNo, FULLNAME, ExportFlg from tblPrivatePort").Rows.Count > 0, "tblPrivatePort seed row")
         Assert.NotNull(App.Query("select ApplicantTaxno, brokerFlag, tship_xml_file from profile_applicant"))
         Assert.NotNull(App.Query("select BrokerTaxno, ApplicantTaxno from tblBroker_Applicant"))
         Assert.NotNull(App.Query("select DocType, RefNo, FieldNameEdit from tblLogEditField"))
         Assert.NotNull(App.Query("select AudiFg, auditlog_path from xml_doc_path"))
         Assert.NotNull(App.Query("select container_opt_branch from hman_bl_edi"))
-        Assert.True(App.Query("select * from running_cat where doc_code = 'RMMAN'").Rows.Count > 0)
+        Assert.True(App.Query("select * from running_cat where doc_code = 'RMMAN'").Rows.Count > 0, "running_cat RMMAN row")
         ' UpdateProfile copied the default gateway into xml_doc_path.
         Assert.Equal("XML\Audit\", App.Query("select auditlog_path from xml_doc_path").Rows(0)(0).ToString)
-        Assert.True(IO.Directory.Exists(IO.Path.Combine(UI.AppDir, "Txt")))
+        Assert.True(IO.Directory.Exists("Txt\"), "profile folder")
     End Sub
 
     ' Select_company refuses a missing company, an empty user or password and a wrong password with
@@ -45,18 +45,21 @@ Public Class StartTests
         App.Start()
         UI.ClearMessages()
         Dim stillOpen As New List(Of Boolean)
+        ' The clicks are posted to the dialog's own loop, so the message boxes they raise are answered.
         UI.OnDialog("Select_company", Sub(f)
                                           Dim dlg = CType(f, Select_company)
-                                          dlg.btOk.PerformClick()
-                                          stillOpen.Add(dlg.Visible)
-                                          App.Pick(dlg.cbCompany, 0)
-                                          dlg.txUser.Text = "admin" : dlg.txPassword.Text = ""
-                                          dlg.btOk.PerformClick()
-                                          stillOpen.Add(dlg.Visible)
-                                          dlg.txPassword.Text = "wrongpw"
-                                          dlg.btOk.PerformClick()
-                                          stillOpen.Add(dlg.Visible)
-                                          dlg.btCancel.PerformClick()
+                                          dlg.BeginInvoke(New MethodInvoker(Sub()
+                                                                                dlg.btOk.PerformClick()
+                                                                                stillOpen.Add(dlg.Visible)
+                                                                                App.Pick(dlg.cbCompany, 0)
+                                                                                dlg.txUser.Text = "admin" : dlg.txPassword.Text = ""
+                                                                                dlg.btOk.PerformClick()
+                                                                                stillOpen.Add(dlg.Visible)
+                                                                                dlg.txPassword.Text = "wrongpw"
+                                                                                dlg.btOk.PerformClick()
+                                                                                stillOpen.Add(dlg.Visible)
+                                                                                dlg.btCancel.PerformClick()
+                                                                            End Sub))
                                       End Sub)
         Dim flag = UI.RunGet(Function()
                                  Using d As New Select_company
