@@ -233,19 +233,19 @@ Partial Public Class Companyconfig
 
     Private Sub btn_del_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_del.Click
         If DG_Detail.CurrentRow IsNot Nothing AndAlso Not DG_Detail.CurrentRow.IsNewRow Then
-            DG_Detail.Rows.Remove(DG_Detail.CurrentRow())
+            CType(DG_Detail.CurrentRow.DataBoundItem, DataRowView).Delete()
         End If
     End Sub
 
     Private Sub btn_del_nb_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_del_nb.Click
         If DG_Detail_nb.CurrentRow IsNot Nothing AndAlso Not DG_Detail_nb.CurrentRow.IsNewRow Then
-            DG_Detail_nb.Rows.Remove(DG_Detail_nb.CurrentRow())
+            CType(DG_Detail_nb.CurrentRow.DataBoundItem, DataRowView).Delete()
         End If
     End Sub
 
     Private Sub btn_del_ts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_del_ts.Click
         If DG_Detail_ts.CurrentRow IsNot Nothing AndAlso Not DG_Detail_ts.CurrentRow.IsNewRow Then
-            DG_Detail_ts.Rows.Remove(DG_Detail_ts.CurrentRow())
+            CType(DG_Detail_ts.CurrentRow.DataBoundItem, DataRowView).Delete()
         End If
     End Sub
 

@@ -412,12 +412,12 @@ Partial Public Class Profileconfig
     End Sub
 
     Private Sub btn_del_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_del.Click
-        ' Skips the case of no current row and the placeholder new row, which DataGridView refuses
-        ' to remove.
+        ' Skips the case of no current row and the placeholder new row, which has no data row to
+        ' delete.
         If DG_Detail.CurrentRow IsNot Nothing AndAlso Not DG_Detail.CurrentRow.IsNewRow Then
             ' This removes the row only from the bound tblRunningCAT table. Nothing in this
             ' handler writes to the database, and only the CAT grid has a delete.
-            DG_Detail.Rows.Remove(DG_Detail.CurrentRow())
+            CType(DG_Detail.CurrentRow.DataBoundItem, DataRowView).Delete()
         End If
     End Sub
     

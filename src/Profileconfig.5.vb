@@ -202,12 +202,12 @@ Partial Public Class Profileconfig
         Me.Close()
     End Sub
     Private Sub btn_del_nb_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_del_nb.Click
-        ' Removes the current row from the grid only. Nothing is written to the database by this
-        ' handler.
-        DG_Detail_nb.Rows.Remove(DG_Detail_nb.CurrentRow)
+        ' Deletes the current row from the grid's table only. Nothing is written to the database by
+        ' this handler.
+        CType(DG_Detail_nb.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
     Private Sub btn_del_ts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_del_ts.Click
-        DG_Detail_ts.Rows.Remove(DG_Detail_ts.CurrentRow)
+        CType(DG_Detail_ts.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
     Private Sub btn_pathsend_nb_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_pathsend_nb.Click
         If FBDFile.ShowDialog() = Windows.Forms.DialogResult.OK Then

@@ -125,16 +125,15 @@ Public Class ConfigurationTests
             Assert.Equal({"P6\NB\Send\*.xml", "F", "P6\NB\Audit\"}, Values("select sent_path, AudiFg, auditlog_path from xml_doc_path"))
             Assert.Equal({"NB61", "5", "VSL"}, Values("select prefix, running, doc_type from reference_no where doc_code = 'CUSREP' and active_status = 'Y'"))
             Assert.Equal({"P6XMLNB", "0105500000072", "P6NB"}, Values("select xml_user_id, company_tax_no, shipagent_code from profile"))
-            ' Delete takes the current row off the grid. (Mono's grid does not pass the removal of a
-            ' bound row on to its table, so the Save that would write it is left out.)
+            ' Delete, then Save removes the row.
             frm = OpenOnTab(Of Profileconfig)(App.Main.ProfileSettingToolStripMenuItem, 1)
             UI.Run(Sub()
                        frm.DG_Detail_nb.CurrentCell = GridRow(frm.DG_Detail_nb, 3, "NB61").Cells(1)
-                       Dim before = frm.DG_Detail_nb.RowCount
                        frm.btn_del_nb.PerformClick()
-                       Assert.Equal(before - 1, frm.DG_Detail_nb.RowCount)
+                       frm.btn_save_nb.PerformClick()
                        frm.Close()
                    End Sub)
+            Assert.Equal(0, App.Query("select * from running_nb where mailbox = 'NB61'").Rows.Count)
 
             frm = OpenOnTab(Of Profileconfig)(App.Main.ProfileSettingToolStripMenuItem, 2)
             UI.Run(Sub()
@@ -147,7 +146,7 @@ Public Class ConfigurationTests
             Assert.Equal({"P6\TS\Send\*.xml", "D", "P6TSSRV", "1"}, Values("select sent_path, AudiFg, AudiServer, flag_default from backup_gateway where gateway = 'TRADESIAM'"))
             Assert.Equal("0", Values("select flag_default from backup_gateway where gateway = 'NETBAY'")(0))
             Assert.Equal({"P6\TS\Send\*.xml", "D", "P6TSSRV"}, Values("select sent_path, AudiFg, AudiServer from xml_doc_path"))
-            Assert.Equal("Update Success | Update Success", UI.AllMessages())
+            Assert.Equal("Update Success | Update Success | Update Success", UI.AllMessages())
         Finally
             Restore(snap)
         End Try
@@ -208,7 +207,7 @@ Public Class ConfigurationTests
             Assert.True(UI.RunGet(Function() frm.IsDisposed))
 
             ' TRADESIAM: a new running-number row gets its defaults; Set Default makes TRADESIAM the
-            ' default gateway; Delete takes a row off the grid.
+            ' default gateway; Delete then Save removes the row.
             frm = OpenOnTab(Of Companyconfig)(App.Main.ApplicantProfileToolStripMenuItem, 2)
             UI.Run(Sub()
                        frm.txt_userid_ts_app.Text = "P6APPTS" : frm.txt_pathsend_ts.Text = "P6\APP\TS\*.xml"
@@ -227,15 +226,14 @@ Public Class ConfigurationTests
             Assert.Equal("P6\APP\TS\*.xml", Values("select sent_path from xml_doc_path_app")(0))
             Assert.Equal("P6APPTS", Values("select xml_user_id_appli from profile_applicant")(0))
             Assert.Equal({"TRADESIAM"}, App.Query("select gateway from reference_no_app where doc_code = 'TSHIP' and active_status = 'Y'").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString.Trim).ToArray())
-            ' Delete takes the current row off the grid (see the Profile Setting test).
             frm = OpenOnTab(Of Companyconfig)(App.Main.ApplicantProfileToolStripMenuItem, 2)
             UI.Run(Sub()
-                       frm.DG_Detail_ts.CurrentCell = GridRow(frm.DG_Detail_ts, 1, "TGDS").Cells(1)
-                       Dim before = frm.DG_Detail_ts.RowCount
+                       frm.DG_Detail_ts.CurrentCell = GridRow(frm.DG_Detail_ts, 3, "TS61").Cells(1)
                        frm.btn_del_ts.PerformClick()
-                       Assert.Equal(before - 1, frm.DG_Detail_ts.RowCount)
+                       frm.btn_save_ts.PerformClick()
                        frm.Close()
                    End Sub)
+            Assert.Equal(0, App.Query("select * from running_ts_app where mailbox = 'TS61'").Rows.Count)
         Finally
             Restore(snap)
         End Try
