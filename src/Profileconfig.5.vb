@@ -328,7 +328,8 @@ Partial Public Class Profileconfig
 
         If Not changes Is Nothing Then
             For j = 0 To DG_Detail_nb.RowCount - 1
-                ' As in the CAT grid, a row with no doc code, the grid's own new row included, is skipped.
+                ' As in the CAT grid, a row with no doc code, the grid's own new row included, is
+                ' skipped.
                 If IsDBNull(DG_Detail_nb.Item(1, j).Value) OrElse DG_Detail_nb.Item(1, j).Value = Nothing Then
                 Else
                     If IsDBNull(DG_Detail_nb.Item(0, j).Value) Then DG_Detail_nb.Item(0, j).Value = "1"

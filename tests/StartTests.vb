@@ -34,8 +34,11 @@ Public Class StartTests
         Assert.NotNull(App.Query("select container_opt_branch from hman_bl_edi"))
         Assert.True(App.Query("select * from running_cat where doc_code = 'RMMAN'").Rows.Count > 0, "running_cat RMMAN row")
         ' UpdateProfile copied the default gateway into xml_doc_path.
-        Assert.Equal("XML\Audit\", App.Query("select auditlog_path from xml_doc_path").Rows(0)(0).ToString)
-        Assert.True(IO.Directory.Exists("Txt\"), "profile folder")
+        Dim gw = App.Query("select sent_path, auditlog_path from backup_gateway where flag_default = '1'").Rows(0)
+        Dim doc = App.Query("select sent_path, auditlog_path from xml_doc_path").Rows(0)
+        Assert.Equal({gw(0).ToString, gw(1).ToString}, {doc(0).ToString, doc(1).ToString})
+        ' The folder of profile.cusrep_xml_file, made beside the working folder.
+        Assert.True(IO.Directory.Exists(App.Query("select cusrep_xml_file from profile").Rows(0)(0).ToString.Replace("CUSREP95.TXT", "")), "profile folder")
     End Sub
 
     ' Select_company refuses a missing company, an empty user or password and a wrong password with
