@@ -700,8 +700,7 @@ CREATE TABLE [dbo].[response_msg] (
 )
 GO
 
--- Schema errors from the answer text files (SendReceive.5, Track_ErrSchema). There is no
--- error_items column: Track_ErrSchema reads one that never existed.
+-- Schema errors from the answer text files (SendReceive.5, Track_ErrSchema).
 CREATE TABLE [dbo].[err_msg] (
     [Transaction_No] varchar(35) NULL,
     [Reference_No] varchar(35) NULL,
