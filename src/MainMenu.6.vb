@@ -1046,7 +1046,7 @@ Partial Public Class MainMenu
             ' running_ts receive it in mailbox. All four inserts share one Try, so if one throws,
             ' the inserts after it are skipped.
             sqlStr = "Insert Into reference_no (seq_no, doc_code, prefix, running, active_status, doc_name, doc_type)"
-            sqlStr += "values(1,'RMMAN','" & puConfCat.Replace("'", "''") & "',0,'Y','Change Manifest (RMMAN)','RMM')"
+            sqlStr += "values(1,'RMMAN','" & puEMailCat.Replace("'", "''") & "',0,'Y','Change Manifest (RMMAN)','RMM')"
 
             res = Conn.Update_Insert_Delete_Data(sqlStr, SqlConn)
             sqlStr = "Insert Into running_cat (seq_no, doc_code, prefix, running, active_status, doc_name, doc_type)"

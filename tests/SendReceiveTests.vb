@@ -40,10 +40,9 @@ Public Class SendReceiveTests
         Assert.Equal(sRcn, App.Query("Select received_ctrn_no from cusrep_edi Where reference_no = '" & sRef & "'").Rows(0)(0).ToString)
         Assert.Equal(3, App.Query("Select * from response_file Where reference_no = '" & sRef & "' and doc_type = 'VSL'").Rows.Count)
 
-        ' The audit log window lists the three sends and the three answers (by their text: its reference
-        ' column is cut at the last active reference prefix, which the start leaves blank on RMMAN).
-        Assert.Equal(3, audit.Where(Function(a) a(0) = "Send File" AndAlso a(3) = "Success" AndAlso a(4).Contains("SendFile ebxml_VSED_" & sRef & "_")).Count)
-        Assert.Equal(3, audit.Where(Function(a) a(0) = "Receive File" AndAlso a(3) = "Success" AndAlso a(4).Contains("_" & sRef & "_")).Count)
+        ' The audit log window lists the three sends and the three answers under the reference.
+        Assert.Equal(3, audit.Where(Function(a) a(0) = "Send File" AndAlso a(1) = sRef AndAlso a(3) = "Success" AndAlso a(4).Contains("SendFile ebxml_VSED_" & sRef & "_")).Count)
+        Assert.Equal(3, audit.Where(Function(a) a(0) = "Receive File" AndAlso a(1) = sRef AndAlso a(3) = "Success" AndAlso a(4).Contains("_" & sRef & "_")).Count)
 
         ' Its OK opens tracking: Customs' answer for the schedule.
         Dim t = AuditOkOpensTracking()

@@ -33,6 +33,8 @@ Public Class StartTests
         Assert.NotNull(App.Query("select AudiFg, auditlog_path from xml_doc_path"))
         Assert.NotNull(App.Query("select container_opt_branch from hman_bl_edi"))
         Assert.True(App.Query("select * from running_cat where doc_code = 'RMMAN'").Rows.Count > 0, "running_cat RMMAN row")
+        ' The RMMAN reference prefix is the CAT gateway's mailbox, as for the other documents.
+        Assert.Equal(App.Query("select mailbox from backup_gateway where gateway = 'CAT'").Rows(0)(0).ToString.Trim, App.Query("select prefix from reference_no where doc_code = 'RMMAN'").Rows(0)(0).ToString.Trim)
         ' UpdateProfile copied the default gateway into xml_doc_path.
         Dim gw = App.Query("select sent_path, auditlog_path from backup_gateway where flag_default = '1'").Rows(0)
         Dim doc = App.Query("select sent_path, auditlog_path from xml_doc_path").Rows(0)
