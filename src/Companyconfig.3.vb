@@ -227,8 +227,51 @@ Partial Public Class Companyconfig
         Set_DataList()
     End Sub
 
-    Private Sub btn_close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btn_close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click, btn_close_nb.Click
         Me.Close()
+    End Sub
+
+    Private Sub btn_del_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_del.Click
+        If DG_Detail.CurrentRow IsNot Nothing AndAlso Not DG_Detail.CurrentRow.IsNewRow Then
+            CType(DG_Detail.CurrentRow.DataBoundItem, DataRowView).Delete()
+        End If
+    End Sub
+
+    Private Sub btn_del_nb_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_del_nb.Click
+        If DG_Detail_nb.CurrentRow IsNot Nothing AndAlso Not DG_Detail_nb.CurrentRow.IsNewRow Then
+            CType(DG_Detail_nb.CurrentRow.DataBoundItem, DataRowView).Delete()
+        End If
+    End Sub
+
+    Private Sub btn_del_ts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_del_ts.Click
+        If DG_Detail_ts.CurrentRow IsNot Nothing AndAlso Not DG_Detail_ts.CurrentRow.IsNewRow Then
+            CType(DG_Detail_ts.CurrentRow.DataBoundItem, DataRowView).Delete()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The applicant list belongs to the broker in the broker fields; FrmBrokerApplicant reads it
+    ''' from sBroker and sBrokerBn.
+    ''' </summary>
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+        sBroker = txBrokerno.Text : sBrokerBn = txBrokerbranch.Text
+        Dim frm As New FrmBrokerApplicant
+        frm.ShowDialog()
+    End Sub
+
+    ' The two profiles exclude each other, as Set_DataList sets them from brokerFlag.
+    Private Sub chkApplicant_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkApplicant.CheckedChanged
+        If chkApplicant.Checked Then
+            gbBroker.Enabled = False : gbApplicant.Enabled = True
+            chkBroker.Checked = False
+        End If
+    End Sub
+
+    Private Sub chkBroker_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkBroker.CheckedChanged
+        If chkBroker.Checked Then
+            gbBroker.Enabled = True : gbApplicant.Enabled = False
+            chkApplicant.Checked = False
+        End If
     End Sub
 
     ''' <summary>
@@ -427,7 +470,7 @@ Partial Public Class Companyconfig
                 ' RowCount can include the grid's blank new-row line. Its doc_code is empty, so it
                 ' is skipped like any row without a doc_code.
                 For i As Integer = 0 To DG_Detail.RowCount - 1
-                    If IsDBNull(DG_Detail.Rows(i).Cells(1).Value) Or DG_Detail.Rows(i).Cells(1).Value = Nothing Then
+                    If IsDBNull(DG_Detail.Rows(i).Cells(1).Value) OrElse DG_Detail.Rows(i).Cells(1).Value = Nothing Then
                     Else
                         ' New rows get seq_no "1" when none was entered.
                         If IsDBNull(DG_Detail.Rows(i).Cells(0).Value) Then DG_Detail.Rows(i).Cells(0).Value = "1"

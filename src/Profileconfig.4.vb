@@ -322,9 +322,10 @@ Partial Public Class Profileconfig
             ByVal display_name As String, ByVal value_name As String)
         Try
             SqlConn = Conn.OpenConnection("")
-            sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
+            ' A DataSet of its own: sSQLrec holds the CAT grid's table, which btn_save writes back.
+            Dim ds_list As DataSet = Conn.SelectDataset(str_sql, table_name, SqlConn)
             With cb_name
-                .DataSource = sSQLrec.Tables(table_name)
+                .DataSource = ds_list.Tables(table_name)
                 .DisplayMember = display_name
                 .ValueMember = value_name
             End With
@@ -411,12 +412,12 @@ Partial Public Class Profileconfig
     End Sub
 
     Private Sub btn_del_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_del.Click
-        ' Skips the case of no current row and the placeholder new row, which DataGridView refuses
-        ' to remove.
+        ' Skips the case of no current row and the placeholder new row, which has no data row to
+        ' delete.
         If DG_Detail.CurrentRow IsNot Nothing AndAlso Not DG_Detail.CurrentRow.IsNewRow Then
             ' This removes the row only from the bound tblRunningCAT table. Nothing in this
             ' handler writes to the database, and only the CAT grid has a delete.
-            DG_Detail.Rows.Remove(DG_Detail.CurrentRow())
+            CType(DG_Detail.CurrentRow.DataBoundItem, DataRowView).Delete()
         End If
     End Sub
     
