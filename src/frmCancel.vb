@@ -573,6 +573,23 @@ Public Class frmCancel
     End Sub
 
 
+    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
+        ' "F3" beside the port: the port picker, as F3 opens it on the document forms.
+        sPortcase = Trim(txPOD.Text)
+        fromPort.ShowDialog()
+        txPOD.Text = sPort
+        sPort = ""
+    End Sub
+
+    ''' <summary>
+    ''' Clears the form and its lines, so another cancellation can be selected and saved.
+    ''' </summary>
+    Private Sub btClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btClear.Click
+        emptyData()
+        lsCancel.Items.Clear()
+        txStatus.Text = ""
+    End Sub
+
     Private Sub btClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btClose.Click
         Me.Close()
     End Sub

@@ -126,6 +126,14 @@ Partial Public Class frmCusrep
 
     End Sub
 
+    Private Sub btnF31_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnF31.Click
+        txLastport_KeyDown(txLastport, New KeyEventArgs(Keys.F3))
+    End Sub
+
+    Private Sub btnF32_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnF32.Click
+        txNextport_KeyDown(txNextport, New KeyEventArgs(Keys.F3))
+    End Sub
+
     Private Sub txLastport_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txLastport.Leave
         If ValidatePort(txLastport.Text) Then
             Exit Sub

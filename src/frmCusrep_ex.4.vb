@@ -98,6 +98,14 @@ Partial Public Class frmCusrep_ex
         sPort = ""
     End Sub
 
+    Private Sub btnF31_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnF31.Click
+        txLastport_KeyDown(txLastport, New KeyEventArgs(Keys.F3))
+    End Sub
+
+    Private Sub btnF32_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnF32.Click
+        txNextport_KeyDown(txNextport, New KeyEventArgs(Keys.F3))
+    End Sub
+
     Private Sub txLastport_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txLastport.Leave
         If ValidatePort(txLastport.Text) = False Then
             MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")

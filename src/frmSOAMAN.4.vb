@@ -120,6 +120,25 @@ Partial Public Class frmSOAMAN
         sReferenceNo = ""
     End Sub
 
+    Private Sub btRCV_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btRCV.Click
+        ' "..." takes the received control number of a vessel schedule (CUSREP) picked from the list.
+        sCaseSelectVSL = "VSED"
+        frmSelectdata.ShowDialog()
+        If sReferenceNo <> "" Then
+            Try
+                SqlConn = Conn.OpenConnection("")
+                Dim cmd As New System.Data.SqlClient.SqlCommand("Select received_ctrn_no From cusrep_edi Where reference_no = @reference_no", SqlConn)
+                cmd.Parameters.AddWithValue("@reference_no", sReferenceNo)
+                txRCVNo.Text = Convert.ToString(cmd.ExecuteScalar())
+                Conn.CloseConnection(SqlConn)
+            Catch ex As Exception
+                MsgBox(ex.ToString)
+                Conn.CloseConnection(SqlConn)
+            End Try
+        End If
+        sReferenceNo = ""
+    End Sub
+
     Private Sub btAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btAdd.Click
         EmptyField()
     End Sub

@@ -145,6 +145,9 @@ Public Class frmVessel
         End If
         sPort = ""
     End Sub
+    Private Sub btnF3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnF3.Click
+        txPOD_KeyDown(txPOD, New KeyEventArgs(Keys.F3))
+    End Sub
     ''' <summary>
     ''' Returns the Show column of the first row, or "" when none match. Unlike the other helpers,
     ''' errors are not caught here, so they reach the caller.
