@@ -133,7 +133,7 @@ Partial Public Class frmCusrep
                     strSQL &= "shipagent_tax_id,shipagent_branch,last_user, last_update, active_status,shipagent_code)values"
                     strSQL += "('" & strRefno & "','" & .txVoy.Text.Replace("'", "''") & "','" & .cbCallsign.Text.Replace("'", "''") & "','" & .dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','"
                     strSQL += .cbProcess.SelectedValue.ToString.Replace("'", "''") & "','" & .txVessel.Text.Replace("'", "''") & "','" & .cbModTran.SelectedValue.ToString.Replace("'", "''") & "','" & .txMaster.Text.Replace("'", "''") & "','"
-                    strSQL += .txUserid.Text.Replace("'", "''") & "','" & .txNational.Text.Replace("'", "''") & "'," & FormatNumber(.txNet.Text, "2") & "," & FormatNumber(.txGross.Text, "2") & "," & FormatNumber(.txDead.Text, "2") & ",'" & .txShipIMO.Text.Replace("'", "''") & "','"
+                    strSQL += .txUserid.Text.Replace("'", "''") & "','" & .txNational.Text.Replace("'", "''") & "'," & gen.FormatNumber(.txNet.Text, "2") & "," & gen.FormatNumber(.txGross.Text, "2") & "," & gen.FormatNumber(.txDead.Text, "2") & ",'" & .txShipIMO.Text.Replace("'", "''") & "','"
                     strSQL += .txPOD.Text.Replace("'", "''") & "','" & .cbTypeTran.Text.Replace("'", "''") & "','"
                     strSQL += .txShipId.Text.Replace("'", "''") & "','" & .txShipBranch.Text.Replace("'", "''") & "','" & Trim(sLoginUser).Replace("'", "''") & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "','" & "Y" & "','" & .txShipId.Text.Replace("'", "''") & "')"
                     Success = Conn.Update_Insert_Delete_Data(strSQL, SqlConn)
@@ -147,8 +147,8 @@ Partial Public Class frmCusrep
                     strdetSQL = "Insert INTO cusrep_det_edi(seq_no,reference_no,port_of_discharge, last_port, no_mbl, no_hbl, no_container, gwt, unit_of_wt, "
                     strdetSQL &= "message_function, voyage, arrival_date, ad_date, ad_no, next_port,"
                     strdetSQL &= "update_by, update_date, flag_accept, last_entry, active_status, flag_accept_bkk, flag_accept_lcb, flag_accept_md, flag_accept_b2b)values"
-                    strdetSQL += "(" & maxseq.ToString & ",'" & strRefno & "','" & .txPOD.Text.Replace("'", "''") & "','" & .txLastport.Text.Replace("'", "''") & "'," & FormatNumber(.txMBLNo.Text, "2") & "," & FormatNumber(.txHBLNo.Text, "2") & "," & FormatNumber(.txContNo.Text, "2") & ","
-                    strdetSQL += FormatNumber(.txGWeight.Text, "2") & ",'" & .cbUnit.Text.Replace("'", "''") & "','" & .cbMessage.SelectedValue.ToString.Replace("'", "''") & "','" & .txVoy.Text.Replace("'", "''") & "','" & .dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','"
+                    strdetSQL += "(" & maxseq.ToString & ",'" & strRefno & "','" & .txPOD.Text.Replace("'", "''") & "','" & .txLastport.Text.Replace("'", "''") & "'," & gen.FormatNumber(.txMBLNo.Text, "2") & "," & gen.FormatNumber(.txHBLNo.Text, "2") & "," & gen.FormatNumber(.txContNo.Text, "2") & ","
+                    strdetSQL += gen.FormatNumber(.txGWeight.Text, "2") & ",'" & .cbUnit.Text.Replace("'", "''") & "','" & .cbMessage.SelectedValue.ToString.Replace("'", "''") & "','" & .txVoy.Text.Replace("'", "''") & "','" & .dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','"
                     strdetSQL += .dtpBerth.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','" & .txBerthNo.Text.Replace("'", "''") & "','" & .txNextport.Text.Replace("'", "''") & "','" & sLoginUser.Replace("'", "''") & "',getdate(),'" & "N" & "','" & "Y" & "','" & "Y" & "','" & "N" & "','" & "N" & "','" & "N" & "','" & "N" & "')"
                     Success = Conn.Update_Insert_Delete_Data(strdetSQL, SqlConn)
                     If Success = True Then
@@ -175,8 +175,8 @@ Partial Public Class frmCusrep
                     Success = Conn.Update_Insert_Delete_Data(strSQL, SqlConn)
 
                     strdetSQL = "Update cusrep_det_edi Set voyage = '" & .txVoy.Text.Replace("'", "''") & "',arrival_date = '" & .dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "',next_port = '" & .txNextport.Text.Replace("'", "''") & "'"
-                    strdetSQL &= ",ad_date = '" & .dtpBerth.Value.ToString("yyyy-MM-dd HH:mm:ss") & "',last_port = '" & .txLastport.Text.Replace("'", "''") & "',no_mbl = " & FormatNumber(.txMBLNo.Text, "2") & ",no_hbl = " & FormatNumber(.txHBLNo.Text, "2") & ",no_container = " & FormatNumber(.txContNo.Text, "2") & ""
-                    strdetSQL &= ",gwt = '" & FormatNumber(.txGWeight.Text, "2") & "', unit_of_wt = '" & .cbUnit.Text.Replace("'", "''") & "',message_function = " & .cbMessage.SelectedValue.ToString & ",ad_no = '" & .txBerthNo.Text.Replace("'", "''") & "'"
+                    strdetSQL &= ",ad_date = '" & .dtpBerth.Value.ToString("yyyy-MM-dd HH:mm:ss") & "',last_port = '" & .txLastport.Text.Replace("'", "''") & "',no_mbl = " & gen.FormatNumber(.txMBLNo.Text, "2") & ",no_hbl = " & gen.FormatNumber(.txHBLNo.Text, "2") & ",no_container = " & gen.FormatNumber(.txContNo.Text, "2") & ""
+                    strdetSQL &= ",gwt = '" & gen.FormatNumber(.txGWeight.Text, "2") & "', unit_of_wt = '" & .cbUnit.Text.Replace("'", "''") & "',message_function = " & .cbMessage.SelectedValue.ToString & ",ad_no = '" & .txBerthNo.Text.Replace("'", "''") & "'"
                     strdetSQL &= ",update_by = '" & Trim(sLoginUser).Replace("'", "''") & "'"
                     strdetSQL &= ",update_date = getdate() "
                     strdetSQL &= " Where reference_no = '" & .txRefno.Text.Replace("'", "''") & "'"
@@ -293,7 +293,7 @@ exitsub:
                     Conn.CloseConnection(SqlConn)
                     MsgBox("Copy Reference : " & .txRefno.Text & " To Reference : " & newReference_no & " Completed")
                     gen.Updaterefno("CUSREP")
-                    SetDataToUI(sReferenceNo)
+                    SetDataToUI(newReference_no)
                 End If
 
             End With

@@ -395,7 +395,7 @@ Partial Public Class frmCusrep_ex
                 MsgBox("Copy Reference : " & txRefno.Text & " To Reference : " & sReference & " Completed")
 
                 gen.Updaterefno("CUSREP")
-                SetDataToUI(sReferenceNo)
+                SetDataToUI(sReference)
             End If
 
         Catch ex As Exception
