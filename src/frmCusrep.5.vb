@@ -293,7 +293,7 @@ exitsub:
                     Conn.CloseConnection(SqlConn)
                     MsgBox("Copy Reference : " & .txRefno.Text & " To Reference : " & newReference_no & " Completed")
                     gen.Updaterefno("CUSREP")
-                    SetDataToUI(newReference_no)
+                    SetDataToUI(sReferenceNo)
                 End If
 
             End With

@@ -395,7 +395,7 @@ Partial Public Class frmCusrep_ex
                 MsgBox("Copy Reference : " & txRefno.Text & " To Reference : " & sReference & " Completed")
 
                 gen.Updaterefno("CUSREP")
-                SetDataToUI(sReference)
+                SetDataToUI(sReferenceNo)
             End If
 
         Catch ex As Exception
