@@ -1,0 +1,234 @@
+Imports ZenneLin
+
+' Job 11: Ship Agent Operator SAOPER, import (frmSOAMAN, processing 23) and export (frmSOAMAN_ex, 22).
+Public Class SaoperTests
+    Private Const AGENT As String = "ZLSAAG"
+    Private Const AGENT_TAX As String = "0105500000303"
+    Private Const OPER As String = "ZLSAOP"
+    Private Const OPER_TAX As String = "0105500000404"
+    Private Const PKG As String = "ZP"
+
+    Private Function Arrange(ByVal cs As String, ByVal seq As Integer, ByVal voy As String, ByVal arrival As Date, ByVal proc As String, ByVal rcv As String) As String
+        App.Start()
+        Dim company = ProfileCompany()
+        ShipAgent(AGENT, "ZL SAOPER AGENT", AGENT_TAX, "000003")
+        ShipAgent(OPER, "ZL CONTAINER OPERATOR", OPER_TAX, "000004")
+        Callsign(cs, "ZL SAOPER STAR", AGENT)
+        Port("THZSA", "ZL SAOPER PORT")
+        App.Exec("Delete From RFPKG Where G_UNITC = '" & PKG & "'")
+        Assert.True(App.Exec("Insert Into RFPKG (G_UNITC, G_UNITN) Values ('" & PKG & "','ZL PACKAGE')"))
+        App.Exec("Delete From mman_bl_edi Where callsign = '" & cs & "'")
+        App.Exec("Delete From mman_edi Where callsign = '" & cs & "'")
+        VesselRow(seq, cs, voy, arrival, proc, "THZSA", AGENT, AGENT_TAX, rcv)
+        Return company
+    End Function
+
+    ' One container operator line as a person enters it: operator from the list, weight, units, counts.
+    Private Sub FillLine(ByVal f As Form, ByVal operatorName As String, ByVal gross As String)
+        Dim c = Function(name As String) UI.Field(Of Control)(f, name)
+        PickFromList(CType(c("cbOperator"), ComboBox), operatorName)
+        Raise(c("cbOperator"), "LostFocus")
+        TypeAndLeave(c("txGross"), gross)
+        TypeAndLeave(c("cbGUnit"), "KGM")
+        TypeAndLeave(c("txPackage"), "120")
+        PickFromList(CType(c("cbPUnit"), ComboBox), PKG)
+        Raise(c("cbPUnit"), "Leave")
+        TypeAndLeave(c("txNOHbl"), "3")
+        TypeAndLeave(c("txNOCont"), "2")
+    End Sub
+
+    <Fact>
+    Public Sub ImportOperatorReportSavedDeletedCopiedExported()
+        Dim arrival As New Date(2031, 5, 6, 10, 0, 0)
+        Dim company = Arrange("ZLSA01", 900201, "S301N", arrival, "23", "")
+        ' A vessel schedule accepted by customs: its received control number is what "..." fetches.
+        App.Exec("Delete From cusrep_det_edi Where reference_no = 'ZLSARCV000001'")
+        App.Exec("Delete From cusrep_edi Where reference_no = 'ZLSARCV000001'")
+        App.Exec("Insert Into cusrep_edi (reference_no, received_ctrn_no, processing_indicator, callsign, voyage, arrival_date) Values ('ZLSARCV000001','ZLRCV0000001','23','ZLSA01','S301N','2031-05-06 10:00:00')")
+        App.Exec("Insert Into cusrep_det_edi (seq_no, reference_no, voyage, arrival_date, port_of_discharge) Values (1,'ZLSARCV000001','S301N','2031-05-06 10:00:00','THZSA')")
+        Dim f = App.OpenFromMenu(Of frmSOAMAN)(App.Main.ShipAgentOperatorToolStripMenuItem)
+
+        OnSelectVessel(arrival, "S301N")
+        OnSelectData("ZLSARCV000001")
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   f.btVessel.PerformClick()
+                   Assert.Equal("ZLSA01", f.txCallsign.Text)
+                   Assert.Equal(company, f.txComTaxNo.Text)
+                   f.btRCV.PerformClick()
+                   Assert.Equal("ZLRCV0000001", f.txRCVNo.Text)
+                   FillLine(f, "ZL CONTAINER OPERATOR", "2500.75")
+                   f.btSave.PerformClick()
+               End Sub)
+        Assert.Contains("Update Success", UI.AllMessages())
+        Dim refNo = UI.RunGet(Function() f.txRefNo.Text)
+        Assert.StartsWith("AAAA", refNo)
+        Dim h = App.Query("Select * From mman_edi Where reference_no = '" & refNo & "'")
+        Assert.Equal(1, h.Rows.Count)
+        Assert.Equal("ZLRCV0000001", h.Rows(0)("received_ctrn_no").ToString())
+        Assert.Equal(company, h.Rows(0)("company_tax_no").ToString())
+        Dim l = App.Query("Select * From mman_bl_edi Where reference_no = '" & refNo & "'")
+        Assert.Equal(1, l.Rows.Count)
+        Assert.Equal(OPER_TAX, l.Rows(0)("container_opt_tax_id").ToString())
+        Assert.Equal(2500.75D, CDec(l.Rows(0)("gwt")))
+        Assert.Equal(PKG, l.Rows(0)("pkg_unit").ToString())
+        Assert.Equal("Y", Scalar("Select mman_tran From vessel_edi Where seq_no = 900201"))
+
+        ' A second line (the agent as operator), then deleted again from the list.
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   FillLine(f, "ZL SAOPER AGENT", "100")
+                   f.btSave.PerformClick()
+                   Assert.Equal(2, f.lsSAOMAN.Items.Count)
+               End Sub)
+        Assert.Equal("2", Scalar("Select count(*) From mman_bl_edi Where reference_no = '" & refNo & "'"))
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   SelectRow(f.lsSAOMAN, 4, AGENT_TAX)
+                   f.btDel.PerformClick()
+                   Assert.Equal(1, f.lsSAOMAN.Items.Count)
+               End Sub)
+        Assert.Contains("Delete Record", UI.AllMessages())
+        Assert.Equal("0", Scalar("Select count(*) From mman_bl_edi Where reference_no = '" & refNo & "' and container_opt_tax_id = '" & AGENT_TAX & "'"))
+
+        ' Export: header 176 and one line of 59 characters in the profile's SAOPER file.
+        Dim flat = FlatFile("mman_xml_file")
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   f.Button10.PerformClick()
+                   f.btExport.PerformClick()
+               End Sub)
+        Assert.Contains("Export File Complete : 1 Container Operator(s)", UI.AllMessages())
+        Dim lines = ReadFlat(flat)
+        Assert.Equal(2, lines.Length)
+        Assert.Equal(176, lines(0).Length)
+        Assert.Equal(59, lines(1).Length)
+        Assert.Equal(refNo, Trim(Mid(lines(0), 1, 13)))
+        Assert.Equal("ZLRCV0000001", Trim(Mid(lines(0), 14, 17)))
+        Assert.Equal(company, Trim(Mid(lines(0), 31, 17)))
+        Assert.Equal(OPER_TAX, Trim(Mid(lines(1), 1, 17)))
+        Assert.Equal("    2500750", Mid(lines(1), 35, 11))
+        Assert.Equal("Y", Mid(lines(1), 59, 1))
+
+        ' Export XML: ebxml_SAOPER_<ref>_..._TCD.XML; the flat file is gone.
+        UI.ClearMessages()
+        UI.Run(Sub() f.btXML.PerformClick())
+        Assert.Contains("Export XML File To", UI.AllMessages())
+        Dim xmls = XmlFiles("SAOPER", refNo)
+        Assert.NotEmpty(xmls)
+        Assert.Contains("<ReceivedControlNumber>ZLRCV0000001</ReceivedControlNumber>", IO.File.ReadAllText(xmls(0)))
+        Assert.False(IO.File.Exists(flat))
+
+        ' Copy Ref.: a new reference with the header and its line, shown on the form.
+        UI.ClearMessages()
+        UI.Run(Sub() f.btCopyRef.PerformClick())
+        Assert.Contains("Completed", UI.AllMessages())
+        Dim copyRef = Scalar("Select max(reference_no) From mman_edi Where callsign = 'ZLSA01'")
+        Assert.NotEqual(refNo, copyRef)
+        Assert.Equal("1", Scalar("Select count(*) From mman_bl_edi Where reference_no = '" & copyRef & "'"))
+        Assert.Equal(copyRef, UI.RunGet(Function() f.txRefNo.Text))
+        UI.Run(Sub() f.Close())
+
+        ' Reopened from mainscreen's list by double-click.
+        ReopenFromMainscreen("SAOPER", "ZLSA01", arrival, refNo, True)
+        Dim g = Child(Of frmSOAMAN)()
+        Assert.NotNull(g)
+        UI.Run(Sub()
+                   Assert.Equal(refNo, g.txRefNo.Text)
+                   Assert.Equal(1, g.lsSAOMAN.Items.Count)
+                   g.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ExportOperatorReportSavedExported()
+        Dim arrival As New Date(2031, 5, 7, 22, 0, 0)
+        Dim company = Arrange("ZLSA02", 900202, "S302S", arrival, "22", "ZLRCV0000002")
+        Dim f = App.OpenFromMenu(Of frmSOAMAN_ex)(App.Main.ShipAgentOperatorToolStripMenuItem1)
+        OnSelectVessel(arrival, "S302S")
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   f.btVessel.PerformClick()
+                   Assert.Equal("ZLRCV0000002", f.txRCVNo.Text)
+                   FillLine(f, "ZL CONTAINER OPERATOR", "75")
+                   f.btSave.PerformClick()
+               End Sub)
+        Assert.Contains("Update Success", UI.AllMessages())
+        Dim refNo = UI.RunGet(Function() f.txRefNo.Text)
+        Assert.Equal("22", Scalar("Select processing_indicator From mman_edi Where reference_no = '" & refNo & "'"))
+        Assert.Equal("1", Scalar("Select count(*) From mman_bl_edi Where reference_no = '" & refNo & "'"))
+
+        Dim flat = FlatFile("mman_xml_file")
+        UI.Run(Sub()
+                   f.Button10.PerformClick()
+                   f.btExport.PerformClick()
+               End Sub)
+        Dim lines = ReadFlat(flat)
+        Assert.Equal(2, lines.Length)
+        Assert.Equal(refNo, Trim(Mid(lines(0), 1, 13)))
+        UI.Run(Sub() f.btXML.PerformClick())
+        Assert.NotEmpty(XmlFiles("SAOPER", refNo))
+        Assert.False(IO.File.Exists(flat))
+        UI.Run(Sub() f.Close())
+    End Sub
+
+    <Fact>
+    Public Sub SaveAndExportRefuseMissingFieldsAndUnknownCodes()
+        Dim arrival As New Date(2031, 5, 8, 10, 0, 0)
+        Arrange("ZLSA03", 900203, "S303N", arrival, "23", "")
+        Dim f = App.OpenFromMenu(Of frmSOAMAN)(App.Main.ShipAgentOperatorToolStripMenuItem)
+        OnSelectVessel(arrival, "S303N")
+        UI.Run(Sub() f.btVessel.PerformClick())
+        ' Each required line field emptied in turn is refused; nothing is written.
+        Dim cases As New Dictionary(Of String, Action) From {
+            {"Container Operator", Sub() f.cbOperator.Text = ""},
+            {"Gross Weight", Sub() f.txGross.Text = ""},
+            {"Gross Unit", Sub() f.cbGUnit.Text = ""},
+            {"No of Package", Sub() f.txPackage.Text = ""},
+            {"Package Unit", Sub() f.cbPUnit.Text = ""},
+            {"No of HBL", Sub() f.txNOHbl.Text = ""},
+            {"No of Container", Sub() f.txNOCont.Text = ""}}
+        For Each c In cases
+            UI.ClearMessages()
+            UI.Run(Sub()
+                       FillLine(f, "ZL CONTAINER OPERATOR", "10")
+                       c.Value.Invoke()
+                       f.btSave.PerformClick()
+                   End Sub)
+            Assert.Contains("กรุณาใส่ค่า " & c.Key & " ก่อน Add", UI.AllMessages())
+        Next
+        Assert.Equal("0", Scalar("Select count(*) From mman_edi Where callsign = 'ZLSA03'"))
+
+        ' Units not in their master are refused when the field is left.
+        UI.ClearMessages()
+        UI.Run(Sub() TypeAndLeave(f.cbPUnit, "Q9"))
+        Assert.Contains("ไม่พบ Package Unit นี้ในระบบ", UI.AllMessages())
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   TypeAndLeave(f.cbGUnit, "LBR")
+                   f.cbGUnit.Text = "KGM"
+               End Sub)
+        Assert.Contains("ไม่พบ Weight Unit นี้ในระบบ", UI.AllMessages())
+
+        ' The same operator twice on one reference is refused.
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   FillLine(f, "ZL CONTAINER OPERATOR", "10")
+                   f.btSave.PerformClick()
+                   FillLine(f, "ZL CONTAINER OPERATOR", "20")
+                   f.btSave.PerformClick()
+               End Sub)
+        Assert.Contains("Container Operator Tax ID ซ้ำ", UI.AllMessages())
+
+        ' No received control number: the export is refused and leaves no file.
+        Dim flat = FlatFile("mman_xml_file")
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   f.Button10.PerformClick()
+                   f.btExport.PerformClick()
+                   f.Close()
+               End Sub)
+        Assert.Contains("Receive Control No. ไม่บันทึกค่า", UI.AllMessages())
+        Assert.False(IO.File.Exists(flat))
+    End Sub
+End Class
