@@ -8,7 +8,8 @@ Partial Public Class frmImportData
         Dim blankline As Integer = 0
         Dim ubounlines As Integer = 0
         Dim newfilename As String = ""
-        Dim arrayname() As String = Split(strfile, "\")
+        ' The file name is what follows the last "\" or "/", so Test.xml is made in the file's own folder.
+        Dim arrayname() As String = Split(strfile.Replace("/", "\"), "\")
         ubounlines = UBound(arrayname)
         newfilename = arrayname(ubounlines)
         Dim filenamenew As String = strfile.Replace(newfilename, "")
@@ -28,8 +29,10 @@ Partial Public Class frmImportData
             Loop
             FileClose(filebk)
         End If
-        ' Every output line is written to Test.xml in the file's folder. WriteLog is used only
-        ' while that file does not exist yet, so it must not exist before the call.
+        ' Every output line is written to Test.xml in the file's folder, created by the first line
+        ' (WriteAllText) while that file does not exist yet, so it must not exist before the call.
+        ' The lines are written in UTF-8, the encoding FileOpen reads them in under Mono, so the
+        ' XML keeps its bytes (Cls_WriteFile writes in the ANSI code page, for the flat files).
         Dim tempfilename As String = filenamenew & "\Test.xml"
         If blankline > 1 Then
             If File.Exists(strfile) = True Then
@@ -58,9 +61,9 @@ Partial Public Class frmImportData
                     End If
 
                     If File.Exists(tempfilename) = True Then
-                        varWriteNad.AppendLog(tempfilename, linetext)
+                        File.AppendAllText(tempfilename, linetext & vbNewLine, New System.Text.UTF8Encoding(False))
                     Else
-                        varWriteNad.WriteLog(tempfilename, linetext)
+                        File.WriteAllText(tempfilename, linetext & vbNewLine, New System.Text.UTF8Encoding(False))
                     End If
                 Loop
                 FileClose(filebk)
@@ -95,9 +98,9 @@ Partial Public Class frmImportData
                     End If
 
                     If File.Exists(tempfilename) = True Then
-                        varWriteNad.AppendLog(tempfilename, linetext)
+                        File.AppendAllText(tempfilename, linetext & vbNewLine, New System.Text.UTF8Encoding(False))
                     Else
-                        varWriteNad.WriteLog(tempfilename, linetext)
+                        File.WriteAllText(tempfilename, linetext & vbNewLine, New System.Text.UTF8Encoding(False))
                     End If
                 Loop
                 FileClose(filebk)
