@@ -132,6 +132,26 @@ Public Class CancelTests
                End Sub)
         Assert.Contains(" Receive Control No. ไม่บันทึกค่า", UI.AllMessages())
 
+        ' A vessel schedule (VSED) is cancelled whole: cancel-all is forced and one row is written.
+        App.Exec("Delete From cusrep_det_edi Where reference_no = 'ZLCNVS0000001'")
+        App.Exec("Delete From cusrep_edi Where reference_no = 'ZLCNVS0000001'")
+        App.Exec("Insert Into cusrep_edi (reference_no, received_ctrn_no, processing_indicator, callsign, shipagent_tax_id, shipagent_branch, arrival_date) Values ('ZLCNVS0000001','ZLRCV0000402','23','ZLCN02','" & AGENT_TAX & "','000005','" & arrival.ToString("yyyy-MM-dd HH:mm:ss") & "')")
+        App.Exec("Insert Into cusrep_det_edi (seq_no, reference_no, voyage, arrival_date, port_of_discharge, ad_no, flag_accept) Values (1,'ZLCNVS0000001','K402N','" & arrival.ToString("yyyy-MM-dd HH:mm:ss") & "','THZKA','B02','A')")
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   f.btClear.PerformClick()
+                   SelectDocument(f, "VSED", "ZLCNVS0000001")
+                   Assert.True(f.rbAll.Checked)
+                   Assert.False(f.rbSome.Enabled)
+                   f.btSave.PerformClick()
+               End Sub)
+        Assert.Contains("Update Success", UI.AllMessages())
+        Dim vs = App.Query("Select * From cancel_edi Where reference_m = 'ZLCNVS0000001'")
+        Assert.Equal(1, vs.Rows.Count)
+        Assert.Equal("VSED", vs.Rows(0)("document_type").ToString())
+        Assert.Matches("^AAAAVS\d{7}$", vs.Rows(0)("reference_no").ToString())
+        Assert.Equal("K402N", vs.Rows(0)("voyage").ToString())
+
         ' "F3" beside the port opens the port picker.
         Port("THZKA", "ZL CANCEL PORT")
         OnPickPort("THZKA")

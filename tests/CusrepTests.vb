@@ -77,13 +77,16 @@ Public Class CusrepTests
         Assert.Contains("Update Success", UI.AllMessages())
         Assert.Equal("SGZCB", Scalar("Select next_port From cusrep_det_edi Where reference_no = '" & refNo & "'"))
 
-        ' Edit Header / Save Edit: the master name change is stored and the changed tonnage logged.
+        ' Edit Header / Save Edit: a changed nationality is stored and logged with its old value.
         UI.ClearMessages()
         UI.Run(Sub()
                    f.btEditH.PerformClick()
+                   f.txNational.Text = "SG"
                    f.btSEdit.PerformClick()
                End Sub)
         Assert.Contains("Save Edit Success", UI.AllMessages())
+        Assert.Equal("SG", Scalar("Select nationality From cusrep_edi Where reference_no = '" & refNo & "'"))
+        Assert.Equal("TH", Scalar("Select OldData From tblLogEditField Where DocType = 'CUSREP' and RefNo = '" & refNo & "' and FieldNameEdit = 'Nationality'"))
 
         ' Export: the flat file of the profile, two fixed-width records, the Thai master name in code page 874.
         Dim flat = FlatFile("cusrep_xml_file")

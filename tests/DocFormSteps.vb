@@ -182,7 +182,7 @@ Friend Module DocFormSteps
     Public Function XmlFiles(ByVal docName As String, ByVal refNo As String) As String()
         Dim dir = IO.Path.Combine(UI.AppDir, "XMLFile")
         If Not IO.Directory.Exists(dir) Then Return New String() {}
-        Return IO.Directory.GetFiles(dir, "ebxml_" & docName & "_" & refNo & "_*.XML")
+        Return IO.Directory.GetFiles(dir, "ebxml_" & docName & "_" & refNo & "_*").Where(Function(p) p.ToLower().EndsWith(".xml")).ToArray()
     End Function
 
     ' Reopens a document as a person does from mainscreen (Main Screen menu): its tab, the document

@@ -15,8 +15,10 @@ Public Class SaoperTests
         ShipAgent(OPER, "ZL CONTAINER OPERATOR", OPER_TAX, "000004")
         Callsign(cs, "ZL SAOPER STAR", AGENT)
         Port("THZSA", "ZL SAOPER PORT")
-        App.Exec("Delete From RFPKG Where G_UNITC = '" & PKG & "'")
-        Assert.True(App.Exec("Insert Into RFPKG (G_UNITC, G_UNITN) Values ('" & PKG & "','ZL PACKAGE')"))
+        For Each p In {"ZN", "ZO", PKG}
+            App.Exec("Delete From RFPKG Where G_UNITC = '" & p & "'")
+            Assert.True(App.Exec("Insert Into RFPKG (G_UNITC, G_UNITN) Values ('" & p & "','ZL PACKAGE " & p & "')"))
+        Next
         App.Exec("Delete From mman_bl_edi Where callsign = '" & cs & "'")
         App.Exec("Delete From mman_edi Where callsign = '" & cs & "'")
         VesselRow(seq, cs, voy, arrival, proc, "THZSA", AGENT, AGENT_TAX, rcv)
@@ -115,7 +117,7 @@ Public Class SaoperTests
         UI.Run(Sub() f.btXML.PerformClick())
         Assert.Contains("Export XML File To", UI.AllMessages())
         Dim xmls = XmlFiles("SAOPER", refNo)
-        Assert.NotEmpty(xmls)
+        Assert.True(xmls.Length > 0, UI.AllMessages())
         Assert.Contains("<ReceivedControlNumber>ZLRCV0000001</ReceivedControlNumber>", IO.File.ReadAllText(xmls(0)))
         Assert.False(IO.File.Exists(flat))
 
@@ -127,6 +129,22 @@ Public Class SaoperTests
         Assert.NotEqual(refNo, copyRef)
         Assert.Equal("1", Scalar("Select count(*) From mman_bl_edi Where reference_no = '" & copyRef & "'"))
         Assert.Equal(copyRef, UI.RunGet(Function() f.txRefNo.Text))
+
+        ' Edit: the first reference picked again, Edit H / Save Edit changes its received control
+        ' number and logs the old one.
+        OnSelectData(refNo)
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   f.btEdit.PerformClick()
+                   Assert.Equal(refNo, f.txRefNo.Text)
+                   Assert.Equal(1, f.lsSAOMAN.Items.Count)
+                   f.btEditH.PerformClick()
+                   f.txRCVNo.Text = "ZLRCV0000009"
+                   f.btSEdit.PerformClick()
+               End Sub)
+        Assert.Contains("Save Edit Success", UI.AllMessages())
+        Assert.Equal("ZLRCV0000009", Scalar("Select received_ctrn_no From mman_edi Where reference_no = '" & refNo & "'"))
+        Assert.Equal("ZLRCV0000001", Scalar("Select OldData From tblLogEditField Where DocType = 'SAOPER' and RefNo = '" & refNo & "' and NewData = 'ZLRCV0000009'"))
         UI.Run(Sub() f.Close())
 
         ' Reopened from mainscreen's list by double-click.
@@ -166,8 +184,9 @@ Public Class SaoperTests
         Dim lines = ReadFlat(flat)
         Assert.Equal(2, lines.Length)
         Assert.Equal(refNo, Trim(Mid(lines(0), 1, 13)))
+        UI.ClearMessages()
         UI.Run(Sub() f.btXML.PerformClick())
-        Assert.NotEmpty(XmlFiles("SAOPER", refNo))
+        Assert.True(XmlFiles("SAOPER", refNo).Length > 0, UI.AllMessages())
         Assert.False(IO.File.Exists(flat))
         UI.Run(Sub() f.Close())
     End Sub
