@@ -112,6 +112,15 @@ Public Class SaoperTests
         Assert.Equal("    2500750", Mid(lines(1), 35, 11))
         Assert.Equal("Y", Mid(lines(1), 59, 1))
 
+        ' Export EDI and Export PAT: a header and one operator record in the EDI folder's MMAN.txt.
+        For Each b In {f.btEDI, f.btPAT}
+            Dim edi = EdiFile("MMAN.txt")
+            UI.ClearMessages()
+            UI.Run(Sub() b.PerformClick())
+            Assert.Contains("Export File Complete : 1  Container Operator(s)", UI.AllMessages())
+            Assert.Equal(2, ReadFlat(edi).Length)
+        Next
+
         ' Export XML: ebxml_SAOPER_<ref>_..._TCD.XML; the flat file is gone.
         UI.ClearMessages()
         UI.Run(Sub() f.btXML.PerformClick())
