@@ -184,8 +184,17 @@ Public Class CusrepTests
         UI.Run(Sub() f.btXML.PerformClick())
         Assert.NotEmpty(XmlFiles("VSED", refNo))
         Assert.False(IO.File.Exists(flat))
-
         UI.Run(Sub() f.Close())
+
+        ' Reopened from mainscreen's Manifest - Export list by double-click.
+        ReopenFromMainscreen("CUSREP", "ZLCR03", arrival, refNo, False)
+        Dim g = Child(Of frmCusrep_ex)()
+        Assert.NotNull(g)
+        UI.Run(Sub()
+                   Assert.Equal(refNo, g.txRefno.Text)
+                   Assert.Equal("C203N", g.txVoy.Text)
+                   g.Close()
+               End Sub)
     End Sub
 
     <Fact>
