@@ -103,6 +103,8 @@ Public Class CancelTests
                    Assert.Equal("Cancel No Accept", g.txStatus.Text)
                    g.Close()
                End Sub)
+        ' frmCancel_Load keeps the reference mainscreen set (the next Cancel Manifest opened from the
+        ' menu shows it again); cleared here so later tests start from an empty form.
         modGParam.sReferenceNo = ""
     End Sub
 
