@@ -95,7 +95,7 @@ Partial Public Class Profileconfig
             For j = 0 To DG_Detail.RowCount - 1
                 ' Rows with no document type in column 1, such as a blank trailing row, are left
                 ' untouched.
-                If IsDBNull(DG_Detail.Item(1, j).Value) Or DG_Detail.Item(1, j).Value = Nothing Then
+                If IsDBNull(DG_Detail.Item(1, j).Value) OrElse DG_Detail.Item(1, j).Value = Nothing Then
                 Else
                     If IsDBNull(DG_Detail.Item(0, j).Value) Then DG_Detail.Item(0, j).Value = "1"
                     ' Column 5 gets a running-number code derived from the document type only when
@@ -165,6 +165,11 @@ Partial Public Class Profileconfig
             txCANMAN.Text = FBDFile.SelectedPath & "\"
         End If
     End Sub
+    Private Sub btRMman_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btRMman.Click
+        If FBDFile.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            txRMMAN.Text = FBDFile.SelectedPath & "\"
+        End If
+    End Sub
     Private Sub cbCompany_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbCompany.DropDown
         Dim sSQL As String
         sSQL = " Select shipagent_code,shipagent_name from shipagent order by shipagent_code"
@@ -197,12 +202,12 @@ Partial Public Class Profileconfig
         Me.Close()
     End Sub
     Private Sub btn_del_nb_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_del_nb.Click
-        ' Removes the current row from the grid only. Nothing is written to the database by this
-        ' handler.
-        DG_Detail_nb.Rows.Remove(DG_Detail_nb.CurrentRow)
+        ' Deletes the current row from the grid's table only. Nothing is written to the database by
+        ' this handler.
+        CType(DG_Detail_nb.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
     Private Sub btn_del_ts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_del_ts.Click
-        DG_Detail_ts.Rows.Remove(DG_Detail_ts.CurrentRow)
+        CType(DG_Detail_ts.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
     Private Sub btn_pathsend_nb_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_pathsend_nb.Click
         If FBDFile.ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -323,7 +328,9 @@ Partial Public Class Profileconfig
 
         If Not changes Is Nothing Then
             For j = 0 To DG_Detail_nb.RowCount - 1
-                If IsDBNull(DG_Detail_nb.Item(1, j).Value) Then
+                ' As in the CAT grid, a row with no doc code, the grid's own new row included, is
+                ' skipped.
+                If IsDBNull(DG_Detail_nb.Item(1, j).Value) OrElse DG_Detail_nb.Item(1, j).Value = Nothing Then
                 Else
                     If IsDBNull(DG_Detail_nb.Item(0, j).Value) Then DG_Detail_nb.Item(0, j).Value = "1"
                     ' Same type-to-code mapping as the CAT grid: for example, "TSHIP" gives "TSH".
