@@ -11,6 +11,9 @@ Public Class CancelTests
     ' with two operator lines.
     Private Function Arrange(ByVal refNo As String, ByVal cs As String, ByVal rcv As String) As String
         App.Start()
+        ' A new document: no reference handed on by an earlier job (Import File hands its saved one to the
+        ' document form opened next).
+        modGParam.sReferenceNo = ""
         Dim company = ProfileCompany()
         ShipAgent("ZLCNAG", "ZL CANCEL AGENT", AGENT_TAX, "000005")
         Callsign(cs, "ZL CANCEL STAR", "ZLCNAG")

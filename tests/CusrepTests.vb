@@ -9,6 +9,9 @@ Public Class CusrepTests
 
     Private Sub Arrange(ByVal cs As String, ByVal seq As Integer, ByVal voy As String, ByVal arrival As Date, ByVal proc As String)
         App.Start()
+        ' A new document: no reference handed on by an earlier job (Import File hands its saved one to the
+        ' document form opened next).
+        modGParam.sReferenceNo = ""
         ShipAgent(AGENT, "ZL CUSREP AGENT", AGENT_TAX, "000002")
         Callsign(cs, "ZL CUSREP STAR", AGENT)
         Port("THZCA", "ZL CUSREP PORT")

@@ -10,6 +10,9 @@ Public Class SaoperTests
 
     Private Function Arrange(ByVal cs As String, ByVal seq As Integer, ByVal voy As String, ByVal arrival As Date, ByVal proc As String, ByVal rcv As String) As String
         App.Start()
+        ' A new document: no reference handed on by an earlier job (Import File hands its saved one to the
+        ' document form opened next).
+        modGParam.sReferenceNo = ""
         Dim company = ProfileCompany()
         ShipAgent(AGENT, "ZL SAOPER AGENT", AGENT_TAX, "000003")
         ShipAgent(OPER, "ZL CONTAINER OPERATOR", OPER_TAX, "000004")

@@ -124,12 +124,16 @@ Public Module UI
                 If f.Modal AndAlso dialogs.ContainsKey(name) AndAlso dialogs(name).Count > 0 Then handler = dialogs(name).Dequeue()
             End SyncLock
             If handler IsNot Nothing Then
+                ' Posted to the dialog's own loop, so the timer goes on answering what the handler opens.
                 handling.Add(f)
-                Try
-                    handler(f)
-                Finally
-                    handling.Remove(f)
-                End Try
+                Dim dlg = f
+                f.BeginInvoke(New MethodInvoker(Sub()
+                                                    Try
+                                                        handler(dlg)
+                                                    Finally
+                                                        handling.Remove(dlg)
+                                                    End Try
+                                                End Sub))
                 Return
             End If
         Next

@@ -9,6 +9,8 @@ dotnet build ZenneLin.slnx -nologo -v q || exit 1
 out="$root/tests/bin/Debug/net48"
 work="$root/tests/bin/run"
 rm -rf "$work" && mkdir -p "$work/sqldata"
+# A fresh start beside the program too: the folders it and the tests write files into.
+(cd "$out" && rm -rf EDIFile ExcelFile LogUpdate Txt XML XMLFile download p*work *\\*)
 export MONO_IOMAP=all
 # Thai ANSI code page (874) for the program's flat files, as on its home system; culture stays neutral.
 export LC_CTYPE=th_TH.TIS-620
