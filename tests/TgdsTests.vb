@@ -84,7 +84,7 @@ Public Class TgdsTests
                                                 Dim ls = Tship.Ctl(Of ListView)(f, "lsDetail")
                                                 pair = ls.Items(0).SubItems(1).Text & "/" & ls.Items(0).SubItems(5).Text
                                                 ' The F3 button beside the inbound POL opens the port picker.
-                                                Tship.Ctl(Of TextBox)(f, "txPOL_im").Text = "SGZ"
+                                                Tship.Ctl(Of TextBox)(f, "txPOL_im").Text = "SGQZ"
                                                 Tship.PickPort()
                                                 Tship.Ctl(Of Button)(f, "btF31_im").PerformClick()
                                                 pair &= "/" & Tship.Ctl(Of TextBox)(f, "txPOL_im").Text
@@ -96,7 +96,7 @@ Public Class TgdsTests
                    frm.btFDA.PerformClick()
                End Sub)
         Tship.CheckDialogs()
-        Assert.Equal("ZLTBL2-IN/ZLTBL2-OUT/SGZLS", pair)
+        Assert.Equal("ZLTBL2-IN/ZLTBL2-OUT/SGQZ2", pair)
         UI.Run(Sub() frm.Close())
 
         ' Reopened from mainscreen's Transshipment tab, Export XML, Print.
@@ -125,7 +125,7 @@ Public Class TgdsTests
         Dim c = App.Query("Select * from cancel_edi Where reference_no = '" & cancelRef & "'").Rows(0)
         Assert.Equal("TGDS", c("document_type").ToString)
         Assert.Equal(ref, c("reference_m").ToString)
-        Assert.Equal("THZLC", c("port_of_discharge").ToString)
+        Assert.Equal("THQZ1", c("port_of_discharge").ToString)
     End Sub
 
     <Fact>
@@ -135,7 +135,7 @@ Public Class TgdsTests
         Dim clis = App.OpenFromMenu(Of frmCLIS)(App.Main.ContainerListToolStripMenuItem1)
         Dim picked As String = ""
         Tship.Dialog("frmUpdateConlist", Sub(f)
-                                             For Each p In {"txPOD|THZ|Button1", "txPOL|SGZ|Button8", "txDel|THZ|Button9"}
+                                             For Each p In {"txPOD|THQZ|Button1", "txPOL|SGQZ|Button8", "txDel|THQZ|Button9"}
                                                  Dim a = p.Split("|"c)
                                                  Tship.Ctl(Of TextBox)(f, a(0)).Text = a(1)
                                                  Tship.PickPort()
@@ -146,7 +146,7 @@ Public Class TgdsTests
                                          End Sub)
         UI.Run(Sub() clis.btSetAuto.PerformClick())
         Tship.CheckDialogs()
-        Assert.Equal("THZLC/SGZLS/THZLC/", picked)
+        Assert.Equal("THQZ1/SGQZ2/THQZ1/", picked)
         UI.Run(Sub() clis.Close())
     End Sub
 

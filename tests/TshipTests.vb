@@ -25,11 +25,11 @@ Public Class TshipTests
         Assert.Equal("ZLTBL1-IN", imp("bl_no").ToString)
         Assert.Equal("ZLT CONSIGNEE CO", imp("ConsineeName").ToString)
         Assert.Equal("ZLTBL1-OUT", imp("bl_no_ex").ToString)
-        Assert.Equal("THZLC|SGZLS", imp("POD").ToString & "|" & imp("POL").ToString)
+        Assert.Equal("THQZ1|SGQZ2", imp("POD").ToString & "|" & imp("POL").ToString)
         Dim exp = App.Query("Select * from tship_exp_edi Where ReferenceNo = '" & ref & "'").Rows(0)
         Assert.Equal("ZLT SHIPPER PTE", exp("ShipperName").ToString)
         Assert.Equal("ZLTBL1-IN", exp("bl_no_im").ToString)
-        Assert.Equal("THZLC", exp("POL").ToString)
+        Assert.Equal("THQZ1", exp("POL").ToString)
         Assert.Equal(1, App.Query("Select * from tship_permit_edi Where ReferenceNo = '" & ref & "' and PermitNo = 'PMT-ZLTBL1'").Rows.Count)
 
         ' Reopened from mainscreen's Transshipment tab (double-click on the search result).
@@ -65,7 +65,7 @@ Public Class TshipTests
         Dim c = App.Query("Select * from cancel_edi Where reference_no = '" & cancelRef & "'").Rows(0)
         Assert.Equal("TSHP", c("document_type").ToString)
         Assert.Equal(ref, c("reference_m").ToString)
-        Assert.Equal("THZLC", c("port_of_discharge").ToString)
+        Assert.Equal("THQZ1", c("port_of_discharge").ToString)
     End Sub
 
     <Fact>
@@ -186,11 +186,11 @@ Public Class TshipTests
         App.Exec("Delete From hman_bl_edi Where reference_no = '" & mm & "'")
         App.Exec("Delete From hman_edi Where reference_no = '" & mm & "'")
         App.Exec("Insert INTO hman_edi(seq_no,reference_no,received_ctrn_no,voyage,callsign,arrival_date,processing_indicator,port_of_discharge,company_tax_no,company_branch) " &
-                 "values(1,'" & mm & "','MMANZLT01','V0504','ZLTIN01','2024-05-04 00:00:00','23','THZLC','0105599999999','000000')")
+                 "values(1,'" & mm & "','MMANZLT01','V0504','ZLTIN01','2024-05-04 00:00:00','23','THQZ1','0105599999999','000000')")
         For Each bl In {"ZLTMM-T1|3|1", "ZLTMM-R1|7|2"}
             Dim p = bl.Split("|"c)
             App.Exec("Insert INTO hman_bl_edi(seq_no,reference_no,bl_no,pol,port_of_discharge,applicant_detail,cnee_detail,cnee_country,cargo_movment,goods_desc,marks_no,no_of_pkg,pkg_unit,gwt,wt_unit,shed_no,consignee_code,shipping_code) " &
-                     "values(" & p(2) & ",'" & mm & "','" & p(0) & "','SGZLS','THZLC','ZLT SHIPPER PTE','ZLT CONSIGNEE CO','TH','" & p(1) & "','SILK BALES " & p(0) & "','MARKS " & p(0) & "',5,'ZP',500,'KGM','ZL01','ZLTCNEE01','ZLTSHPR01')")
+                     "values(" & p(2) & ",'" & mm & "','" & p(0) & "','SGQZ2','THQZ1','ZLT SHIPPER PTE','ZLT CONSIGNEE CO','TH','" & p(1) & "','SILK BALES " & p(0) & "','MARKS " & p(0) & "',5,'ZP',500,'KGM','ZL01','ZLTCNEE01','ZLTSHPR01')")
         Next
 
         Dim frm = App.OpenFromMenu(Of frmTSHIP)(App.Main.TransshipmentMessageToolStripMenuItem)
@@ -346,42 +346,39 @@ Public Class TshipTests
     End Sub
 End Class
 
-' Steps a person takes in the transshipment forms, shared by TshipTests and TgdsTests.
-Friend Module Tship
+' Steps a person takes in the transshipment forms, shared by TshipTests and TgdsTests (a class, so
+' its names do not clash with other test modules).
+Friend NotInheritable Class Tship
     Public Const ApplicantTax As String = "0105500012345"
     Public Const GoodsTH As String = "ผ้าไหมไทย"
-    Private dialogErrors As New List(Of Exception)
+    Private Shared ReadOnly dialogErrors As New List(Of Exception)
 
-    Public Function Ctl(Of T)(ByVal owner As Object, ByVal name As String) As T
+    Public Shared Function Ctl(Of T)(ByVal owner As Object, ByVal name As String) As T
         Return UI.Field(Of T)(owner, name)
     End Function
 
     ' Raises a control's event the way the mouse or the keyboard does (OnClick, OnDoubleClick, OnLeave, OnDropDown).
-    Public Sub Raise(ByVal c As Control, ByVal method As String)
+    Public Shared Sub Raise(ByVal c As Control, ByVal method As String)
         c.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {EventArgs.Empty})
     End Sub
 
-    ' A modal dialog's steps; a failure closes the dialog and is reported by CheckDialogs. The
-    ' steps are posted to the dialog's own message loop (not run inside the harness's timer tick,
-    ' which Mono does not re-enter), so the pickers and message boxes they open are answered too.
-    Public Sub Dialog(ByVal formName As String, ByVal steps As Action(Of Form))
+    ' A modal dialog's steps; a failure closes the dialog and is reported by CheckDialogs.
+    Public Shared Sub Dialog(ByVal formName As String, ByVal steps As Action(Of Form))
         UI.OnDialog(formName, Sub(f)
-                                  f.BeginInvoke(New MethodInvoker(Sub()
-                                                                      Try
-                                                                          steps(f)
-                                                                      Catch ex As Exception
-                                                                          SyncLock dialogErrors
-                                                                              dialogErrors.Add(ex)
-                                                                          End SyncLock
-                                                                          f.Close()
-                                                                      End Try
-                                                                  End Sub))
+                                  Try
+                                      steps(f)
+                                  Catch ex As Exception
+                                      SyncLock dialogErrors
+                                          dialogErrors.Add(ex)
+                                      End SyncLock
+                                      f.Close()
+                                  End Try
                               End Sub)
     End Sub
 
     ' Also disposes the closed default instances of the dialogs (ShowDialog only hides them), as
     ' otherwise their finalizers run at the end of the test run against owners already torn down.
-    Public Sub CheckDialogs()
+    Public Shared Sub CheckDialogs()
         UI.Run(Sub()
                    Dim forms = Global.ZenneLin.My.MyProject.Forms
                    For Each name In {"FrmTSHIP_S_C_Pre", "frmSelectdata", "frmDetailItem", "frmPermitDetail", "frmImportTSHIP", "frmTranContBLDetail", "frmTshipXML", "frmTshipMMAN", "Master_Product", "frmUpdateConlist", "fromPort"}
@@ -399,16 +396,18 @@ Friend Module Tship
         End SyncLock
     End Sub
 
-    Public Function Folder(ByVal name As String) As String
+    Public Shared Function Folder(ByVal name As String) As String
         Return IO.Path.Combine(UI.AppDir, "TshipTest", name)
     End Function
 
     ' Master data the forms look codes up in, and the applicant profile as Configuration >
     ' Applicant Profile (Companyconfig) saves it: one row, flat-file paths under the program folder.
-    Public Sub Arrange()
+    Public Shared Sub Arrange()
         App.Start()
-        Exec("port", "port_code", "THZLC", "Insert INTO port(port_code,country_code,port_name) values('THZLC','TH','ZLT LAEM CHABANG')")
-        Exec("port", "port_code", "SGZLS", "Insert INTO port(port_code,country_code,port_name) values('SGZLS','SG','ZLT SINGAPORE')")
+        ' A new document: no reference handed on by an earlier job.
+        modGParam.sReferenceNo = ""
+        Exec("port", "port_code", "THQZ1", "Insert INTO port(port_code,country_code,port_name) values('THQZ1','TH','ZLT LAEM CHABANG')")
+        Exec("port", "port_code", "SGQZ2", "Insert INTO port(port_code,country_code,port_name) values('SGQZ2','SG','ZLT SINGAPORE')")
         Exec("port_lodgement", "lodgement_code", "ZL01", "Insert INTO port_lodgement(lodgement_code,lodgement_name) values('ZL01','ZLT SHED IN')")
         Exec("port_lodgement", "lodgement_code", "ZL02", "Insert INTO port_lodgement(lodgement_code,lodgement_name) values('ZL02','ZLT SHED OUT')")
         Exec("unit", "unit_code", "ZP", "Insert INTO unit(unit_code,unit_name) values('ZP','ZLT PACKAGE')")
@@ -429,13 +428,13 @@ Friend Module Tship
         App.Exec("Update profile_applicant Set xml_user_id_appli = 'ZLTUSER'")
     End Sub
 
-    Private Sub Exec(ByVal table As String, ByVal keyCol As String, ByVal key As String, ByVal insert As String)
+    Private Shared Sub Exec(ByVal table As String, ByVal keyCol As String, ByVal key As String, ByVal insert As String)
         App.Exec("Delete From " & table & " Where " & keyCol & " = '" & key & "'")
         App.Exec(insert)
     End Sub
 
     ' New Reference, then a transhipment header (indicator 28, type 1 follows on Leave), saved.
-    Public Sub NewHeader(ByVal frm As frmTSHIP)
+    Public Shared Sub NewHeader(ByVal frm As frmTSHIP)
         Ctl(Of Button)(frm, "btNew").PerformClick()
         App.Pick(frm.cbIndicator, 1)
         Raise(frm.cbIndicator, "OnLeave")
@@ -444,7 +443,7 @@ Friend Module Tship
     End Sub
 
     ' Add, then a goods line saved (transhipment lines need both descriptions).
-    Public Sub SaveItem(ByVal frm As frmTSHIP, ByVal goodsEN As String)
+    Public Shared Sub SaveItem(ByVal frm As frmTSHIP, ByVal goodsEN As String)
         Ctl(Of Button)(frm, "btAdd").PerformClick()
         Ctl(Of TextBox)(frm, "txtGoodsDescTH").Text = GoodsTH
         Ctl(Of TextBox)(frm, "txGoodsDescEN").Text = goodsEN
@@ -453,7 +452,7 @@ Friend Module Tship
     End Sub
 
     ' Picks a customer in FrmTSHIP_S_C_Pre by name: List, select, "C >", Ok.
-    Private Sub PickCustomer(ByVal name As String)
+    Private Shared Sub PickCustomer(ByVal name As String)
         Dialog("FrmTSHIP_S_C_Pre", Sub(p)
                                        Ctl(Of TextBox)(p, "txt_carName").Text = name
                                        Ctl(Of Button)(p, "btn_list").PerformClick()
@@ -465,7 +464,7 @@ Friend Module Tship
     End Sub
 
     ' Picks the first port fromPort lists for the typed prefix, then Ok.
-    Public Sub PickPort()
+    Public Shared Sub PickPort()
         Dialog("fromPort", Sub(p)
                                Dim ls = Ctl(Of ListView)(p, "lsPort")
                                ls.Items(0).Selected = True
@@ -476,7 +475,7 @@ Friend Module Tship
     ' A whole TSHIP declaration entered as a person does, from MainMenu > Transshipment & Transit
     ' Message: header, one goods line, its inbound/outbound B/L (Detail Item, parties picked in
     ' FrmTSHIP_S_C_Pre) and a permit (Permit Detail). Returns the reference number.
-    Public Function EnterTship(ByVal bl As String) As String
+    Public Shared Function EnterTship(ByVal bl As String) As String
         Dim frm = App.OpenFromMenu(Of frmTSHIP)(App.Main.TransshipmentMessageToolStripMenuItem)
         UI.ClearMessages()
         UI.Run(Sub()
@@ -494,14 +493,14 @@ Friend Module Tship
                                     Ctl(Of ComboBox)(f, "cbModTran_im").Text = "1"
                                     Ctl(Of ComboBox)(f, "cbVessel_im").Text = "ZLT INBOUND"
                                     ' Ports are picked with the F3 buttons beside the boxes (fromPort, code prefix typed first).
-                                    Ctl(Of TextBox)(f, "txPOD_im").Text = "THZ"
+                                    Ctl(Of TextBox)(f, "txPOD_im").Text = "THQZ"
                                     PickPort()
                                     Ctl(Of Button)(f, "btF3_im").PerformClick()
                                     Ctl(Of DateTimePicker)(f, "dtpArrival_im").Value = New Date(2024, 5, 2)
                                     PickCustomer("ZLT CONSIGNEE")
                                     Ctl(Of Button)(f, "btConsignee_im").PerformClick()
                                     Ctl(Of TextBox)(f, "txShipMarks_im").Text = "ZLT MARKS"
-                                    Ctl(Of TextBox)(f, "txPOL_im").Text = "SGZ"
+                                    Ctl(Of TextBox)(f, "txPOL_im").Text = "SGQZ"
                                     PickPort()
                                     Ctl(Of Button)(f, "btF31_im").PerformClick()
                                     Ctl(Of ComboBox)(f, "cbShed_im").Text = "ZL01"
@@ -515,7 +514,7 @@ Friend Module Tship
                                     Ctl(Of ComboBox)(f, "cbModTran_ex").Text = "1"
                                     Ctl(Of ComboBox)(f, "cbVessel_ex").Text = "ZLT OUTBOUND"
                                     Ctl(Of TextBox)(f, "txVoy_ex").Text = "V0501"
-                                    Ctl(Of TextBox)(f, "txPOL_ex").Text = "THZ"
+                                    Ctl(Of TextBox)(f, "txPOL_ex").Text = "THQZ"
                                     PickPort()
                                     Ctl(Of Button)(f, "btF3_ex").PerformClick()
                                     Ctl(Of DateTimePicker)(f, "dtpDeparture_ex").Value = New Date(2024, 5, 6)
@@ -552,8 +551,8 @@ Friend Module Tship
     End Function
 
     ' One GoodsShipment of an MMAN XML file, with the parties of Arrange.
-    Public Function MmanShipment(ByVal bl As String, ByVal movement As String) As String
-        Return "<GoodsShipment><MasterBL>" & bl & "</MasterBL><PortOfLoading>SGZLS</PortOfLoading><PortOfDischarge>THZLC</PortOfDischarge>" &
+    Public Shared Function MmanShipment(ByVal bl As String, ByVal movement As String) As String
+        Return "<GoodsShipment><MasterBL>" & bl & "</MasterBL><PortOfLoading>SGQZ2</PortOfLoading><PortOfDischarge>THQZ1</PortOfDischarge>" &
                "<ShedNumberReleasePort>ZL01</ShedNumberReleasePort><TotalGrossWeightInfo><Weight>880.5</Weight><UnitCode>KGM</UnitCode></TotalGrossWeightInfo>" &
                "<TotalPackageInfo><Amount>8</Amount><UnitCode>ZP</UnitCode></TotalPackageInfo>" &
                "<ShipperInfo><Name>ZLT SHIPPER PTE</Name><StreetAndNumber>2 ZLT STREET</StreetAndNumber><CountryCode>SG</CountryCode></ShipperInfo>" &
@@ -562,7 +561,7 @@ Friend Module Tship
     End Function
 
     ' mainscreen (View > Main Screen), Transshipment tab: type, reference, Search, double-click.
-    Public Function OpenFromMainscreen(ByVal docType As String, ByVal ref As String) As Form
+    Public Shared Function OpenFromMainscreen(ByVal docType As String, ByVal ref As String) As Form
         Dim ms = App.OpenFromMenu(Of mainscreen)(App.Main.MainScreenToolStripMenuItem)
         Return UI.RunGet(Function()
                              ' The Transshipment tab.
@@ -585,7 +584,7 @@ Friend Module Tship
     End Function
 
     ' The ebxml file Gen_XmlFileList wrote into Profile.pathXMLFile (blank: sPathXML).
-    Public Function ReadXml(ByVal docType As String, ByVal ref As String) As String
+    Public Shared Function ReadXml(ByVal docType As String, ByVal ref As String) As String
         Dim dir = App.Query("Select pathXMLFile from profile").Rows(0)(0).ToString
         If dir = "" Then dir = modGParam.sPathXML
         dir = dir.Replace("*.xml", "").Replace("\", "/")
@@ -596,7 +595,7 @@ Friend Module Tship
         Return text
     End Function
 
-    Public Function CloseOpenForm(ByVal name As String) As Boolean
+    Public Shared Function CloseOpenForm(ByVal name As String) As Boolean
         Return UI.RunGet(Function()
                              For Each f As Form In Application.OpenForms
                                  If f.GetType().Name = name AndAlso f.Visible Then
@@ -610,7 +609,7 @@ Friend Module Tship
 
     ' Data Entry > Cancel Transhipment: doc type, Select Document (frmSelectdata), Export (saves
     ' first). Checks the flat file and returns the cancel reference.
-    Public Function Cancel(ByVal docType As String, ByVal ref As String, ByVal decNo As String) As String
+    Public Shared Function Cancel(ByVal docType As String, ByVal ref As String, ByVal decNo As String) As String
         Dim fc = App.OpenFromMenu(Of frmCancelTranship)(App.Main.CancelTranshipmentToolStripMenuItem)
         Dialog("frmSelectdata", Sub(f)
                                     Ctl(Of ComboBox)(f, "cbRefno").Text = ref
@@ -636,4 +635,4 @@ Friend Module Tship
         UI.Run(Sub() fc.Close())
         Return cancelRef
     End Function
-End Module
+End Class
