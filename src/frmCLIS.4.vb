@@ -323,6 +323,25 @@ Partial Public Class frmCLIS
         sReferenceNo = ""
     End Sub
 
+    Private Sub btSRcn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btSRcn.Click
+        ' "...." takes the received control number of a vessel schedule (CUSREP) picked from the list.
+        sCaseSelectVSL = "VSED"
+        frmSelectdata.ShowDialog()
+        If sReferenceNo <> "" Then
+            Try
+                SqlConn = Conn.OpenConnection("")
+                Dim cmd As New System.Data.SqlClient.SqlCommand("Select received_ctrn_no From cusrep_edi Where reference_no = @reference_no", SqlConn)
+                cmd.Parameters.AddWithValue("@reference_no", sReferenceNo)
+                txRCNNo.Text = Convert.ToString(cmd.ExecuteScalar())
+                Conn.CloseConnection(SqlConn)
+            Catch ex As Exception
+                MsgBox(ex.ToString)
+                Conn.CloseConnection(SqlConn)
+            End Try
+        End If
+        sReferenceNo = ""
+    End Sub
+
     Private Sub btDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btDel.Click
         If lsCLIS.SelectedItems.Count <= 0 Then
             MsgBox("กรุณาเลือก Container Record ก่อนทำการ Delete")

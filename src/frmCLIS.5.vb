@@ -243,9 +243,9 @@ Partial Public Class frmCLIS
                                         & "('" & txRefNo.Text & "','" & vRackSeq & "','1','" & txContainerNo.Text & "','" & vRackNo & "','" & vRackDesc & "'," & vContWt & ",'" & vEntry & "')"
 
                             vInterim = Conn.Update_Insert_Delete_Data(vQueryValue, SqlConn)
-                            Conn.CloseConnection(SqlConn)
 
                         Next I
+                        Conn.CloseConnection(SqlConn)
 
                     End If
 

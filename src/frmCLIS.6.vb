@@ -354,10 +354,10 @@ Partial Public Class frmCLIS
                                 cValue = UBound(Values)
                                 ' This rack weight uses the widths 8 and 3, not the 10 and 6 used
                                 ' in the container record.
-                                If cValue > 1 Then
+                                If cValue > 0 Then
                                     GrossWeight = gen.FullSpaceFront(Values(0), 8)
                                     MetricKilogram = gen.FullZero(Values(1), 3)
-                                ElseIf cValue = 1 Then
+                                Else
                                     GrossWeight = gen.FullSpaceFront(Values(0), 8)
                                     MetricKilogram = "000"
                                 End If
@@ -444,6 +444,30 @@ Partial Public Class frmCLIS
             txTransit.Text = sPort
         End If
         sPort = ""
+    End Sub
+
+    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
+        txPOD_KeyDown(txPOD, New KeyEventArgs(Keys.F3))
+    End Sub
+
+    Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
+        txPOL_KeyDown(txPOL, New KeyEventArgs(Keys.F3))
+    End Sub
+
+    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
+        txDel_KeyDown(txDel, New KeyEventArgs(Keys.F3))
+    End Sub
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        txOrigin_KeyDown(txOrigin, New KeyEventArgs(Keys.F3))
+    End Sub
+
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+        txTransit_KeyDown(txTransit, New KeyEventArgs(Keys.F3))
+    End Sub
+
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        txFinal_KeyDown(txFinal, New KeyEventArgs(Keys.F3))
     End Sub
 
     ''' <summary>

@@ -253,9 +253,9 @@ Partial Public Class frmCLIS_ex
                         strRDet = strRDet & "('" & SqlStr(txRefNo.Text) & "','" & SqlStr(seq) & "','1','" & SqlStr(txContainerNo.Text) & "','" & SqlStr(rackNo) & "','" & SqlStr(rackDescription) & "'," & containerWt & ",'" & conLast & "')"
 
                         RackSaved = Conn.Update_Insert_Delete_Data(strRDet, SqlConn)
-                        Conn.CloseConnection(SqlConn)
 
                     Next
+                    Conn.CloseConnection(SqlConn)
 
                 End If
 

@@ -329,10 +329,10 @@ Partial Public Class frmCLIS_ex
                             ' container line was already built and written above.
                             Dim Number() As String = Split(gen.FormatNumber(drRack("container_wt").ToString(), "2"), ".")
                             Dim cnt As Integer = UBound(Number)
-                            If cnt > 1 Then
+                            If cnt > 0 Then
                                 sGwNo = gen.FullSpaceFront(Number(0), 8)
                                 sGwDec = gen.FullZero(Number(1), 3)
-                            ElseIf cnt = 1 Then
+                            Else
                                 sGwNo = gen.FullSpaceFront(Number(0), 8)
                                 sGwDec = "000"
                             End If
@@ -414,6 +414,30 @@ Partial Public Class frmCLIS_ex
             txTransit.Text = sPort
         End If
         sPort = ""
+    End Sub
+
+    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
+        txPOD_KeyDown(txPOD, New KeyEventArgs(Keys.F3))
+    End Sub
+
+    Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
+        txPOL_KeyDown(txPOL, New KeyEventArgs(Keys.F3))
+    End Sub
+
+    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
+        txDel_KeyDown(txDel, New KeyEventArgs(Keys.F3))
+    End Sub
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        txOrigin_KeyDown(txOrigin, New KeyEventArgs(Keys.F3))
+    End Sub
+
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+        txTransit_KeyDown(txTransit, New KeyEventArgs(Keys.F3))
+    End Sub
+
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        txFinal_KeyDown(txFinal, New KeyEventArgs(Keys.F3))
     End Sub
 
     ''' <summary>

@@ -401,6 +401,12 @@ Public Class frmChg2
         Next
     End Sub
 
+    Private Sub btClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btClear.Click
+        lsSelect.Items.Clear()
+        lsUpdate.Items.Clear()
+        cbRefno.Text = ""
+    End Sub
+
     Private Sub btDesel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btDesel.Click
         Dim i As Integer
         For i = 0 To lsUpdate.Items.Count - 1

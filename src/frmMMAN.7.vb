@@ -140,6 +140,26 @@ Partial Public Class frmMMAN
         ' Cleared so a later dialog that returns nothing does not reload this reference.
         sReferenceNo = ""
     End Sub
+
+    Private Sub btRcv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btRcv.Click
+        ' "...." takes the received control number of a vessel schedule (CUSREP) picked from the list.
+        sCaseSelectVSL = "VSED"
+        frmSelectdata.ShowDialog()
+        If sReferenceNo <> "" Then
+            Try
+                SqlConn = Conn.OpenConnection("")
+                Dim cmd As New System.Data.SqlClient.SqlCommand("Select received_ctrn_no From cusrep_edi Where reference_no = @reference_no", SqlConn)
+                cmd.Parameters.AddWithValue("@reference_no", sReferenceNo)
+                txRCVNo.Text = Convert.ToString(cmd.ExecuteScalar())
+                Conn.CloseConnection(SqlConn)
+            Catch ex As Exception
+                MsgBox(ex.ToString)
+                Conn.CloseConnection(SqlConn)
+            End Try
+        End If
+        sReferenceNo = ""
+    End Sub
+
     ''' <summary>
     ''' Clears the container entry fields. An empty txSDSeq makes the next Add append a new row
     ''' instead of overwriting the one at indexUpdate.

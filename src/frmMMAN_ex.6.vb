@@ -185,6 +185,25 @@ Partial Public Class frmMMAN_ex
         sReferenceNo = ""
     End Sub
 
+    Private Sub btRcv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btRcv.Click
+        ' "...." takes the received control number of a vessel schedule (CUSREP) picked from the list.
+        sCaseSelectVSL = "VSED"
+        frmSelectdata.ShowDialog()
+        If sReferenceNo <> "" Then
+            Try
+                SqlConn = Conn.OpenConnection("")
+                Dim cmd As New System.Data.SqlClient.SqlCommand("Select received_ctrn_no From cusrep_edi Where reference_no = @reference_no", SqlConn)
+                cmd.Parameters.AddWithValue("@reference_no", sReferenceNo)
+                txRCVNo.Text = Convert.ToString(cmd.ExecuteScalar())
+                Conn.CloseConnection(SqlConn)
+            Catch ex As Exception
+                MsgBox(ex.ToString)
+                Conn.CloseConnection(SqlConn)
+            End Try
+        End If
+        sReferenceNo = ""
+    End Sub
+
 
     ''' <summary>
     ''' Clears the container entry fields; emptying txSDSeq puts btnAddSub back into add mode.

@@ -37,6 +37,18 @@ Partial Public Class frmMMAN_ex
         End If
         sPort = ""
     End Sub
+
+    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
+        txPOL_KeyDown(txPOL, New KeyEventArgs(Keys.F3))
+    End Sub
+
+    Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
+        txPOD_KeyDown(txPOD, New KeyEventArgs(Keys.F3))
+    End Sub
+
+    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
+        txDel_KeyDown(txDel, New KeyEventArgs(Keys.F3))
+    End Sub
     Private Sub btSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btSelect.Click
         Dim i As Integer
         For i = 0 To lsMMAN.Items.Count - 1

@@ -641,4 +641,16 @@ Public Class frmUpdateBL
         sPort = ""
     End Sub
 
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        txPOD_KeyDown(txPOD, New KeyEventArgs(Keys.F3))
+    End Sub
+
+    Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
+        txPOL_KeyDown(txPOL, New KeyEventArgs(Keys.F3))
+    End Sub
+
+    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
+        txDel_KeyDown(txDel, New KeyEventArgs(Keys.F3))
+    End Sub
+
 End Class
