@@ -142,7 +142,7 @@ Public Class ClisTests
         Assert.Equal(274, lines(3).Length)
         Assert.Equal("     800000Y", lines(3).Substring(262, 12))
 
-        ' Export XML: ebxml_CLIS_<reference>_..._TCD.XML with the container and both racks.
+        ' Export XML: ebxml_CLIS_<reference>_..._TCD.xml with the container and both racks.
         UI.ClearMessages()
         ClearXml("CLIS", refNo)
         UI.Run(Sub() Click(f, "btXML"))
@@ -350,6 +350,27 @@ Public Class ClisTests
         ClearXml("CLIS", refNo)
         UI.Run(Sub() Click(x, "btXML"))
         Assert.Equal(1, XmlFiles("CLIS", refNo).Length)
+
+        ' The F3 buttons beside the six port fields, and "...." beside Receive Control No.
+        CusrepRow("ZLCR0000306", "ZLCL06", "C306N", arrival, "22", "RCVCUSREP306")
+        For Each pc In New String() {"THZMA", "CNZMB", "THZMA", "CNZMB", "THZMA", "CNZMB"}
+            OnPickPort(pc)
+        Next
+        OnSelectData("ZLCR0000306", arrival)
+        UI.Run(Sub()
+                   Click(x, "btAdd")
+                   For Each b In New String() {"Button7", "Button8", "Button9", "Button1", "Button4", "Button2"}
+                       Click(x, b)
+                   Next
+                   Assert.Equal("THZMA", Ctl(x, "txPOD").Text)
+                   Assert.Equal("CNZMB", Ctl(x, "txPOL").Text)
+                   Assert.Equal("THZMA", Ctl(x, "txDel").Text)
+                   Assert.Equal("CNZMB", Ctl(x, "txOrigin").Text)
+                   Assert.Equal("THZMA", Ctl(x, "txTransit").Text)
+                   Assert.Equal("CNZMB", Ctl(x, "txFinal").Text)
+                   Click(x, "btSRcn")
+                   Assert.Equal("RCVCUSREP306", Ctl(x, "txRCNNo").Text)
+               End Sub)
 
         ' Reopened from Main Screen, Manifest-Export.
         ReopenFromMainscreen("CLIS", "ZLCL06", arrival, refNo, False)

@@ -37,12 +37,6 @@ Public MustInherit Class ManifestSteps
         m.Invoke(ctrl, New Object() {If(args, EventArgs.Empty)})
     End Sub
 
-    ' Runs a step of a dialog handler after the handler returns: a step that opens a message box or
-    ' another dialog must run so, for the harness to answer it.
-    Protected Shared Sub Later(ByVal dlg As Form, ByVal steps As Action)
-        dlg.BeginInvoke(New MethodInvoker(Sub() steps()))
-    End Sub
-
     ' Types a text into a field and leaves it (its Leave and LostFocus handlers run).
     Protected Shared Sub TypeAndLeave(ByVal ctrl As Control, ByVal text As String)
         ctrl.Text = text
@@ -215,13 +209,13 @@ Public MustInherit Class ManifestSteps
         Return IO.File.ReadAllLines(path, Encoding.GetEncoding(874))
     End Function
 
-    ' The Export XML files of a reference, in the program's XML folder (Profile.pathXMLFile or the
+    ' The Export XML files (.xml) of a reference, in the program's XML folder (Profile.pathXMLFile or the
     ' XMLFile folder beside the exe).
     Protected Shared Function XmlFiles(ByVal docName As String, ByVal refNo As String) As String()
         Dim dir = Scalar("Select pathXMLFile From profile")
         If String.IsNullOrEmpty(dir) Then dir = IO.Path.Combine(UI.AppDir, "XMLFile") Else dir = IO.Path.Combine(UI.AppDir, dir.Replace("\", IO.Path.DirectorySeparatorChar))
         If Not IO.Directory.Exists(dir) Then Return New String() {}
-        Return IO.Directory.GetFiles(dir, "ebxml_" & docName & "_" & refNo & "_*.XML")
+        Return IO.Directory.GetFiles(dir, "ebxml_" & docName & "_" & refNo & "_*").Where(Function(f) f.EndsWith(".xml", StringComparison.OrdinalIgnoreCase)).ToArray()
     End Function
 
     ' Removes the Export XML files an earlier test run left for a reference (the reference numbers
