@@ -5,8 +5,11 @@ Imports ZenneLin
 ' Issue 5: eman.XML_Converter.GenFlateToXML. A document saved in its form and exported as its flat file
 ' becomes XML in the sent folder when its type is ticked in Send & Receive; that XML, read by Import File's
 ' "XML File" layout, gives back the document's values. CANCEL and RMMAN have no reader in the program:
-' their XML is read here with XmlDocument.
+' their XML is read here with XmlDocument. The steps are those of the document forms' tests (ManifestSteps
+' for MMAN and CLIS, DocFormSteps for the others, named where both have one).
 Public Class XmlConverterTests
+    Inherits ManifestSteps
+
     Private Const AGENT As String = "ZLXAG"
     Private Const AGENT_TAX As String = "0105500000909"
     Private Const OPER As String = "ZLXOP"
@@ -21,7 +24,7 @@ Public Class XmlConverterTests
         NewDocument("ZLX01")
         Port("THZXA", "ZLX PORT") : Port("SGZXB", "ZLX LAST") : Port("HKZXC", "ZLX NEXT")
         Berth("ZXB1", "ZLX BERTH")
-        VesselRow(900501, "ZLX01", "X501S", arrival, "23", "THZXA", AGENT, AGENT_TAX, "")
+        DocFormSteps.VesselRow(900501, "ZLX01", "X501S", arrival, "23", "THZXA", AGENT, AGENT_TAX, "")
         Dim f = App.OpenFromMenu(Of frmCusrep)(App.Main.VesselScheduleToolStripMenuItem1)
         OnSelectVessel(arrival, "X501S")
         UI.Run(Sub()
@@ -55,7 +58,7 @@ Public Class XmlConverterTests
         Port("THZXA", "ZLX PORT")
         App.Exec("Delete From RFPKG Where G_UNITC = 'ZX'")
         Assert.True(App.Exec("Insert Into RFPKG (G_UNITC, G_UNITN) Values ('ZX','ZLX PACKAGE')"))
-        VesselRow(900502, "ZLX02", "X502N", arrival, "22", "THZXA", AGENT, AGENT_TAX, "ZLXRCV0000502")
+        DocFormSteps.VesselRow(900502, "ZLX02", "X502N", arrival, "22", "THZXA", AGENT, AGENT_TAX, "ZLXRCV0000502")
         Dim f = App.OpenFromMenu(Of frmSOAMAN_ex)(App.Main.ShipAgentOperatorToolStripMenuItem1)
         OnSelectVessel(arrival, "X502N")
         UI.Run(Sub()
@@ -80,6 +83,136 @@ Public Class XmlConverterTests
         Dim g = ImportXml(1, sXml)
         Assert.Equal({"X502N", "ZLX02", "ZLXRCV0000502", "", company, "000000", AGENT_TAX, "000001", "2032-03-05 00:00:00", "THZXA"}, P10.Cols(g(0).Rows(0), 0, 10))
         Assert.Equal({OPER_TAX, "000009", "3", "2", "2,500.750", "KGM", "120", "ZX", "Y"}, P10.Cols(g(1).Rows(0), 0, 9))
+    End Sub
+
+    ' The master sea cargo manifest (frmMMAN, import): one bill with its ports, shed, weight, measurement,
+    ' packages, the three parties picked from the customer master, goods, marks and one container.
+    <Fact>
+    Public Sub MmanManifestComesBackFromItsXml()
+        Dim arrival As New Date(2032, 3, 7, 6, 0, 0)
+        NewDocument("ZLX03")
+        Port("THZXA", "ZLX PORT") : Port("CNZXD", "ZLX LOADING")
+        Shed("ZXS1", "ZLX SHED")
+        LookupCode("cargo_type", "CARGOTYPE_CODE", "CARGOTYPE_DESC", "1", "General Cargo")
+        LookupCode("cargo_movement", "CARGOMOVE_CODE", "CARGOMOVE_DESC", "3", "FCL/FCL")
+        Customer("ZXSHP1", "S", "ZLX SHIPPER CO", "1 HARBOUR RD", "CN")
+        Customer("ZXCNE1", "C", "ZLX CONSIGNEE CO", "2 SILOM RD", "TH")
+        Customer("ZXNTF1", "N", "ZLX NOTIFY CO", "3 SATHORN RD", "TH")
+        DocFormSteps.VesselRow(900503, "ZLX03", "X503S", arrival, "23", "THZXA", AGENT, AGENT_TAX, "ZLXRCV0000503")
+        Dim f = App.OpenFromMenu(Of frmMMAN)(App.Main.MasterSeaCargoToolStripMenuItem)
+        OnSelectVessel(arrival, "X503S")
+        UI.OnDialog("FrmMMAN_S_C_N_A_Pre", Sub(d)
+                                               SelectRow(Lv(d, "lsCustomer"), 4, "ZXSHP1") : Click(d, "Button1")
+                                               SelectRow(Lv(d, "lsCustomer"), 4, "ZXCNE1") : Click(d, "Button2")
+                                               SelectRow(Lv(d, "lsCustomer"), 4, "ZXNTF1") : Click(d, "Button3")
+                                               Click(d, "btOk")
+                                           End Sub)
+        UI.OnDialog("frmRichTextBox", Sub(d)
+                                          Ctl(d, "rtbGoods").Text = "800 BAGS OF RICE"
+                                          Click(d, "btOk")
+                                      End Sub)
+        UI.OnDialog("frmMarkNo", Sub(d)
+                                     Ctl(d, "rtbMark").Text = "ZLX/RICE 1-800"
+                                     Click(d, "btOk")
+                                 End Sub)
+        UI.Run(Sub()
+                   Click(f, "btVessel")
+                   Click(f, "btHSave")
+                   Click(f, "btAdd")
+                   Ctl(f, "txBLNo").Text = "ZXBL50301"
+                   Ctl(f, "txPOL").Text = "CNZXD"
+                   Ctl(f, "txPOD").Text = "THZXA"
+                   Ctl(f, "txDel").Text = "THZXA"
+                   TypeAndLeave(Ctl(f, "txGross"), "20480.25")
+                   Ctl(f, "cbGUnit").Text = "KGM"
+                   TypeAndLeave(Ctl(f, "txMeasure"), "33.5")
+                   Ctl(f, "cbMUnit").Text = "MTQ"
+                   TypeAndLeave(Ctl(f, "txPackage"), "800")
+                   Ctl(f, "cbPUnit").Text = "BG"
+                   Ctl(f, "cbShed").Text = "ZXS1"
+                   PickValue(Cbo(f, "cbCargoType"), "1")
+                   PickValue(Cbo(f, "cbMovement"), "3")
+                   Click(f, "btShipper")
+                   Click(f, "btGoods")
+                   Click(f, "btMark")
+                   Ctl(f, "txContainerNo").Text = "ZLXU5030101"
+                   Ctl(f, "cbConStatus").Text = "FCL"
+                   Ctl(f, "txRackInd").Text = "N"
+                   PickValue(Cbo(f, "cbSCargoType"), "1")
+                   Click(f, "btnAddSub")
+                   Click(f, "btSave")
+               End Sub)
+        Dim sRef = Export(f, "hman_xml_file", Sub()
+                                                  Tick(Lv(f, "lsMMAN"), 1, "ZXBL50301")
+                                                  Click(f, "btExport")
+                                              End Sub)
+
+        Dim g = ImportXml(2, SendToXml(Function(s) s.chkMMAN, "MMAN", sRef))
+        Assert.Equal({"X503S", "ZLX03", "ZLXRCV0000503", "", AGENT_TAX, "000001", AGENT_TAX, "000001", "2032-03-07 00:00:00"}, P10.Cols(g(0).Rows(0), 0, 9))
+        Dim b = g(1).Rows(0)
+        Assert.Equal({"ZXBL50301", "20,480.250", "KGM", "33.500", "MTQ", "800", "BG", "CNZXD", "THZXA", "THZXA", "ZXS1", "ZLX SHIPPER CO"}, P10.Cols(b, 0, 12))
+        Assert.Equal({"CN", "ZLX CONSIGNEE CO", "TH", "ZLX NOTIFY CO", "TH"}, P10.Cols(b, "col20", "col21", "col29", "col30", "col38"))
+        ' The parties' addresses (from the customer master) travel in their full name and address.
+        Assert.Equal({"ZLX SHIPPER CO 1 HARBOUR RD DISTRICT SUBPROV PROVINCE 10110 CN", "ZLX CONSIGNEE CO 2 SILOM RD DISTRICT SUBPROV PROVINCE 10110 TH",
+                      "ZLX NOTIFY CO 3 SATHORN RD DISTRICT SUBPROV PROVINCE 10110 TH"}, P10.Cols(b, "col70", "col71", "col72"))
+        Assert.Equal({"ZLX/RICE 1-800", "800 BAGS OF RICE", "3", "1", "Y"}, P10.Cols(b, "col49", "col50", "col51", "col52", "col69"))
+        Assert.Equal(1, g(2).Rows.Count)
+        Assert.Equal({"ZLXU5030101", "FCL", "N", "1", "", "", "Y", "ZXBL50301"}, P10.Cols(g(2).Rows(0), 0, 8))
+    End Sub
+
+    ' The container list (frmCLIS, import): one container with its operator, ports, shed, stowage, size
+    ' and type, status, weight and commodity, and its two racks.
+    <Fact>
+    Public Sub ClisListComesBackFromItsXml()
+        Dim arrival As New Date(2032, 3, 8, 6, 0, 0)
+        NewDocument("ZLX04")
+        Port("THZXA", "ZLX PORT") : Port("CNZXD", "ZLX LOADING")
+        Shed("ZXS1", "ZLX SHED")
+        If Scalar("Select count(*) From container_status Where STATUS = 'Z'") = "0" Then
+            Assert.True(App.Exec("Insert Into container_status (STATUS, STATUS_DESC, seq_no) Values ('Z','ZL FULL LOAD','91')"))
+        End If
+        DocFormSteps.VesselRow(900504, "ZLX04", "X504S", arrival, "23", "THZXA", AGENT, AGENT_TAX, "ZLXRCV0000504")
+        Dim f = App.OpenFromMenu(Of frmCLIS)(App.Main.ContainerListToolStripMenuItem1)
+        OnSelectVessel(arrival, "X504S")
+        UI.Run(Sub()
+                   Click(f, "btVessel")
+                   Click(f, "btHSave")
+                   Click(f, "btAdd")
+                   Ctl(f, "txContainerNo").Text = "ZLXU5040101"
+                   Ctl(f, "cbOperator").Text = OPER_TAX
+                   Ctl(f, "txOptBranch").Text = "000009"
+                   Ctl(f, "txPOL").Text = "CNZXD"
+                   Ctl(f, "txOrigin").Text = "CNZXD"
+                   Ctl(f, "txPOD").Text = "THZXA"
+                   Ctl(f, "txDel").Text = "THZXA"
+                   Ctl(f, "cbShed").Text = "ZXS1"
+                   Ctl(f, "txStowage").Text = "0140506"
+                   Ctl(f, "cbContSizeType").Text = "22G1"
+                   PickValue(Cbo(f, "cbContStatus"), "91")
+                   TypeAndLeave(Ctl(f, "txGross"), "18250.5")
+                   Ctl(f, "cbGUnit").Text = "KGM"
+                   Ctl(f, "txCommodity").Text = "FROZEN SHRIMP"
+                   Click(f, "btRackDetail")
+                   For Each r In {({"R1", "20.5", "ZLX RACK ONE"}), ({"R2", "640", "ZLX RACK TWO"})}
+                       Ctl(f, "txRackNo").Text = r(0)
+                       Ctl(f, "txtContWt").Text = r(1)
+                       Ctl(f, "txRackDesc").Text = r(2)
+                       Click(f, "btnAddSub")
+                   Next
+                   Click(f, "btSave")
+               End Sub)
+        Dim sRef = Export(f, "baplie_xml_file", Sub()
+                                                    Tick(Lv(f, "lsCLIS"), 1, "ZLXU5040101")
+                                                    Click(f, "btExport")
+                                                End Sub)
+
+        Dim g = ImportXml(3, SendToXml(Function(s) s.chkCLIS, "CLIS", sRef))
+        Assert.Equal({"X504S", "ZLX04", "ZLXRCV0000504", "", AGENT_TAX, "000001"}, P10.Cols(g(0).Rows(0), 0, 6))
+        Dim c = g(1).Rows(0)
+        Assert.Equal({"ZLXU5040101", OPER_TAX, "000009", "CNZXD", "CNZXD", "THZXA", "THZXA", "ZXS1"}, P10.Cols(c, 0, 8))
+        Assert.Equal({"0140506", "22G1", "Z", "FROZEN SHRIMP", "18,250.500", "KGM", "Y"}, P10.Cols(c, "col11", "col14", "col16", "col28", "col29", "col30", "col32"))
+        Assert.Equal({"R1", "ZLX RACK ONE", "20.500", "N"}, P10.Cols(g(2).Rows(0), 0, 4))
+        Assert.Equal({"R2", "ZLX RACK TWO", "640.000", "Y"}, P10.Cols(g(2).Rows(1), 0, 4))
     End Sub
 
     ' A cancellation (frmCancel) of the second operator line of an accepted SAOPER report: its flat file
@@ -176,11 +309,13 @@ Public Class XmlConverterTests
         modGParam.sReferenceNo = ""
         ShipAgent(AGENT, "ZLX SHIP AGENT", AGENT_TAX, "000002")
         ShipAgent(OPER, "ZLX CONTAINER OPERATOR", OPER_TAX, "000009")
-        Callsign(cs, "ZLX STAR", AGENT)
+        DocFormSteps.Callsign(cs, "ZLX STAR", AGENT)
         App.Exec("Delete From cusrep_det_edi Where reference_no In (Select reference_no From cusrep_edi Where callsign = '" & cs & "')")
         App.Exec("Delete From cusrep_edi Where callsign = '" & cs & "'")
         App.Exec("Delete From mman_bl_edi Where callsign = '" & cs & "'")
         App.Exec("Delete From mman_edi Where callsign = '" & cs & "'")
+        App.Exec("Delete From hman_edi Where callsign = '" & cs & "'")
+        App.Exec("Delete From baplie_edi Where callsign = '" & cs & "'")
     End Sub
 
     ' The saved document's reference, after its form's Export wrote the profile's flat file; the form is
@@ -188,7 +323,7 @@ Public Class XmlConverterTests
     Private Function Export(ByVal f As Form, ByVal column As String, ByVal clickExport As Action) As String
         Dim sRef = UI.RunGet(Function() UI.Field(Of Control)(f, "txRefNo").Text)
         Assert.True(sRef.Length = 13, "not saved: " & UI.AllMessages())
-        Dim flat = FlatFile(column)
+        Dim flat = DocFormSteps.FlatFile(column)
         UI.ClearMessages()
         UI.Run(Sub()
                    clickExport()
