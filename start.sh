@@ -7,8 +7,11 @@ root=$(pwd)
 dotnet build ZenneLin.slnx -nologo -v q || exit 1
 mkdir -p run/data
 export MONO_IOMAP=all
-# Thai ANSI code page (874) for the program's flat files, as on its home system; culture stays neutral.
-export LC_CTYPE=th_TH.TIS-620
+# As on its home system: dd/MM/yyyy dates with Gregorian years, which its SQL, flat files and XML expect
+# (Mono takes the culture from LANG; a th_TH one brings the Buddhist calendar), and the Thai ANSI code page
+# (874) for its flat files (Mono takes it from LC_CTYPE's charset).
+unset LC_ALL
+export LANG=en_GB.UTF-8 LC_CTYPE=th_TH.TIS-620
 
 pids=()
 cleanup() { for p in "${pids[@]}"; do kill "$p" 2>/dev/null; done; }

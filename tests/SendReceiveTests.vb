@@ -139,14 +139,9 @@ Public Class SendReceiveTests
         P10.WriteLines(Path.Combine(UI.AppDir, "Txt", sName), aLine)
     End Sub
 
-    ' Opens Send & Receive from the menu. A fresh database's applicant path set (backup_gateway_app,
-    ' xml_doc_path_app) points at C:\NetAgent; it is set, as Applicant Profile does, to the folders of the
-    ' seed's path set, which receive scans as well.
+    ' Opens Send & Receive from the menu.
     Private Shared Function OpenSend() As SendReceive
         P10.Arrange()
-        Dim sSet = "sent_path = '.\XML\Out\*.xml', receive_path = '.\XML\In\', send_received_xml = 'Gateway.exe', path_receive_text_file = '.\XML\In\*.txt', auditlog_path = '.\XML\Audit\'"
-        App.Exec("Update xml_doc_path_app Set " & sSet)
-        App.Exec("Update backup_gateway_app Set " & sSet.Replace("send_received_xml", "send_receive_xml") & " Where flag_default = '1'")
         Return App.OpenFromMenu(Of SendReceive)(App.Main.SendReceiveToolStripMenuItem)
     End Function
 

@@ -334,13 +334,9 @@ Public Class XmlConverterTests
         Return sRef
     End Function
 
-    ' Send & Receive opened from its menu item, with the seed's path set (as SendReceiveTests sets it),
-    ' the document type ticked: returns a copy of the XML it wrote for Customs into the sent folder
-    ' (closing the form deletes that folder's XML files).
+    ' Send & Receive opened from its menu item, the document type ticked: returns a copy of the XML it
+    ' wrote for Customs into the sent folder (closing the form deletes that folder's XML files).
     Private Function SendToXml(ByVal box As Func(Of SendReceive, CheckBox), ByVal sName As String, ByVal sRef As String) As String
-        Dim sSet = "sent_path = '.\XML\Out\*.xml', receive_path = '.\XML\In\', send_received_xml = 'Gateway.exe', path_receive_text_file = '.\XML\In\*.txt', auditlog_path = '.\XML\Audit\'"
-        App.Exec("Update xml_doc_path_app Set " & sSet)
-        App.Exec("Update backup_gateway_app Set " & sSet.Replace("send_received_xml", "send_receive_xml") & " Where flag_default = '1'")
         Dim f = App.OpenFromMenu(Of SendReceive)(App.Main.SendReceiveToolStripMenuItem)
         UI.ClearMessages()
         UI.Run(Sub() box(f).Checked = True)

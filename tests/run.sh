@@ -12,8 +12,11 @@ rm -rf "$work" && mkdir -p "$work/sqldata"
 # A fresh start beside the program too: the folders it and the tests write files into.
 (cd "$out" && rm -rf EDIFile ExcelFile LogUpdate Txt XML XMLFile download p*work *\\*)
 export MONO_IOMAP=all
-# Thai ANSI code page (874) for the program's flat files, as on its home system; culture stays neutral.
-export LC_CTYPE=th_TH.TIS-620
+# As on its home system: dd/MM/yyyy dates with Gregorian years, which its SQL, flat files and XML expect
+# (Mono takes the culture from LANG; a th_TH one brings the Buddhist calendar), and the Thai ANSI code page
+# (874) for its flat files (Mono takes it from LC_CTYPE's charset).
+unset LC_ALL
+export LANG=en_GB.UTF-8 LC_CTYPE=th_TH.TIS-620
 
 pids=()
 cleanup() { for p in "${pids[@]}"; do kill "$p" 2>/dev/null; done; }

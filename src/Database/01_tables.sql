@@ -20,8 +20,10 @@ CREATE TABLE [dbo].[users] (
 GO
 
 -- One row. Read by MainMenu_Load (cusrep_xml_file, CARoom) before AlterField runs.
--- AlterField adds gateway, pathEDIFile, pathXMLFile, rmman_xml_file, tship_xml_file,
--- tgds_xml_file and xml_user_id_appli. flag is declared here, so its ADD fails harmlessly: the seed row
+-- AlterField adds gateway, pathEDIFile, pathXMLFile, tship_xml_file, tgds_xml_file and
+-- xml_user_id_appli. rmman_xml_file is declared here, so the seed row carries this install's RMMAN file:
+-- AlterField's ADD then fails, and with it the step that set the path to C:\Program Files\... and
+-- added the RMMAN running numbers (the seed adds those). flag is declared here, so its ADD fails harmlessly: the seed row
 -- carries flag '1', which the Import File readers select the profile by (Where flag = '1') and which
 -- nothing else sets on a new database (Update Database sets it only in the step that adds the column).
 CREATE TABLE [dbo].[profile] (
@@ -36,7 +38,8 @@ CREATE TABLE [dbo].[profile] (
     [baplie_xml_file] varchar(255) NULL,
     [cancel_xml_file] varchar(255) NULL,
     [CARoom] varchar(35) NULL,
-    [flag] varchar(1) NULL
+    [flag] varchar(1) NULL,
+    [rmman_xml_file] varchar(255) NULL
 )
 GO
 
@@ -73,6 +76,27 @@ CREATE TABLE [dbo].[backup_gateway] (
     [path_receive_text_file] varchar(255) NULL,
     [flag_default] varchar(1) NULL,
     [auditlog_path] varchar(255) NULL
+)
+GO
+
+-- The applicant (TSHIP/TGDS) gateways, as AlterField creates the table. Declared here so the seed row
+-- carries this install's folders: AlterField's CREATE then fails and its C:\NetAgent rows are not added.
+-- UpdateProfile copies the flag_default '1' row into xml_doc_path_app (which AlterField creates) on every start.
+CREATE TABLE [dbo].[backup_gateway_app] (
+    [Seq] int NOT NULL,
+    [gateway] char(10) NULL,
+    [mailbox] char(4) NULL,
+    [Company_tax_id] char(17) NULL,
+    [xml_user_id_appli] varchar(35) NULL,
+    [sent_path] varchar(255) NULL,
+    [receive_path] varchar(255) NULL,
+    [backup_path] varchar(255) NULL,
+    [send_receive_xml] varchar(255) NULL,
+    [backup_text_response] varchar(255) NULL,
+    [path_receive_text_file] varchar(255) NULL,
+    [flag_default] char(1) NULL,
+    [auditlog_path] varchar(255) NULL,
+    CONSTRAINT [PK_backup_gateway_app] PRIMARY KEY ([Seq])
 )
 GO
 

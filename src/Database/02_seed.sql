@@ -12,9 +12,9 @@ GO
 -- The profile row MainMenu_Load reads before AlterField: it creates the folder of
 -- cusrep_xml_file (the text "CUSREP95.TXT" removed), and a blank CARoom lets
 -- UpdateStructure19 run once. The other files share that folder, which SendReceive scans.
--- flag '1' marks it as the profile Import File reads.
-INSERT INTO [dbo].[profile] ([cusrep_xml_file], [mman_xml_file], [hman_xml_file], [baplie_xml_file], [cancel_xml_file], [CARoom], [flag])
-VALUES ('.\Txt\CUSREP95.TXT', '.\Txt\SAOPER95.TXT', '.\Txt\MMAN95.TXT', '.\Txt\BAPLIE95.TXT', '.\Txt\CANCEL95.TXT', '', '1')
+-- flag '1' marks it as the profile Import File reads. rmman_xml_file is Change Manifest's file.
+INSERT INTO [dbo].[profile] ([cusrep_xml_file], [mman_xml_file], [hman_xml_file], [baplie_xml_file], [cancel_xml_file], [CARoom], [flag], [rmman_xml_file])
+VALUES ('.\Txt\CUSREP95.TXT', '.\Txt\SAOPER95.TXT', '.\Txt\MMAN95.TXT', '.\Txt\BAPLIE95.TXT', '.\Txt\CANCEL95.TXT', '', '1', '.\Txt\RMMAN95.TXT')
 GO
 
 -- The one xml_doc_path row; UpdateProfile rewrites it from the default backup_gateway row on
@@ -24,15 +24,20 @@ INSERT INTO [dbo].[xml_doc_path] ([gateway], [sent_path], [receive_path], [send_
 VALUES ('CAT', '.\XML\Out\*.xml', '.\XML\In\', 'Gateway.exe', '.\XML\In\*.txt')
 GO
 
--- The default gateway. cls_generate.Updaterefno reads the flag_default '1' row, and AlterField
--- copies the CAT mailbox into the RMMAN row it adds to running_cat.
+-- The default gateway. cls_generate.Updaterefno reads the flag_default '1' row.
 INSERT INTO [dbo].[backup_gateway] ([Seq], [gateway], [mailbox], [xml_userid], [Company_tax_id], [shipagent_code], [sent_path], [receive_path], [send_receive_xml], [path_receive_text_file], [flag_default], [auditlog_path])
 VALUES (1, 'CAT', 'AAAA', '', '', '', '.\XML\Out\*.xml', '.\XML\In\', 'Gateway.exe', '.\XML\In\*.txt', '1', '.\XML\Audit\')
 GO
 
+-- The default applicant gateway: the gateway stand-in's applicant folder set (stubs/Gateway/App.config),
+-- which Send & Receive's receive lists after the main set. Its audit folder is the one gateway log
+-- the audit window reads after a send, whichever set was sent.
+INSERT INTO [dbo].[backup_gateway_app] ([Seq], [gateway], [mailbox], [Company_tax_id], [xml_user_id_appli], [sent_path], [receive_path], [send_receive_xml], [path_receive_text_file], [flag_default], [auditlog_path])
+VALUES (1, 'CAT', 'HHHH', '', '', '.\XML\App\Out\*.xml', '.\XML\App\In\', 'Gateway.exe', '.\XML\App\In\*.txt', '1', '.\XML\Audit\')
+GO
+
 -- Reference numbers for the documents cls_generate.GenerateRefno numbers (prefix AAAA plus a
--- 9-digit running number). AlterField adds RMMAN itself, and the TSHIP/TGDS/CANCEL rows of
--- reference_no_app.
+-- 9-digit running number). AlterField adds the TSHIP/TGDS/CANCEL rows of reference_no_app.
 INSERT INTO [dbo].[reference_no] ([seq_no], [doc_code], [prefix], [running], [active_status]) VALUES (1, 'CUSREP', 'AAAA', 0, 'Y')
 GO
 INSERT INTO [dbo].[reference_no] ([seq_no], [doc_code], [prefix], [running], [active_status]) VALUES (1, 'SAOPER', 'AAAA', 0, 'Y')
@@ -42,6 +47,8 @@ GO
 INSERT INTO [dbo].[reference_no] ([seq_no], [doc_code], [prefix], [running], [active_status]) VALUES (1, 'CLIS', 'AAAA', 0, 'Y')
 GO
 INSERT INTO [dbo].[reference_no] ([seq_no], [doc_code], [prefix], [running], [active_status]) VALUES (1, 'CANCEL', 'AAAA', 0, 'Y')
+GO
+INSERT INTO [dbo].[reference_no] ([seq_no], [doc_code], [prefix], [running], [active_status]) VALUES (1, 'RMMAN', 'AAAA', 0, 'Y')
 GO
 
 -- The CAT gateway's copy of the same counters: Updaterefno writes running_CAT after each
@@ -55,6 +62,15 @@ GO
 INSERT INTO [dbo].[running_cat] ([seq_no], [doc_code], [prefix], [running], [active_status]) VALUES (1, 'CLIS', 'AAAA', 0, 'Y')
 GO
 INSERT INTO [dbo].[running_cat] ([seq_no], [doc_code], [prefix], [running], [active_status]) VALUES (1, 'CANCEL', 'AAAA', 0, 'Y')
+GO
+INSERT INTO [dbo].[running_cat] ([seq_no], [doc_code], [prefix], [running], [active_status]) VALUES (1, 'RMMAN', 'AAAA', 0, 'Y')
+GO
+
+-- The RMMAN rows of the NETBAY and TRADESIAM counters, as AlterField adds them with those gateways'
+-- mailboxes (none on a new database) in the step that declaring profile.rmman_xml_file skips.
+INSERT INTO [dbo].[running_nb] ([seq_no], [doc_code], [mailbox], [running], [active_status]) VALUES (1, 'RMMAN', '', 0, 'Y')
+GO
+INSERT INTO [dbo].[running_ts] ([seq_no], [doc_code], [mailbox], [running], [active_status]) VALUES (1, 'RMMAN', '', 0, 'Y')
 GO
 
 -- Processing indicators the menus and combos use: 22 export, 23 import (MainMenu sProcessing),
