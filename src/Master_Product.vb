@@ -504,7 +504,7 @@ Public Class Master_Product
             ' When no item matches, FindItemWithText returns Nothing and .Index throws. The empty
             ' Catch then leaves the selection unchanged.
             Dim idx As Integer = lst_Customer.FindItemWithText(bl).Index
-            If idx > 0 Then
+            If idx >= 0 Then
                 If Not Trim(bl) = "" Then
                     Dim idxp As Integer = lst_Customer.FindItemWithText(Trim(bl)).Index
                     lst_Customer.Items.Item(idxp).Selected = False     ' แก้ใน

@@ -441,6 +441,7 @@ Partial Public Class frmCLIS
     Private Sub btAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btAdd.Click
         EmptyField()
         emptySDetail()
+        lsSubDet.Items.Clear()
         Exit Sub
     End Sub
 

@@ -298,6 +298,7 @@ Partial Public Class frmCLIS_ex
     Private Sub btAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btAdd.Click
         EmptyField()
         emptySDetail()
+        lsSubDet.Items.Clear()
     End Sub
 
     Private Sub txStowage_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txStowage.Leave

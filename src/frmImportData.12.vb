@@ -164,8 +164,8 @@ Partial Public Class frmImportData
                     nHead = xml.SelectNodes("/CustomsVesselSchedule/DocumentControl/TonnageInfo")
                     For Each inH In nHead
                         rowxml2.Item(9) = gen.FormatNumber(inH.Item("DeadWeight").InnerText, "3")
-                        rowxml2.Item(10) = gen.FormatNumber(inH.Item("Gross").InnerText, "1")
-                        rowxml2.Item(11) = gen.FormatNumber(inH.Item("Net").InnerText, "1")
+                        rowxml2.Item(10) = gen.FormatNumber(inH.Item("Net").InnerText, "1")
+                        rowxml2.Item(11) = gen.FormatNumber(inH.Item("Gross").InnerText, "1")
                     Next
 
 
@@ -181,15 +181,12 @@ Partial Public Class frmImportData
                         rowxml2 = dtX2.NewRow
                         rowxml2.Item(0) = nodeG.Item("VoyageNumber").InnerText
                         rowxml2.Item(1) = nodeG.Item("DischargeLoadPort").InnerText
-                        ' This path is absolute, so every port-call row gets the date and time
-                        ' from the last ExpectedArrivalDepartureInfo in the whole file. Berth and
-                        ' weight below work the same way.
-                        Dim nHead3 As XmlNodeList = xml.SelectNodes("/CustomsVesselSchedule/GoodsShipment/ExpectedArrivalDepartureInfo")
+                        Dim nHead3 As XmlNodeList = nodeG.SelectNodes("ExpectedArrivalDepartureInfo")
                         For Each inH2 In nHead3
                             ' Date and Time are joined with a single space.
                             rowxml2.Item(2) = inH2.Item("Date").InnerText + " " + inH2.Item("Time").InnerText
                         Next
-                        Dim nHead7 As XmlNodeList = xml.SelectNodes("/CustomsVesselSchedule/GoodsShipment/BerthInfo")
+                        Dim nHead7 As XmlNodeList = nodeG.SelectNodes("BerthInfo")
                         For Each inH7 In nHead7
                             rowxml2.Item(3) = inH7.Item("Number").InnerText
                         Next
@@ -212,7 +209,7 @@ Partial Public Class frmImportData
                         Else
                             rowxml2.Item(8) = Trim(nodeG.Item("NumberOfContainers").InnerText)
                         End If
-                        Dim nHead9 As XmlNodeList = xml.SelectNodes("/CustomsVesselSchedule/GoodsShipment/TotalGrossWeightInfo")
+                        Dim nHead9 As XmlNodeList = nodeG.SelectNodes("TotalGrossWeightInfo")
                         For Each inH9 In nHead9
                             rowxml2.Item(9) = gen.FormatNumber(inH9.Item("Weight").InnerText, "1")
                             rowxml2.Item(10) = Trim(inH9.Item("UnitCode").InnerText)

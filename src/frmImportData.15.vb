@@ -542,7 +542,7 @@ Partial Public Class frmImportData
                             drow_detail(1) = itemsd("Status").InnerText
                             drow_detail(2) = itemsd("RackIndicator").InnerText
                             drow_detail(3) = itemsd("LastEntry").InnerText
-                            drow_detail(4) = ""
+                            drow_detail(4) = containerno
                             ' The integer sequence is stored as text because every column of this
                             ' table is a string.
                             drow_detail(5) = lo_stdetail

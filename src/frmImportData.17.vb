@@ -51,9 +51,9 @@ Partial Public Class frmImportData
                     strRefno = gen.GenerateRefno("SAOPER", "")
                     SqlConn = Conn.OpenConnection("")
                     Success = SaveData("Insert INTO mman_edi(seq_no,reference_no,voyage, callsign, arrival_date, shipagent_code, company_tax_no, shipagent_tax_id, port_of_discharge, " _
-                        & "edi_user_id, last_user, last_update, active_status,received_ctrn_no,processing_indicator,berth_no)values",
+                        & "edi_user_id, last_user, last_update, active_status,received_ctrn_no,processing_indicator,berth_no,company_branch,shipagent_branch)values",
                         iSeq, strRefno, GridText(h, 0), GridText(h, 1), DateParam(GridText(h, 8)), AgentCode(GridText(h, 6)), GridText(h, 4), GridText(h, 6), GridText(h, 9),
-                        GridText(h, 10), Trim(sLoginUser), Now, "Y", GridText(h, 2), GridText(h, 3), "")
+                        GridText(h, 10), Trim(sLoginUser), Now, "Y", GridText(h, 2), GridText(h, 3), "", GridText(h, 5), GridText(h, 7))
                     For Each d As DataRow In tDet.Rows
                         i = i + 1
                         SaveData("Insert INTO mman_bl_edi(seq_no,reference_no,voyage,callsign,arrival_date,priority_no, gwt,wt_unit ,total_pkg , pkg_unit, no_hbl, no_container,agent_code, container_opt_tax_id, container_opt_branch," _

@@ -399,11 +399,10 @@ Partial Public Class frmImportData
 
 
                 ' The 8-character integer part and 3-character decimals are joined and shown with
-                ' one decimal. For example, "00001234" and "567" give 1234.567, displayed as
-                ' 1,234.6, with grouping that depends on regional settings.
-                myrow(1) = FormatNumber(Trim(Mid(str1, 3254, 8)) & "." & Trim(Mid(str1, 3262, 3)), "1")
+                ' three decimals. For example, "00001234" and "567" give 1,234.567.
+                myrow(1) = gen.FormatNumber(Trim(Mid(str1, 3254, 8)) & "." & Trim(Mid(str1, 3262, 3)), "1")
                 myrow(2) = Trim(Mid(str1, 3265, 3))
-                myrow(3) = FormatNumber(Trim(Mid(str1, 3278, 8)) & "." & Trim(Mid(str1, 3286, 3)), "1")
+                myrow(3) = gen.FormatNumber(Trim(Mid(str1, 3278, 8)) & "." & Trim(Mid(str1, 3286, 3)), "1")
                 myrow(4) = Trim(Mid(str1, 3289, 3))
                 ' This field has no separate decimal part and is shown with three decimals.
                 myrow(5) = FormatNumber(Trim(Mid(str1, 3268, 8)), "3")

@@ -289,7 +289,7 @@ Partial Public Class frmMMAN_ex
                     ' New rows are numbered from the current count, e.g. three rows give "4".
                     txSDSeq.Text = lsSubDet.Items.Count + 1
                     'Add
-                    AnyData = {"", txSDSeq.Text, txRefno.Text, txBLNo.Text, txContainerNo.Text, cbConStatus.Text, txRackInd.Text, cbSCargoType.Text, cbSIMOClass.Text, cbSUNNo.Text}
+                    AnyData = {"", txSDSeq.Text, txRefno.Text, txBLNo.Text, txContainerNo.Text, cbConStatus.Text, txRackInd.Text, CStr(cbSCargoType.SelectedValue), cbSIMOClass.Text, cbSUNNo.Text}
                     ' Columns: 0 blank, 1 seq, 2 reference, 3 BL, 4 container, 5 status, 6 rack, 7
                     ' cargo type, 8 IMO class, 9 UN number. lsSubDet_Click and lsMMAN_Click use
                     ' the same positions.
@@ -303,7 +303,7 @@ Partial Public Class frmMMAN_ex
                     lsSubDet.Items(indexUpdate).SubItems(4).Text = txContainerNo.Text
                     lsSubDet.Items(indexUpdate).SubItems(5).Text = cbConStatus.Text
                     lsSubDet.Items(indexUpdate).SubItems(6).Text = txRackInd.Text
-                    lsSubDet.Items(indexUpdate).SubItems(7).Text = cbSCargoType.Text
+                    lsSubDet.Items(indexUpdate).SubItems(7).Text = CStr(cbSCargoType.SelectedValue)
                     lsSubDet.Items(indexUpdate).SubItems(8).Text = cbSIMOClass.Text
                     lsSubDet.Items(indexUpdate).SubItems(9).Text = cbSUNNo.Text
 

@@ -591,14 +591,14 @@ Partial Public Class frmMMAN_ex
         lsMMAN.ListViewItemSorter = lvwColumnSorter
         If e.Column = lvwColumnSorter.SortColumn Then
 
-            If lvwColumnSorter.Order = SortOrder.Ascending Then
-                lvwColumnSorter.Order = SortOrder.Descending
+            If lvwColumnSorter.Order = System.Windows.Forms.SortOrder.Ascending Then
+                lvwColumnSorter.Order = System.Windows.Forms.SortOrder.Descending
             Else
-                lvwColumnSorter.Order = SortOrder.Ascending
+                lvwColumnSorter.Order = System.Windows.Forms.SortOrder.Ascending
             End If
         Else
             lvwColumnSorter.SortColumn = e.Column
-            lvwColumnSorter.Order = SortOrder.Ascending
+            lvwColumnSorter.Order = System.Windows.Forms.SortOrder.Ascending
         End If
 
         'Perform The Sort. 

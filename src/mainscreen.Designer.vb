@@ -2056,13 +2056,13 @@ Partial Class mainscreen
         '
         'ColumnHeader140
         '
-        Me.ColumnHeader140.Text = "POD"
+        Me.ColumnHeader140.Text = "POL"
         Me.ColumnHeader140.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         Me.ColumnHeader140.Width = 100
         '
         'ColumnHeader141
         '
-        Me.ColumnHeader141.Text = "POL"
+        Me.ColumnHeader141.Text = "POD"
         Me.ColumnHeader141.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         Me.ColumnHeader141.Width = 100
         '
@@ -2132,13 +2132,13 @@ Partial Class mainscreen
         '
         'ColumnHeader151
         '
-        Me.ColumnHeader151.Text = "POD"
+        Me.ColumnHeader151.Text = "POL"
         Me.ColumnHeader151.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         Me.ColumnHeader151.Width = 100
         '
         'ColumnHeader152
         '
-        Me.ColumnHeader152.Text = "POL"
+        Me.ColumnHeader152.Text = "POD"
         Me.ColumnHeader152.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         Me.ColumnHeader152.Width = 100
         '

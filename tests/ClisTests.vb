@@ -382,4 +382,28 @@ Public Class ClisTests
                    g.Close()
                End Sub)
     End Sub
+    ' Add starts the next container with an empty rack list, on the import and the export form, so Save
+    ' stores no racks of the container before under it (issue 19, item 6).
+    <Fact>
+    Public Sub AddStartsTheNextContainerWithoutTheRacksBefore()
+        Dim arrival As New Date(2031, 6, 14, 6, 0, 0)
+        Arrange("ZLCL07", 900307, "C307S", arrival, "23")
+        Dim f = App.OpenFromMenu(Of frmCLIS)(App.Main.ContainerListToolStripMenuItem1)
+        Dim refNo = SaveHeader(f, arrival, "C307S")
+        EnterContainer(f, "ZLCU3070101", TwoRacks)
+        EnterContainer(f, "ZLCU3070102", New String()() {})
+        Assert.Equal("2", Scalar("Select count(*) From baplie_rack_det Where reference_no = '" & refNo & "'"))
+        Assert.Equal("0", Scalar("Select count(*) From baplie_rack_det Where reference_no = '" & refNo & "' and container_no = 'ZLCU3070102'"))
+        UI.Run(Sub() f.Close())
+
+        Dim arrivalEx As New Date(2031, 6, 16, 18, 0, 0)
+        Arrange("ZLCL08", 900308, "C308N", arrivalEx, "22")
+        Dim x = App.OpenFromMenu(Of frmCLIS_ex)(App.Main.ContainerListToolStripMenuItem2)
+        Dim refEx = SaveHeader(x, arrivalEx, "C308N")
+        EnterContainer(x, "ZLCU3080101", TwoRacks)
+        EnterContainer(x, "ZLCU3080102", New String()() {})
+        Assert.Equal("2", Scalar("Select count(*) From baplie_rack_det Where reference_no = '" & refEx & "'"))
+        Assert.Equal("0", Scalar("Select count(*) From baplie_rack_det Where reference_no = '" & refEx & "' and container_no = 'ZLCU3080102'"))
+        UI.Run(Sub() x.Close())
+    End Sub
 End Class

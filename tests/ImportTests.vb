@@ -91,7 +91,7 @@ Public Class ImportTests
         P10.Import(f, 2, P10.Work("mman_flat.txt"), f.rbXML)
         Dim h = P10.Grid(f.dghead), d = P10.Grid(f.dgdetail), s = P10.Grid(f.dgsdetail)
         Assert.Equal({"P10V001", "ZLP10A", "RCN0000001"}, P10.Cols(h.Rows(0), 0, 3))
-        Assert.Equal({"P10BL0001", "1,500.5"}, P10.Cols(d.Rows(0), 0, 2))
+        Assert.Equal({"P10BL0001", "1,500.500"}, P10.Cols(d.Rows(0), 0, 2))
         Assert.Equal({"SGSIN", "THBKK", "THBKK", "2801", "P10 SHIPPER LTD"}, P10.Cols(d.Rows(0), 7, 12))
         Assert.Equal("MACHINE PARTS", d.Rows(0)(49))
         Assert.Equal(2, s.Rows.Count)
@@ -197,6 +197,69 @@ Public Class ImportTests
         Assert.Equal(1, r.Rows.Count)
         Assert.Equal({"P10U1234567", "1", "FLAT RACK"}, P10.Cols(r.Rows(0), "container_no", "rack_no", "rack_description"))
         Assert.Equal(2000D, CDec(r.Rows(0)("container_wt")))
+        P10.Close(f)
+    End Sub
+
+    ' CUSREP XML with two ports: the header keeps Net as nrt and Gross as grt, and each port row its
+    ' own date, berth and weight (issue 19, items 1 and 2).
+    <Fact>
+    Public Sub CusrepXmlSaveKeepsTonnageAndEachPortsOwnValues()
+        Dim f = P10.OpenImport()
+        P10.Import(f, 0, P10.Work("cusrep_ports.xml"), f.rbXMLFile)
+        Dim sRef = P10.Save(f)
+        Dim h = App.Query("Select * from cusrep_edi Where reference_no = '" & sRef & "'")
+        Assert.Equal({500D, 1200D}, {CDec(h.Rows(0)("nrt")), CDec(h.Rows(0)("grt"))})
+        Dim d = App.Query("Select * from cusrep_det_edi Where reference_no = '" & sRef & "' Order By seq_no")
+        Assert.Equal(2, d.Rows.Count)
+        Assert.Equal({"THBKK", "B01", "THLCH", "B02"}, {d.Rows(0)("port_of_discharge"), d.Rows(0)("ad_no"), d.Rows(1)("port_of_discharge"), d.Rows(1)("ad_no")})
+        Assert.Equal(New DateTime(2025, 1, 15, 8, 0, 0), CDate(d.Rows(0)("arrival_date")))
+        Assert.Equal(New DateTime(2025, 1, 17, 10, 30, 0), CDate(d.Rows(1)("arrival_date")))
+        Assert.Equal({1500.5D, 700.25D}, {CDec(d.Rows(0)("gwt")), CDec(d.Rows(1)("gwt"))})
+        P10.Close(f)
+    End Sub
+
+    ' SAOPER Save keeps the company's and the ship agent's branches of the header grid (item 5).
+    <Fact>
+    Public Sub SaoperSaveKeepsTheBranches()
+        Dim f = P10.OpenImport()
+        Dim sFile = P10.Work("saoper_flat.txt")
+        Dim aLine = File.ReadAllLines(sFile, P10.Thai)
+        aLine(0) = P10.Overlay(P10.Overlay(aLine(0), 48, "000005"), 71, "000006")
+        P10.WriteLines(sFile, aLine)
+        P10.Import(f, 1, sFile, f.rbXML)
+        P10.SetCell(f.dghead, "col4", "23")
+        Dim sRef = P10.Save(f)
+        Dim h = App.Query("Select * from mman_edi Where reference_no = '" & sRef & "'")
+        Assert.Equal({"0105551000011", "000005", "0105551000011", "000006"}, P10.Cols(h.Rows(0), "company_tax_no", "company_branch", "shipagent_tax_id", "shipagent_branch"))
+        P10.Close(f)
+    End Sub
+
+    ' MMAN flat: weight and measurement keep their three decimals (item 4).
+    <Fact>
+    Public Sub MmanFlatSaveKeepsThreeDecimals()
+        Dim f = P10.OpenImport()
+        Dim sFile = P10.Work("mman_flat.txt")
+        Dim aLine = File.ReadAllLines(sFile, P10.Thai)
+        aLine(1) = P10.Overlay(P10.Overlay(aLine(1), 3254, "00000025750"), 3278, "00000012345")
+        P10.WriteLines(sFile, aLine)
+        P10.Import(f, 2, sFile, f.rbXML)
+        P10.SetCell(f.dghead, "col4", "23")
+        Dim sRef = P10.Save(f)
+        Dim b = App.Query("Select * from hman_bl_edi Where reference_no = '" & sRef & "'")
+        Assert.Equal({25.75D, 12.345D}, {CDec(b.Rows(0)("gwt")), CDec(b.Rows(0)("measurement"))})
+        P10.Close(f)
+    End Sub
+
+    ' CLIS XML: the racks are saved under their container, as from the flat file (item 3).
+    <Fact>
+    Public Sub ClisXmlSaveStoresRacksUnderTheirContainer()
+        Dim f = P10.OpenImport()
+        P10.Import(f, 3, P10.Work("clis.xml"), f.rbXMLFile)
+        P10.SetCell(f.dghead, "col7", "2025-01-15 00:00:00")
+        Dim sRef = P10.Save(f)
+        Dim r = App.Query("Select * from baplie_rack_det Where reference_no = '" & sRef & "'")
+        Assert.Equal(1, r.Rows.Count)
+        Assert.Equal({"P10U1234567", "1", "FLAT RACK"}, P10.Cols(r.Rows(0), "container_no", "rack_no", "rack_description"))
         P10.Close(f)
     End Sub
 

@@ -137,4 +137,29 @@ Public Class MainscreenTests
                    frm.Close()
                End Sub)
     End Sub
+    ' Manifest-Import tab: the MMAN and CLIS detail lists show each port under its own header (issue 19,
+    ' item 9).
+    <Fact>
+    Public Sub ImportTabDetailListsShowPolAndPodUnderTheirHeaders()
+        AddVesselAndAgent("P19CSP", "P19 PORT VESSEL", "P19AGP", "P19 PORT AGENT", "0105500000191")
+        App.Exec("Insert Into hman_edi (reference_no, processing_indicator, voyage, callsign, arrival_date) Values ('P19MM00000001', '23', 'V191', 'P19CSP', '2026-12-20 10:00:00')")
+        App.Exec("Insert Into hman_bl_edi (reference_no, bl_no, pol, port_of_discharge, delivery_place) Values ('P19MM00000001', 'P19BL0001', 'CNSHA', 'THBKK', 'THLKR')")
+        App.Exec("Insert Into baplie_edi (reference_no, processing_indicator, voyage, callsign, arrival_date) Values ('P19CL00000001', '23', 'V191', 'P19CSP', '2026-12-20 10:00:00')")
+        App.Exec("Insert Into baplie_bl_edi (reference_no, container_no, pol, pod, delivery_place) Values ('P19CL00000001', 'P19U0000001', 'CNSHA', 'THBKK', 'THLKR')")
+        Dim frm = OpenMainscreen()
+        UI.Run(Sub()
+                   frm.txt_sdate_im.Value = New Date(2026, 12, 20) : frm.txt_edate_im.Value = New Date(2026, 12, 20)
+                   frm.txCallsign_im.Text = "P19CSP"
+                   For Each pair In {Tuple.Create("MMAN", frm.lsMMAN_im), Tuple.Create("CLIS", frm.lsCLIS_im)}
+                       frm.cbDoctype_im.SelectedIndex = frm.cbDoctype_im.Items.IndexOf(pair.Item1)
+                       frm.btn_list_im.PerformClick()
+                       frm.lst_header_im.Items(0).Selected = True
+                       Fire(frm.lst_header_im, "Click")
+                       Dim lv = pair.Item2
+                       Dim shown = Function(header As String) lv.Items(0).SubItems(lv.Columns.Cast(Of ColumnHeader).Single(Function(c) c.Text = header).Index).Text
+                       Assert.Equal({"CNSHA", "THBKK", "THLKR"}, {shown("POL"), shown("POD"), shown("DEL")})
+                   Next
+                   frm.Close()
+               End Sub)
+    End Sub
 End Class

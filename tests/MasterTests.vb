@@ -206,4 +206,24 @@ Public Class MasterTests
         Assert.Contains("Duplicate Data in Product Code : P7-PROD", UI.AllMessages())
         Assert.Equal("P7 GOODS", App.Query("select DescEN from tblProduct where ProductID = 'P7-PROD'").Rows(0)(0))
     End Sub
+    ' The first product of the list, just added, is edited and saved again: the edit is stored (issue 19,
+    ' item 10).
+    <Fact>
+    Public Sub FirstProductAddedCanBeEditedAtOnce()
+        App.Exec("delete from tblProduct")
+        Dim frm = App.OpenFromMenu(Of Master_Product)(App.Main.ProductToolStripMenuItem)
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   frm.btn_add.PerformClick()
+                   frm.txt_code.Text = "P19-PROD"
+                   UI.Field(Of TextBox)(frm, "txtGoodsDescriptionThai_Inv").Text = "สินค้า"
+                   UI.Field(Of TextBox)(frm, "txtGoodsDescriptionEnglish_Inv").Text = "P19 GOODS"
+                   frm.btn_save.PerformClick()
+                   UI.Field(Of TextBox)(frm, "txtGoodsDescriptionEnglish_Inv").Text = "P19 GOODS EDITED"
+                   frm.btn_save.PerformClick()
+                   frm.Close()
+               End Sub)
+        Assert.DoesNotContain("Duplicate", UI.AllMessages())
+        Assert.Equal("P19 GOODS EDITED", App.Query("select DescEN from tblProduct where ProductID = 'P19-PROD'").Rows(0)(0))
+    End Sub
 End Class

@@ -566,4 +566,55 @@ Public Class MmanTests
                    g.Close()
                End Sub)
     End Sub
+    ' Export side: a container's cargo type is stored as its code, as on the import side (issue 19,
+    ' item 7).
+    <Fact>
+    Public Sub ExportMmanContainerStoresTheCargoTypeCode()
+        Dim arrival As New Date(2031, 5, 18, 18, 0, 0)
+        Arrange("ZLMM18", 900218, "M218N", arrival, "22")
+        Dim x = App.OpenFromMenu(Of frmMMAN_ex)(App.Main.MasterSeaCargoToolStripMenuItem1)
+        Dim refNo = SaveHeader(x, arrival, "M218N")
+        EnterBL(x, "ZMBL21801", "ZLMU2180101")
+        Dim c = App.Query("Select * From hman_cont_det Where reference_no = '" & refNo & "'")
+        Assert.Equal(1, c.Rows.Count)
+        Assert.Equal({"ZLMU2180101", "1"}, {c.Rows(0)("container_no").ToString(), c.Rows(0)("cargo_type").ToString()})
+        UI.Run(Sub() x.Close())
+    End Sub
+
+    ' The export B/L list and Change Manifest's detail list sort on a column click: ascending first,
+    ' descending on the next click (item 8).
+    <Fact>
+    Public Sub ColumnClickSortsAscendingThenDescending()
+        Dim arrival As New Date(2031, 5, 19, 18, 0, 0)
+        Arrange("ZLMM19", 900219, "M219N", arrival, "22")
+        App.Exec("Insert Into hman_edi (reference_no, processing_indicator, voyage, callsign, arrival_date, shipagent_code) Values ('ZLMS190000001', '22', 'M219N', 'ZLMM19', '2031-05-19 18:00:00', '" & AGENT & "')")
+        Dim seq = 0
+        For Each bl In {"ZMBL21902", "ZMBL21901", "ZMBL21903"}
+            seq += 1
+            App.Exec("Insert Into hman_bl_edi (reference_no, seq_no, priority_no, bl_no, callsign, voyage) Values ('ZLMS190000001', " & seq & ", " & seq & ", '" & bl & "', 'ZLMM19', 'M219N')")
+        Next
+        ReopenFromMainscreen("MMAN", "ZLMM19", arrival, "ZLMS190000001", False)
+        Dim g = Child(Of frmMMAN_ex)()
+        Assert.NotNull(g)
+        UI.Run(Sub()
+                   Dim list = Lv(g, "lsMMAN")
+                   Raise(list, "ColumnClick", New ColumnClickEventArgs(1))
+                   Assert.Equal("ZMBL21901", list.Items(0).SubItems(1).Text)
+                   Raise(list, "ColumnClick", New ColumnClickEventArgs(1))
+                   Assert.Equal("ZMBL21903", list.Items(0).SubItems(1).Text)
+                   g.Close()
+               End Sub)
+
+        Dim f = P8C.Open()
+        P8C.SelectDocument(f, "SAOPER", "P8CSA00000001")
+        P8C.ImportInDialog(f, f.btImXMLData, P8C.Work("p8c_saoper.xml"), True)
+        UI.Run(Sub()
+                   Assert.Equal(2, f.lsDetail.Items.Count)
+                   Raise(f.lsDetail, "ColumnClick", New ColumnClickEventArgs(1))
+                   Assert.Equal("1", f.lsDetail.Items(0).SubItems(1).Text)
+                   Raise(f.lsDetail, "ColumnClick", New ColumnClickEventArgs(1))
+                   Assert.Equal("2", f.lsDetail.Items(0).SubItems(1).Text)
+                   f.Close()
+               End Sub)
+    End Sub
 End Class

@@ -43,7 +43,7 @@ Public Class XmlConverterTests
 
         Dim sXml = SendToXml(Function(s) s.chkVSED, "VSED", sRef)
         Dim g = ImportXml(0, sXml)
-        Assert.Equal({"ZLX01", "23", AGENT_TAX, "000001", "1", "11", "ZLX01 VESSEL", MASTER_TH, "TH", "12,000", "8,600.000", "5,400.000", "9123456"}, P10.Cols(g(0).Rows(0), 0, 13))
+        Assert.Equal({"ZLX01", "23", AGENT_TAX, "000001", "1", "11", "ZLX01 VESSEL", MASTER_TH, "TH", "12,000", "5,400.000", "8,600.000", "9123456"}, P10.Cols(g(0).Rows(0), 0, 13))
         Assert.Equal({"X501S", "THZXA", "2032-03-04 06:30:00", "ZXB1", "SGZXB", "HKZXC"}, P10.Cols(g(1).Rows(0), 0, 6))
         Assert.Equal({"12,500.500", "KGM", "Y"}, {g(1).Rows(0)(9), g(1).Rows(0)(10), g(1).Rows(0)(12)})
     End Sub
