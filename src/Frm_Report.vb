@@ -726,7 +726,7 @@ Public Class Frm_Report
             ' Rebinding clears the selection, so the description of the previously chosen code is
             ' found first and reselected here. A match at index 0 is never reselected because of
             ' the index > 0 test.
-            Dim index As Integer = cbCargo.FindStringExact(vShow.ToString(), 1)
+            Dim index As Integer = cbCargo.FindStringExact(vShow.ToString(), If(cbCargo.Items.Count > 2, 1, -1))
             If index > 0 Then
                 cbCargo.SelectedIndex = index
             End If
@@ -745,7 +745,7 @@ Public Class Frm_Report
 
             Set_Dropdown(sSQL, "cargo_movement", cbMove, "Show", "CARGOMOVE_CODE")
 
-            Dim index As Integer = cbMove.FindStringExact(vShow.ToString(), 1)
+            Dim index As Integer = cbMove.FindStringExact(vShow.ToString(), If(cbMove.Items.Count > 2, 1, -1))
             If index > 0 Then
                 cbMove.SelectedIndex = index
             End If

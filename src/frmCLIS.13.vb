@@ -275,7 +275,7 @@ Partial Public Class frmCLIS
             sOld = SetCursorDDL(sql, "shipagent_", " and tax_id = '" & QuoteSql(txShipagentId.Text) & "'")
             Set_Dropdown(sql, "shipagent", txShipagentId, "Show", "tax_id")
             ' A match at index 0 is never selected because of the sIndex > 0 test.
-            sIndex = txShipagentId.FindStringExact(sOld, 1)
+            sIndex = txShipagentId.FindStringExact(sOld, If(txShipagentId.Items.Count > 2, 1, -1))
             If sIndex > 0 Then
                 txShipagentId.SelectedIndex = sIndex
             End If

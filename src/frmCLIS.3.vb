@@ -452,7 +452,7 @@ Partial Public Class frmCLIS
             ' FindStringExact starts searching after index 1 and returns -1 when nothing matches.
             ' Only an index above zero is applied; otherwise the selection left by rebinding
             ' stays.
-            intTmp = cbContAction.FindStringExact(strTmp, 1)
+            intTmp = cbContAction.FindStringExact(strTmp, If(cbContAction.Items.Count > 2, 1, -1))
             If intTmp > 0 Then
                 cbContAction.SelectedIndex = intTmp
             End If
@@ -481,7 +481,7 @@ Partial Public Class frmCLIS
             strTmp = ""
             strTmp = SetCursorDDL(strSQL, "tbl_Port", strSQL1)
             Set_Dropdown(strSQL, "container_material", cbContMeter, "Show", "material_code")
-            intTmp = cbContMeter.FindStringExact(strTmp, 1)
+            intTmp = cbContMeter.FindStringExact(strTmp, If(cbContMeter.Items.Count > 2, 1, -1))
             If intTmp > 0 Then
                 cbContMeter.SelectedIndex = intTmp
             End If
@@ -509,7 +509,7 @@ Partial Public Class frmCLIS
             strTmp = ""
             strTmp = SetCursorDDL(strSQL, "tbl_Port", strSQL1)
             Set_Dropdown(strSQL, "container_status", cbContStatus, "Show", "seq_no")
-            intTmp = cbContStatus.FindStringExact(strTmp, 1)
+            intTmp = cbContStatus.FindStringExact(strTmp, If(cbContStatus.Items.Count > 2, 1, -1))
             If intTmp > 0 Then
                 cbContStatus.SelectedIndex = intTmp
             End If
@@ -537,7 +537,7 @@ Partial Public Class frmCLIS
             strTmp = ""
             strTmp = SetCursorDDL(strSQL, "tbl_Port", strSQL1)
             Set_Dropdown(strSQL, "container_type", cbContType, "Show", "CONTAINER_TYPE_CODE")
-            intTmp = cbContType.FindStringExact(strTmp, 1)
+            intTmp = cbContType.FindStringExact(strTmp, If(cbContType.Items.Count > 2, 1, -1))
             If intTmp > 0 Then
                 cbContType.SelectedIndex = intTmp
             End If
@@ -573,7 +573,7 @@ Partial Public Class frmCLIS
             strTmp = ""
             strTmp = SetCursorDDL(strSQL, "tbl_Port", strSQL1)
             Set_Dropdown(strSQL, "shipagent", cbOperator, "Show", "tax_id")
-            intTmp = cbOperator.FindStringExact(strTmp, 1)
+            intTmp = cbOperator.FindStringExact(strTmp, If(cbOperator.Items.Count > 2, 1, -1))
             If intTmp > 0 Then
                 cbOperator.SelectedIndex = intTmp
             End If

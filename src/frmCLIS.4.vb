@@ -24,7 +24,7 @@ Partial Public Class frmCLIS
 
             ' The match is only applied when its index is above zero; otherwise the selection is
             ' left as Set_Dropdown set it.
-            Dim iFindText As Integer = cbIMOClass.FindStringExact(wTemp, 1)
+            Dim iFindText As Integer = cbIMOClass.FindStringExact(wTemp, If(cbIMOClass.Items.Count > 2, 1, -1))
             If iFindText > 0 Then
                 Me.cbIMOClass.SelectedIndex = iFindText
             End If
@@ -61,7 +61,7 @@ Partial Public Class frmCLIS
 
             Set_Dropdown(wSQL, "port_lodgement", cbShed, "Show", "lodgement_code")
 
-            Dim iFindText As Integer = cbShed.FindStringExact(wTemp, 1)
+            Dim iFindText As Integer = cbShed.FindStringExact(wTemp, If(cbShed.Items.Count > 2, 1, -1))
             If iFindText > 0 Then
                 Me.cbShed.SelectedIndex = iFindText
             End If
@@ -118,7 +118,7 @@ Partial Public Class frmCLIS
 
             Set_Dropdown(wSQL, "unclass", cbUNNo, "Show", "un_code")
 
-            Dim iFindText As Integer = cbUNNo.FindStringExact(wTemp, 1)
+            Dim iFindText As Integer = cbUNNo.FindStringExact(wTemp, If(cbUNNo.Items.Count > 2, 1, -1))
             If iFindText > 0 Then
                 Me.cbUNNo.SelectedIndex = iFindText
             End If

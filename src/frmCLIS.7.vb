@@ -223,7 +223,7 @@ Partial Public Class frmCLIS
             Call Set_Dropdown(strSQLstring, "ISOType", cbISOType, "Show", "ISOType_Code")
             ' The search starts after index 1, and only an index above 0 is applied, so a match on
             ' the first item is never selected here.
-            Dim FoundRowIndex As Integer = cbISOType.FindStringExact(strSeekString, 1)
+            Dim FoundRowIndex As Integer = cbISOType.FindStringExact(strSeekString, If(cbISOType.Items.Count > 2, 1, -1))
             If FoundRowIndex > 0 Then cbISOType.SelectedIndex = FoundRowIndex
         End If
     End Sub

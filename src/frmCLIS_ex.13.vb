@@ -160,7 +160,7 @@ Label7:
             ' The tax id condition is built from the typed text before Set_Dropdown runs.
             tmp_code = SetCursorDDL(sSQL, "shipagent_", " and tax_id = '" & SqlText(txShipagentId.Text) & "'")
             Set_Dropdown(sSQL, "shipagent", txShipagentId, "Show", "tax_id")
-            ix = txShipagentId.FindStringExact(tmp_code, 1)
+            ix = txShipagentId.FindStringExact(tmp_code, If(txShipagentId.Items.Count > 2, 1, -1))
             ' Because the test is ix > 0, a match at index 0 is never selected.
             If ix > 0 Then txShipagentId.SelectedIndex = ix
         End If

@@ -485,7 +485,7 @@ Partial Public Class frmCLIS_ex
             strShow = SetCursorDDL(str_sql, "tbl_Port", " Where CONTAINER_ACTION_CODE = '" & Replace(cbContAction.SelectedValue.ToString(), "'", "''") & "'")
 
             Set_Dropdown(str_sql, "container_action", cbContAction, "Show", "CONTAINER_ACTION_CODE")
-            intIndexcbContAction = cbContAction.FindStringExact(strShow, 1)
+            intIndexcbContAction = cbContAction.FindStringExact(strShow, If(cbContAction.Items.Count > 2, 1, -1))
             ' When the match is at index 0 or there is no match (-1), the selection the rebind
             ' produced is kept.
             If intIndexcbContAction > 0 Then cbContAction.SelectedIndex = intIndexcbContAction
@@ -509,7 +509,7 @@ Partial Public Class frmCLIS_ex
             strShow = SetCursorDDL(str_sql, "tbl_Port", " Where material_code = '" & Replace(cbContMeter.SelectedValue.ToString(), "'", "''") & "'")
 
             Set_Dropdown(str_sql, "container_material", cbContMeter, "Show", "material_code")
-            intIndexcbContMeter = cbContMeter.FindStringExact(strShow, 1)
+            intIndexcbContMeter = cbContMeter.FindStringExact(strShow, If(cbContMeter.Items.Count > 2, 1, -1))
             If intIndexcbContMeter > 0 Then cbContMeter.SelectedIndex = intIndexcbContMeter
         End If
     End Sub
@@ -531,7 +531,7 @@ Partial Public Class frmCLIS_ex
             strShow = SetCursorDDL(str_sql, "tbl_Port", " Where seq_no = '" & Replace(cbContStatus.SelectedValue.ToString(), "'", "''") & "'")
 
             Set_Dropdown(str_sql, "container_status", cbContStatus, "Show", "seq_no")
-            intIndexcbContStatus = cbContStatus.FindStringExact(strShow, 1)
+            intIndexcbContStatus = cbContStatus.FindStringExact(strShow, If(cbContStatus.Items.Count > 2, 1, -1))
             If intIndexcbContStatus > 0 Then cbContStatus.SelectedIndex = intIndexcbContStatus
         End If
     End Sub
@@ -553,7 +553,7 @@ Partial Public Class frmCLIS_ex
             strShow = SetCursorDDL(str_sql, "tbl_Port", " Where CONTAINER_TYPE_CODE = '" & Replace(cbContType.SelectedValue.ToString(), "'", "''") & "'")
 
             Set_Dropdown(str_sql, "container_type", cbContType, "Show", "CONTAINER_TYPE_CODE")
-            intIndexcbContType = cbContType.FindStringExact(strShow, 1)
+            intIndexcbContType = cbContType.FindStringExact(strShow, If(cbContType.Items.Count > 2, 1, -1))
             If intIndexcbContType > 0 Then cbContType.SelectedIndex = intIndexcbContType
         End If
     End Sub
@@ -581,7 +581,7 @@ Partial Public Class frmCLIS_ex
             strShow = SetCursorDDL(str_sql, "tbl_Port", " and tax_id = '" & Replace(cbOperator.Text, "'", "''") & "'")
 
             Set_Dropdown(str_sql, "shipagent", cbOperator, "Show", "tax_id")
-            intIndexcbOperator = cbOperator.FindStringExact(strShow, 1)
+            intIndexcbOperator = cbOperator.FindStringExact(strShow, If(cbOperator.Items.Count > 2, 1, -1))
             If intIndexcbOperator > 0 Then cbOperator.SelectedIndex = intIndexcbOperator
         End If
     End Sub

@@ -46,7 +46,7 @@ Partial Public Class frmCLIS_ex
             Call Set_Dropdown(SqlString, "imoclass", cbIMOClass, "Show", "imo_code")
             ' Only a match above index 0 is selected, because of the check below; otherwise
             ' SelectedIndex stays as Set_Dropdown left it.
-            index = cbIMOClass.FindStringExact(sValue, 1)
+            index = cbIMOClass.FindStringExact(sValue, If(cbIMOClass.Items.Count > 2, 1, -1))
             If index > 0 Then
                 cbIMOClass.SelectedIndex = index
             End If
@@ -81,7 +81,7 @@ Partial Public Class frmCLIS_ex
             Dim sValue As String = ""
             sValue = SetCursorDDL(SqlString, "tbl_Port", " Where lodgement_code = '" & Replace(cbShed.Text, "'", "''") & "'")
             Call Set_Dropdown(SqlString, "port_lodgement", cbShed, "Show", "lodgement_code")
-            index = cbShed.FindStringExact(sValue, 1)
+            index = cbShed.FindStringExact(sValue, If(cbShed.Items.Count > 2, 1, -1))
             If index > 0 Then
                 cbShed.SelectedIndex = index
             End If
@@ -138,7 +138,7 @@ Partial Public Class frmCLIS_ex
             Dim sValue As String = ""
             sValue = SetCursorDDL(SqlString, "tbl_Port", " Where un_code = '" & Replace(cbUNNo.Text, "'", "''") & "'")
             Call Set_Dropdown(SqlString, "unclass", cbUNNo, "Show", "un_code")
-            index = cbUNNo.FindStringExact(sValue, 1)
+            index = cbUNNo.FindStringExact(sValue, If(cbUNNo.Items.Count > 2, 1, -1))
             If index > 0 Then
                 cbUNNo.SelectedIndex = index
             End If

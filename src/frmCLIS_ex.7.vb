@@ -236,7 +236,7 @@ Partial Public Class frmCLIS_ex
             Set_Dropdown(dataSql, "ISOType", cbISOType, "Show", "ISOType_Code")
             ' FindStringExact searches the display text, which is the description ("Show"), not
             ' the code.
-            Dim ix As Integer = cbISOType.FindStringExact((ISOTypeCode), 1)
+            Dim ix As Integer = cbISOType.FindStringExact((ISOTypeCode), If(cbISOType.Items.Count > 2, 1, -1))
             If ix > 0 Then
                 cbISOType.SelectedIndex = ix
             End If

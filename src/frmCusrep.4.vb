@@ -172,7 +172,7 @@ Partial Public Class frmCusrep
             ' The lookup must run after Set_Dropdown, which rebinds the list. Only a match above
             ' index 0 is reselected; -1 (not found) or 0 leaves the selection as Set_Dropdown left
             ' it.
-            nIdx = cbCallsign.FindStringExact(sTmp, 1)
+            nIdx = cbCallsign.FindStringExact(sTmp, If(cbCallsign.Items.Count > 2, 1, -1))
             If nIdx > 0 Then
                 cbCallsign.SelectedIndex = nIdx
             End If
@@ -200,7 +200,7 @@ Partial Public Class frmCusrep
 
             Call Set_Dropdown(strSelect, "tblprocessing_indicator", cbProcess, "Show", "processing_indicator")
 
-            nIdx = cbProcess.FindStringExact(sTmp, 1)
+            nIdx = cbProcess.FindStringExact(sTmp, If(cbProcess.Items.Count > 2, 1, -1))
             If nIdx > 0 Then
                 cbProcess.SelectedIndex = nIdx
             End If
@@ -227,7 +227,7 @@ Partial Public Class frmCusrep
 
             Call Set_Dropdown(strSelect, "message_function", cbMessage, "Show", "message_function")
 
-            nIdx = cbMessage.FindStringExact(sTmp, 1)
+            nIdx = cbMessage.FindStringExact(sTmp, If(cbMessage.Items.Count > 2, 1, -1))
             If nIdx > 0 Then
                 cbMessage.SelectedIndex = nIdx
             End If
@@ -253,7 +253,7 @@ Partial Public Class frmCusrep
 
             Call Set_Dropdown(strSelect, "mode_of_transport", cbModTran, "Show", "trans_code")
 
-            nIdx = cbModTran.FindStringExact(sTmp, 1)
+            nIdx = cbModTran.FindStringExact(sTmp, If(cbModTran.Items.Count > 2, 1, -1))
             If nIdx > 0 Then
                 cbModTran.SelectedIndex = nIdx
             End If
@@ -283,7 +283,7 @@ Partial Public Class frmCusrep
 
             Call Set_Dropdown(strSelect, "type_of_transport", cbTypeTran, "Show", "type_of_transport")
 
-            nIdx = cbTypeTran.FindStringExact(sTmp, 1)
+            nIdx = cbTypeTran.FindStringExact(sTmp, If(cbTypeTran.Items.Count > 2, 1, -1))
             If nIdx > 0 Then
                 cbTypeTran.SelectedIndex = nIdx
             End If

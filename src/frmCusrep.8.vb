@@ -247,7 +247,7 @@ Partial Public Class frmCusrep
             Call Set_Dropdown(tmpSql, "shipagent", txShipId, "Show", "tax_id")
             ' The search starts after index 0 and only an index above 0 is applied, so a match in
             ' the first item leaves the selection as it is.
-            idx = Me.txShipId.FindStringExact(sTmp, 1)
+            idx = Me.txShipId.FindStringExact(sTmp, If(Me.txShipId.Items.Count > 2, 1, -1))
             If idx > 0 Then
                 txShipId.SelectedIndex = idx
             End If

@@ -132,7 +132,7 @@ Partial Public Class frmCusrep_ex
             Call Set_Dropdown(sSQL, "tblPort", cbCallsign, "Show", "callsign")
             ' The search starts after index 1, and only a match above index 0 is applied. On no
             ' match (-1) the reloaded list keeps its default selection.
-            iResult = cbCallsign.FindStringExact(sSelect, 1)
+            iResult = cbCallsign.FindStringExact(sSelect, If(cbCallsign.Items.Count > 2, 1, -1))
             If iResult > 0 Then
                 cbCallsign.SelectedIndex = iResult
             End If
@@ -152,7 +152,7 @@ Partial Public Class frmCusrep_ex
             ' Unlike cbCallsign, this lookup is keyed by SelectedValue, not by the typed text.
             sSelect = SetCursorDDL(sSQL, "tbl_Port", " Where processing_indicator = '" & Replace(cbProcess.SelectedValue.ToString, "'", "''") & "'")
             Call Set_Dropdown(sSQL, "tblprocessing_indicator", cbProcess, "Show", "processing_indicator")
-            iResult = cbProcess.FindStringExact(sSelect, 1)
+            iResult = cbProcess.FindStringExact(sSelect, If(cbProcess.Items.Count > 2, 1, -1))
             If iResult > 0 Then
                 cbProcess.SelectedIndex = iResult
             End If
@@ -172,7 +172,7 @@ Partial Public Class frmCusrep_ex
             ' Keyed by SelectedValue, as in cbProcess.
             sSelect = SetCursorDDL(sSQL, "tbl_Port", " Where message_function = '" & Replace(cbMessage.SelectedValue.ToString, "'", "''") & "'")
             Call Set_Dropdown(sSQL, "message_function", cbMessage, "Show", "message_function")
-            iResult = cbMessage.FindStringExact(sSelect, 1)
+            iResult = cbMessage.FindStringExact(sSelect, If(cbMessage.Items.Count > 2, 1, -1))
             If iResult > 0 Then
                 cbMessage.SelectedIndex = iResult
             End If
@@ -192,7 +192,7 @@ Partial Public Class frmCusrep_ex
             ' Keyed by SelectedValue, as in cbProcess.
             sSelect = SetCursorDDL(sSQL, "tbl_Port", " Where trans_code = '" & Replace(cbModTran.SelectedValue.ToString, "'", "''") & "'")
             Call Set_Dropdown(sSQL, "mode_of_transport", cbModTran, "Show", "trans_code")
-            iResult = cbModTran.FindStringExact(sSelect, 1)
+            iResult = cbModTran.FindStringExact(sSelect, If(cbModTran.Items.Count > 2, 1, -1))
             If iResult > 0 Then
                 cbModTran.SelectedIndex = iResult
             End If
@@ -217,7 +217,7 @@ Partial Public Class frmCusrep_ex
             ' Keyed by SelectedValue, as in cbProcess.
             sSelect = SetCursorDDL(sSQL, "tbl_Port", " Where type_of_transport = '" & Replace(cbTypeTran.SelectedValue.ToString, "'", "''") & "'")
             Call Set_Dropdown(sSQL, "type_of_transport", cbTypeTran, "Show", "type_of_transport")
-            iResult = cbTypeTran.FindStringExact(sSelect, 1)
+            iResult = cbTypeTran.FindStringExact(sSelect, If(cbTypeTran.Items.Count > 2, 1, -1))
             If iResult > 0 Then
                 cbTypeTran.SelectedIndex = iResult
             End If

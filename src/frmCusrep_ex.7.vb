@@ -250,7 +250,7 @@ Partial Public Class frmCusrep_ex
             selectV = ""
             selectV = SetCursorDDL(sql, "shipagent_", " and tax_id = '" & SqlStr(txShipId.Text) & "'")
             Set_Dropdown(sql, "shipagent", txShipId, "Show", "tax_id")
-            selidx = txShipId.FindStringExact(selectV, 1)
+            selidx = txShipId.FindStringExact(selectV, If(txShipId.Items.Count > 2, 1, -1))
             ' A match at index 0 is never selected.
             If selidx > 0 Then
                 txShipId.SelectedIndex = selidx

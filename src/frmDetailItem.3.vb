@@ -480,7 +480,7 @@ Partial Public Class frmDetailItem
 
             ' FindStringExact starts searching after index 1, and only an index above 0 is
             ' applied. A match on the first item keeps whatever selection the rebinding left.
-            i = cbModTran_im.FindStringExact(strCode2, 1)
+            i = cbModTran_im.FindStringExact(strCode2, If(cbModTran_im.Items.Count > 2, 1, -1))
             If i > 0 Then
                 cbModTran_im.SelectedIndex = i
             End If
@@ -501,7 +501,7 @@ Partial Public Class frmDetailItem
 
             Call Set_Dropdown(sSQL2, "mode_of_transport", cbModTran_ex, "Show", "trans_code")
 
-            i = cbModTran_ex.FindStringExact(strCode2, 1)
+            i = cbModTran_ex.FindStringExact(strCode2, If(cbModTran_ex.Items.Count > 2, 1, -1))
             If i > 0 Then
                 cbModTran_ex.SelectedIndex = i
             End If
@@ -587,7 +587,7 @@ Partial Public Class frmDetailItem
 
             Call Set_Dropdown(sSQL2, "callsign", cbVessel_ex, "Show", "vessel")
 
-            i = cbVessel_ex.FindStringExact(strCode2, 1)
+            i = cbVessel_ex.FindStringExact(strCode2, If(cbVessel_ex.Items.Count > 2, 1, -1))
             If i > 0 Then
                 cbVessel_ex.SelectedIndex = i
             End If
@@ -612,7 +612,7 @@ Partial Public Class frmDetailItem
             Call Set_Dropdown(sSQL2, "callsign", cbVessel_im, "Show", "vessel")
 
             ' Only an index above 0 is applied, matching the mode-of-transport handlers.
-            i = cbVessel_im.FindStringExact(strCode2, 1)
+            i = cbVessel_im.FindStringExact(strCode2, If(cbVessel_im.Items.Count > 2, 1, -1))
             If i > 0 Then
                 cbVessel_im.SelectedIndex = i
             End If

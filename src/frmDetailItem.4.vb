@@ -27,7 +27,7 @@ Partial Public Class frmDetailItem
             ' FindStringExact starts after index 1 and wraps round, and returns -1 when nothing
             ' matches. Because of the b > 0 test, only a match at index 1 or later is selected; a
             ' match at index 0 leaves the selection unchanged.
-            b = cbPUnit_ex.FindStringExact(a, 1)
+            b = cbPUnit_ex.FindStringExact(a, If(cbPUnit_ex.Items.Count > 2, 1, -1))
             If (b > 0) Then
                 cbPUnit_ex.SelectedIndex = b
             End If
@@ -93,7 +93,7 @@ Partial Public Class frmDetailItem
             Dim b As Integer
             a = SetCursorDDL(Sqlt, "unit_", " Where G_UNITC = '" & Replace(cbPUnit_im.Text, "'", "''") & "'")
             Call Set_Dropdown(Sqlt, "unit", cbPUnit_im, "Show", "G_UNITC")
-            b = cbPUnit_im.FindStringExact(a, 1)
+            b = cbPUnit_im.FindStringExact(a, If(cbPUnit_im.Items.Count > 2, 1, -1))
             If (b > 0) Then
                 cbPUnit_im.SelectedIndex = b
             End If
@@ -149,7 +149,7 @@ Partial Public Class frmDetailItem
             Dim b As Integer
             a = SetCursorDDL(Sqlt, "unit_", " Where unit_code = '" & Replace(cbQUnit_ex.Text, "'", "''") & "'")
             Call Set_Dropdown(Sqlt, "unit", cbQUnit_ex, "Show", "unit_code")
-            b = cbQUnit_ex.FindStringExact(a, 1)
+            b = cbQUnit_ex.FindStringExact(a, If(cbQUnit_ex.Items.Count > 2, 1, -1))
             If (b > 0) Then
                 cbQUnit_ex.SelectedIndex = b
             End If
@@ -204,7 +204,7 @@ Partial Public Class frmDetailItem
             Dim b As Integer
             a = SetCursorDDL(Sqlt, "unit_", " Where unit_code = '" & Replace(cbQUnit_im.Text, "'", "''") & "'")
             Call Set_Dropdown(Sqlt, "unit", cbQUnit_im, "Show", "unit_code")
-            b = cbQUnit_im.FindStringExact(a, 1)
+            b = cbQUnit_im.FindStringExact(a, If(cbQUnit_im.Items.Count > 2, 1, -1))
             If (b > 0) Then
                 cbQUnit_im.SelectedIndex = b
             End If
@@ -466,7 +466,7 @@ Partial Public Class frmDetailItem
             Dim b As Integer
             a = SetCursorDDL(Sqlt, "shed", " Where lodgement_code = '" & Replace(cbShed_ex.Text, "'", "''") & "'")
             Call Set_Dropdown(Sqlt, "port_lodgement", cbShed_ex, "Show", "lodgement_code")
-            b = cbShed_ex.FindStringExact(a, 1)
+            b = cbShed_ex.FindStringExact(a, If(cbShed_ex.Items.Count > 2, 1, -1))
             If (b > 0) Then
                 cbShed_ex.SelectedIndex = b
             End If
@@ -526,7 +526,7 @@ Partial Public Class frmDetailItem
             Dim b As Integer
             a = SetCursorDDL(Sqlt, "shed", " Where lodgement_code = '" & Replace(cbShed_im.Text, "'", "''") & "'")
             Call Set_Dropdown(Sqlt, "port_lodgement", cbShed_im, "Show", "lodgement_code")
-            b = cbShed_im.FindStringExact(a, 1)
+            b = cbShed_im.FindStringExact(a, If(cbShed_im.Items.Count > 2, 1, -1))
             If (b > 0) Then
                 cbShed_im.SelectedIndex = b
             End If

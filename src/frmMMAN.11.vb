@@ -294,7 +294,7 @@ Partial Public Class frmMMAN
             sText = ""
             sText = SetCursorDDL(sqlTemp, "tbl_Country", " Where country_code = '" & cbShpCn.Text.Replace("'", "''") & "'")
             Set_Dropdown(strsql, "tblCountry", cbShpCn, "Show", "CountryCode")
-            iFindText = cbShpCn.FindStringExact(sText, 1)
+            iFindText = cbShpCn.FindStringExact(sText, If(cbShpCn.Items.Count > 2, 1, -1))
             If iFindText > 0 Then
                 cbShpCn.SelectedIndex = iFindText
             End If
@@ -317,7 +317,7 @@ Partial Public Class frmMMAN
             sText = ""
             sText = SetCursorDDL(sqlTemp, "tbl_Country", " Where country_code = '" & cbCneeCn.Text.Replace("'", "''") & "'")
             Set_Dropdown(strsql, "tblCountry", cbCneeCn, "Show", "CountryCode")
-            iFindText = cbCneeCn.FindStringExact(sText, 1)
+            iFindText = cbCneeCn.FindStringExact(sText, If(cbCneeCn.Items.Count > 2, 1, -1))
             If iFindText > 0 Then
                 cbCneeCn.SelectedIndex = iFindText
             End If
@@ -340,7 +340,7 @@ Partial Public Class frmMMAN
             sText = ""
             sText = SetCursorDDL(sqlTemp, "tbl_Country", " Where country_code = '" & cbNotiCn.Text.Replace("'", "''") & "'")
             Set_Dropdown(strsql, "tblCountry", cbNotiCn, "Show", "CountryCode")
-            iFindText = cbNotiCn.FindStringExact(sText, 1)
+            iFindText = cbNotiCn.FindStringExact(sText, If(cbNotiCn.Items.Count > 2, 1, -1))
             If iFindText > 0 Then
                 cbNotiCn.SelectedIndex = iFindText
             End If
@@ -363,7 +363,7 @@ Partial Public Class frmMMAN
             sText = ""
             sText = SetCursorDDL(sqlTemp, "tbl_Country", " Where country_code = '" & cbAppCn.Text.Replace("'", "''") & "'")
             Set_Dropdown(strsql, "tblCountry", cbAppCn, "Show", "CountryCode")
-            iFindText = cbAppCn.FindStringExact(sText, 1)
+            iFindText = cbAppCn.FindStringExact(sText, If(cbAppCn.Items.Count > 2, 1, -1))
             If iFindText > 0 Then
                 cbAppCn.SelectedIndex = iFindText
             End If

@@ -312,7 +312,7 @@ Partial Public Class frmMMAN
 
             ' The search starts after index 1 and wraps round. A match at index 0 is not selected
             ' because of the > 0 test.
-            CursorV = txShipId.FindStringExact(cri, 1)
+            CursorV = txShipId.FindStringExact(cri, If(txShipId.Items.Count > 2, 1, -1))
             If CursorV > 0 Then
                 txShipId.SelectedIndex = CursorV
             End If

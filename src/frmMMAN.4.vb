@@ -374,7 +374,7 @@ Partial Public Class frmMMAN
             Call Set_Dropdown(sql, "shipagent", cbOperator, "Show", "tax_id")
             ' With start index 1 and the check index > 0, a match in the first item is never
             ' selected.
-            Dim index As Integer = cbOperator.FindStringExact(CodeNew, 1)
+            Dim index As Integer = cbOperator.FindStringExact(CodeNew, If(cbOperator.Items.Count > 2, 1, -1))
             If index > 0 Then
                 cbOperator.SelectedIndex = index
             End If
@@ -461,7 +461,7 @@ Partial Public Class frmMMAN
             ' is taken as a unit code and CodeNew is its "code | name" text.
             CodeNew = SetCursorDDL(sql, "tbl_Port", " Where G_UNITC = '" & Replace(cbPUnit.Text, "'", "''") & "'")
             Call Set_Dropdown(sql, "unit", cbPUnit, "Show", "G_UNITC")
-            Dim index As Integer = cbPUnit.FindStringExact(CodeNew, 1)
+            Dim index As Integer = cbPUnit.FindStringExact(CodeNew, If(cbPUnit.Items.Count > 2, 1, -1))
             If index > 0 Then
                 cbPUnit.SelectedIndex = index
             End If

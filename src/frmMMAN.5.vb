@@ -29,7 +29,7 @@ Partial Public Class frmMMAN
             Set_Dropdown(sql, "cargo_type", cbCargoType, "Show", "CARGOTYPE_CODE")
             ' A result of 0 or -1 leaves the selection as Set_Dropdown left it, so an entry at
             ' index 0 is never restored here.
-            Dim idx As Integer = cbCargoType.FindStringExact(ss, 1)
+            Dim idx As Integer = cbCargoType.FindStringExact(ss, If(cbCargoType.Items.Count > 2, 1, -1))
             If idx > 0 Then
                 cbCargoType.SelectedIndex = idx
             End If
@@ -75,7 +75,7 @@ Partial Public Class frmMMAN
             Dim ss As String = ""
             ss = SetCursorDDL(sql, "cargotype", " Where CARGOTYPE_CODE = '" & Replace(cbSCargoType.SelectedValue.ToString, "'", "''") & "'")
             Set_Dropdown(sql, "cargo_type", cbSCargoType, "Show", "CARGOTYPE_CODE")
-            Dim idx As Integer = cbSCargoType.FindStringExact(ss, 1)
+            Dim idx As Integer = cbSCargoType.FindStringExact(ss, If(cbSCargoType.Items.Count > 2, 1, -1))
             If idx > 0 Then
                 cbSCargoType.SelectedIndex = idx
             End If
@@ -114,7 +114,7 @@ Partial Public Class frmMMAN
             Dim ss As String = ""
             ss = SetCursorDDL(sql, "shed", " Where lodgement_code = '" & Replace(cbShed.SelectedValue.ToString, "'", "''") & "'")
             Set_Dropdown(sql, "port_lodgement", cbShed, "Show", "lodgement_code")
-            Dim idx2 As Integer = cbShed.FindStringExact(ss, 1)
+            Dim idx2 As Integer = cbShed.FindStringExact(ss, If(cbShed.Items.Count > 2, 1, -1))
             If idx2 > 0 Then
                 cbShed.SelectedIndex = idx2
             End If
@@ -171,7 +171,7 @@ Partial Public Class frmMMAN
             ' the box holds a bare code. With "code | name" text nothing matches by code.
             ss = SetCursorDDL(sql, "imo_class", " Where imo_code = '" & Replace(cbSIMOClass.Text, "'", "''") & "'")
             Set_Dropdown(sql, "imoclass", cbSIMOClass, "Show", "imo_code")
-            Dim idx2 As Integer = cbSIMOClass.FindStringExact(ss, 1)
+            Dim idx2 As Integer = cbSIMOClass.FindStringExact(ss, If(cbSIMOClass.Items.Count > 2, 1, -1))
             If idx2 > 0 Then
                 cbSIMOClass.SelectedIndex = idx2
             End If
@@ -187,7 +187,7 @@ Partial Public Class frmMMAN
             Dim ss As String = ""
             ss = SetCursorDDL(sql, "imo_class", " Where imo_code = '" & Replace(cbIMOClass.Text, "'", "''") & "'")
             Set_Dropdown(sql, "imoclass", cbIMOClass, "Show", "imo_code")
-            Dim idx2 As Integer = cbIMOClass.FindStringExact(ss, 1)
+            Dim idx2 As Integer = cbIMOClass.FindStringExact(ss, If(cbIMOClass.Items.Count > 2, 1, -1))
             If idx2 > 0 Then
                 cbIMOClass.SelectedIndex = idx2
             End If
@@ -228,7 +228,7 @@ Partial Public Class frmMMAN
             Dim ss As String = ""
             ss = SetCursorDDL(sql, "cargomovement", " Where CARGOMOVE_CODE = '" & Replace(cbMovement.SelectedValue.ToString, "'", "''") & "'")
             Set_Dropdown(sql, "cargo_movement", cbMovement, "Show", "CARGOMOVE_CODE")
-            Dim idx As Integer = cbMovement.FindStringExact(ss, 1)
+            Dim idx As Integer = cbMovement.FindStringExact(ss, If(cbMovement.Items.Count > 2, 1, -1))
             If idx > 0 Then
                 cbMovement.SelectedIndex = idx
             End If
@@ -252,7 +252,7 @@ Partial Public Class frmMMAN
             ' Text is taken as un_code, as for the IMO class boxes.
             ss = SetCursorDDL(sql, "un_class", " Where un_code = '" & Replace(cbSUNNo.Text, "'", "''") & "'")
             Set_Dropdown(sql, "unclass", cbSUNNo, "Show", "un_code")
-            Dim idx As Integer = cbSUNNo.FindStringExact(ss, 1)
+            Dim idx As Integer = cbSUNNo.FindStringExact(ss, If(cbSUNNo.Items.Count > 2, 1, -1))
             If idx > 0 Then
                 cbSUNNo.SelectedIndex = idx
             End If
@@ -294,7 +294,7 @@ Partial Public Class frmMMAN
             Dim ss As String = ""
             ss = SetCursorDDL(sql, "un_class", " Where un_code = '" & Replace(cbUNNo.Text, "'", "''") & "'")
             Set_Dropdown(sql, "unclass", cbUNNo, "Show", "un_code")
-            Dim idx As Integer = cbUNNo.FindStringExact(ss, 1)
+            Dim idx As Integer = cbUNNo.FindStringExact(ss, If(cbUNNo.Items.Count > 2, 1, -1))
             If idx > 0 Then
                 cbUNNo.SelectedIndex = idx
             End If
@@ -339,7 +339,7 @@ Partial Public Class frmMMAN
             ' Text is taken as STATUS, as for the IMO class boxes.
             ss = SetCursorDDL(sql, "STATUS", " Where STATUS = '" & Replace(cbConStatus.Text, "'", "''") & "'")
             Set_Dropdown(sql, "container_status", cbConStatus, "Show", "STATUS")
-            Dim idx As Integer = cbConStatus.FindStringExact(ss, 1)
+            Dim idx As Integer = cbConStatus.FindStringExact(ss, If(cbConStatus.Items.Count > 2, 1, -1))
             If idx > 0 Then
                 cbConStatus.SelectedIndex = idx
             End If

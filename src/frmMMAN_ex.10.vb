@@ -254,7 +254,7 @@ Partial Public Class frmMMAN_ex
             ' reselected if FindStringExact finds it. Otherwise the typed text is left as it is.
             C_Seq = SetCursorDDL(strsql, "tbl_Country", " Where country_code = '" & cbShpCn.Text.Replace("'", "''") & "'")
             Set_Dropdown(modGParam.strsql, "tblCountry", cbShpCn, "Show", "CountryCode")
-            Dim FindIdx As Integer = cbShpCn.FindStringExact(C_Seq, 1)
+            Dim FindIdx As Integer = cbShpCn.FindStringExact(C_Seq, If(cbShpCn.Items.Count > 2, 1, -1))
             If FindIdx > 0 Then
                 cbShpCn.SelectedIndex = FindIdx
             End If
@@ -276,7 +276,7 @@ Partial Public Class frmMMAN_ex
             Dim C_Seq As String = ""
             C_Seq = SetCursorDDL(strsql, "tbl_Country", " Where country_code = '" & cbCneeCn.Text.Replace("'", "''") & "'")
             Set_Dropdown(modGParam.strsql, "tblCountry", cbCneeCn, "Show", "CountryCode")
-            Dim FindIdx As Integer = cbCneeCn.FindStringExact(C_Seq, 1)
+            Dim FindIdx As Integer = cbCneeCn.FindStringExact(C_Seq, If(cbCneeCn.Items.Count > 2, 1, -1))
             If FindIdx > 0 Then
                 cbCneeCn.SelectedIndex = FindIdx
             End If
@@ -296,7 +296,7 @@ Partial Public Class frmMMAN_ex
             Dim C_Seq As String = ""
             C_Seq = SetCursorDDL(strsql, "tbl_Country", " Where country_code = '" & cbNotiCn.Text.Replace("'", "''") & "'")
             Set_Dropdown(modGParam.strsql, "tblCountry", cbNotiCn, "Show", "CountryCode")
-            Dim FindIdx As Integer = cbNotiCn.FindStringExact(C_Seq, 1)
+            Dim FindIdx As Integer = cbNotiCn.FindStringExact(C_Seq, If(cbNotiCn.Items.Count > 2, 1, -1))
             If FindIdx > 0 Then
                 cbNotiCn.SelectedIndex = FindIdx
             End If
@@ -316,7 +316,7 @@ Partial Public Class frmMMAN_ex
             Dim C_Seq As String = ""
             C_Seq = SetCursorDDL(strsql, "tbl_Country", " Where country_code = '" & cbAppCn.Text.Replace("'", "''") & "'")
             Set_Dropdown(modGParam.strsql, "tblCountry", cbAppCn, "Show", "CountryCode")
-            Dim FindIdx As Integer = cbAppCn.FindStringExact(C_Seq, 1)
+            Dim FindIdx As Integer = cbAppCn.FindStringExact(C_Seq, If(cbAppCn.Items.Count > 2, 1, -1))
             If FindIdx > 0 Then
                 cbAppCn.SelectedIndex = FindIdx
             End If

@@ -325,7 +325,7 @@ Partial Public Class frmMMAN_ex
 
             ObjectResult = SetCursorDDL(sSql, "shipagent_", " and tax_id = '" + Replace(Me.txShipId.Text, "'", "''") + "'")
             Set_Dropdown(sSql, "shipagent", Me.txShipId, "Show", "tax_id")
-            Dim i As Integer = Me.txShipId.FindStringExact(ObjectResult, 1)
+            Dim i As Integer = Me.txShipId.FindStringExact(ObjectResult, If(Me.txShipId.Items.Count > 2, 1, -1))
             ' Only an index above zero is applied, so this path never selects the first item.
             If i > 0 Then
                 Me.txShipId.SelectedIndex = i

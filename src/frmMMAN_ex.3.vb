@@ -412,7 +412,7 @@ Partial Public Class frmMMAN_ex
             Value = SetCursorDDL(str_sql, "shipagent_", " and tax_id = '" & Replace(cbOperator.Text, "'", "''") & "'")
             Set_Dropdown(str_sql, "shipagent", cbOperator, "Show", "tax_id")
             ' The > 0 check means an entry at index 0 is never selected here.
-            index = cbOperator.FindStringExact(Value, 1)
+            index = cbOperator.FindStringExact(Value, If(cbOperator.Items.Count > 2, 1, -1))
             If index > 0 Then
                 cbOperator.SelectedIndex = index
             End If
@@ -504,7 +504,7 @@ Partial Public Class frmMMAN_ex
             ' own. The typed text is matched against G_UNITC, not the full "code | name" text.
             Value = SetCursorDDL(str_sql, "tbl_Port", " Where G_UNITC = '" & Replace(cbPUnit.Text, "'", "''") & "'")
             Set_Dropdown(str_sql, "unit", cbPUnit, "Show", "G_UNITC")
-            index = cbPUnit.FindStringExact(Value, 1)
+            index = cbPUnit.FindStringExact(Value, If(cbPUnit.Items.Count > 2, 1, -1))
             If index > 0 Then
                 cbPUnit.SelectedIndex = index
             End If

@@ -44,7 +44,7 @@ Partial Public Class frmMMAN_ex
             ' index above 0 is applied, so a match on the first item is never reselected.
             sCur_value = SetCursorDDL(strsql, "cargotype", " Where CARGOTYPE_CODE = '" & Replace(cbCargoType.SelectedValue.ToString, "'", "''") & "'")
             Call Set_Dropdown(strsql, "cargo_type", cbCargoType, "Show", "CARGOTYPE_CODE")
-            retindex = cbCargoType.FindStringExact(sCur_value, 1)
+            retindex = cbCargoType.FindStringExact(sCur_value, If(cbCargoType.Items.Count > 2, 1, -1))
             If retindex > 0 Then
                 cbCargoType.SelectedIndex = retindex
             End If
@@ -91,7 +91,7 @@ Partial Public Class frmMMAN_ex
             ' match at index 0 is not applied.
             sCur_value = SetCursorDDL(strsql, "cargotype", " Where CARGOTYPE_CODE = '" & Replace(cbSCargoType.SelectedValue.ToString, "'", "''") & "'")
             Call Set_Dropdown(strsql, "cargo_type", cbSCargoType, "Show", "CARGOTYPE_CODE")
-            retindex = cbSCargoType.FindStringExact(sCur_value, 1)
+            retindex = cbSCargoType.FindStringExact(sCur_value, If(cbSCargoType.Items.Count > 2, 1, -1))
             If retindex > 0 Then
                 cbSCargoType.SelectedIndex = retindex
             End If
@@ -137,7 +137,7 @@ Partial Public Class frmMMAN_ex
             ' on the box's Text.
             sCur_value = SetCursorDDL(strsql, "shed", " Where lodgement_code = '" & Replace(cbShed.SelectedValue.ToString, "'", "''") & "'")
             Call Set_Dropdown(strsql, "port_lodgement", cbShed, "Show", "lodgement_code")
-            retindex = cbShed.FindStringExact(sCur_value, 1)
+            retindex = cbShed.FindStringExact(sCur_value, If(cbShed.Items.Count > 2, 1, -1))
             If retindex > 0 Then
                 cbShed.SelectedIndex = retindex
             End If
@@ -197,7 +197,7 @@ Partial Public Class frmMMAN_ex
             ' box currently shows.
             sCur_value = SetCursorDDL(strsql, "imo_class", " Where imo_code = '" & Replace(cbSIMOClass.Text, "'", "''") & "'")
             Call Set_Dropdown(strsql, "imoclass", cbSIMOClass, "Show", "imo_code")
-            retindex = cbSIMOClass.FindStringExact(sCur_value, 1)
+            retindex = cbSIMOClass.FindStringExact(sCur_value, If(cbSIMOClass.Items.Count > 2, 1, -1))
             If retindex > 0 Then
                 cbSIMOClass.SelectedIndex = retindex
             End If
@@ -218,7 +218,7 @@ Partial Public Class frmMMAN_ex
             sCur_value = ""
             sCur_value = SetCursorDDL(strsql, "imo_class", " Where imo_code = '" & Replace(cbIMOClass.Text, "'", "''") & "'")
             Call Set_Dropdown(strsql, "imoclass", cbIMOClass, "Show", "imo_code")
-            retindex = cbIMOClass.FindStringExact(sCur_value, 1)
+            retindex = cbIMOClass.FindStringExact(sCur_value, If(cbIMOClass.Items.Count > 2, 1, -1))
             If retindex > 0 Then
                 cbIMOClass.SelectedIndex = retindex
             End If
@@ -267,7 +267,7 @@ Partial Public Class frmMMAN_ex
             sCur_value = SetCursorDDL(strsql, "cargomovement", " Where CARGOMOVE_CODE = '" & Replace(cbMovement.SelectedValue.ToString, "'", "''") & "'")
 
             Call Set_Dropdown(strsql, "cargo_movement", cbMovement, "Show", "CARGOMOVE_CODE")
-            retindex = cbMovement.FindStringExact(sCur_value, 1)
+            retindex = cbMovement.FindStringExact(sCur_value, If(cbMovement.Items.Count > 2, 1, -1))
             If retindex > 0 Then
                 cbMovement.SelectedIndex = retindex
             End If
@@ -295,7 +295,7 @@ Partial Public Class frmMMAN_ex
             sCur_value = ""
             sCur_value = SetCursorDDL(strsql, "un_class", " Where un_code = '" & Replace(cbSUNNo.Text, "'", "''") & "'")
             Call Set_Dropdown(strsql, "unclass", cbSUNNo, "Show", "un_code")
-            retindex = cbSUNNo.FindStringExact(sCur_value, 1)
+            retindex = cbSUNNo.FindStringExact(sCur_value, If(cbSUNNo.Items.Count > 2, 1, -1))
             If retindex > 0 Then
                 cbSUNNo.SelectedIndex = retindex
             End If
@@ -345,7 +345,7 @@ Partial Public Class frmMMAN_ex
             sCur_value = ""
             sCur_value = SetCursorDDL(strsql, "un_class", " Where un_code = '" & Replace(cbUNNo.Text, "'", "''") & "'")
             Call Set_Dropdown(strsql, "unclass", cbUNNo, "Show", "un_code")
-            retindex = cbUNNo.FindStringExact(sCur_value, 1)
+            retindex = cbUNNo.FindStringExact(sCur_value, If(cbUNNo.Items.Count > 2, 1, -1))
             If retindex > 0 Then
                 cbUNNo.SelectedIndex = retindex
             End If
@@ -393,7 +393,7 @@ Partial Public Class frmMMAN_ex
             ' only at an index above 0.
             sCur_value = SetCursorDDL(strsql, "STATUS", " Where STATUS = '" & Replace(cbConStatus.Text, "'", "''") & "'")
             Call Set_Dropdown(strsql, "container_status", cbConStatus, "Show", "STATUS")
-            retindex = cbConStatus.FindStringExact(sCur_value, 1)
+            retindex = cbConStatus.FindStringExact(sCur_value, If(cbConStatus.Items.Count > 2, 1, -1))
             If retindex > 0 Then
                 cbConStatus.SelectedIndex = retindex
             End If

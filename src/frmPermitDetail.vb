@@ -194,7 +194,7 @@ Public Class frmPermitDetail
             ' same entry can be selected again after the list is rebound.
             cursor = SetCursorDDL(sSql, "Authority", " Where AuthorityTaxNo = '" & SqlText(cbIssue.Text) & "'")
             Set_Dropdown(sSql, "tblAuthority", cbIssue, "Show", "AuthorityTaxNo")
-            indexSelect = cbIssue.FindStringExact(cursor, 1)
+            indexSelect = cbIssue.FindStringExact(cursor, If(cbIssue.Items.Count > 2, 1, -1))
             If indexSelect > 0 Then
                 cbIssue.SelectedIndex = indexSelect
             End If

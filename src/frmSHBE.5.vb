@@ -200,7 +200,7 @@ Partial Public Class frmSHBE
             Call Set_Dropdown(sSql, "tblprocessing_indicator", cbProcess, "Show", "processing_indicator")
             ' Only an index above 0 is applied, so no match (-1) and a match on the first item
             ' both keep the selection that Set_Dropdown left.
-            AddIndex = cbProcess.FindStringExact(StrFindSource, 1)
+            AddIndex = cbProcess.FindStringExact(StrFindSource, If(cbProcess.Items.Count > 2, 1, -1))
             If AddIndex > 0 Then
                 cbProcess.SelectedIndex = AddIndex
             End If
@@ -222,7 +222,7 @@ Partial Public Class frmSHBE
             ' Appended with and because the base query already filters out null tax ids.
             StrFindSource = SetCursorDDL(sSql, "tbl_Port", " and tax_id = '" & Replace(cbOperator.Text, "'", "''") & "'")
             Call Set_Dropdown(sSql, "shipagent", cbOperator, "Show", "tax_id")
-            AddIndex = cbOperator.FindStringExact(StrFindSource, 1)
+            AddIndex = cbOperator.FindStringExact(StrFindSource, If(cbOperator.Items.Count > 2, 1, -1))
             If AddIndex > 0 Then
                 cbOperator.SelectedIndex = AddIndex
             End If
@@ -305,7 +305,7 @@ Partial Public Class frmSHBE
             Dim StrFindSource As String = ""
             StrFindSource = SetCursorDDL(sSql, "tbl_Port", " and tax_id = '" & Replace(cbOperator.Text, "'", "''") & "'")
             Call Set_Dropdown(sSql, "shipagent", cbOperator, "Show", "tax_id")
-            AddIndex = cbOperator.FindStringExact(StrFindSource, 1)
+            AddIndex = cbOperator.FindStringExact(StrFindSource, If(cbOperator.Items.Count > 2, 1, -1))
             If AddIndex > 0 Then
                 cbOperator.SelectedIndex = AddIndex
             End If

@@ -411,7 +411,7 @@ Partial Public Class frmSOAMAN
             Set_Dropdown(str_Sql, "shipagent", cbOperator, "Show", "tax_id")
 
             Dim x As Integer
-            x = cbOperator.FindStringExact(sqlStr2, 1)
+            x = cbOperator.FindStringExact(sqlStr2, If(cbOperator.Items.Count > 2, 1, -1))
             If x > 0 Then
 
                 ' Setting the index raises SelectedValueChanged, which fills the operator name,

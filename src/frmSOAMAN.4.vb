@@ -49,7 +49,7 @@ Partial Public Class frmSOAMAN
             Set_Dropdown(TSQL, "unit", cbPUnit, "Show", "G_UNITC")
             ' Only an index above zero is applied; a miss returns -1 and leaves the selection
             ' unchanged.
-            row = cbPUnit.FindStringExact(ddlData, 1)
+            row = cbPUnit.FindStringExact(ddlData, If(cbPUnit.Items.Count > 2, 1, -1))
             If row > 0 Then cbPUnit.SelectedIndex = row
         End If
     End Sub

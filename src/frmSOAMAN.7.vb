@@ -223,7 +223,7 @@ Partial Public Class frmSOAMAN
             ' The search starts after item 1 and wraps around, and only an index above 0 is
             ' applied. Because of this, the first item is never selected here, even when it
             ' matches.
-            Dim index As Integer = txShipId.FindStringExact(sh, 1)
+            Dim index As Integer = txShipId.FindStringExact(sh, If(txShipId.Items.Count > 2, 1, -1))
             If index > 0 Then
                 txShipId.SelectedIndex = index
             End If
@@ -325,7 +325,7 @@ Partial Public Class frmSOAMAN
             Dim sh As String = ""
             sh = SetCursorDDL(sql, "shipagent_", " and tax_id = '" & SqlStr(txComTaxNo.Text) & "'")
             Set_Dropdown(sql, "shipagent", txComTaxNo, "Show", "tax_id")
-            Dim index As Integer = txComTaxNo.FindStringExact(sh, 1)
+            Dim index As Integer = txComTaxNo.FindStringExact(sh, If(txComTaxNo.Items.Count > 2, 1, -1))
             If index > 0 Then
                 txComTaxNo.SelectedIndex = index
             End If

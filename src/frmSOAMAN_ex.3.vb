@@ -461,7 +461,7 @@ Partial Public Class frmSOAMAN_ex
             Set_Dropdown(ddl_sql, "shipagent", cbOperator, "Show", "tax_id")
             ' The search starts after index 1, and only cX > 0 is applied. A match at index 0 or
             ' no match (-1) leaves the selection as the rebinding set it.
-            cX = cbOperator.FindStringExact(chk_cursor, 1)
+            cX = cbOperator.FindStringExact(chk_cursor, If(cbOperator.Items.Count > 2, 1, -1))
             If cX > 0 Then
                 cbOperator.SelectedIndex = cX
             End If

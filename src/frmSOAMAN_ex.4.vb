@@ -45,7 +45,7 @@ Partial Public Class frmSOAMAN_ex
             Set_Dropdown(sql, "unit", cbPUnit, "Show", "G_UNITC")
             ' FindStringExact searches from the item after index 1 and wraps around. Only a match
             ' above index 0 is applied, so if there is no match the typed text stays as it is.
-            Dim i As Integer = cbPUnit.FindStringExact(cursor, 1)
+            Dim i As Integer = cbPUnit.FindStringExact(cursor, If(cbPUnit.Items.Count > 2, 1, -1))
             If i > 0 Then
                 cbPUnit.SelectedIndex = i
             End If

@@ -316,7 +316,7 @@ Partial Public Class frmSOAMAN_ex
             Set_Dropdown(strSqld, "shipagent", txShipId, "Show", "tax_id")
             ' The start index 1 makes the search begin at the third item and wrap around. A result
             ' of 0 or -1 leaves the current selection unchanged.
-            strcut = txShipId.FindStringExact(itemcheck, 1)
+            strcut = txShipId.FindStringExact(itemcheck, If(txShipId.Items.Count > 2, 1, -1))
             If strcut > 0 Then
                 txShipId.SelectedIndex = strcut
             End If
@@ -419,7 +419,7 @@ Partial Public Class frmSOAMAN_ex
             Set_Dropdown(strSqld, "shipagent", txComTaxNo, "Show", "tax_id")
             ' The start index 1 makes the search begin at the third item and wrap around. A result
             ' of 0 or -1 leaves the current selection unchanged.
-            strcut = txComTaxNo.FindStringExact(itemcheck, 1)
+            strcut = txComTaxNo.FindStringExact(itemcheck, If(txComTaxNo.Items.Count > 2, 1, -1))
             If strcut > 0 Then
                 txComTaxNo.SelectedIndex = strcut
             End If

@@ -353,7 +353,7 @@ Partial Public Class frmTSHIP
 
             sData = SetCursorDDL(SqlStr, "shed", " Where lodgement_code = '" & Replace(cbBonded.Text, "'", "''") & "'")
             Set_Dropdown(SqlStr, "port_lodgement", cbBonded, "Show", "lodgement_code")
-            cursorPos = cbBonded.FindStringExact(sData, 1)
+            cursorPos = cbBonded.FindStringExact(sData, If(cbBonded.Items.Count > 2, 1, -1))
             If cursorPos > 0 Then cbBonded.SelectedIndex = cursorPos
         End If
     End Sub
@@ -583,7 +583,7 @@ Partial Public Class frmTSHIP
                 sData = ""
                 sData = SetCursorDDL(SqlStr, "customer_", " and ApplicantTaxno = '" & Replace(cbApplicantTaxno.Text, "'", "''") & "'")
                 Set_Dropdown(SqlStr, "customer", cbApplicantTaxno, "Show", "ApplicantTaxno")
-                cursorPos = cbApplicantTaxno.FindStringExact(sData, 1)
+                cursorPos = cbApplicantTaxno.FindStringExact(sData, If(cbApplicantTaxno.Items.Count > 2, 1, -1))
                 If cursorPos > 0 Then cbApplicantTaxno.SelectedIndex = cursorPos
             Catch ex As Exception
 

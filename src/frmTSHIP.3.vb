@@ -64,7 +64,7 @@ Partial Public Class frmTSHIP
             Call Set_Dropdown(qr, "customer", cbBrokerTaxno, "Show", "company_tax_no")
             ' Only a result above zero is applied, so a match at index 0 is never selected this
             ' way.
-            Dim nResult As Integer = cbBrokerTaxno.FindStringExact(reVal, 1)
+            Dim nResult As Integer = cbBrokerTaxno.FindStringExact(reVal, If(cbBrokerTaxno.Items.Count > 2, 1, -1))
             If nResult > 0 Then
                 cbBrokerTaxno.SelectedIndex = nResult
             End If
@@ -141,7 +141,7 @@ Partial Public Class frmTSHIP
             Call Set_Dropdown(qr, "tblBank", txAccount, "Show", "BankAccountNumber")
             ' Only a result above zero is applied, so a match at index 0 is never selected this
             ' way.
-            Dim nResult As Integer = txAccount.FindStringExact(reVal, 1)
+            Dim nResult As Integer = txAccount.FindStringExact(reVal, If(txAccount.Items.Count > 2, 1, -1))
             If nResult > 0 Then
                 txAccount.SelectedIndex = nResult
             End If

@@ -524,7 +524,7 @@ Partial Public Class frmTranContBLDetail
             'Set DDL
             Set_Dropdown(strSql, "mode_of_transport", cbModTran_im, "Show", "trans_code")
             'Get Curson
-            Dim idx As Integer = cbModTran_im.FindStringExact(Getword, 1)
+            Dim idx As Integer = cbModTran_im.FindStringExact(Getword, If(cbModTran_im.Items.Count > 2, 1, -1))
             If idx > 0 Then
                 cbModTran_im.SelectedIndex = idx
             End If
@@ -543,7 +543,7 @@ Partial Public Class frmTranContBLDetail
             'Set DDL
             Set_Dropdown(strSql, "mode_of_transport", cbModTran_ex, "Show", "trans_code")
             'Get Curson
-            Dim idx As Integer = cbModTran_ex.FindStringExact(Getword, 1)
+            Dim idx As Integer = cbModTran_ex.FindStringExact(Getword, If(cbModTran_ex.Items.Count > 2, 1, -1))
             If idx > 0 Then
                 cbModTran_ex.SelectedIndex = idx
             End If

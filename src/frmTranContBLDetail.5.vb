@@ -21,7 +21,7 @@ Partial Public Class frmTranContBLDetail
             Call Set_Dropdown(sSql, "callsign", cbVessel_ex, "Show", "vessel")
             ' FindStringExact returns -1 when idx is not in the list. The z > 0 test also rejects
             ' index 0, so a match on the first item is never selected here.
-            Dim z As Integer = cbVessel_ex.FindStringExact(idx, 1)
+            Dim z As Integer = cbVessel_ex.FindStringExact(idx, If(cbVessel_ex.Items.Count > 2, 1, -1))
             If z > 0 Then
                 cbVessel_ex.SelectedIndex = z
             End If
@@ -38,7 +38,7 @@ Partial Public Class frmTranContBLDetail
             Dim idx As String = ""
             idx = SetCursorDDL(sSql, "callsign2", " Where vessel = '" & Replace(cbVessel_im.SelectedValue.ToString, "'", "''") & "'")
             Call Set_Dropdown(sSql, "callsign", cbVessel_im, "Show", "vessel")
-            Dim z As Integer = cbVessel_im.FindStringExact(idx, 1)
+            Dim z As Integer = cbVessel_im.FindStringExact(idx, If(cbVessel_im.Items.Count > 2, 1, -1))
             If z > 0 Then
                 cbVessel_im.SelectedIndex = z
             End If
@@ -81,7 +81,7 @@ Partial Public Class frmTranContBLDetail
             ' showing, the WHERE clause compares G_UNITC against the full display string.
             idx = SetCursorDDL(sSql, "unit_", " Where G_UNITC = '" & Replace(cbPUnit_ex.Text, "'", "''") & "'")
             Call Set_Dropdown(sSql, "unit", cbPUnit_ex, "Show", "G_UNITC")
-            Dim z As Integer = cbPUnit_ex.FindStringExact(idx, 1)
+            Dim z As Integer = cbPUnit_ex.FindStringExact(idx, If(cbPUnit_ex.Items.Count > 2, 1, -1))
             If z > 0 Then
                 cbPUnit_ex.SelectedIndex = z
             End If
@@ -149,7 +149,7 @@ Partial Public Class frmTranContBLDetail
             Dim idx As String = ""
             idx = SetCursorDDL(sSql, "unit_", " Where G_UNITC = '" & Replace(cbPUnit_im.Text, "'", "''") & "'")
             Call Set_Dropdown(sSql, "unit", cbPUnit_im, "Show", "G_UNITC")
-            Dim z As Integer = cbPUnit_im.FindStringExact(idx, 1)
+            Dim z As Integer = cbPUnit_im.FindStringExact(idx, If(cbPUnit_im.Items.Count > 2, 1, -1))
             If z > 0 Then
                 cbPUnit_im.SelectedIndex = z
             End If
@@ -200,7 +200,7 @@ Partial Public Class frmTranContBLDetail
             Dim idx As String = ""
             idx = SetCursorDDL(sSql, "unit_", " Where unit_code = '" & Replace(cbQUnit_ex.Text, "'", "''") & "'")
             Call Set_Dropdown(sSql, "unit", cbQUnit_ex, "Show", "unit_code")
-            Dim z As Integer = cbQUnit_ex.FindStringExact(idx, 1)
+            Dim z As Integer = cbQUnit_ex.FindStringExact(idx, If(cbQUnit_ex.Items.Count > 2, 1, -1))
             If z > 0 Then
                 cbQUnit_ex.SelectedIndex = z
             End If
@@ -254,7 +254,7 @@ Partial Public Class frmTranContBLDetail
             Dim idx As String = ""
             idx = SetCursorDDL(sSql, "unit_", " Where unit_code = '" & Replace(cbQUnit_im.Text, "'", "''") & "'")
             Call Set_Dropdown(sSql, "unit", cbQUnit_im, "Show", "unit_code")
-            Dim z As Integer = cbQUnit_im.FindStringExact(idx, 1)
+            Dim z As Integer = cbQUnit_im.FindStringExact(idx, If(cbQUnit_im.Items.Count > 2, 1, -1))
             If z > 0 Then
                 cbQUnit_im.SelectedIndex = z
             End If
@@ -511,7 +511,7 @@ Partial Public Class frmTranContBLDetail
             Dim idx As String = ""
             idx = SetCursorDDL(sSql, "shed", " Where lodgement_code = '" & Replace(cbShed_ex.Text, "'", "''") & "'")
             Call Set_Dropdown(sSql, "port_lodgement", cbShed_ex, "Show", "lodgement_code")
-            Dim z As Integer = cbShed_ex.FindStringExact(idx, 1)
+            Dim z As Integer = cbShed_ex.FindStringExact(idx, If(cbShed_ex.Items.Count > 2, 1, -1))
             If z > 0 Then
                 cbShed_ex.SelectedIndex = z
             End If
@@ -564,7 +564,7 @@ Partial Public Class frmTranContBLDetail
             ' therefore has the same need for a selected item that the vessel boxes have.
             idx = SetCursorDDL(sSql, "shed", " Where lodgement_code = '" & Replace(cbShed_im.SelectedValue.ToString, "'", "''") & "'")
             Call Set_Dropdown(sSql, "port_lodgement", cbShed_im, "Show", "lodgement_code")
-            Dim z As Integer = cbShed_im.FindStringExact(idx, 1)
+            Dim z As Integer = cbShed_im.FindStringExact(idx, If(cbShed_im.Items.Count > 2, 1, -1))
             If z > 0 Then
                 cbShed_im.SelectedIndex = z
             End If

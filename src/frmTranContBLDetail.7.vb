@@ -33,7 +33,7 @@ Partial Public Class frmTranContBLDetail
             ' code is read here, before Set_Dropdown rebinds the list.
             strShipID = SetCursorDDL(strsql, "shed", " Where lodgement_code = '" & Replace(txPOL_ex.Text, "'", "''") & "'")
             Set_Dropdown(strsql, "port_lodgement", txPOL_ex, "Show", "lodgement_code")
-            Dim i As Integer = cbShed_ex.FindStringExact(strShipID, 1)
+            Dim i As Integer = cbShed_ex.FindStringExact(strShipID, If(cbShed_ex.Items.Count > 2, 1, -1))
             If i > 0 Then
                 txPOL_ex.SelectedIndex = i
             End If
@@ -90,7 +90,7 @@ Partial Public Class frmTranContBLDetail
             ' item being selected.
             strShipID = SetCursorDDL(strsql, "shed", " Where lodgement_code = '" & Replace(txPOD.SelectedValue.ToString, "'", "''") & "'")
             Set_Dropdown(strsql, "port_lodgement", txPOD, "Show", "lodgement_code")
-            Dim i As Integer = cbShed_im.FindStringExact(strShipID, 1)
+            Dim i As Integer = cbShed_im.FindStringExact(strShipID, If(cbShed_im.Items.Count > 2, 1, -1))
             If i > 0 Then
                 txPOD.SelectedIndex = i
             End If

@@ -165,7 +165,7 @@ Partial Public Class frmTranContainer
                 str = SetCursorDDL(str_sql, "customer_", " and ApplicantTaxno = '" & txApplicantTaxno.Text.Replace("'", "''") & "'")
                 Set_Dropdown(str_sql, "customer", txApplicantTaxno, "Show", "ApplicantTaxno")
                 ' Index 0 is never selected here, even when it holds the match.
-                Dim Index As Integer = txApplicantTaxno.FindStringExact(str, 1)
+                Dim Index As Integer = txApplicantTaxno.FindStringExact(str, If(txApplicantTaxno.Items.Count > 2, 1, -1))
                 If Index > 0 Then
                     txApplicantTaxno.SelectedIndex = Index
                 End If

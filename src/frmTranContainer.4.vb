@@ -301,7 +301,7 @@ Partial Public Class frmTranContainer
             VesselIn = SetCursorDDL(wh_vessel, "callsign2", " Where vessel = '" & Replace(cbVessel.SelectedValue.ToString(), "'", "''") & "'")
             Set_Dropdown(wh_vessel, "callsign", cbVessel, "Show", "vessel")
             ' FindStringExact returns -1 when nothing matches; only a positive index is applied.
-            Iret = cbVessel.FindStringExact(VesselIn, 1)
+            Iret = cbVessel.FindStringExact(VesselIn, If(cbVessel.Items.Count > 2, 1, -1))
             If Iret > 0 Then
                 cbVessel.SelectedIndex = Iret
             End If
@@ -325,7 +325,7 @@ Partial Public Class frmTranContainer
             Dim shedIn As String = ""
             shedIn = SetCursorDDL(wh_Shed, "shed", " Where lodgement_code = '" & Replace(cbBonded.Text, "'", "''") & "'")
             Set_Dropdown(wh_Shed, "port_lodgement", cbBonded, "Show", "lodgement_code")
-            Iret = cbBonded.FindStringExact(shedIn, 1)
+            Iret = cbBonded.FindStringExact(shedIn, If(cbBonded.Items.Count > 2, 1, -1))
             If Iret > 0 Then
                 cbBonded.SelectedIndex = Iret
             End If

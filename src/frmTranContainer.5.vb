@@ -86,7 +86,7 @@ Partial Public Class frmTranContainer
             Set_Dropdown(sSql, "port_lodgement", cbShed_ex, "Show", "lodgement_code")
             ' FindStringExact starts after item 1, wraps around, and returns -1 when nothing
             ' matches. The selection changes only for a result above 0.
-            iSetCur = cbShed_ex.FindStringExact(sCurValue, 1)
+            iSetCur = cbShed_ex.FindStringExact(sCurValue, If(cbShed_ex.Items.Count > 2, 1, -1))
             If iSetCur > 0 Then cbShed_ex.SelectedIndex = iSetCur
         End If
 
@@ -155,7 +155,7 @@ Partial Public Class frmTranContainer
             sCurValue = ""
             sCurValue = SetCursorDDL(sSql, "shed", " Where lodgement_code = '" & Replace(cbShed_im.Text, "'", "''") & "'") ' Comment เพราะต้อง Set Default ก่อน แล้วมาดึง Table ขึ้นใหม่ จะได้รายการเต็ม
             Set_Dropdown(sSql, "port_lodgement", cbShed_im, "Show", "lodgement_code")
-            iSetCur = cbShed_im.FindStringExact(sCurValue, 1)
+            iSetCur = cbShed_im.FindStringExact(sCurValue, If(cbShed_im.Items.Count > 2, 1, -1))
             If iSetCur > 0 Then cbShed_im.SelectedIndex = iSetCur
         End If
 
@@ -216,7 +216,7 @@ Partial Public Class frmTranContainer
             sCurValue = ""
             sCurValue = SetCursorDDL(sSql, "shed", " Where lodgement_code = '" & Replace(txPOL_ex.Text, "'", "''") & "'") ' Comment เพราะต้อง Set Default ก่อน แล้วมาดึง Table ขึ้นใหม่ จะได้รายการเต็ม
             Set_Dropdown(sSql, "port_lodgement", txPOL_ex, "Show", "lodgement_code")
-            iSetCur = txPOL_ex.FindStringExact(sCurValue, 1)
+            iSetCur = txPOL_ex.FindStringExact(sCurValue, If(txPOL_ex.Items.Count > 2, 1, -1))
             If iSetCur > 0 Then txPOL_ex.SelectedIndex = iSetCur
         End If
 
@@ -270,7 +270,7 @@ Partial Public Class frmTranContainer
             sCurValue = ""
             sCurValue = SetCursorDDL(sSql, "shed", " Where lodgement_code = '" & Replace(txPOD_im.Text, "'", "''") & "'") ' Comment เพราะต้อง Set Default ก่อน แล้วมาดึง Table ขึ้นใหม่ จะได้รายการเต็ม
             Set_Dropdown(sSql, "port_lodgement", txPOD_im, "Show", "lodgement_code")
-            iSetCur = txPOD_im.FindStringExact(sCurValue, 1)
+            iSetCur = txPOD_im.FindStringExact(sCurValue, If(txPOD_im.Items.Count > 2, 1, -1))
             If iSetCur > 0 Then txPOD_im.SelectedIndex = iSetCur
         End If
 
@@ -491,7 +491,7 @@ Partial Public Class frmTranContainer
             ' description.
             sCurValue = SetCursorDDL(sSql, "tbl_Port", " Where STATUS = '" & Replace(cbContStatus.SelectedValue.ToString(), "'", "''") & "'") ' Comment เพราะต้อง Set Default ก่อน แล้วมาดึง Table ขึ้นใหม่ จะได้รายการเต็ม
             Set_Dropdown(sSql, "container_status", cbContStatus, "Show", "STATUS")
-            iSetCur = cbContStatus.FindStringExact(sCurValue, 1)
+            iSetCur = cbContStatus.FindStringExact(sCurValue, If(cbContStatus.Items.Count > 2, 1, -1))
             If iSetCur > 0 Then cbContStatus.SelectedIndex = iSetCur
         End If
 

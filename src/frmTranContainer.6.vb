@@ -287,7 +287,7 @@ Partial Public Class frmTranContainer
             sValue = SetCursorDDL(sDsql, "customer_", " and company_tax_no = '" & Replace(cbBrokerTaxno.Text, "'", "''") & "'")
             Set_Dropdown(sDsql, "customer", cbBrokerTaxno, "Show", "company_tax_no")
             ' Only a match at index 1 or later changes the selection; no match returns -1.
-            setNum = cbBrokerTaxno.FindStringExact(sValue, 1)
+            setNum = cbBrokerTaxno.FindStringExact(sValue, If(cbBrokerTaxno.Items.Count > 2, 1, -1))
             If setNum > 0 Then
                 cbBrokerTaxno.SelectedIndex = setNum
             End If
@@ -375,7 +375,7 @@ Partial Public Class frmTranContainer
             ' unlike the broker lookup, which appends " and".
             sValue = SetCursorDDL(sDsql, "customer_", " where MANCDE+SUBCDE = '" & Replace(txCarType.Text, "'", "''") & "'")
             Set_Dropdown(sDsql, "customer", txCarType, "Show", "CarType")
-            setNum = txCarType.FindStringExact(sValue, 1)
+            setNum = txCarType.FindStringExact(sValue, If(txCarType.Items.Count > 2, 1, -1))
             If setNum > 0 Then
                 txCarType.SelectedIndex = setNum
             End If

@@ -214,7 +214,7 @@ Partial Public Class frmTranContainer
             Dim i As Integer
             ' Only an index above 0 is applied, so the first item in the list is never selected
             ' here.
-            i = txContSizeType.FindStringExact(sFindShow, 1)
+            i = txContSizeType.FindStringExact(sFindShow, If(txContSizeType.Items.Count > 2, 1, -1))
             If i > 0 Then
                 txContSizeType.SelectedIndex = i
             End If

@@ -529,7 +529,7 @@ Public Class frmUpdateConlist
             Set_Dropdown(sSql, "container_status", cbContStatus, "Show", "seq_no")
             ' FindStringExact starts after index 1 and wraps around. Because of the > 0 test, a
             ' match at index 0 is never reselected.
-            Dim didx As Integer = cbContStatus.FindStringExact(getCur, 1)
+            Dim didx As Integer = cbContStatus.FindStringExact(getCur, If(cbContStatus.Items.Count > 2, 1, -1))
             If didx > 0 Then
                 cbContStatus.SelectedIndex = didx
             End If

@@ -189,7 +189,7 @@ Public Class frmVessel
                 ToFind = SetCursorDDL(strSql, "tbl_Port", " Where callsign = '" & SqlEsc(AnyData(0)) & "'")
                 Set_Dropdown(strSql, "tblPort", cmbCallsign, "Show", "callsign")
                 Dim FoundRec As Integer
-                FoundRec = cmbCallsign.FindStringExact(ToFind, 1)
+                FoundRec = cmbCallsign.FindStringExact(ToFind, If(cmbCallsign.Items.Count > 2, 1, -1))
                 ' Only a positive index is applied. A result of 0 or -1 leaves the selection as it
                 ' is.
                 If FoundRec > 0 Then

@@ -553,7 +553,7 @@ Partial Public Class mainscreen
             Call Set_Dropdown(Qu, "tblPort", cbVessel, "Show", "callsign")
             ' Only a match above index 0 is reselected. Otherwise the selection stays as
             ' Set_Dropdown left it.
-            nIndex = cbVessel.FindStringExact(Text_H, 1)
+            nIndex = cbVessel.FindStringExact(Text_H, If(cbVessel.Items.Count > 2, 1, -1))
             If nIndex > 0 Then cbVessel.SelectedIndex = nIndex
         End If
     End Sub

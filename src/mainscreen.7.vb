@@ -580,7 +580,7 @@ Partial Public Class mainscreen
             Set_Dropdown(ssql, "tblPort", cbVessel_im, "Show", "callsign")
             ' The search starts after index 1 and returns -1 when there is no match. In that case
             ' the selection is left as the reload set it.
-            Dim studInd = cbVessel_im.FindStringExact(s, 1)
+            Dim studInd = cbVessel_im.FindStringExact(s, If(cbVessel_im.Items.Count > 2, 1, -1))
             If studInd > 0 Then
                 cbVessel_im.SelectedIndex = studInd
             End If

@@ -98,6 +98,7 @@ Public Class DropDownTests
         ShipAgent(AGENT, "ZL DROPDOWN AGENT", AGENT_TAX, "000005")
         Callsign("ZLDD02", "ZL DROPDOWN MOON", AGENT)
         Port("THZDE", "ZL DROPDOWN BAY")
+        Berth("ZDB1", "ZL DROPDOWN BERTH")
         App.Exec("Delete From cusrep_det_edi Where reference_no In (Select reference_no From cusrep_edi Where callsign = 'ZLDD02')")
         App.Exec("Delete From cusrep_edi Where callsign = 'ZLDD02'")
         Dim arrival As New Date(2031, 6, 4, 7, 0, 0)
@@ -115,6 +116,10 @@ Public Class DropDownTests
                            PickFromList(f.cbTypeTran, "11 |")
                            Assert.Equal(1, f.cbTypeTran.Items.Count)
                            Raise(f.cbTypeTran, "Leave")
+                           f.txMaster.Text = "ZL MASTER"
+                           TypeAndLeave(f.txLastport, "THZDE")
+                           TypeAndLeave(f.txNextport, "THZDE")
+                           TypeAndLeave(f.txBerthNo, "ZDB1")
                            TypeAndLeave(f.txGWeight, "800")
                            TypeAndLeave(f.cbUnit, "KGM")
                            f.btnSave.PerformClick()
@@ -122,8 +127,8 @@ Public Class DropDownTests
             Assert.Contains("Update Success", UI.AllMessages())
             Dim h = App.Query("Select * From cusrep_edi Where callsign = 'ZLDD02'")
             Assert.Equal(1, h.Rows.Count)
-            Assert.Equal("2", h.Rows(0)("message_function").ToString())
             Assert.Equal("11", h.Rows(0)("type_of_transport").ToString())
+            Assert.Equal("2", Scalar("Select message_function From cusrep_det_edi Where reference_no = '" & h.Rows(0)("reference_no").ToString() & "'"))
         Finally
             UI.Run(Sub() f.Close())
         End Try
