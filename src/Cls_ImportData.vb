@@ -229,26 +229,36 @@ End Class
 Public Class Cls_WriteFile
 
     ''' <summary>
-    ''' Creates the file or truncates an existing one, so only this entry remains
+    ''' OpenMode.Output creates the file or truncates an existing one, so only this entry remains
     ''' afterward.
     ''' </summary>
     Public Sub WriteLog(ByVal sLog As String, ByVal strError As String)
+        Dim FileNum As Integer
         Try
-            ' Written in the system's ANSI code page, as FileOpen/Print do on Windows (Mono's FileOpen writes UTF-8 only).
-            IO.File.WriteAllText(sLog, strError & vbNewLine, System.Text.Encoding.Default)
+            FileNum = FreeFile()
+            FileOpen(FileNum, sLog, OpenMode.Output)
+            ' Print adds no line break of its own, so vbNewLine ends the entry.
+            Print(FileNum, strError & vbNewLine)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            FileClose(FileNum)
         End Try
     End Sub
 
     ''' <summary>
-    ''' Creates the file if it is missing and writes after any existing entries.
+    ''' OpenMode.Append creates the file if it is missing and writes after any existing entries.
     ''' </summary>
     Public Sub AppendLog(ByVal sLog As String, ByVal strError As String)
+        Dim FileNum As Integer
         Try
-            IO.File.AppendAllText(sLog, strError & vbNewLine, System.Text.Encoding.Default)
+            FileNum = FreeFile()
+            FileOpen(FileNum, sLog, OpenMode.Append)
+            Print(FileNum, strError & vbNewLine)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            FileClose(FileNum)
         End Try
     End Sub
 End Class

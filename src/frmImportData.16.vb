@@ -29,10 +29,8 @@ Partial Public Class frmImportData
             Loop
             FileClose(filebk)
         End If
-        ' Every output line is written to Test.xml in the file's folder, created by the first line
-        ' (WriteAllText) while that file does not exist yet, so it must not exist before the call.
-        ' The lines are written in UTF-8, the encoding FileOpen reads them in under Mono, so the
-        ' XML keeps its bytes (Cls_WriteFile writes in the ANSI code page, for the flat files).
+        ' Every output line is written to Test.xml in the file's folder. WriteLog is used only
+        ' while that file does not exist yet, so it must not exist before the call.
         Dim tempfilename As String = filenamenew & "\Test.xml"
         If blankline > 1 Then
             If File.Exists(strfile) = True Then
@@ -61,9 +59,9 @@ Partial Public Class frmImportData
                     End If
 
                     If File.Exists(tempfilename) = True Then
-                        File.AppendAllText(tempfilename, linetext & vbNewLine, New System.Text.UTF8Encoding(False))
+                        varWriteNad.AppendLog(tempfilename, linetext)
                     Else
-                        File.WriteAllText(tempfilename, linetext & vbNewLine, New System.Text.UTF8Encoding(False))
+                        varWriteNad.WriteLog(tempfilename, linetext)
                     End If
                 Loop
                 FileClose(filebk)
@@ -98,9 +96,9 @@ Partial Public Class frmImportData
                     End If
 
                     If File.Exists(tempfilename) = True Then
-                        File.AppendAllText(tempfilename, linetext & vbNewLine, New System.Text.UTF8Encoding(False))
+                        varWriteNad.AppendLog(tempfilename, linetext)
                     Else
-                        File.WriteAllText(tempfilename, linetext & vbNewLine, New System.Text.UTF8Encoding(False))
+                        varWriteNad.WriteLog(tempfilename, linetext)
                     End If
                 Loop
                 FileClose(filebk)

@@ -61,13 +61,11 @@ Partial Public Class frmImportXML
                     If InStr(strLine, "<CustomsShipAgentOperator", CompareMethod.Text) > 0 Then strLine = strLine.Replace(strLine, "<CustomsShipAgentOperator>")
                     If InStr(strLine, "<CustomsMasterSeaCargoManifest", CompareMethod.Text) > 0 Then strLine = strLine.Replace(strLine, "<CustomsMasterSeaCargoManifest>")
                     If InStr(strLine, "<CustomsContainerList", CompareMethod.Text) > 0 Then strLine = strLine.Replace(strLine, "<CustomsContainerList>")
-                    ' The first line creates the scratch file; later lines are appended, in UTF-8, the
-                    ' encoding FileOpen reads them in under Mono, so the XML keeps its bytes
-                    ' (Cls_WriteFile writes in the ANSI code page, for the flat files).
+                    ' The first line creates the scratch file; later lines are appended.
                     If File.Exists(strTempFile) Then
-                        File.AppendAllText(strTempFile, strLine & vbNewLine, New System.Text.UTF8Encoding(False))
+                        objWriteFile.AppendLog(strTempFile, strLine)
                     Else
-                        File.WriteAllText(strTempFile, strLine & vbNewLine, New System.Text.UTF8Encoding(False))
+                        objWriteFile.WriteLog(strTempFile, strLine)
                     End If
                 Loop
                 FileClose(intFile)
@@ -90,9 +88,9 @@ Partial Public Class frmImportXML
                         If InStr(strHead, "<CustomsContainerList", CompareMethod.Text) > 0 Then strLine = Replace(strLine, strHead, "<CustomsContainerList>")
                     End If
                     If File.Exists(strTempFile) Then
-                        File.AppendAllText(strTempFile, strLine & vbNewLine, New System.Text.UTF8Encoding(False))
+                        objWriteFile.AppendLog(strTempFile, strLine)
                     Else
-                        File.WriteAllText(strTempFile, strLine & vbNewLine, New System.Text.UTF8Encoding(False))
+                        objWriteFile.WriteLog(strTempFile, strLine)
                     End If
                 Loop
                 FileClose(intFile)
