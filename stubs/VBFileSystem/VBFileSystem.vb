@@ -51,7 +51,8 @@ Public Module AnsiFileSystem
     End Function
 
     ' Input reads an existing file; Output creates or empties it; Append creates it or writes after its
-    ' end. Share Default is LockReadWrite, as in Visual Basic. RecordLength is not read.
+    ' end. Share Default is LockReadWrite, as in Visual Basic. Access and RecordLength are not read
+    ' (Input reads, Output and Append write).
     Public Sub FileOpen(ByVal FileNumber As Integer, ByVal FileName As String, ByVal Mode As OpenMode,
                         Optional ByVal Access As OpenAccess = OpenAccess.Default,
                         Optional ByVal Share As OpenShare = OpenShare.Default,
