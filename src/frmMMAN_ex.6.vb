@@ -330,15 +330,15 @@ Partial Public Class frmMMAN_ex
                 ' The list is loaded before SelectedValue is set, since a value can only be
                 ' selected once its item exists.
                 Set_Dropdown(sSql, "cargo_type", cbSCargoType, "CARGOTYPE_DESC", "CARGOTYPE_CODE")
-                ' Column 7 holds the display label written by lsMMAN_Click, not the code, so it is
-                ' mapped back here: "General" to 1, "Dangerous" to 2, anything else, blank
-                ' included, to 7. Only General disables the UN and IMO boxes.
-                If UCase(.SelectedItems(0).SubItems(7).Text) = "GENERAL" Then
+                ' Column 7 holds the display label written by lsMMAN_Click, or the code of a row added
+                ' on screen, so it is mapped back here: "General" or 1 to 1, "Dangerous" or 2 to 2,
+                ' anything else, blank included, to 7. Only General disables the UN and IMO boxes.
+                If UCase(.SelectedItems(0).SubItems(7).Text) = "GENERAL" Or .SelectedItems(0).SubItems(7).Text = "1" Then
                     cbSCargoType.SelectedValue = "1"
                     cbSUNNo.Enabled = False
                     cbSIMOClass.Enabled = False
 
-                ElseIf UCase(.SelectedItems(0).SubItems(7).Text) = "DANGEROUS" Then
+                ElseIf UCase(.SelectedItems(0).SubItems(7).Text) = "DANGEROUS" Or .SelectedItems(0).SubItems(7).Text = "2" Then
                     cbSCargoType.SelectedValue = "2"
                     cbSUNNo.Enabled = True
                     cbSIMOClass.Enabled = True

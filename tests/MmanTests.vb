@@ -578,7 +578,20 @@ Public Class MmanTests
         Dim c = App.Query("Select * From hman_cont_det Where reference_no = '" & refNo & "'")
         Assert.Equal(1, c.Rows.Count)
         Assert.Equal({"ZLMU2180101", "1"}, {c.Rows(0)("container_no").ToString(), c.Rows(0)("cargo_type").ToString()})
-        UI.Run(Sub() x.Close())
+        ' A container added on screen shows its cargo type again when its row is clicked.
+        UI.Run(Sub()
+                   Lv(x, "lsMMAN").Items(0).Selected = True
+                   Raise(Lv(x, "lsMMAN"), "Click")
+                   Ctl(x, "txContainerNo").Text = "ZLMU2180102"
+                   PickValue(Cbo(x, "cbSCargoType"), "2")
+                   Click(x, "btnAddSub")
+                   PickValue(Cbo(x, "cbSCargoType"), "1")
+                   Dim list = Lv(x, "lsSubDet")
+                   list.Items(list.Items.Count - 1).Selected = True
+                   Raise(list, "Click")
+                   Assert.Equal("2", CStr(Cbo(x, "cbSCargoType").SelectedValue))
+                   x.Close()
+               End Sub)
     End Sub
 
     ' The export B/L list and Change Manifest's detail list sort on a column click: ascending first,
