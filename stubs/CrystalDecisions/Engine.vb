@@ -2,7 +2,7 @@
 ' A ReportDocument here does not read or lay out the .rpt file: Load only checks that the layout file
 ' exists (the real engine fails too when it is missing) and remembers its name. The document keeps the
 ' rows handed to it (SetDataSource, Database.Tables(name).SetDataSource, Subreports(name)), the viewer
-' shows them as tables, and Export writes them as tab-separated text to the disk file named in
+' shows them as tables, and Export writes them as an Excel workbook (.xls) to the disk file named in
 ' ExportOptions. No formulas, grouping, sections or page layout of the real reports are reproduced.
 
 Imports System.Collections
@@ -13,6 +13,8 @@ Imports System.IO
 Imports System.Reflection
 Imports System.Text
 Imports CrystalDecisions.Shared
+Imports NPOI.HSSF.UserModel
+Imports NPOI.SS.UserModel
 
 Namespace CrystalDecisions.CrystalReports.Engine
 
@@ -136,8 +138,9 @@ Namespace CrystalDecisions.CrystalReports.Engine
             Return res
         End Function
 
-        ' Writes every table (the report's, then its sub-reports'): the table name, a line of column
-        ' names and a line per row, tab-separated, with a blank line after each table.
+        ' Excel, the one format the report forms ask for: an .xls workbook (NPOI's HSSF) whose sheet holds
+        ' every table (the report's, then its sub-reports'): the table name, a row of column names and a
+        ' row per row, numbers as numbers, with a blank row after each table.
         Public Sub Export()
             Dim disk As DiskFileDestinationOptions = TryCast(_exportOptions.DestinationOptions, DiskFileDestinationOptions)
             If _exportOptions.ExportDestinationType <> ExportDestinationType.DiskFile OrElse disk Is Nothing Then
@@ -146,17 +149,40 @@ Namespace CrystalDecisions.CrystalReports.Engine
             If disk.DiskFileName Is Nothing OrElse disk.DiskFileName = "" Then
                 Throw New InvalidOperationException("Export needs a disk file name.")
             End If
-            Dim sb As New StringBuilder
+            If _exportOptions.ExportFormatType <> ExportFormatType.Excel Then
+                Throw New InvalidOperationException("This stand-in exports only ExportFormatType.Excel.")
+            End If
+            Dim book As New HSSFWorkbook()
+            Dim sheet As ISheet = book.CreateSheet("Sheet1")
+            Dim r As Integer = 0
             For Each kv As KeyValuePair(Of String, Object) In AllTables()
                 Dim t As RowTable = RowTable.FromRows(kv.Value)
-                sb.Append(kv.Key).Append(vbCrLf)
-                sb.Append(String.Join(vbTab, t.Columns.ToArray())).Append(vbCrLf)
-                For Each r As String() In t.Rows
-                    sb.Append(String.Join(vbTab, r)).Append(vbCrLf)
+                sheet.CreateRow(r).CreateCell(0).SetCellValue(kv.Key)
+                r = r + 1
+                Dim head As IRow = sheet.CreateRow(r)
+                For c As Integer = 0 To t.Columns.Count - 1
+                    head.CreateCell(c).SetCellValue(t.Columns(c))
                 Next
-                sb.Append(vbCrLf)
+                r = r + 1
+                For Each v As Object() In t.Values
+                    Dim row As IRow = sheet.CreateRow(r)
+                    For c As Integer = 0 To v.Length - 1
+                        If v(c) Is Nothing OrElse TypeOf v(c) Is DBNull Then Continue For
+                        Select Case Type.GetTypeCode(v(c).GetType())
+                            Case TypeCode.Byte, TypeCode.Int16, TypeCode.Int32, TypeCode.Int64, TypeCode.Single, TypeCode.Double, TypeCode.Decimal
+                                row.CreateCell(c).SetCellValue(Convert.ToDouble(v(c)))
+                            Case Else
+                                row.CreateCell(c).SetCellValue(RowTable.CellText(v(c)))
+                        End Select
+                    Next
+                    r = r + 1
+                Next
+                r = r + 1
             Next
-            File.WriteAllText(disk.DiskFileName, sb.ToString(), Encoding.UTF8)
+            Using fs As New FileStream(disk.DiskFileName, FileMode.Create, FileAccess.Write)
+                book.Write(fs)
+            End Using
+            book.Close()
         End Sub
     End Class
 

@@ -1,7 +1,7 @@
 ' Stand-in for CrystalDecisions.Shared (Crystal Reports runtime), written for this project.
 ' It holds only the export settings the report forms set (disk file destination, Excel format)
 ' and RequestContext, which the generated Cached* report wrappers name as a parameter type.
-' ReportDocument.Export reads these settings; no Crystal export formats are produced here.
+' ReportDocument.Export reads these settings and writes the Excel format as an .xls workbook.
 
 Namespace CrystalDecisions.Shared
 

@@ -234,7 +234,9 @@ Module Program
                 Dim i As Integer = 0
                 For Each b As XmlElement In Descendants(root, "BillofLading")
                     i = i + 1
-                    If ValueAt(b, "HouseBL") = "" Then aRows.Add({"", i.ToString, "REQUIRED", "BillofLading/HouseBL is required"})
+                    ' The import bill holds its house bill as HouseBL, the export bill as House (Cls_XMLTemplate).
+                    Dim sHouse As String = If(b.ParentNode.LocalName = "ExportTransitEntry", "House", "HouseBL")
+                    If ValueAt(b, sHouse) = "" Then aRows.Add({"", i.ToString, "REQUIRED", "BillofLading/" & sHouse & " is required"})
                 Next
             Case "TGDS"
                 sTable = "TransitionControlReject"
@@ -311,14 +313,15 @@ Module Program
             Case "TransitionControlAccept" : aCols = {"TransitionControlNumber", "DischargePort", "LoadPort", "Message"}
             Case "TransitionControlReject" : aCols = {"HouseBillofLading", "DeclarationNumber", "ErrorCode", "Message"}
         End Select
-        ' The answer's time stamp sits at position 41 of its name, where tracking and mainscreen read it.
-        Dim sBase As String = "ebxml_" & Fill(sType, 8) & "_" & Fill(sRef, 13) & "_" & Fill(sDept, 10) & "_" & Now.ToString("yyyyMMddHHmmss")
-        Dim sName As String = sBase & ".XML"
-        Dim n As Integer = 1
-        While File.Exists(Path.Combine(sRecv, sName))
+        ' ebxml_<type>_<reference>_<nnnn>_0000_RECV_<yyyyMMddHHmmss>_<department>.XML: the receive time is
+        ' both the seventh "_" part (mainscreen's Export and Transshipment tabs) and characters 41-54 (the
+        ' Import tab, tracking and the queries' order); the type is its 4 letters, the reference 13.
+        Dim sName As String = ""
+        Dim n As Integer = 0
+        Do
             n = n + 1
-            sName = sBase & "_" & n.ToString & ".XML"
-        End While
+            sName = "ebxml_" & Left(sType, 4) & "_" & sRef & "_" & Format(n, "0000") & "_0000_RECV_" & Now.ToString("yyyyMMddHHmmss") & "_" & sDept & ".XML"
+        Loop While File.Exists(Path.Combine(sRecv, sName))
         Dim xs As New XmlWriterSettings
         xs.Indent = True
         xs.Encoding = New UTF8Encoding(False)
@@ -363,10 +366,6 @@ Module Program
     Private Sub Audit(ByVal sAudit As String, ByVal sText As String, ByVal sStatus As String)
         File.AppendAllText(Path.Combine(sAudit, Today.ToString("yyyyMMdd") & ".log"), Now.ToString("HH:mm:ss") & ":" & sText.Replace(":", " ") & ":" & sStatus & vbCrLf)
     End Sub
-
-    Private Function Fill(ByVal s As String, ByVal n As Integer) As String
-        Return Left(s & New String("_"c, n), n)
-    End Function
 
     Private Function Child(ByVal el As XmlElement, ByVal sName As String) As XmlElement
         If el Is Nothing Then Return Nothing
