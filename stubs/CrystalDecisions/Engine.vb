@@ -11,7 +11,6 @@ Imports System.ComponentModel
 Imports System.Data
 Imports System.IO
 Imports System.Reflection
-Imports System.Text
 Imports CrystalDecisions.Shared
 Imports NPOI.HSSF.UserModel
 Imports NPOI.SS.UserModel
