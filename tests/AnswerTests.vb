@@ -141,9 +141,6 @@ Public Class AnswerTests
     ' A TSHIP entered with its inbound and outbound B/L, reopened and exported (the flat file
     ' TSHIP95.TXT), then ticked in Send & Receive and sent; returns its reference.
     Private Shared Function SendTship(ByVal bl As String) As String
-        ' The applicant's Thai name in plain letters: Send & Receive lists the flat file through FileOpen,
-        ' which reads UTF-8 under Mono and would shift the header record (issue 16).
-        App.Exec("Update profile_applicant Set ApplicantNameTH = 'ZLT APPLICANT CO'")
         Dim ref = Tship.EnterTship(bl)
         Dim frm = CType(Tship.OpenFromMainscreen("TSHIP", ref), frmTSHIP)
         UI.ClearMessages()
@@ -175,13 +172,9 @@ Public Class AnswerTests
         Return sRef
     End Function
 
-    ' Send & Receive from the menu, with the applicant path set pointed at the seed's folders (as
-    ' Applicant Profile sets it).
+    ' Send & Receive from the menu.
     Private Shared Function OpenSend() As SendReceive
         P10.Arrange()
-        Dim sSet = "sent_path = '.\XML\Out\*.xml', receive_path = '.\XML\In\', send_received_xml = 'Gateway.exe', path_receive_text_file = '.\XML\In\*.txt', auditlog_path = '.\XML\Audit\'"
-        App.Exec("Update xml_doc_path_app Set " & sSet)
-        App.Exec("Update backup_gateway_app Set " & sSet.Replace("send_received_xml", "send_receive_xml") & " Where flag_default = '1'")
         Return App.OpenFromMenu(Of SendReceive)(App.Main.SendReceiveToolStripMenuItem)
     End Function
 

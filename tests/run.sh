@@ -11,6 +11,8 @@ work="$root/tests/bin/run"
 rm -rf "$work" && mkdir -p "$work/sqldata"
 # A fresh start beside the program too: the folders it and the tests write files into.
 (cd "$out" && rm -rf EDIFile ExcelFile LogUpdate Txt XML XMLFile download p*work *\\*)
+# The gateway's folders (xml_doc_path, backup_gateway_app), as the build makes them beside the program.
+(cd "$out" && mkdir -p XML/Out XML/In XML/App/Out XML/App/In XML/Audit)
 export MONO_IOMAP=all
 # As on its home system: dd/MM/yyyy dates with Gregorian years, which its SQL, flat files and XML expect
 # (Mono takes the culture from LANG; a th_TH one brings the Buddhist calendar), and the Thai ANSI code page
