@@ -15,9 +15,6 @@ Public Class ThaiFileTests
     Public Sub ThaiScheduleFlatFileIsListedWithItsReference()
         Const sRef = "P16THAI000001"
         P10.Arrange()
-        Dim sSet = "sent_path = '.\XML\Out\*.xml', receive_path = '.\XML\In\', send_received_xml = 'Gateway.exe', path_receive_text_file = '.\XML\In\*.txt', auditlog_path = '.\XML\Audit\'"
-        App.Exec("Update xml_doc_path_app Set " & sSet)
-        App.Exec("Update backup_gateway_app Set " & sSet.Replace("send_received_xml", "send_receive_xml") & " Where flag_default = '1'")
         Dim sFlat = Path.Combine(UI.AppDir, "Txt", "CUSREP95.TXT")
         Dim aLine = File.ReadAllLines(Path.GetFullPath(Path.Combine(UI.AppDir, "..", "..", "..", "data", "cusrep_flat.txt")), P10.Thai)
         aLine(0) = P10.Overlay(P10.Overlay(aLine(0), 1, sRef), 112, MASTER_TH.PadRight(35))
