@@ -224,6 +224,7 @@ Partial Public Class Companyconfig
 
 #Region "Event "
     Private Sub Companyconfig_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         Set_DataList()
     End Sub
 
@@ -313,7 +314,7 @@ Partial Public Class Companyconfig
                     ' not kept.
                     MessageBox.Show("ไม่พบประเทศนี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                     cbCountry.Text = ""
-                    cbCountry.Select()
+                    SelectAgain(cbCountry)
                     Exit Sub
                 End If
                 sSQL = " Select * from country where country_code = '" & SqlQuote(msplit(0)) & "'"

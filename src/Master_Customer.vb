@@ -148,6 +148,7 @@ Public Class Master_Customer
     ''' fAdd is set to False last, so a Save without Add is treated as an edit.
     ''' </summary>
     Private Sub Master_Customer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         If sEntryToCus = True Then
             btn_select.Visible = True
             btn_cancel.Visible = True

@@ -77,6 +77,7 @@ Partial Public Class SendReceive
     End Sub
 
     Private Sub SendReceive_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         Call NormalPath()
     End Sub
 

@@ -347,6 +347,7 @@ Public Class FrmBrokerApplicant
     End Sub
 
     Private Sub FrmBrokerApplicant_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         Set_GridList()
         ' Clearing after the grid loads leaves the form ready for a new applicant rather than
         ' editing one.
@@ -385,7 +386,7 @@ Public Class FrmBrokerApplicant
                 Else
                     MessageBox.Show("ไม่พบประเทศนี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                     cbCountry.Text = ""
-                    cbCountry.Select()
+                    SelectAgain(cbCountry)
                     Exit Sub
                 End If
 

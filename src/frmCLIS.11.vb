@@ -399,6 +399,7 @@ Partial Public Class frmCLIS
     End Sub
 
     Private Sub frmCLIS_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         If sReferenceNo <> "" Then
             Call SetDataToUI(sReferenceNo)
             Call Set_DataGrid(sReferenceNo)

@@ -90,7 +90,7 @@ Partial Public Class frmCLIS
 
                 MessageBox.Show("ไม่พบ Shed No นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
                 cbShed.Text = ""
-                cbShed.Select()
+                SelectAgain(cbShed)
             End If
         Else
         End If

@@ -282,7 +282,7 @@ Partial Public Class frmCLIS
                 txGross.Text = CDec(txGross.Text).ToString("####0.000000")
             Catch ex As Exception
                 MsgBox("ป้อนได้เฉพาะตัวเลขเท่านั้น")
-                txGross.Select() : Exit Sub
+                SelectAgain(txGross) : Exit Sub
             End Try
         End If
     End Sub
@@ -298,7 +298,7 @@ Partial Public Class frmCLIS
         If schk = True Then Exit Sub
 
         MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
-        txPOD.Select()
+        SelectAgain(txPOD)
     End Sub
 
     Private Sub txPOL_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txPOL.Leave
@@ -308,7 +308,7 @@ Partial Public Class frmCLIS
         If schk = True Then Exit Sub
 
         MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
-        txPOL.Select()
+        SelectAgain(txPOL)
     End Sub
 
     Private Sub txDel_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txDel.Leave
@@ -318,7 +318,7 @@ Partial Public Class frmCLIS
         If schk = True Then Exit Sub
 
         MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
-        txDel.Select()
+        SelectAgain(txDel)
 
     End Sub
 
@@ -329,7 +329,7 @@ Partial Public Class frmCLIS
         If schk = True Then Exit Sub
 
         MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
-        txFinal.Select()
+        SelectAgain(txFinal)
 
     End Sub
 
@@ -340,7 +340,7 @@ Partial Public Class frmCLIS
         If schk = True Then Exit Sub
 
         MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
-        txTransit.Select()
+        SelectAgain(txTransit)
 
     End Sub
 
@@ -351,7 +351,7 @@ Partial Public Class frmCLIS
         If schk = True Then Exit Sub
 
         MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
-        txOrigin.Select()
+        SelectAgain(txOrigin)
 
     End Sub
 
@@ -366,7 +366,7 @@ Partial Public Class frmCLIS
         If schk = True Then Exit Sub
 
         MessageBox.Show("ไม่พบ Weight Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
-        cbGUnit.Select()
+        SelectAgain(cbGUnit)
 
     End Sub
 
@@ -450,7 +450,7 @@ Partial Public Class frmCLIS
         If txProcessing.Text = "23" Then
             If Len(Trim(txStowage.Text)) <= 0 Then
                 MsgBox("ข้อมูลขาเข้า ต้องป้อน Stowage Position ด้วย")
-                txStowage.Select()
+                SelectAgain(txStowage)
                 Exit Sub
             End If
         Else
@@ -470,7 +470,7 @@ Partial Public Class frmCLIS
             ' characters are read.
             If Len(cbContSizeType.Text) < 4 Then
                 MsgBox("COntainer Size Type ต้องมีขนาดเท่ากับ 4 ตัวอักษร")
-                cbContSizeType.Select() : Exit Sub
+                SelectAgain(cbContSizeType) : Exit Sub
             End If
         End If
         ' The ISO type is taken from characters 3–4 when none was chosen. Set_Dropdown then loads

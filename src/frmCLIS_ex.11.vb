@@ -435,6 +435,7 @@ Partial Public Class frmCLIS_ex
     ''' next opening without a new reference does not reload the same manifest.
     ''' </summary>
     Private Sub frmCLIS_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         If sReferenceNo <> "" Then
             SetDataToUI(sReferenceNo)
             Set_DataGrid(sReferenceNo)

@@ -106,7 +106,7 @@ Partial Public Class frmCLIS_ex
             Else
                 MessageBox.Show("ไม่พบ Shed No นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
                 cbShed.Text = ""
-                cbShed.Select()
+                SelectAgain(cbShed)
             End If
 
         Else

@@ -156,7 +156,7 @@ Partial Public Class frmCLIS_ex
         Catch er
             MsgBox("ป้อนได้เฉพาะตัวเลขเท่านั้น")
             ' Focus goes back so the value is corrected before the user moves on.
-            txGross.Select()
+            SelectAgain(txGross)
             Exit Sub
         End Try
 
@@ -169,7 +169,7 @@ Partial Public Class frmCLIS_ex
 
         Else
             MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
-            txPOD.Select()
+            SelectAgain(txPOD)
         End If
     End Sub
 
@@ -178,7 +178,7 @@ Partial Public Class frmCLIS_ex
 
         Else
             MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
-            txPOL.Select()
+            SelectAgain(txPOL)
         End If
     End Sub
 
@@ -187,7 +187,7 @@ Partial Public Class frmCLIS_ex
 
         Else
             MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
-            txDel.Select()
+            SelectAgain(txDel)
         End If
     End Sub
 
@@ -196,7 +196,7 @@ Partial Public Class frmCLIS_ex
 
         Else
             MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
-            txFinal.Select()
+            SelectAgain(txFinal)
         End If
     End Sub
 
@@ -205,7 +205,7 @@ Partial Public Class frmCLIS_ex
 
         Else
             MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
-            txTransit.Select()
+            SelectAgain(txTransit)
         End If
     End Sub
 
@@ -214,7 +214,7 @@ Partial Public Class frmCLIS_ex
 
         Else
             MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
-            txOrigin.Select()
+            SelectAgain(txOrigin)
         End If
     End Sub
 
@@ -224,7 +224,7 @@ Partial Public Class frmCLIS_ex
 
         Else
             MessageBox.Show("ไม่พบ Weight Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
-            cbGUnit.Select()
+            SelectAgain(cbGUnit)
         End If
     End Sub
 
@@ -305,7 +305,7 @@ Partial Public Class frmCLIS_ex
         If txProcessing.Text = "23" Then '---------------------ขาเข้า-----------------------
             If Len(Trim(txStowage.Text)) <= 0 Then
                 MsgBox("ข้อมูลขาเข้า ต้องป้อน Stowage Position ด้วย")
-                txStowage.Select()
+                SelectAgain(txStowage)
                 Return
             End If
         Else '--------ขาออก---------
@@ -325,7 +325,7 @@ Partial Public Class frmCLIS_ex
         If Len(cbContSizeType.Text) > 0 Then
             If Len(cbContSizeType.Text) < 4 Then
                 MsgBox("COntainer Size Type ต้องมีขนาดเท่ากับ 4 ตัวอักษร")
-                cbContSizeType.Select()
+                SelectAgain(cbContSizeType)
                 Return
             End If
         End If

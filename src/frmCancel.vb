@@ -696,6 +696,7 @@ Public Class frmCancel
     ''' of an empty one.
     ''' </summary>
     Private Sub frmCancel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
 
         emptyData()
         If modGParam.sReferenceNo <> "" Then

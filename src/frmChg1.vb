@@ -304,6 +304,7 @@ Public Class frmChg1
     ''' prefilled from sVoyEx.
     ''' </summary>
     Private Sub frmChg1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         lsSelect.Items.Clear()
         lsUpdate.Items.Clear()
         cbRefno.SelectedValue = ""

@@ -289,6 +289,7 @@ Public Class frmChg2
     End Sub
 
     Private Sub frmChg1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         lsSelect.Items.Clear()
         lsUpdate.Items.Clear()
         cbRefno.SelectedValue = ""

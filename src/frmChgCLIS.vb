@@ -400,6 +400,7 @@ Public Class frmChgCLIS
     ''' before btList_Click runs, because that handler appends filters to it.
     ''' </summary>
     Private Sub frmChg1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         lsSelect.Items.Clear()
         lsUpdate.Items.Clear()
         cbRefno.SelectedValue = ""

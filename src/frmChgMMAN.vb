@@ -387,6 +387,7 @@ Public Class frmChgMMAN
         Next
     End Sub
     Private Sub frmChg1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
 
         lsSelect.Items.Clear()
         lsUpdate.Items.Clear()

@@ -362,6 +362,7 @@ Public Class frmChgSAOPER
     End Sub
 
     Private Sub frmChg1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+        FocusOnDropDown(Me)
         lsSelect.Items.Clear()
         lsUpdate.Items.Clear()
 

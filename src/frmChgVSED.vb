@@ -320,6 +320,7 @@ Public Class frmChgVSED
     End Sub
 
     Private Sub frmChg1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         lsSelect.Items.Clear()
         cbRefno.SelectedValue = ""
 

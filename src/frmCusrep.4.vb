@@ -85,7 +85,7 @@ Partial Public Class frmCusrep
         Else
             MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
             ' Returns focus to the field so the bad entry can be corrected.
-            txPOD.Select()
+            SelectAgain(txPOD)
             Exit Sub
         End If
 
@@ -109,7 +109,7 @@ Partial Public Class frmCusrep
 
         Else
             MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
-            txNextport.Select()
+            SelectAgain(txNextport)
             Exit Sub
         End If
 
@@ -140,7 +140,7 @@ Partial Public Class frmCusrep
 
         Else
             MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
-            txLastport.Select()
+            SelectAgain(txLastport)
             Exit Sub
         End If
 

@@ -329,7 +329,7 @@ exitsub:
         If ValidateWT(cbUnit.Text) = True Then
         Else
             MessageBox.Show("ไม่พบ Weight Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
-            cbUnit.Select()
+            SelectAgain(cbUnit)
         End If
     End Sub
     Private Sub cbUnit_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbUnit.LostFocus

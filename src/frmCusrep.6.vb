@@ -266,7 +266,7 @@ Partial Public Class frmCusrep
         ' An unknown berth gives a warning, and focus is put back on the box.
         If ValidateBerth(txBerthNo.Text) = False Then
             MessageBox.Show("ไม่พบ Berth No นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
-            txBerthNo.Select()
+            SelectAgain(txBerthNo)
         End If
     End Sub
 
@@ -294,6 +294,7 @@ Partial Public Class frmCusrep
     ''' set again.
     ''' </summary>
     Private Sub frmCusrep_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
 
         EmptyField()
         If sReferenceNo <> "" Then
@@ -376,14 +377,14 @@ Partial Public Class frmCusrep
                         MessageBox.Show("ไม่พบ Mode of Transport นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                         cbModTran.Text = ""
                         cbModTran.SelectedValue = ""
-                        cbModTran.Select()
+                        SelectAgain(cbModTran)
                         Exit Sub
                     End If
                 Catch ex As Exception
                     MsgBox("บันทึกข้อมูล Mode of Transport ไม่ถูกต้องกรุณาแก้ไข")
                     cbModTran.Text = ""
                     cbModTran.SelectedValue = ""
-                    cbModTran.Select()
+                    SelectAgain(cbModTran)
                 End Try
             End If
         End If

@@ -486,7 +486,7 @@ Partial Public Class frmCusrep
                 txHBLNo.Text = gen.FormatNumber(txHBLNo.Text, "3")
             Catch ex As Exception
                 MsgBox("ป้อนได้เฉพาะตัวเลขเท่านั้น")
-                txHBLNo.Select()
+                SelectAgain(txHBLNo)
                 Exit Sub
             End Try
         End If
@@ -498,7 +498,7 @@ Partial Public Class frmCusrep
                 txMBLNo.Text = gen.FormatNumber(txMBLNo.Text, "3")
             Catch ex As Exception
                 MsgBox("ป้อนได้เฉพาะตัวเลขเท่านั้น")
-                txMBLNo.Select()
+                SelectAgain(txMBLNo)
                 Exit Sub
             End Try
         End If
@@ -510,7 +510,7 @@ Partial Public Class frmCusrep
                 txContNo.Text = gen.FormatNumber(txContNo.Text, "3")
             Catch ex As Exception
                 MsgBox("ป้อนได้เฉพาะตัวเลขเท่านั้น")
-                txContNo.Select()
+                SelectAgain(txContNo)
                 Exit Sub
             End Try
         End If

@@ -67,7 +67,7 @@ Partial Public Class frmCusrep_ex
         ' entered.
         If ValidatePort(txPOD.Text) = False Then
             MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
-            txPOD.Select()
+            SelectAgain(txPOD)
         End If
     End Sub
 
@@ -83,7 +83,7 @@ Partial Public Class frmCusrep_ex
     Private Sub txNextport_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txNextport.Leave
         If ValidatePort(txNextport.Text) = False Then
             MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
-            txNextport.Select()
+            SelectAgain(txNextport)
         End If
     End Sub
 
@@ -109,7 +109,7 @@ Partial Public Class frmCusrep_ex
     Private Sub txLastport_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txLastport.Leave
         If ValidatePort(txLastport.Text) = False Then
             MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
-            txLastport.Select()
+            SelectAgain(txLastport)
         End If
     End Sub
 

@@ -248,7 +248,7 @@ Partial Public Class frmCusrep_ex
         ' focus here.
         If Not ValidateBerth(txBerthNo.Text) Then
             MessageBox.Show("ไม่พบ Berth No นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
-            txBerthNo.Select()
+            SelectAgain(txBerthNo)
             Exit Sub
         End If
     End Sub
@@ -274,6 +274,7 @@ Partial Public Class frmCusrep_ex
     End Sub
 
     Private Sub frmCusrep_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         Call EmptyField()
         ' sReferenceNo is read once and then cleared, so the next open starts with an empty form.
         If sReferenceNo <> "" Then
@@ -359,7 +360,7 @@ Partial Public Class frmCusrep_ex
                         cbModTran.Text = ""
                         cbModTran.SelectedValue = ""
 
-                        cbModTran.Select()
+                        SelectAgain(cbModTran)
                         Exit Sub
                     End If
 
@@ -369,7 +370,7 @@ Partial Public Class frmCusrep_ex
                     MsgBox("บันทึกข้อมูล Mode of Transport ไม่ถูกต้องกรุณาแก้ไข")
                     cbModTran.Text = ""
                     cbModTran.SelectedValue = ""
-                    cbModTran.Select()
+                    SelectAgain(cbModTran)
                 End Try
             End If
         End If

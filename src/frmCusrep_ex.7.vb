@@ -462,7 +462,7 @@ Partial Public Class frmCusrep_ex
                 txHBLNo.Text = gen.FormatNumber(txHBLNo.Text, "3")
             Catch ex As Exception
                 MsgBox("ป้อนได้เฉพาะตัวเลขเท่านั้น")
-                txHBLNo.Select()
+                SelectAgain(txHBLNo)
                 Exit Sub
             End Try
 
@@ -479,7 +479,7 @@ Partial Public Class frmCusrep_ex
                 txMBLNo.Text = gen.FormatNumber(txMBLNo.Text, "3")
             Catch ex As Exception
                 MsgBox("ป้อนได้เฉพาะตัวเลขเท่านั้น")
-                txMBLNo.Select()
+                SelectAgain(txMBLNo)
                 Exit Sub
             End Try
 
@@ -496,7 +496,7 @@ Partial Public Class frmCusrep_ex
                 txContNo.Text = gen.FormatNumber(txContNo.Text, "3")
             Catch ex As Exception
                 MsgBox("ป้อนได้เฉพาะตัวเลขเท่านั้น")
-                txContNo.Select()
+                SelectAgain(txContNo)
                 Exit Sub
             End Try
 

@@ -434,7 +434,7 @@ Partial Public Class frmCusrep_ex
         If ValidateWT(cbUnit.Text) Then
         Else
             MessageBox.Show("ไม่พบ Weight Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
-            cbUnit.Select()
+            SelectAgain(cbUnit)
         End If
     End Sub
 

@@ -361,6 +361,7 @@ Partial Public Class frmDetailItem
     End Sub
 
     Private Sub frmDetailItem_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         emptyDetail()
         ' sReferenceNo and sItemNo must be set before the form is shown.
         Call Set_DataGrid(sReferenceNo, sItemNo)
@@ -538,7 +539,7 @@ Partial Public Class frmDetailItem
                     MsgBox("บันทึกข้อมูล Mode of Transport ไม่ถูกต้องกรุณาแก้ไข")
                     cbModTran_ex.Text = ""
                     cbModTran_ex.SelectedValue = ""
-                    cbModTran_ex.Select()
+                    SelectAgain(cbModTran_ex)
                 End Try
 
             End If
@@ -563,7 +564,7 @@ Partial Public Class frmDetailItem
                     MsgBox("บันทึกข้อมูล Mode of Transport ไม่ถูกต้องกรุณาแก้ไข")
                     cbModTran_im.Text = ""
                     cbModTran_im.SelectedValue = ""
-                    cbModTran_im.Select()
+                    SelectAgain(cbModTran_im)
                 End Try
 
             End If

@@ -62,7 +62,7 @@ Partial Public Class frmDetailItem
                 ' enter a known code or leave the box blank.
                 MessageBox.Show("ไม่พบ Package Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                 cbPUnit_ex.Text = ""
-                cbPUnit_ex.Select()
+                SelectAgain(cbPUnit_ex)
             End If
         Else
 
@@ -117,7 +117,7 @@ Partial Public Class frmDetailItem
             Else
                 MessageBox.Show("ไม่พบ Package Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                 cbPUnit_im.Text = ""
-                cbPUnit_im.Select()
+                SelectAgain(cbPUnit_im)
             End If
         Else
 
@@ -176,7 +176,7 @@ Partial Public Class frmDetailItem
             Else
                 MessageBox.Show("ไม่พบ QTY Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                 cbQUnit_ex.Text = ""
-                cbQUnit_ex.Select()
+                SelectAgain(cbQUnit_ex)
             End If
         Else
 
@@ -227,7 +227,7 @@ Partial Public Class frmDetailItem
             Else
                 MessageBox.Show("ไม่พบ QTY Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                 cbQUnit_im.Text = ""
-                cbQUnit_im.Select()
+                SelectAgain(cbQUnit_im)
             End If
         Else
 
@@ -274,7 +274,7 @@ Partial Public Class frmDetailItem
                 Else
                     MessageBox.Show("ไม่พบประเทศนี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                     cbOrigin_im.Text = ""
-                    cbOrigin_im.Select()
+                    SelectAgain(cbOrigin_im)
                     ' Exit Sub keeps Set_Dropdown2 from running for a rejected code. This is the
                     ' reverse of the unit and shed handlers, where Set_Dropdown2 runs before the
                     ' check.
@@ -332,7 +332,7 @@ Partial Public Class frmDetailItem
                 Else
                     MessageBox.Show("ไม่พบประเทศนี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                     cbConsignment_im.Text = ""
-                    cbConsignment_im.Select()
+                    SelectAgain(cbConsignment_im)
                     Exit Sub
                 End If
                 Sql = " Select * from country where country_code = '" & Replace(ss(0), "'", "''") & "'"
@@ -379,7 +379,7 @@ Partial Public Class frmDetailItem
                 Else
                     MessageBox.Show("ไม่พบประเทศนี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                     cbPurchase_ex.Text = ""
-                    cbPurchase_ex.Select()
+                    SelectAgain(cbPurchase_ex)
                     Exit Sub
                 End If
                 Sql = " Select * from country where country_code = '" & Replace(ss(0), "'", "''") & "'"
@@ -426,7 +426,7 @@ Partial Public Class frmDetailItem
                 Else
                     MessageBox.Show("ไม่พบประเทศนี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                     cbDestination_ex.Text = ""
-                    cbDestination_ex.Select()
+                    SelectAgain(cbDestination_ex)
                     Exit Sub
                 End If
                 Sql = " Select * from country where country_code = '" & Replace(ss(0), "'", "''") & "'"
@@ -493,7 +493,7 @@ Partial Public Class frmDetailItem
             Else
                 MessageBox.Show("ไม่พบ Shed No นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
                 cbShed_ex.Text = ""
-                cbShed_ex.Select()
+                SelectAgain(cbShed_ex)
             End If
         Else
 
@@ -549,7 +549,7 @@ Partial Public Class frmDetailItem
             Else
                 MessageBox.Show("ไม่พบ Shed No นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
                 cbShed_im.Text = ""
-                cbShed_im.Select()
+                SelectAgain(cbShed_im)
             End If
         Else
 

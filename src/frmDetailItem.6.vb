@@ -51,7 +51,7 @@ Partial Public Class frmDetailItem
                 MessageBox.Show("ไม่พบ Gross Weight Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                 ' Clearing the text and reselecting the box puts the user back in it. Leaving it
                 ' blank passes the next check.
-                cbGUnit_ex.Text = "" : cbGUnit_ex.Select()
+                cbGUnit_ex.Text = "" : SelectAgain(cbGUnit_ex)
             End If
         Else
         End If
@@ -62,7 +62,7 @@ Partial Public Class frmDetailItem
             If ValidateWT(cbGUnit_im.Text) Then
             Else
                 MessageBox.Show("ไม่พบ Gross Weight Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
-                cbGUnit_im.Text = "" : cbGUnit_im.Select()
+                cbGUnit_im.Text = "" : SelectAgain(cbGUnit_im)
             End If
         Else
         End If
@@ -73,7 +73,7 @@ Partial Public Class frmDetailItem
             If ValidateWT(cbNUnit_ex.Text) Then
             Else
                 MessageBox.Show("ไม่พบ Net Weight Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
-                cbNUnit_ex.Text = "" : cbNUnit_ex.Select()
+                cbNUnit_ex.Text = "" : SelectAgain(cbNUnit_ex)
             End If
         Else
         End If
@@ -84,7 +84,7 @@ Partial Public Class frmDetailItem
             If ValidateWT(cbNUnit_im.Text) Then
             Else
                 MessageBox.Show("ไม่พบ Net Weight Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
-                cbNUnit_im.Text = "" : cbNUnit_im.Select()
+                cbNUnit_im.Text = "" : SelectAgain(cbNUnit_im)
             End If
         Else
         End If

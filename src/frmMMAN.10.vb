@@ -92,7 +92,7 @@ Partial Public Class frmMMAN
                 ' On failure the text is left as typed and focus goes back to the field until a
                 ' number is entered.
                 MsgBox("ป้อนได้เฉพาะตัวเลขเท่านั้น")
-                txGross.Select()
+                SelectAgain(txGross)
                 Exit Sub
             End Try
         End If
@@ -105,7 +105,7 @@ Partial Public Class frmMMAN
                 txMeasure.Text = gen.FormatNumber(txMeasure.Text, "1")
             Catch s As Exception
                 MsgBox("ป้อนได้เฉพาะตัวเลขเท่านั้น")
-                txMeasure.Select()
+                SelectAgain(txMeasure)
                 Exit Sub
             End Try
         End If
@@ -119,7 +119,7 @@ Partial Public Class frmMMAN
                 txPackage.Text = gen.FormatNumber(txPackage.Text, "3")
             Catch s As Exception
                 MsgBox("ป้อนได้เฉพาะตัวเลขเท่านั้น")
-                txPackage.Select()
+                SelectAgain(txPackage)
                 Exit Sub
             End Try
         End If
@@ -132,7 +132,7 @@ Partial Public Class frmMMAN
 
         Else
             MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
-            txPOD.Select()
+            SelectAgain(txPOD)
         End If
     End Sub
     Private Sub txPOL_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txPOL.Leave
@@ -140,7 +140,7 @@ Partial Public Class frmMMAN
 
         Else
             MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
-            txPOL.Select()
+            SelectAgain(txPOL)
         End If
     End Sub
 
@@ -149,7 +149,7 @@ Partial Public Class frmMMAN
 
         Else
             MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
-            txDel.Select()
+            SelectAgain(txDel)
         End If
     End Sub
 

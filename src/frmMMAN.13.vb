@@ -38,6 +38,7 @@ Partial Public Class frmMMAN
     End Sub
 
     Private Sub frmMMAN_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
 
         ' An empty reference means nothing is pending, and the form opens with no record loaded.
         If sReferenceNo <> "" Then

@@ -483,7 +483,7 @@ Partial Public Class frmMMAN
         If ValidateWT(cbGUnit.Text) = True Then
         Else
             MessageBox.Show("ไม่พบ Weight Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
-            cbGUnit.Select()
+            SelectAgain(cbGUnit)
         End If
     End Sub
     Private Sub cbGUnit_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbGUnit.LostFocus
@@ -511,7 +511,7 @@ Partial Public Class frmMMAN
                 MessageBox.Show("ไม่พบ Package Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                 ' Cleared before focus returns so the rejected value does not stay in the box.
                 cbPUnit.Text = ""
-                cbPUnit.Select()
+                SelectAgain(cbPUnit)
             End If
         Else
         End If
@@ -537,7 +537,7 @@ Partial Public Class frmMMAN
         If ValidateWT(cbMUnit.Text) = True Then
         Else
             MessageBox.Show("ไม่พบ Weight Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
-            cbMUnit.Select()
+            SelectAgain(cbMUnit)
         End If
     End Sub
     Private Sub cbMUnit_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbMUnit.LostFocus

@@ -144,7 +144,7 @@ Partial Public Class frmMMAN
             Else
                 MessageBox.Show("ไม่พบ Shed No นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
                 cbShed.Text = ""
-                cbShed.Select()
+                SelectAgain(cbShed)
             End If
         End If
     End Sub

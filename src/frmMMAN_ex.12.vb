@@ -10,6 +10,7 @@ Partial Public Class frmMMAN_ex
     End Sub
 
     Private Sub frmMMAN_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
 
         If sReferenceNo <> "" Then
             SetDataToUI(sReferenceNo)

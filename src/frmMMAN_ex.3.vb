@@ -533,7 +533,7 @@ Partial Public Class frmMMAN_ex
         If ValidateWT(cbGUnit.Text) = False Then
 
             MessageBox.Show("ไม่พบ Weight Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
-            cbGUnit.Select()
+            SelectAgain(cbGUnit)
         End If
 
     End Sub
@@ -561,7 +561,7 @@ Partial Public Class frmMMAN_ex
             Else
                 MessageBox.Show("ไม่พบ Package Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                 cbPUnit.Text = ""
-                cbPUnit.Select()
+                SelectAgain(cbPUnit)
             End If
         Else
 

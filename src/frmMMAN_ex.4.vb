@@ -22,7 +22,7 @@ Partial Public Class frmMMAN_ex
             MessageBox.Show("ไม่พบ Weight Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
             ' On an unknown unit, focus is sent back to the box and the text is kept for
             ' correction. The shed box clears its text instead.
-            cbMUnit.Select()
+            SelectAgain(cbMUnit)
         End If
     End Sub
 
@@ -163,7 +163,7 @@ Partial Public Class frmMMAN_ex
                 ' Unlike the weight unit check, an unknown shed clears the text before focus is
                 ' returned.
                 cbShed.Text = ""
-                cbShed.Select()
+                SelectAgain(cbShed)
                 Exit Sub
             End If
         Else

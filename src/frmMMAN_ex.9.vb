@@ -90,7 +90,7 @@ Partial Public Class frmMMAN_ex
                 txGross.Text = gen.FormatNumber(txGross.Text, "1")
             Catch ex As Exception
                 MsgBox("ป้อนได้เฉพาะตัวเลขเท่านั้น")
-                txGross.Select()
+                SelectAgain(txGross)
                 Exit Sub
             End Try
         End If
@@ -102,7 +102,7 @@ Partial Public Class frmMMAN_ex
                 txMeasure.Text = gen.FormatNumber(txMeasure.Text, "1")
             Catch ex As Exception
                 MsgBox("ป้อนได้เฉพาะตัวเลขเท่านั้น")
-                txMeasure.Select()
+                SelectAgain(txMeasure)
                 Exit Sub
             End Try
         End If
@@ -114,7 +114,7 @@ Partial Public Class frmMMAN_ex
                 txPackage.Text = gen.FormatNumber(txPackage.Text, "3")
             Catch ex As Exception
                 MsgBox("ป้อนได้เฉพาะตัวเลขเท่านั้น")
-                txPackage.Select()
+                SelectAgain(txPackage)
                 Exit Sub
             End Try
         End If
@@ -127,7 +127,7 @@ Partial Public Class frmMMAN_ex
             Exit Sub
         Else
             MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
-            txPOD.Select()
+            SelectAgain(txPOD)
         End If
     End Sub
 
@@ -136,7 +136,7 @@ Partial Public Class frmMMAN_ex
             Exit Sub
         Else
             MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
-            txPOL.Select()
+            SelectAgain(txPOL)
         End If
     End Sub
 
@@ -145,7 +145,7 @@ Partial Public Class frmMMAN_ex
             Exit Sub
         Else
             MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
-            txDel.Select()
+            SelectAgain(txDel)
         End If
     End Sub
 

@@ -172,6 +172,7 @@ Public Class frmPermitDetail
     End Sub
 
     Private Sub frmPermitDetail_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         ' These must be set before SetGrid, which selects rows by the two text boxes.
         txRefno.Text = sReferenceNo
         txItem.Text = sItemNo

@@ -340,7 +340,7 @@ Partial Public Class frmSHBE
 
         Else
             MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
-            txPOD.Select()
+            SelectAgain(txPOD)
         End If
     End Sub
 #End Region
@@ -393,14 +393,14 @@ Partial Public Class frmSHBE
                         MessageBox.Show("ไม่พบ Mode of Transport นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                         cbModTran.Text = ""
                         cbModTran.SelectedValue = ""
-                        cbModTran.Select()
+                        SelectAgain(cbModTran)
                         Exit Sub
                     End If
                 Catch ex As Exception
                     MsgBox("บันทึกข้อมูล Mode of Transport ไม่ถูกต้องกรุณาแก้ไข")
                     cbModTran.Text = ""
                     cbModTran.SelectedValue = ""
-                    cbModTran.Select()
+                    SelectAgain(cbModTran)
                 End Try
             End If
         End If

@@ -83,6 +83,7 @@ Partial Public Class frmSHBE
     ''' </summary>
     Public Sub New()
         InitializeComponent()
+        FocusOnDropDown(Me)
     End Sub
 
     'Form overrides dispose to clean up the component list.

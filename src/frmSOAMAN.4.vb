@@ -70,7 +70,7 @@ Partial Public Class frmSOAMAN
             ' Unlike the package unit, the rejected weight unit text is left in the box.
             MessageBox.Show("ไม่พบ Weight Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
             'ต้องการให้ Focus กลับมาที่ Weight Unit Textbox
-            cbGUnit.Select()
+            SelectAgain(cbGUnit)
         End If
     End Sub
 
@@ -93,7 +93,7 @@ Partial Public Class frmSOAMAN
             MessageBox.Show("ไม่พบ Package Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
             'ต้องการให้ Focus ย้อนกลับไปที่ Package
             cbPUnit.Text = ""
-            cbPUnit.Select()
+            SelectAgain(cbPUnit)
         End If
     End Sub
 

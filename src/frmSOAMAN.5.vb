@@ -329,7 +329,7 @@ Partial Public Class frmSOAMAN
 
             Catch ex As Exception
                 MsgBox("ป้อนได้เฉพาะตัวเลขเท่านั้น")
-                txGross.Select()
+                SelectAgain(txGross)
                 Exit Sub
             End Try
         End If
@@ -374,13 +374,14 @@ Partial Public Class frmSOAMAN
 
             Catch ex As Exception
                 MsgBox("ป้อนได้เฉพาะตัวเลขเท่านั้น")
-                txPackage.Select()
+                SelectAgain(txPackage)
                 Exit Sub
             End Try
         End If
     End Sub
 
     Private Sub frmSOAMAN_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         If sReferenceNo <> "" Then
             SetDataToUI(sReferenceNo)
             Set_DataGrid(sReferenceNo)

@@ -416,7 +416,7 @@ Partial Public Class frmSOAMAN
                 txNOHbl.Text = gen.FormatNumber(txNOHbl.Text, "3")
             Catch ex As Exception
                 MsgBox("ป้อนได้เฉพาะตัวเลขเท่านั้น")
-                txNOHbl.Select()
+                SelectAgain(txNOHbl)
             End Try
         End If
     End Sub
@@ -427,7 +427,7 @@ Partial Public Class frmSOAMAN
                 txNOCont.Text = gen.FormatNumber(txNOCont.Text, "3")
             Catch ex As Exception
                 MsgBox("ป้อนได้เฉพาะตัวเลขเท่านั้น")
-                txNOCont.Select()
+                SelectAgain(txNOCont)
             End Try
         End If
     End Sub

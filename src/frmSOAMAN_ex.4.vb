@@ -66,7 +66,7 @@ Partial Public Class frmSOAMAN_ex
         If ValidateWT(cbGUnit.Text) = True Then
         Else
             MessageBox.Show("ไม่พบ Weight Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
-            cbGUnit.Select()
+            SelectAgain(cbGUnit)
             Exit Sub
         End If
     End Sub
@@ -92,7 +92,7 @@ Partial Public Class frmSOAMAN_ex
             ' A rejected package unit is cleared, but a rejected weight unit keeps its text for
             ' correction.
             cbPUnit.Text = ""
-            cbPUnit.Select()
+            SelectAgain(cbPUnit)
             Exit Sub
         End If
 

@@ -345,7 +345,7 @@ Partial Public Class frmSOAMAN_ex
                 txGross.Text = gen.FormatNumber(txGross.Text, "1")
             Catch ex As Exception
                 MsgBox("ป้อนได้เฉพาะตัวเลขเท่านั้น")
-                txGross.Select()
+                SelectAgain(txGross)
                 Exit Sub
             End Try
         End If
@@ -396,13 +396,14 @@ Partial Public Class frmSOAMAN_ex
                 txPackage.Text = gen.FormatNumber(txPackage.Text, "3")
             Catch ex As Exception
                 MsgBox("ป้อนได้เฉพาะตัวเลขเท่านั้น")
-                txPackage.Select()
+                SelectAgain(txPackage)
                 Exit Sub
             End Try
         End If
     End Sub
 
     Private Sub frmSOAMAN_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         If sReferenceNo <> "" Then
             Call SetDataToUI(sReferenceNo)
             Call Set_DataGrid(sReferenceNo)

@@ -516,7 +516,7 @@ Partial Public Class frmSOAMAN_ex
                 txNOHbl.Text = gen.FormatNumber(txNOHbl.Text, "3")
             Catch ex As Exception
                 MsgBox("ป้อนได้เฉพาะตัวเลขเท่านั้น")
-                txNOHbl.Select()
+                SelectAgain(txNOHbl)
                 Exit Sub
             End Try
         End If
@@ -532,7 +532,7 @@ Partial Public Class frmSOAMAN_ex
                 txNOCont.Text = gen.FormatNumber(txNOCont.Text, "3")
             Catch ex As Exception
                 MsgBox("ป้อนได้เฉพาะตัวเลขเท่านั้น")
-                txNOCont.Select()
+                SelectAgain(txNOCont)
                 Exit Sub
             End Try
         End If

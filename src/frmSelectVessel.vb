@@ -169,6 +169,7 @@ Public Class frmSelectVessel
     ''' sProcessing becomes an empty literal.
     ''' </summary>
     Private Sub frmSelectVessel_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         lsVessel.Items.Clear()
         sCaseSelect = modGParam.sCaseSelectVSL
         Dim s_code As String = ""

@@ -66,6 +66,7 @@ Public Class frmSelectdata
     ''' the non-transit cases, so btList always filters those cases by that one value.
     ''' </summary>
     Private Sub frmSelectdata_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         lsSelect.Items.Clear()
         lsSelectT.Items.Clear()
         cbRefno.SelectedValue = ""

@@ -379,7 +379,7 @@ Partial Public Class frmTSHIP
             Else
                 MessageBox.Show("ไม่พบ Shed No นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
                 cbBonded.Text = ""
-                cbBonded.Select()
+                SelectAgain(cbBonded)
             End If
         Else
 

@@ -109,6 +109,7 @@ Partial Public Class frmTSHIP
     End Sub
 
     Private Sub frmTSHIP_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
 
         ' sReferenceNo is shared state. Empty means a new declaration, anything else loads that
         ' reference for editing.

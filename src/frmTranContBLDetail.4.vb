@@ -573,7 +573,7 @@ Partial Public Class frmTranContBLDetail
                     MsgBox("บันทึกข้อมูล Mode of Transport ไม่ถูกต้องกรุณาแก้ไข")
                     cbModTran_ex.Text = ""
                     cbModTran_ex.SelectedValue = ""
-                    cbModTran_ex.Select()
+                    SelectAgain(cbModTran_ex)
                 End Try
             End If
         End If
@@ -596,7 +596,7 @@ Partial Public Class frmTranContBLDetail
                     MsgBox("บันทึกข้อมูล Mode of Transport ไม่ถูกต้องกรุณาแก้ไข")
                     cbModTran_im.Text = ""
                     cbModTran_im.SelectedValue = ""
-                    cbModTran_im.Select()
+                    SelectAgain(cbModTran_im)
                 End Try
             End If
         End If

@@ -117,7 +117,7 @@ Partial Public Class frmTranContBLDetail
                 ' cannot leave it holding an unknown code.
                 MessageBox.Show("ไม่พบ Package Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                 cbPUnit_ex.Text = ""
-                cbPUnit_ex.Select()
+                SelectAgain(cbPUnit_ex)
             End If
         Else
 
@@ -173,7 +173,7 @@ Partial Public Class frmTranContBLDetail
             Else
                 MessageBox.Show("ไม่พบ Package Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                 cbPUnit_im.Text = ""
-                cbPUnit_im.Select()
+                SelectAgain(cbPUnit_im)
             End If
         Else
 
@@ -227,7 +227,7 @@ Partial Public Class frmTranContBLDetail
             Else
                 MessageBox.Show("ไม่พบ QTY Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                 cbQUnit_ex.Text = ""
-                cbQUnit_ex.Select()
+                SelectAgain(cbQUnit_ex)
             End If
         Else
 
@@ -278,7 +278,7 @@ Partial Public Class frmTranContBLDetail
             Else
                 MessageBox.Show("ไม่พบ QTY Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                 cbQUnit_im.Text = ""
-                cbQUnit_im.Select()
+                SelectAgain(cbQUnit_im)
             End If
         Else
 
@@ -325,7 +325,7 @@ Partial Public Class frmTranContBLDetail
                 Else
                     MessageBox.Show("ไม่พบประเทศนี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                     cbOrigin_im.Text = ""
-                    cbOrigin_im.Select()
+                    SelectAgain(cbOrigin_im)
                     Exit Sub
                 End If
                 sSql = " Select * from country where country_code = '" & Replace(act(0), "'", "''") & "'"
@@ -378,7 +378,7 @@ Partial Public Class frmTranContBLDetail
                 Else
                     MessageBox.Show("ไม่พบประเทศนี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                     cbConsignment_im.Text = ""
-                    cbConsignment_im.Select()
+                    SelectAgain(cbConsignment_im)
                     Exit Sub
                 End If
                 sSql = " Select * from country where country_code = '" & Replace(act(0), "'", "''") & "'"
@@ -427,7 +427,7 @@ Partial Public Class frmTranContBLDetail
                 Else
                     MessageBox.Show("ไม่พบประเทศนี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                     cbPurchase_ex.Text = ""
-                    cbPurchase_ex.Select()
+                    SelectAgain(cbPurchase_ex)
                     Exit Sub
                 End If
                 sSql = " Select * from country where country_code = '" & Replace(act(0), "'", "''") & "'"
@@ -476,7 +476,7 @@ Partial Public Class frmTranContBLDetail
                 Else
                     MessageBox.Show("ไม่พบประเทศนี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                     cbDestination_ex.Text = ""
-                    cbDestination_ex.Select()
+                    SelectAgain(cbDestination_ex)
                     Exit Sub
                 End If
                 sSql = " Select * from country where country_code = '" & Replace(act(0), "'", "''") & "'"
@@ -535,7 +535,7 @@ Partial Public Class frmTranContBLDetail
             Else
                 MessageBox.Show("ไม่พบ Shed No นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
                 cbShed_ex.Text = ""
-                cbShed_ex.Select()
+                SelectAgain(cbShed_ex)
             End If
         Else
 
@@ -588,7 +588,7 @@ Partial Public Class frmTranContBLDetail
             Else
                 MessageBox.Show("ไม่พบ Shed No นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
                 cbShed_im.Text = ""
-                cbShed_im.Select()
+                SelectAgain(cbShed_im)
             End If
         Else
 

@@ -15,6 +15,7 @@ Partial Public Class frmTranContBLDetail
     ''' sets for sReferenceNo and sItemNo.
     ''' </summary>
     Private Sub frmTranContBLDetail_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         emptyDetail()
         Set_DataGrid(sReferenceNo, sItemNo)
     End Sub
@@ -55,7 +56,7 @@ Partial Public Class frmTranContBLDetail
             If Not ValidateShed(cbShed_ex.Text) Then
                 MessageBox.Show("ไม่พบ Shed No นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
                 txPOL_ex.Text = ""
-                txPOL_ex.Select()
+                SelectAgain(txPOL_ex)
             End If
         Else
         End If
@@ -114,7 +115,7 @@ Partial Public Class frmTranContBLDetail
             If Not ValidateShed(txPOD.Text) Then
                 MessageBox.Show("ไม่พบ Shed No นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
                 txPOD.Text = ""
-                txPOD.Select()
+                SelectAgain(txPOD)
             End If
         Else
         End If
@@ -135,7 +136,7 @@ Partial Public Class frmTranContBLDetail
             If ValidateWT(cbGUnit_ex.Text) = False Then
                 MessageBox.Show("ไม่พบ Gross Weight Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                 cbGUnit_ex.Text = ""
-                cbGUnit_ex.Select()
+                SelectAgain(cbGUnit_ex)
             End If
         Else
         End If
@@ -146,7 +147,7 @@ Partial Public Class frmTranContBLDetail
             If ValidateWT(cbGUnit_im.Text) = False Then
                 MessageBox.Show("ไม่พบ Gross Weight Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                 cbGUnit_im.Text = ""
-                cbGUnit_im.Select()
+                SelectAgain(cbGUnit_im)
             End If
         Else
         End If
@@ -157,7 +158,7 @@ Partial Public Class frmTranContBLDetail
             If ValidateWT(cbNUnit_ex.Text) = False Then
                 MessageBox.Show("ไม่พบ Net Weight Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                 cbNUnit_ex.Text = ""
-                cbNUnit_ex.Select()
+                SelectAgain(cbNUnit_ex)
             End If
         Else
         End If
@@ -168,7 +169,7 @@ Partial Public Class frmTranContBLDetail
             If ValidateWT(cbNUnit_im.Text) = False Then
                 MessageBox.Show("ไม่พบ Net Weight Unit นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
                 cbNUnit_im.Text = ""
-                cbNUnit_im.Select()
+                SelectAgain(cbNUnit_im)
             End If
         Else
         End If

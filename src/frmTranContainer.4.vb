@@ -276,6 +276,7 @@ Partial Public Class frmTranContainer
     ''' afterwards.
     ''' </summary>
     Private Sub frmTranContainer_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         getApplicantProfile()
         'Header
         If sReferenceNo = "" Then
@@ -350,7 +351,7 @@ Partial Public Class frmTranContainer
             Else
                 MessageBox.Show("ไม่พบ Shed No นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
                 cbBonded.Text = ""
-                cbBonded.Select()
+                SelectAgain(cbBonded)
             End If
         Else
 

@@ -117,7 +117,7 @@ Partial Public Class frmTranContainer
             Else
                 MessageBox.Show("ไม่พบ Shed No นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
                 cbShed_ex.Text = ""
-                cbShed_ex.Select()
+                SelectAgain(cbShed_ex)
             End If
 
         Else
@@ -182,7 +182,7 @@ Partial Public Class frmTranContainer
             Else
                 MessageBox.Show("ไม่พบ Shed No นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
                 cbShed_im.Text = ""
-                cbShed_im.Select()
+                SelectAgain(cbShed_im)
             End If
         Else
         End If
@@ -240,7 +240,7 @@ Partial Public Class frmTranContainer
             Else
                 MessageBox.Show("ไม่พบ Shed No นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
                 txPOL_ex.Text = ""
-                txPOL_ex.Select()
+                SelectAgain(txPOL_ex)
             End If
         Else
         End If
@@ -293,7 +293,7 @@ Partial Public Class frmTranContainer
             Else
                 MessageBox.Show("ไม่พบ Shed No นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
                 txPOD_im.Text = ""
-                txPOD_im.Select()
+                SelectAgain(txPOD_im)
             End If
         Else
         End If

@@ -462,7 +462,7 @@ Partial Public Class frmTranContainer
                 ' leave it holding a bad code.
                 MessageBox.Show("ไม่พบ Provice Code นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
                 cbCarProvince.Text = ""
-                cbCarProvince.Select()
+                SelectAgain(cbCarProvince)
             End If
         End If
     End Sub
@@ -500,7 +500,7 @@ Partial Public Class frmTranContainer
             Else
                 MessageBox.Show("ไม่พบ Provice Code นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
                 cbCarProvince2.Text = ""
-                cbCarProvince2.Select()
+                SelectAgain(cbCarProvince2)
             End If
         End If
     End Sub
@@ -534,7 +534,7 @@ Partial Public Class frmTranContainer
             Else
                 MessageBox.Show("ไม่พบ Country Code นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
                 cbCarCountry.Text = ""
-                cbCarCountry.Select()
+                SelectAgain(cbCarCountry)
             End If
         End If
     End Sub
@@ -566,7 +566,7 @@ Partial Public Class frmTranContainer
             Else
                 MessageBox.Show("ไม่พบ Country Code นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
                 cbCarCountry2.Text = ""
-                cbCarCountry2.Select()
+                SelectAgain(cbCarCountry2)
             End If
         End If
     End Sub

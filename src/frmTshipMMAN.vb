@@ -851,6 +851,7 @@ Public Class frmTshipMMAN
 
 
     Private Sub frmChg1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
 
         lsSelect.Items.Clear()
         lsTranship.Items.Clear()

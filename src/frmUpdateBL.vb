@@ -107,6 +107,7 @@ Public Class frmUpdateBL
 #End Region
 
     Private Sub frmUpdateBL_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
 
         ' The hidden box keeps the reference number that SetGrid, the updates and the BL lists all
         ' filter on.

@@ -93,6 +93,7 @@ Public Class frmUpdateConlist
     ''' directly, so that value must be set before the form opens.
     ''' </summary>
     Private Sub frmUpdateBL_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         txRefNo.Text = modGParam.sReferenceNo
         SetGrid()
     End Sub

@@ -176,6 +176,7 @@ Public Class frmUpdateSDetail
     End Function
 
     Private Sub frmUpdateBL_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         ' The hidden boxes only hold copies. The load and the update read the shared reference and
         ' BL values directly.
         txRefNo.Text = sReferenceNo

@@ -686,7 +686,7 @@ Public Class frmVessel
         If ValidatePort(txPOD.Text) = True Then
         Else
             MessageBox.Show("ไม่พบ Port นี้ในฐานข้อมูลกรุณาป้อนใหม่", "Warning!!")
-            txPOD.Select()
+            SelectAgain(txPOD)
         End If
     End Sub
 
@@ -791,7 +791,7 @@ Public Class frmVessel
         If ValidateBerth(txBerthNo.Text) = True Then
         Else
             MessageBox.Show("ไม่พบ Berth No นี้ในระบบกรุณาป้อนใหม่", "Warning!!")
-            txBerthNo.Select()
+            SelectAgain(txBerthNo)
         End If
     End Sub
     ''' <summary>

@@ -338,6 +338,7 @@ Partial Public Class mainscreen
     ''' until cbTypeT is changed.
     ''' </summary>
     Private Sub mainscreen_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         cbDoctype.Text = "CUSREP"
         cbDoctype_im.Text = "CUSREP"
         cbTypeT.Text = "TSHIP"

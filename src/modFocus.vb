@@ -1,0 +1,33 @@
+''' <summary>
+''' Focus under Mono's WinForms, where the program runs (Xvfb, no window manager).
+''' </summary>
+Module modFocus
+    ''' <summary>
+    ''' Puts the cursor back in a field whose Leave check refused the entry and showed a message.
+    ''' Under Mono the message box opens while the click that left the field is still under way:
+    ''' the clicked control keeps the mouse (its button-up went to the message box), so every later
+    ''' click goes to it and leaves the field again, and a Select inside Leave is undone by the focus
+    ''' change still running. So the cursor goes back once that click is over, and the clicked
+    ''' control lets go of the mouse.
+    ''' </summary>
+    Public Sub SelectAgain(ByVal ctl As Control)
+        Dim frm As Form = ctl.FindForm()
+        frm.BeginInvoke(New MethodInvoker(Sub()
+                                              If frm.ActiveControl IsNot Nothing Then frm.ActiveControl.Capture = False
+                                              ctl.Focus()
+                                          End Sub))
+    End Sub
+
+    ''' <summary>
+    ''' As on Windows, a combo box whose list the user drops down takes the focus, so its Leave and
+    ''' LostFocus code runs when the user moves on. Under Mono a click gives a combo box the focus
+    ''' only while its form holds the keyboard focus, and a closed dialog or message box leaves it
+    ''' nowhere (Mono asks the window manager to give it back).
+    ''' </summary>
+    Public Sub FocusOnDropDown(ByVal parent As Control)
+        For Each c As Control In parent.Controls
+            If TypeOf c Is ComboBox Then AddHandler CType(c, ComboBox).DropDown, Sub(s, e) CType(s, Control).Focus()
+            FocusOnDropDown(c)
+        Next
+    End Sub
+End Module
