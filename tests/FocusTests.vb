@@ -60,6 +60,7 @@ Public Class FocusTests
     Public Sub MmanOperatorPickedWithTheMouseSavedByTaxIdAndBranch()
         Dim arrival As New Date(2031, 8, 5, 6, 0, 0)
         App.Start()
+        ' Codes that come first in the operator list (it follows the agent code), so both show without scrolling.
         ShipAgent("AAFOC1", "ZL FOCUS FIRST AGENT COMPANY LIMITED", "0105500000611", "000000")
         ShipAgent("AAFOC2", "ZL FOCUS SECOND OPERATOR COMPANY LIMITED", "0105500000622", "000001")
         Callsign("ZLFO01", "ZL FOCUS STAR", "AAFOC1")
