@@ -20,7 +20,7 @@ Public Class Master_Car
     ''' </summary>
     Private Function Set_DataGridCombo(ByVal str_sql As String, ByVal table_name As String, ByVal display_name As String, ByVal value_name As String, ByVal grid_name As String, ByVal wid As Integer, ByVal htext As String) As DataGridViewComboBoxColumn
 
-        Dim Com As New DataGridViewComboBoxColumn
+        Dim Com As New Cls_EntryComboColumn
         Try
 
 

@@ -25,7 +25,7 @@ Partial Class Master_ProcessingIndicator
         Me.GroupBox1 = New System.Windows.Forms.GroupBox
         Me.OPFile = New System.Windows.Forms.OpenFileDialog
         Me.FBDFile = New System.Windows.Forms.FolderBrowserDialog
-        Me.DG_Processing = New System.Windows.Forms.DataGridView
+        Me.DG_Processing = New Cls_EntryGrid
         Me.btAdd = New System.Windows.Forms.Button
         Me.GroupBox1.SuspendLayout()
         CType(Me.DG_Processing, System.ComponentModel.ISupportInitialize).BeginInit()

@@ -23,7 +23,7 @@ Partial Class Master_callsign
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Master_callsign))
-        Me.DG_Callsign = New System.Windows.Forms.DataGridView()
+        Me.DG_Callsign = New Cls_EntryGrid()
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
         Me.gbSearch = New System.Windows.Forms.GroupBox()
         Me.txSearch = New System.Windows.Forms.TextBox()

@@ -16,7 +16,7 @@ Public Class Master_callsign
 
     Private Function Set_DataGridCombo(ByVal str_sql As String, ByVal table_name As String, ByVal display_name As String, ByVal value_name As String, ByVal grid_name As String, ByVal wid As Integer, ByVal htext As String) As DataGridViewComboBoxColumn
 
-        Dim dg_col As New DataGridViewComboBoxColumn
+        Dim dg_col As New Cls_EntryComboColumn
         Try
             SqlConn = Conn.OpenConnection("")
             ' Reassigns sSQLrec, so the callsign table that Set_DataGrid fills lands in the

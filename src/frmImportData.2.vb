@@ -15,7 +15,7 @@ Partial Public Class frmImportData
     ''' paths.
     ''' </summary>
     Private Function Set_DataGridCombo(ByVal str_sql As String, ByVal table_name As String, ByVal display_name As String, ByVal value_name As String, ByVal grid_name As String, ByVal wid As Integer, ByVal htext As String) As DataGridViewComboBoxColumn
-        Dim dgcb As New DataGridViewComboBoxColumn
+        Dim dgcb As New Cls_EntryComboColumn
         Try
             SqlConn = Conn.OpenConnection("")
             sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)

@@ -337,7 +337,7 @@ Partial Public Class frmImportXML
                                ByVal table_name As String, ByVal display_name As String, _
                                ByVal value_name As String, ByVal grid_name As String, _
                                ByVal wid As Integer, ByVal htext As String) As DataGridViewComboBoxColumn
-        Dim StrCb As New DataGridViewComboBoxColumn
+        Dim StrCb As New Cls_EntryComboColumn
         Try
             modGParam.SqlConn = Conn.OpenConnection("")
             sSQLrec = Conn.SelectDataset(str_sql, table_name, modGParam.SqlConn)

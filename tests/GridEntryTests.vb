@@ -1,0 +1,86 @@
+Imports ZenneLin
+
+' Jobs 4, 6, 8 and 17: rows entered into the master and setup grids the way the grid takes typing
+' (the cursor on the "*" row, an edit begun, the editing control's text or picked item, the edit
+' ended and the cursor moved on), then saved with the form's Save button and read back from the
+' database. One test per shape of grid: plain text columns, and combo columns.
+Public Class GridEntryTests
+    Public Sub New()
+        App.Start()
+    End Sub
+
+    ' Moves the cursor to a cell (a click, or Tab to the next cell), begins an edit, types the text
+    ' and ends the edit.
+    Private Shared Sub TypeCell(ByVal grid As DataGridView, ByVal row As Integer, ByVal col As Integer, ByVal text As String)
+        grid.CurrentCell = grid.Rows(row).Cells(col)
+        grid.BeginEdit(True)
+        grid.EditingControl.Text = text
+        grid.EndEdit()
+    End Sub
+
+    ' Opens the list of a combo cell and picks the item shown as text.
+    Private Shared Sub PickCell(ByVal grid As DataGridView, ByVal row As Integer, ByVal col As Integer, ByVal text As String)
+        grid.CurrentCell = grid.Rows(row).Cells(col)
+        grid.BeginEdit(True)
+        Dim cb = CType(grid.EditingControl, ComboBox)
+        cb.SelectedIndex = cb.FindStringExact(text)
+        Assert.NotEqual(-1, cb.SelectedIndex)
+        grid.EndEdit()
+    End Sub
+
+    <Fact>
+    Public Sub PlainGridTakesTypedRows()
+        App.Exec("delete from processing_indicator where processing_indicator in ('Z8', 'Z9')")
+        Dim before = App.Query("select * from processing_indicator").Rows.Count
+        Assert.True(before >= 2)
+        Dim frm = App.OpenFromMenu(Of Master_ProcessingIndicator)(App.Main.ProcessingIndicatorToolStripMenuItem)
+        Dim g = frm.DG_Processing
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   ' Onto the "*" row and off it again without typing.
+                   frm.btAdd.PerformClick()
+                   g.CurrentCell = g.Rows(0).Cells(1)
+                   ' Two rows typed one after the other, Tab between the cells.
+                   frm.btAdd.PerformClick()
+                   TypeCell(g, g.CurrentCell.RowIndex, 0, "Z8")
+                   TypeCell(g, g.CurrentCell.RowIndex, 1, "P14 TYPED FIRST")
+                   TypeCell(g, g.NewRowIndex, 0, "Z9")
+                   TypeCell(g, g.CurrentCell.RowIndex, 1, "P14 TYPED SECOND")
+                   frm.btn_Csave.PerformClick()
+                   frm.Close()
+               End Sub)
+        Assert.Equal("Update Success", UI.AllMessages())
+        Assert.Equal("P14 TYPED FIRST", App.Query("select processing_desc from processing_indicator where processing_indicator = 'Z8'").Rows(0)(0))
+        Assert.Equal("P14 TYPED SECOND", App.Query("select processing_desc from processing_indicator where processing_indicator = 'Z9'").Rows(0)(0))
+        Assert.Equal(before + 2, App.Query("select * from processing_indicator").Rows.Count)
+        Assert.Equal("Import", App.Query("select processing_desc from processing_indicator where processing_indicator = '23'").Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub ComboGridStoresPickedCode()
+        DocFormSteps.ShipAgent("P14AGENT", "P14 THAI LINER AGENCY COMPANY", "0105514000014", "000000")
+        App.Exec("delete from callsign where callsign in ('ZL14A', 'ZL14B', 'ZL14C')")
+        App.Exec("insert into callsign (callsign, vessel, shipagent_code, type_transport, nationality) values ('ZL14A', 'P14 FIRST', 'P14AGENT', '11', 'TH')")
+        App.Exec("insert into callsign (callsign, vessel, shipagent_code, type_transport, nationality) values ('ZL14B', 'P14 SECOND', 'P14AGENT', '11', 'TH')")
+        Dim frm = App.OpenFromMenu(Of Master_callsign)(App.Main.CallsignToolStripMenuItem)
+        Dim g = frm.DG_Callsign
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   frm.btAdd.PerformClick()
+                   TypeCell(g, g.CurrentCell.RowIndex, 0, "ZL14C")
+                   TypeCell(g, g.CurrentCell.RowIndex, 1, "P14 PICKED")
+                   PickCell(g, g.CurrentCell.RowIndex, 2, "P14 THAI LINER AGENCY COMPANY")
+                   PickCell(g, g.CurrentCell.RowIndex, 3, "Vessel")
+                   ' The shown text of a combo cell is the picked item's.
+                   Assert.Equal("P14 THAI LINER AGENCY COMPANY", g.CurrentRow.Cells(2).FormattedValue)
+                   frm.btn_Csave.PerformClick()
+                   frm.Close()
+               End Sub)
+        Assert.Equal("Update Success", UI.AllMessages())
+        Dim t = App.Query("select shipagent_code, type_transport, vessel from callsign where callsign = 'ZL14C'")
+        Assert.Equal(1, t.Rows.Count)
+        Assert.Equal("P14AGENT", t.Rows(0)("shipagent_code"))
+        Assert.Equal("11", t.Rows(0)("type_transport"))
+        Assert.Equal("P14 PICKED", t.Rows(0)("vessel"))
+    End Sub
+End Class
