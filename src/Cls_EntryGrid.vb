@@ -56,8 +56,9 @@ Public Class Cls_EntryGrid
     Protected Overrides Function SetCurrentCellAddressCore(ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal setAnchorCellAddress As Boolean, ByVal validateCurrentCell As Boolean, ByVal throughMouseClick As Boolean) As Boolean
         If Manager IsNot Nothing Then
             ' Mono moves the table's position to the "*" row, which the table lacks, and so makes
-            ' the last row current instead; the position goes to that row first.
-            If rowIndex >= 0 AndAlso rowIndex = NewRowIndex AndAlso Manager.Position <> Manager.Count - 1 Then Manager.Position = Manager.Count - 1
+            ' the last row current instead; the position goes to that row first (not while a
+            ' refill of the table has yet to reach the grid's rows).
+            If rowIndex >= 0 AndAlso rowIndex = NewRowIndex AndAlso Rows.Count = Manager.Count + 1 AndAlso Manager.Position <> Manager.Count - 1 Then Manager.Position = Manager.Count - 1
             If rwNew IsNot Nothing AndAlso rowIndex <> CurrentCellAddress.Y AndAlso CurrentRow IsNot Nothing AndAlso TypeOf CurrentRow.DataBoundItem Is DataRowView AndAlso CType(CurrentRow.DataBoundItem, DataRowView).Row Is rwNew Then
                 If IsCurrentCellInEditMode AndAlso Not EndEdit() Then Return False
                 If rwNew.RowState = DataRowState.Added AndAlso IsBlank(rwNew) Then

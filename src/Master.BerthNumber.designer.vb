@@ -33,7 +33,7 @@ Partial Class Master_BerthNumber
         Me.txt_filename = New System.Windows.Forms.TextBox
         Me.btn_browe = New System.Windows.Forms.Button
         Me.Label1 = New System.Windows.Forms.Label
-        Me.DG_Berth = New System.Windows.Forms.DataGridView
+        Me.DG_Berth = New Cls_EntryGrid
         Me.OPFile = New System.Windows.Forms.OpenFileDialog
         Me.FBDFile = New System.Windows.Forms.FolderBrowserDialog
         Me.gbSearch = New System.Windows.Forms.GroupBox

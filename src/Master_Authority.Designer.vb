@@ -23,7 +23,7 @@ Partial Class Master_Authority
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Master_Authority))
-        Me.DG_Transpot = New System.Windows.Forms.DataGridView()
+        Me.DG_Transpot = New Cls_EntryGrid()
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
         Me.btn_close = New System.Windows.Forms.Button()
         Me.btn_Csave = New System.Windows.Forms.Button()

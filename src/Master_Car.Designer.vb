@@ -22,7 +22,7 @@ Partial Class Master_Car
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Master_Car))
         Me.OPFile = New System.Windows.Forms.OpenFileDialog
         Me.FBDFile = New System.Windows.Forms.FolderBrowserDialog
-        Me.DG_Unit = New System.Windows.Forms.DataGridView
+        Me.DG_Unit = New Cls_EntryGrid
         Me.GroupBox2 = New System.Windows.Forms.GroupBox
         Me.btn_New = New System.Windows.Forms.Button
         Me.btn_close = New System.Windows.Forms.Button

@@ -24,7 +24,7 @@ Partial Class Master_CarType
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Master_CarType))
         Me.btAdd = New System.Windows.Forms.Button
-        Me.DG_Country = New System.Windows.Forms.DataGridView
+        Me.DG_Country = New Cls_EntryGrid
         Me.btn_Import = New System.Windows.Forms.Button
         Me.btn_close = New System.Windows.Forms.Button
         Me.FBDFile = New System.Windows.Forms.FolderBrowserDialog

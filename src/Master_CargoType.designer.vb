@@ -27,7 +27,7 @@ Partial Class Master_CargoType
         Me.btn_close = New System.Windows.Forms.Button
         Me.btn_Csave = New System.Windows.Forms.Button
         Me.btn_Cdel = New System.Windows.Forms.Button
-        Me.DG_Transpot = New System.Windows.Forms.DataGridView
+        Me.DG_Transpot = New Cls_EntryGrid
         Me.GroupBox1.SuspendLayout()
         CType(Me.DG_Transpot, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()

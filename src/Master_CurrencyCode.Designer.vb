@@ -29,7 +29,7 @@ Partial Class Master_CurrencyCode
         Me.Label1 = New System.Windows.Forms.Label
         Me.OPFile = New System.Windows.Forms.OpenFileDialog
         Me.FBDFile = New System.Windows.Forms.FolderBrowserDialog
-        Me.DG_Currency = New System.Windows.Forms.DataGridView
+        Me.DG_Currency = New Cls_EntryGrid
         Me.btAdd = New System.Windows.Forms.Button
         Me.GroupBox1.SuspendLayout()
         CType(Me.DG_Currency, System.ComponentModel.ISupportInitialize).BeginInit()

@@ -31,7 +31,7 @@ Partial Class Master_RTCPort
         Me.Label1 = New System.Windows.Forms.Label
         Me.OPFile = New System.Windows.Forms.OpenFileDialog
         Me.FBDFile = New System.Windows.Forms.FolderBrowserDialog
-        Me.DG_RTCPort = New System.Windows.Forms.DataGridView
+        Me.DG_RTCPort = New Cls_EntryGrid
         Me.gbSearch = New System.Windows.Forms.GroupBox
         Me.txSearch = New System.Windows.Forms.TextBox
         Me.cbSearch = New System.Windows.Forms.ComboBox

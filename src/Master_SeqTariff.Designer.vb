@@ -33,7 +33,7 @@ Partial Class Master_SeqTariff
         Me.btn_browe = New System.Windows.Forms.Button
         Me.Label1 = New System.Windows.Forms.Label
         Me.OPFile = New System.Windows.Forms.OpenFileDialog
-        Me.DG_ISOType = New System.Windows.Forms.DataGridView
+        Me.DG_ISOType = New Cls_EntryGrid
         Me.FBDFile = New System.Windows.Forms.FolderBrowserDialog
         Me.GroupBox1.SuspendLayout()
         CType(Me.DG_ISOType, System.ComponentModel.ISupportInitialize).BeginInit()

@@ -34,7 +34,7 @@ Partial Class Master_Shedno
         Me.Label1 = New System.Windows.Forms.Label
         Me.OPFile = New System.Windows.Forms.OpenFileDialog
         Me.FBDFile = New System.Windows.Forms.FolderBrowserDialog
-        Me.DG_RTCShed = New System.Windows.Forms.DataGridView
+        Me.DG_RTCShed = New Cls_EntryGrid
         Me.gbSearch = New System.Windows.Forms.GroupBox
         Me.txSearch = New System.Windows.Forms.TextBox
         Me.cbSearch = New System.Windows.Forms.ComboBox

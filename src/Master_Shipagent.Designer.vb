@@ -22,7 +22,7 @@ Partial Class Master_Shipagent
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.DG_Shipagent = New System.Windows.Forms.DataGridView()
+        Me.DG_Shipagent = New Cls_EntryGrid()
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
         Me.gbSearch = New System.Windows.Forms.GroupBox()
         Me.txSearch = New System.Windows.Forms.TextBox()

@@ -22,7 +22,7 @@ Partial Class Master_Tariff
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.DG_Tariff = New System.Windows.Forms.DataGridView
+        Me.DG_Tariff = New Cls_EntryGrid
         Me.GroupBox1 = New System.Windows.Forms.GroupBox
         Me.btAdd = New System.Windows.Forms.Button
         Me.btn_close = New System.Windows.Forms.Button

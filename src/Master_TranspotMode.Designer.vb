@@ -21,7 +21,7 @@ Partial Class Master_TranspotMode
     Private Sub InitializeComponent()
         Me.OPFile = New System.Windows.Forms.OpenFileDialog
         Me.FBDFile = New System.Windows.Forms.FolderBrowserDialog
-        Me.DG_Transpot = New System.Windows.Forms.DataGridView
+        Me.DG_Transpot = New Cls_EntryGrid
         Me.GroupBox1 = New System.Windows.Forms.GroupBox
         Me.btn_close = New System.Windows.Forms.Button
         Me.btn_Csave = New System.Windows.Forms.Button

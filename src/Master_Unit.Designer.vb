@@ -32,7 +32,7 @@ Partial Class Master_Unit
         Me.Label1 = New System.Windows.Forms.Label()
         Me.OPFile = New System.Windows.Forms.OpenFileDialog()
         Me.FBDFile = New System.Windows.Forms.FolderBrowserDialog()
-        Me.DG_Unit = New System.Windows.Forms.DataGridView()
+        Me.DG_Unit = New Cls_EntryGrid()
         Me.gbSearch = New System.Windows.Forms.GroupBox()
         Me.Button1 = New System.Windows.Forms.Button()
         Me.txSearch = New System.Windows.Forms.TextBox()

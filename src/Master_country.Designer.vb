@@ -20,7 +20,7 @@ Partial Class Master_country
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Master_country))
-        Me.DG_Country = New System.Windows.Forms.DataGridView()
+        Me.DG_Country = New Cls_EntryGrid()
         Me.txt_filename = New System.Windows.Forms.TextBox()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.btn_browe = New System.Windows.Forms.Button()

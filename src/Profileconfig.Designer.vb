@@ -15,7 +15,7 @@ Partial Class Profileconfig
         Me.TabPage1 = New System.Windows.Forms.TabPage
         Me.GroupBox5 = New System.Windows.Forms.GroupBox
         Me.btn_close = New System.Windows.Forms.Button
-        Me.DG_Detail = New System.Windows.Forms.DataGridView
+        Me.DG_Detail = New Cls_EntryGrid
         Me.btn_del = New System.Windows.Forms.Button
         Me.btn_save = New System.Windows.Forms.Button
         Me.GroupBox4 = New System.Windows.Forms.GroupBox
@@ -67,7 +67,7 @@ Partial Class Profileconfig
         Me.TabPage2 = New System.Windows.Forms.TabPage
         Me.GroupBox7 = New System.Windows.Forms.GroupBox
         Me.btn_close_nb = New System.Windows.Forms.Button
-        Me.DG_Detail_nb = New System.Windows.Forms.DataGridView
+        Me.DG_Detail_nb = New Cls_EntryGrid
         Me.btn_del_nb = New System.Windows.Forms.Button
         Me.btn_save_nb = New System.Windows.Forms.Button
         Me.GroupBox8 = New System.Windows.Forms.GroupBox
@@ -119,7 +119,7 @@ Partial Class Profileconfig
         Me.TabPage3 = New System.Windows.Forms.TabPage
         Me.GroupBox12 = New System.Windows.Forms.GroupBox
         Me.btn_close_ts = New System.Windows.Forms.Button
-        Me.DG_Detail_ts = New System.Windows.Forms.DataGridView
+        Me.DG_Detail_ts = New Cls_EntryGrid
         Me.btn_del_ts = New System.Windows.Forms.Button
         Me.btn_save_ts = New System.Windows.Forms.Button
         Me.GroupBox13 = New System.Windows.Forms.GroupBox
