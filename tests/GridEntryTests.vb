@@ -3,7 +3,8 @@ Imports ZenneLin
 ' Jobs 4, 6, 8 and 17: rows entered into the master and setup grids the way the grid takes typing
 ' (the cursor on the "*" row, an edit begun, the editing control's text or picked item, the edit
 ' ended and the cursor moved on), then saved with the form's Save button and read back from the
-' database. One test per shape of grid: plain text columns, and combo columns.
+' database. One test per shape of grid: plain text columns, combo columns, and Import File's
+' one-row header grid whose combo cells commit on each pick.
 Public Class GridEntryTests
     Public Sub New()
         App.Start()
@@ -82,5 +83,20 @@ Public Class GridEntryTests
         Assert.Equal("P14AGENT", t.Rows(0)("shipagent_code"))
         Assert.Equal("11", t.Rows(0)("type_transport"))
         Assert.Equal("P14 PICKED", t.Rows(0)("vessel"))
+    End Sub
+
+    ' Import File's header grid: one imported row, whose combo cells commit on each pick.
+    <Fact>
+    Public Sub HeaderComboGridStoresPickedCode()
+        Dim f = P10.OpenImport()
+        P10.Import(f, 1, P10.Work("saoper_flat.txt"), f.rbXML)
+        UI.Run(Sub()
+                   For Each c As DataGridViewColumn In f.dghead.Columns
+                       If c.DataPropertyName = "col4" Then PickCell(f.dghead, 0, c.Index, "Import")
+                   Next
+               End Sub)
+        Dim sRef = P10.Save(f)
+        Assert.Equal("23", App.Query("Select processing_indicator from mman_edi Where reference_no = '" & sRef & "'").Rows(0)(0))
+        P10.Close(f)
     End Sub
 End Class
