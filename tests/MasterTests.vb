@@ -44,7 +44,7 @@ Public Class MasterTests
                    frm.btn_Csave.PerformClick()
                End Sub)
         Assert.Equal("P7 EDITED", App.Query("select processing_desc from processing_indicator where processing_indicator = 'Z7'").Rows(0)(0))
-        ' Delete in the form as opened again (Mono's grid leaves out the last row of a refill).
+        ' Delete in the form as opened again.
         UI.Run(Sub() frm.Close())
         frm = App.OpenFromMenu(Of Master_ProcessingIndicator)(App.Main.ProcessingIndicatorToolStripMenuItem)
         UI.Run(Sub()
