@@ -49,11 +49,33 @@ for i in $(seq 1 50); do grep -q "listening" "$work/refdata.log" && break; sleep
 export http_proxy="http://127.0.0.1:$refport/" HTTP_PROXY="http://127.0.0.1:$refport/"
 
 runner=$(find "$(dotnet nuget locals global-packages -l | sed 's/^[^:]*: *//')/xunit.runner.console/2.9.3/tools/net48" -name xunit.console.exe | head -1)
-(cd "$out" && mono "$runner" ZenneLin.Tests.dll -parallel none -noshadow -xml "$work/results.xml" "$@")
-rc=$?
-python3 - "$work/results.xml" <<'PY' || true
-import sys, xml.etree.ElementTree as ET
-a = ET.parse(sys.argv[1]).getroot().find("assembly")
-print(f"tests: {a.get('passed')} passed, {int(a.get('failed')) + int(a.get('errors', 0))} failed, {a.get('skipped')} skipped")
+# Mono can crash or hang as it ends (libgdiplus frees a font twice while the test domain's finalizers run),
+# after every test has run: a watchdog ends it then, and the result is read from results.xml, or, where Mono
+# died before writing it, from the runner's own lines (it prints [FAIL] for each failed test).
+log="$work/xunit.log"
+(cd "$out" && exec mono "$runner" ZenneLin.Tests.dll -parallel none -noshadow -xml "$work/results.xml" "$@") >"$log" 2>&1 &
+xp=$!
+tail -n +1 -f --pid=$xp "$log" &
+ended=0
+for i in $(seq 1 2400); do
+  kill -0 $xp 2>/dev/null || break
+  if [ -s "$work/results.xml" ] || grep -q "^  Finished: " "$log"; then ended=$((ended + 1)); fi
+  [ $ended -gt 120 ] && { echo "mono did not end after the tests: stopped"; kill -9 $xp; break; }
+  sleep 1
+done
+kill -9 $xp 2>/dev/null; wait $xp 2>/dev/null
+sleep 1
+python3 - "$work/results.xml" "$log" <<'PY'
+import os, sys, xml.etree.ElementTree as ET
+if os.path.exists(sys.argv[1]):
+    a = ET.parse(sys.argv[1]).getroot().find("assembly")
+    failed = int(a.get('failed')) + int(a.get('errors', 0))
+    print(f"tests: {a.get('passed')} passed, {failed} failed, {a.get('skipped')} skipped")
+    sys.exit(1 if failed or int(a.get('total')) == 0 else 0)
+out = open(sys.argv[2], errors="replace").read()
+if "  Finished: " not in out:
+    print("tests: the run did not finish"); sys.exit(1)
+failed = out.count("[FAIL]") + out.count("[FATAL ERROR]")
+print(f"tests: all ran, {failed} failed (Mono ended before writing results.xml)")
+sys.exit(1 if failed else 0)
 PY
-exit $rc
