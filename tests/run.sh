@@ -55,16 +55,16 @@ runner=$(find "$(dotnet nuget locals global-packages -l | sed 's/^[^:]*: *//')/x
 log="$work/xunit.log"
 (cd "$out" && exec mono "$runner" ZenneLin.Tests.dll -parallel none -noshadow -xml "$work/results.xml" "$@") >"$log" 2>&1 &
 xp=$!
-tail -n +1 -f --pid=$xp "$log" &
+tail -n +1 -f --pid=$xp "$log" & tp=$!
 ended=0
 for i in $(seq 1 2400); do
   kill -0 $xp 2>/dev/null || break
   if [ -s "$work/results.xml" ] || grep -q "^  Finished: " "$log"; then ended=$((ended + 1)); fi
-  [ $ended -gt 120 ] && { echo "mono did not end after the tests: stopped"; kill -9 $xp; break; }
+  [ $ended -gt 120 ] && break
   sleep 1
 done
-kill -9 $xp 2>/dev/null; wait $xp 2>/dev/null
-sleep 1
+kill -0 $xp 2>/dev/null && { echo "mono did not end: stopped"; kill -9 $xp; }
+wait $xp $tp 2>/dev/null
 python3 - "$work/results.xml" "$log" <<'PY'
 import os, sys, xml.etree.ElementTree as ET
 if os.path.exists(sys.argv[1]):
