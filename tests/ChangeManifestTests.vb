@@ -182,17 +182,8 @@ Public Class ChangeManifestTests
         Dim sFlat = Path.Combine(sDir, "RMMAN95.TXT"), sXmlDir = Path.Combine(sDir, "xml")
         P8C.WithProfile("0105558000011", "P8CUSER", sFlat, sXmlDir,
             Sub()
-                Dim f = P8C.Open()
-                Dim sRef = P8C.SelectDocument(f, "SAOPER", "P8CSA00000001")
-                UI.ClearMessages()
-                UI.Run(Sub()
-                           P8C.ClickRow(f.lsDetail, 0)
-                           P8C.SetAction(f, "C  |  ขอแก้ไข")
-                           P8C.AddReason(f, "01", "R001")
-                           f.btSave.PerformClick()
-                           f.btSAll.PerformClick()
-                           f.btExport.PerformClick()
-                       End Sub)
+                Dim sRef As String = Nothing
+                Dim f = P8C.ExportSaoperChange(sRef)
                 Assert.Contains("Export File To : " & sFlat & " Already", UI.AllMessages())
                 Dim aLine = File.ReadAllLines(sFlat, P8C.Thai)
                 Assert.Equal({187, 82, 13}, aLine.Select(Function(s) s.Length).ToArray())
@@ -540,6 +531,22 @@ Friend Module P8C
             App.Exec("Update profile Set company_tax_no = " & Q(old(0)) & ", xml_user_id = " & Q(old(1)) & ", rmman_xml_file = " & Q(old(2)) & ", pathXMLFile = " & Q(old(3)))
         End Try
     End Sub
+
+    ' Opens the SAOPER document, marks its first line as a change with one reason, saves it and exports all.
+    Public Function ExportSaoperChange(ByRef sRef As String) As frmSHBE
+        Dim f = Open()
+        sRef = SelectDocument(f, "SAOPER", "P8CSA00000001")
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   ClickRow(f.lsDetail, 0)
+                   SetAction(f, "C  |  ขอแก้ไข")
+                   AddReason(f, "01", "R001")
+                   f.btSave.PerformClick()
+                   f.btSAll.PerformClick()
+                   f.btExport.PerformClick()
+               End Sub)
+        Return f
+    End Function
 
     Public Sub Close(ByVal f As Form)
         UI.Run(Sub() f.Close())
