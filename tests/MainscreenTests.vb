@@ -162,4 +162,23 @@ Public Class MainscreenTests
                    frm.Close()
                End Sub)
     End Sub
+
+    ' Transshipment tab: a click on a row of the CANCEL list shows its responses (issue 25, item 8).
+    <Fact>
+    Public Sub TransshipmentCancelClickShowsItsResponses()
+        App.Start()
+        App.Exec("Insert Into tship_bl_edi (ReferenceNo, ItemNo, label_status) Values ('P25TS0000001', 1, 'C')")
+        App.Exec("Insert Into cancel_edi (reference_no, document_type, reference_m, received_ctrn_no) Values ('P25TC0000001', 'TSHP', 'P25TS0000001', 'CTRN25')")
+        AddResponse("P25TC0000001", "CCL", "TCD", "TSHIP CANCEL ACCEPTED", "A")
+        Dim frm = OpenMainscreen()
+        UI.Run(Sub()
+                   frm.cbTypeT.Text = "CANCEL"
+                   frm.txRef.Text = "P25TC0000001"
+                   frm.btTran.PerformClick()
+                   frm.lsCancelT.Items(0).Selected = True
+                   Fire(frm.lsCancelT, "Click")
+                   Assert.Equal("TSHIP CANCEL ACCEPTED", frm.lsResponseT.Items(0).SubItems(3).Text)
+                   frm.Close()
+               End Sub)
+    End Sub
 End Class

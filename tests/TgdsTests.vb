@@ -203,4 +203,39 @@ Public Class TgdsTests
         Assert.Equal(0, App.Query("Select * from tgds_bl_edi Where ReferenceNo = '" & ref & "'").Rows.Count)
         UI.Run(Sub() frm.Close())
     End Sub
+
+    ' Reopened, the declaration shows its Job No and Save Header keeps it; Add after a click on a
+    ' line, then Save, adds a second line rather than renaming the clicked one.
+    <Fact>
+    Public Sub ReopenKeepsTheJobNoAndAddAfterALineClickAddsALine()
+        Tship.Arrange()
+        Dim frm = App.OpenFromMenu(Of frmTranContainer)(App.Main.TransToolStripMenuItem)
+        Dim ref = UI.RunGet(Function()
+                                frm.cbTranshipType.Text = "1"
+                                frm.cbIndicator.Text = "28"
+                                frm.txMovement.Text = "3"
+                                frm.txJobno.Text = "JOB-ZLTG"
+                                Tship.Ctl(Of Button)(frm, "btHSave").PerformClick()
+                                Tship.Ctl(Of TextBox)(frm, "txTranDecNo").Text = "A0280ZLT00011"
+                                frm.txNoBl.Text = "1"
+                                Tship.Ctl(Of Button)(frm, "btSave").PerformClick()
+                                Return frm.txRefno.Text
+                            End Function)
+        UI.Run(Sub() frm.Close())
+        frm = CType(Tship.OpenFromMainscreen("TGDS", ref), frmTranContainer)
+        Assert.Equal("JOB-ZLTG", UI.RunGet(Function() frm.txJobno.Text))
+        UI.Run(Sub()
+                   frm.lsDetail.Items(0).Selected = True
+                   Tship.Raise(frm.lsDetail, "OnClick")
+                   Tship.Ctl(Of Button)(frm, "btAdd").PerformClick()
+                   Tship.Ctl(Of TextBox)(frm, "txTranDecNo").Text = "A0280ZLT00012"
+                   frm.txNoBl.Text = "2"
+                   Tship.Ctl(Of Button)(frm, "btSave").PerformClick()
+                   Tship.Ctl(Of Button)(frm, "btHSave").PerformClick()
+                   frm.Close()
+               End Sub)
+        Dim lines = App.Query("Select tship_dec_no from tgds_bl_edi Where ReferenceNo = '" & ref & "' Order By tship_dec_no")
+        Assert.Equal({"A0280ZLT00011", "A0280ZLT00012"}, lines.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString).ToArray())
+        Assert.Equal("JOB-ZLTG", App.Query("Select JOBNO from tgds_edi Where ReferenceNo = '" & ref & "'").Rows(0)(0).ToString)
+    End Sub
 End Class

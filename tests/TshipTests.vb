@@ -227,6 +227,10 @@ Public Class TshipTests
         Assert.Equal("ZLT INBOUND", imp.Rows(0)("VesselName").ToString)
         Assert.Equal("ZLT CONSIGNEE CO", imp.Rows(0)("ConsineeName").ToString)
         UI.Run(Sub() frm.Close())
+        ' The import leaves no deposit amount; reopened, the declaration still shows its XML User ID.
+        frm = CType(Tship.OpenFromMainscreen("TSHIP", ref), frmTSHIP)
+        Assert.Equal("ZLTUSER", UI.RunGet(Function() frm.txUserId.Text))
+        UI.Run(Sub() frm.Close())
     End Sub
 
     <Fact>
