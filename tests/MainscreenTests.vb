@@ -167,7 +167,7 @@ Public Class MainscreenTests
     <Fact>
     Public Sub TransshipmentCancelClickShowsItsResponses()
         App.Start()
-        App.Exec("Insert Into tship_bl_edi (ReferenceNo, ItemNo, label_status) Values ('P25TS0000001', 1, 'C')")
+        App.Exec("Insert Into tship_bl_edi (ReferenceNo, ItemNo, label_status, active_status) Values ('P25TS0000001', 1, 'C', '1')")
         App.Exec("Insert Into cancel_edi (reference_no, document_type, reference_m, received_ctrn_no) Values ('P25TC0000001', 'TSHP', 'P25TS0000001', 'CTRN25')")
         AddResponse("P25TC0000001", "CCL", "TCD", "TSHIP CANCEL ACCEPTED", "A")
         Dim frm = OpenMainscreen()
