@@ -112,11 +112,10 @@ Partial Public Class frmTSHIP
                     txBank.Text = drx("BankName").ToString
                 Next
 
-                ' The Decimal conversion throws on an empty or non-numeric amount, and the Catch
-                ' below then leaves the remaining header fields unfilled. The "##,###.00" format
+                ' An amount left NULL (Read XML, Import MMAN) shows empty. The "##,###.00" format
                 ' gives 1234567.5 as "1,234,567.50" and 0.5 as ".50", since # drops the leading
                 ' zero.
-                txDeposit.Text = CType(dr("TotalDepositAmt").ToString, Decimal).ToString("##,###.00")
+                txDeposit.Text = If(IsDBNull(dr("TotalDepositAmt")), "", CType(dr("TotalDepositAmt").ToString, Decimal).ToString("##,###.00"))
                 txUserId.Text = dr("SenderRegistrationID").ToString
                 txJobno.Text = dr("JOBNO").ToString
             Next

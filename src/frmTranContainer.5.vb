@@ -508,11 +508,12 @@ Partial Public Class frmTranContainer
 #Region "----Button func----"
 
     ''' <summary>
-    ''' Clears the detail inputs and the BL sub-list. txTranDecNo_old and txStatus are left as they
-    ''' are.
+    ''' Clears the detail inputs, txTranDecNo_old (so Save adds a line) and the BL sub-list.
+    ''' txStatus is left as it is.
     ''' </summary>
     Private Sub emtryDetail()
         txTranDecNo.Text = ""
+        txTranDecNo_old.Text = ""
         txNoBl.Text = ""
         lsSubdet.Items.Clear()
     End Sub

@@ -159,6 +159,7 @@ Partial Public Class frmTranContainer
                 Set_Dropdown(Dsql, "container_status", cbContStatus, "Show", "STATUS")
                 cbContStatus.SelectedValue = dr("ContStatusCode").ToString
                 txUserId.Text = dr("SenderRegistrationID").ToString
+                txJobno.Text = dr("JOBNO").ToString
             Next
 
             'Detail

@@ -193,13 +193,13 @@ Partial Public Class mainscreen
         Dim strReference As String = ""
         strReference = lsCancelT.SelectedItems(0).SubItems(2).Text.Replace("'", "''")
         Dim str_detail As String = ""
-        If cbDoctype.Text = "CANCEL" Then
+        If cbTypeT.Text = "CANCEL" Then
             StrSqlControl = "select distinct a.doc_no,a.msg_code,a.msg_desc,a.msg_status,a.port_code,a.file_name,substring(a.file_name,41,14) s"
             StrSqlControl = StrSqlControl & " from response_msg a "
             ' Cancel responses use doc_type 'CCL' and are not filtered by DepartID.
             StrSqlControl = StrSqlControl & " where a.doc_type = 'CCL' and a.reference_no = '" & strReference & "' "
             StrSqlControl = StrSqlControl & " Order By s desc"
-            Call SetdataDetail(StrSqlControl, lst_detail)
+            Call SetdataDetail(StrSqlControl, lsResponseT)
         End If
     End Sub
 

@@ -172,12 +172,13 @@ Public Class MainscreenTests
         AddResponse("P25TC0000001", "CCL", "TCD", "TSHIP CANCEL ACCEPTED", "A")
         Dim frm = OpenMainscreen()
         UI.Run(Sub()
+                   frm.TabControl2.SelectedTab = frm.TabPage13
                    frm.cbTypeT.Text = "CANCEL"
                    frm.txRef.Text = "P25TC0000001"
                    frm.btTran.PerformClick()
                    frm.lsCancelT.Items(0).Selected = True
                    Fire(frm.lsCancelT, "Click")
-                   Assert.Equal("TSHIP CANCEL ACCEPTED", frm.lsResponseT.Items(0).SubItems(3).Text)
+                   Assert.Equal({"TSHIP CANCEL ACCEPTED"}, frm.lsResponseT.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(3).Text).ToArray())
                    frm.Close()
                End Sub)
     End Sub
