@@ -11,6 +11,7 @@ Partial Public Class frmImportData
         dgdetail.DataSource = Nothing
         dgsdetail.DataSource = Nothing
 
+        ScrollToFirstColumn(dghead, dgdetail, dgsdetail)
         dghead.Columns.Clear()
         dgdetail.Columns.Clear()
         dgsdetail.Columns.Clear()

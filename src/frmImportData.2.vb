@@ -111,6 +111,7 @@ Partial Public Class frmImportData
         ' The old binding is dropped before the columns are removed, so the grid holds no rows
         ' while the new columns are built.
         dgview.DataSource = Nothing
+        ScrollToFirstColumn(dgview)
         dgview.Columns.Clear()
         Dim str_sql As String = ""
 

@@ -15,6 +15,7 @@ Partial Public Class frmImportData
     ''' </summary>
     Private Sub SetgridDetailStyle(ByVal dgview As DataGridView)
         dgview.DataSource = Nothing
+        ScrollToFirstColumn(dgview)
         dgview.Columns.Clear()
         Dim strName As String = ""
         Select Case cbDoctype.Text
@@ -173,6 +174,7 @@ Partial Public Class frmImportData
     ''' </summary>
     Private Sub SetgridSDetailStyle(ByVal dgview As DataGridView)
         dgview.DataSource = Nothing
+        ScrollToFirstColumn(dgview)
         dgview.Columns.Clear()
         Dim strName As String = ""
         ' The match is on the exact combo box text, so a value that differs in any way from these

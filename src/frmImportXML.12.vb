@@ -14,6 +14,7 @@ Partial Public Class frmImportXML
         Me.dghead.DataSource = Nothing
         Me.dgdetail.DataSource = Nothing
         Me.dgsdetail.DataSource = Nothing
+        ScrollToFirstColumn(dghead, dgdetail, dgsdetail)
         Me.dghead.Columns.Clear()
         Me.dgdetail.Columns.Clear()
         Me.dgsdetail.Columns.Clear()

@@ -33,6 +33,7 @@ Partial Public Class frmImportXML
       ' The binding is removed before the columns are cleared, so the old data source is not left
       ' on a grid whose columns are being rebuilt.
       dgview.DataSource = Nothing
+      ScrollToFirstColumn(dgview)
       dgview.Columns.Clear()
       Dim sql As String = ""
 
@@ -140,6 +141,7 @@ Partial Public Class frmImportXML
       ' The binding is removed first here too, so a result grid never keeps columns from an
       ' earlier document type.
       dgview.DataSource = Nothing
+      ScrollToFirstColumn(dgview)
       dgview.Columns.Clear()
       Dim sql As String = ""
 

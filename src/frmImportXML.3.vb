@@ -21,6 +21,7 @@ Partial Public Class frmImportXML
         dgview.DataSource = Nothing
         ' Columns are cleared rather than reused because the four layouts differ in count (13, 9,
         ' 73 or 33) and in meaning at the same position.
+        ScrollToFirstColumn(dgview)
         dgview.Columns.Clear()
         Dim Msgtype As String = ""
 

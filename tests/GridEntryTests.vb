@@ -99,4 +99,21 @@ Public Class GridEntryTests
         Assert.Equal("23", App.Query("Select processing_indicator from mman_edi Where reference_no = '" & sRef & "'").Rows(0)(0))
         P10.Close(f)
     End Sub
+
+    ' Import File's header grid scrolled sideways (the cursor moved, as Tab moves it, past its last
+    ' shown column); the next import begins with the document type picked again, which clears the
+    ' grid's columns while it is shown.
+    <Fact>
+    Public Sub ScrolledHeaderGridTakesTheNextImport()
+        Dim f = P10.OpenImport()
+        P10.Import(f, 1, P10.Work("saoper_flat.txt"), f.rbXML)
+        UI.Run(Sub() f.dghead.CurrentCell = f.dghead.Rows(0).Cells(f.dghead.ColumnCount - 1))
+        Assert.True(UI.RunGet(Function() f.dghead.HorizontalScrollingOffset) > 0)
+        UI.Run(Sub() App.Pick(f.cbDoctype, 1))
+        ' A person's pause: the grid is painted with its columns cleared.
+        Threading.Thread.Sleep(1000)
+        P10.Import(f, 1, P10.Work("saoper_flat.txt"), f.rbXML)
+        Assert.Equal("P10V001", P10.Grid(f.dghead).Rows(0)(0))
+        P10.Close(f)
+    End Sub
 End Class
