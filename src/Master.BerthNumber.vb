@@ -93,7 +93,7 @@ Public Class Master_BerthNumber
         ' backwards to keep the indexes valid. Removing bound rows marks them deleted in sSQLrec.
         Max = DG_Berth.Rows.Count - 2
         For i = Max To 1 Step -1
-            DG_Berth.Rows.Remove(DG_Berth.Rows(i))
+            CType(DG_Berth.Rows(i).DataBoundItem, DataRowView).Delete()
         Next
         If File.Exists(path) Then
             dt = New DataTable("Customer")

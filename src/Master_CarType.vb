@@ -90,7 +90,7 @@ Public Class Master_CarType
 
         Dim indx As Integer
         For indx = DG_Country.Rows.Count - 2 To 1 Step -1
-            DG_Country.Rows.Remove(DG_Country.Rows(indx))
+            CType(DG_Country.Rows(indx).DataBoundItem, DataRowView).Delete()
         Next
 
         PopupWait.Show()

@@ -75,7 +75,7 @@ Public Class Master_ContSizeType
         Dim intFileNumber As Integer = 0
 
         For i As Integer = DG_Country.Rows.Count - 2 To 1 Step -1
-            DG_Country.Rows.Remove(DG_Country.Rows(i))
+            CType(DG_Country.Rows(i).DataBoundItem, DataRowView).Delete()
         Next
 
         ' Display the PopupWait form.

@@ -102,7 +102,7 @@ Public Class Master_ISOType
         ' the remaining indexes stay valid.
         ar = DG_ISOType.Rows.Count - 2
         For xk = ar To 0 Step -1
-            DG_ISOType.Rows.Remove(Me.DG_ISOType.Rows(xk))
+            CType(DG_ISOType.Rows(xk).DataBoundItem, DataRowView).Delete()
         Next
 
         If System.IO.File.Exists(sFilename) Then

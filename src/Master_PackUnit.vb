@@ -54,7 +54,7 @@ Public Class Master_PackUnit
         Dim n As Integer
         Dim FileNumber As Short
         For n = DG_Unit.Rows.Count - 2 To 1 Step -1
-            Me.DG_Unit.Rows.Remove(Me.DG_Unit.Rows(n))
+            CType(Me.DG_Unit.Rows(n).DataBoundItem, DataRowView).Delete()
 
         Next
 

@@ -62,7 +62,7 @@ Public Class Master_Province
         ' Counts down so removing a row does not shift the rows still to visit. It starts at Count
         ' - 2 because the last row is the grid's new-row placeholder, which cannot be removed.
         For row As Integer = DG_Country.Rows.Count - 2 To 1 Step -1
-            DG_Country.Rows.Remove(DG_Country.Rows(row))
+            CType(DG_Country.Rows(row).DataBoundItem, DataRowView).Delete()
         Next
         PopupWait.Show()
         If Trim(txt_filename.Text) = "" Then

@@ -170,7 +170,7 @@ Public Class Master_SeqTariff
         Dcolumn = 0
         Drow = DG_ISOType.Rows.Count - 2
         For cRow = Drow To 0 Step -1
-            DG_ISOType.Rows.Remove(DG_ISOType.Rows(cRow))
+            CType(DG_ISOType.Rows(cRow).DataBoundItem, DataRowView).Delete()
         Next
         Dcolumn = 0
 

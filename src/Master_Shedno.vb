@@ -74,7 +74,7 @@ Public Class Master_Shedno
         ' Walks backwards so removing a row does not shift the indices still to visit. It starts
         ' at Count - 2 to leave the last row, the grid's new-row entry, in place.
         For i As Integer = DG_RTCShed.Rows.Count - 2 To 1 Step -1
-            DG_RTCShed.Rows.Remove(DG_RTCShed.Rows(i))
+            CType(DG_RTCShed.Rows(i).DataBoundItem, DataRowView).Delete()
         Next
 
         PopupWait.Show()

@@ -68,7 +68,7 @@ Public Class Master_Unit
         ' Counting down keeps the indexes still to visit from shifting. Row 0 and the last row,
         ' the new-row placeholder, are not removed.
         For I As Integer = DG_Unit.Rows.Count - 2 To 1 Step -1
-            DG_Unit.Rows.Remove(DG_Unit.Rows(I))
+            CType(DG_Unit.Rows(I).DataBoundItem, DataRowView).Delete()
         Next
 
         Dim unit_code As String

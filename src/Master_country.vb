@@ -65,7 +65,7 @@ Public Class Master_country
         ' skips the last row, which is the grid's new-row placeholder, and stopping at 1 keeps row
         ' 0.
         For i = DG_Country.Rows.Count - 2 To 1 Step -1
-            DG_Country.Rows.Remove(DG_Country.Rows(i))
+            CType(DG_Country.Rows(i).DataBoundItem, DataRowView).Delete()
         Next
         PopupWait.Show()
         ' With no filename, the reference file is downloaded into the download folder and imported

@@ -141,6 +141,14 @@ Public Class ReferenceImportTests
                       "03028100|00002|FTA|A|0.000|0.000|KGM|3/2561|2018-01-01|2018-01-01|9999-12-31|ปลาฉลาม สดหรือแช่เย็น (อัตราอาเซียน)",
                       "85171200|00001|000|C|0.000|2.500|C62|7/2562|2019-06-01|2019-06-01|9999-12-31|โทรศัพท์สำหรับเครือข่ายเซลลูลาร์"},
                      Rows("select rtrim(TAR_CL), TAR_SE, PRIVILEGE, DUTY_CODE, AD_V, SPEC_DUTY, SPEC_CODE, rtrim(ANN_NO), ANN_DATE, STR_DATE, FIN_DATE, DESCR from REFDRT order by TAR_CL, TAR_SE"))
+        ' Imported again after reopening: the grid's rows are removed and read anew, each shown once.
+        Dim frm = App.OpenFromMenu(Of Master_SeqTariff)(App.Main.TariffSeqToolStripMenuItem)
+        Assert.Equal(4, UI.RunGet(Function()
+                                      frm.btn_Import.PerformClick()
+                                      Dim n = frm.DG_ISOType.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow)
+                                      frm.Close()
+                                      Return n
+                                  End Function))
     End Sub
 
     <Fact>
