@@ -67,7 +67,6 @@ Public Class Master_Car
     Private Sub GridStyle(ByVal dgview As DataGridView)
         Dim sStr As String
         dgview.DataSource = Nothing
-        ScrollToFirstColumn(dgview)
         dgview.Columns.Clear()
         With dgview
             .Columns.Add(Set_DataGridText("CARLICENSENO", 100, False, "ทะเบียนรถ"))

@@ -39,7 +39,6 @@ Public Class Master_Shipagent
     Private Sub GridStyle(ByVal dgview As DataGridView)
         Try
             dgview.DataSource = Nothing
-            ScrollToFirstColumn(dgview)
             dgview.Columns.Clear()
             With dgview
                 Dim clm As String = ""

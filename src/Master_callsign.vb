@@ -63,7 +63,6 @@ Public Class Master_callsign
         Dim str_sql As String
         ' Clearing first stops the columns doubling up when the grid is rebuilt after Save.
         dgview.DataSource = Nothing
-        ScrollToFirstColumn(dgview)
         dgview.Columns.Clear()
         With dgview
             .Columns.Add(Set_DataGridText("callsign", 150, True, "Callsign", 35, "0"))
