@@ -68,7 +68,7 @@ Partial Public Class frmImportData
                     SqlConn = Conn.OpenConnection("")
                     Success = SaveData("Insert INTO hman_edi(seq_no,reference_no,voyage, callsign, arrival_date, berth_date, shipagent_code, container_opt_tax_id, company_tax_no,processing_indicator,  " _
                         & "user_id, last_user, last_update, active_status,received_ctrn_no,container_opt_branch,company_branch,berth_no)values",
-                        iSeq, strRefno, GridText(h, 0), GridText(h, 1), DateParam(GridText(h, 8)), DateParam(GridText(h, 8)), GridText(h, 11), GridText(h, 6), GridText(h, 4), GridText(h, 3),
+                        iSeq, strRefno, GridText(h, 0), GridText(h, 1), DateParam(GridText(h, 8)), DateParam(GridText(h, 8)), AgentCode(GridText(h, 11)), GridText(h, 6), GridText(h, 4), GridText(h, 3),
                         GridText(h, 9), Trim(sLoginUser), Now, "Y", GridText(h, 2), GridText(h, 7), GridText(h, 5), "")
                     For Each d As DataRow In tDet.Rows
                         i = i + 1
@@ -83,7 +83,7 @@ Partial Public Class frmImportData
                             NumParam(GridText(d, 1)), GridText(d, 2), NumParam(GridText(d, 3)), GridText(d, 4), NumParam(GridText(d, 5)), GridText(d, 6), GridText(d, 47),
                             GridText(d, 8), GridText(d, 10), GridText(d, 7), GridText(d, 9), GridText(d, 51), GridText(d, 53), GridText(d, 52), GridText(d, 50),
                             GridText(d, 49), GridText(d, 48), "", "", "", "", GridText(d, 11), GridText(d, 20), GridText(d, 29), GridText(d, 38), GridText(d, 69), GridText(d, 70), GridText(d, 71), GridText(d, 72),
-                            Trim(sLoginUser), Now, GridText(d, 68), "N", "Y", "N", "N", "N", "N", GridText(d, 19), GridText(d, 28), GridText(d, 37), GridText(h, 7))
+                            Trim(sLoginUser), Now, GridText(d, 68), "N", "Y", "N", "N", "N", "N", GridText(d, 19), GridText(d, 28), GridText(d, 37), GridText(d, 46))
                         ' Columns 55-68 hold the seven charges and their currencies, which the entry form keeps in
                         ' hman_freight_det; a bill with no charge has no freight row.
                         Dim aCharge As Object() = {NumParam(GridText(d, 54)), NumParam(GridText(d, 56)), NumParam(GridText(d, 58)), NumParam(GridText(d, 60)), NumParam(GridText(d, 62)), NumParam(GridText(d, 64)), NumParam(GridText(d, 66))}
@@ -98,7 +98,7 @@ Partial Public Class frmImportData
                         For Each s As DataRow In tSub.Rows
                             SaveData("Insert INTO hman_cont_det( reference_no,shipagent_code, voyage, callsign, arrival_date, item_no, seq_no, priority_no, bl_no, " _
                                 & "container_no, container_status, rack_indicator, cargo_type,  imo_class, un_no, last_user, last_update, last_entry, active_status)values",
-                                strRefno, GridText(h, 11), GridText(h, 0), GridText(h, 1), DateParam(GridText(h, 8)), NumParam(GridText(s, 8)), NumParam(GridText(s, 8)), NumParam(GridText(s, 8)), GridText(s, 7),
+                                strRefno, AgentCode(GridText(h, 11)), GridText(h, 0), GridText(h, 1), DateParam(GridText(h, 8)), NumParam(GridText(s, 8)), NumParam(GridText(s, 8)), NumParam(GridText(s, 8)), GridText(s, 7),
                                 GridText(s, 0), GridText(s, 1), GridText(s, 2), GridText(s, 3), GridText(s, 5), GridText(s, 4), Trim(sLoginUser), Now, GridText(s, 6), "Y")
                         Next
                     End If

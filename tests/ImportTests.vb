@@ -250,6 +250,23 @@ Public Class ImportTests
         P10.Close(f)
     End Sub
 
+    ' MMAN XML: the ship agent is stored by its code, not its tax number, and each B/L's
+    ' container_opt_branch, where the form reads it, holds the transhipment applicant's country (issue 25).
+    <Fact>
+    Public Sub MmanXmlSaveStoresAgentCodeAndApplicantCountry()
+        Dim f = P10.OpenImport()
+        Dim sFile = P10.Work("mman.xml")
+        File.WriteAllText(sFile, File.ReadAllText(sFile).Replace("<TotalGrossWeightInfo>", "<TranshipmentApplicantInfo><Name>P10 APPLICANT</Name><CountryCode>SG</CountryCode></TranshipmentApplicantInfo><TotalGrossWeightInfo>"))
+        P10.Import(f, 2, sFile, f.rbXMLFile)
+        P10.SetCell(f.dghead, "col4", "23")
+        Dim sRef = P10.Save(f)
+        Dim h = App.Query("Select * from hman_edi Where reference_no = '" & sRef & "'")
+        Dim b = App.Query("Select * from hman_bl_edi Where reference_no = '" & sRef & "'")
+        Dim c = App.Query("Select * from hman_cont_det Where reference_no = '" & sRef & "'")
+        Assert.Equal({"P10AGENT", "SG", "P10AGENT"}, {P10.Cols(h.Rows(0), "shipagent_code")(0), P10.Cols(b.Rows(0), "container_opt_branch")(0), P10.Cols(c.Rows(0), "shipagent_code")(0)})
+        P10.Close(f)
+    End Sub
+
     ' CLIS XML: the racks are saved under their container, as from the flat file (item 3).
     <Fact>
     Public Sub ClisXmlSaveStoresRacksUnderTheirContainer()
