@@ -145,6 +145,7 @@ Partial Public Class frmMMAN
     End Sub
 
     Private Sub emptyFgroup()
+        txFSeq.Text = ""
         txFrieght.Text = ""
         txBasic.Text = ""
         txBAF.Text = ""

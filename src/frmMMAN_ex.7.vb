@@ -73,7 +73,7 @@ Partial Public Class frmMMAN_ex
     End Sub
     ''' <summary>
     ''' Inserts only while txFSeq is empty. After a successful insert it is set to "1", so further
-    ''' clicks do nothing until btFDel_Click clears it.
+    ''' clicks do nothing until btFDel_Click or another bill's load (emptyFgroup) clears it.
     ''' </summary>
     Private Sub btFSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btFSave.Click
         Dim sqlstr As String
@@ -208,10 +208,10 @@ Partial Public Class frmMMAN_ex
     End Sub
 
     ''' <summary>
-    ''' Clears amounts and currencies but not txFSeq, so whether a freight row is recorded is left
-    ''' unchanged.
+    ''' Clears amounts, currencies and txFSeq; a bill's load sets txFSeq again when it has a freight row.
     ''' </summary>
     Private Sub emptyFgroup()
+        txFSeq.Text = ""
         txFrieght.Text = ""
         txBasic.Text = ""
         txBAF.Text = ""
