@@ -69,6 +69,7 @@ Partial Public Class frmMMAN
         ' the dialog closes so it shows the updates.
         sReferenceNo = txRefno.Text
         frmUpdateBL.ShowDialog()
+        sReferenceNo = ""
         Set_DataGrid(txRefno.Text)
     End Sub
 
@@ -526,6 +527,7 @@ Partial Public Class frmMMAN
         sReferenceNo = txRefno.Text
         sblno = txBLNo.Text
         frmUpdateSDetail.ShowDialog()
+        sReferenceNo = ""
         emptySDetail()
 
         Dim SelectString As String = "Select * from hman_cont_det where reference_no = '" & SqlText(txRefno.Text) & "' and bl_no = '" & SqlText(txBLNo.Text) & "'"

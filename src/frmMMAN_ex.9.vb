@@ -67,6 +67,7 @@ Partial Public Class frmMMAN_ex
     Private Sub btSetAuto_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btSetAuto.Click
         sReferenceNo = txRefno.Text
         frmUpdateBL.ShowDialog()
+        sReferenceNo = ""
         ' The grid is reloaded after the dialog so that changes made in frmUpdateBL appear.
         Set_DataGrid(txRefno.Text)
     End Sub
@@ -563,6 +564,7 @@ Partial Public Class frmMMAN_ex
         ' The container list is re-read after the dialog closes so that edits made there are
         ' shown.
         frmUpdateSDetail.ShowDialog()
+        sReferenceNo = ""
         Call emptySDetail()
         Dim strSQL As String
         strSQL = "Select * from hman_cont_det where reference_no = '" & Replace(txRefno.Text, "'", "''") & "' and bl_no = '" & Replace(txBLNo.Text, "'", "''") & "'"

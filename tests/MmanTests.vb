@@ -25,8 +25,8 @@ Public Class MmanTests
         Customer("ZMCNE1", "C", "ZL CONSIGNEE CO", "2 SILOM RD", "TH")
         Customer("ZMNTF1", "N", "ZL NOTIFY CO", "3 SATHORN RD", "TH")
         App.Exec("Delete From hman_edi Where callsign = '" & cs & "'")
-        ' A form opened from the menu loads the reference another screen left in sReferenceNo (Print,
-        ' Set Auto Data BL and Update Auto leave it set); these tests start from a blank form.
+        ' A form opened from the menu loads the reference another screen left in sReferenceNo (Print
+        ' leaves it set); these tests start from a blank form.
         sReferenceNo = ""
         FlatFolder("hman_xml_file", "Txt/MMAN95.TXT")
         VesselRow(seq, cs, voy, arrival, proc, AGENT, AGENT_TAX, "RCV" & voy)
@@ -566,6 +566,41 @@ Public Class MmanTests
                    g.Close()
                End Sub)
     End Sub
+    ' Freight saved on one B/L and then on the next: both are stored. Set Auto Data BL leaves no
+    ' reference behind for the export Master Sea Cargo opened next from the menu (issue 25).
+    <Fact>
+    Public Sub ImportMmanFreightOfTwoBLsAndSetAutoLeavesNoReference()
+        Dim arrival As New Date(2031, 5, 14, 6, 0, 0)
+        Arrange("ZLMM10", 900212, "M212S", arrival, "23")
+        Dim f = App.OpenFromMenu(Of frmMMAN)(App.Main.MasterSeaCargoToolStripMenuItem)
+        Dim refNo = SaveHeader(f, arrival, "M212S")
+        EnterBL(f, "ZMBL21201", "ZLMU2120101")
+        EnterBL(f, "ZMBL21202", "ZLMU2120201")
+        For Each bl In {"ZMBL21201", "ZMBL21202"}
+            UI.ClearMessages()
+            UI.Run(Sub()
+                       ClickRow(Lv(f, "lsMMAN"), 1, bl)
+                       Click(f, "btFreight")
+                       For Each charge In New String() {"Frieght", "Basic", "BAF", "CAF", "THC", "CY", "CFS"}
+                           Ctl(f, "tx" & charge).Text = "0"
+                           Ctl(f, "cbCurr" & charge).Text = "USD"
+                       Next
+                       Click(f, "btFSave")
+                       Click(f, "btFClose")
+                   End Sub)
+            Assert.Contains("Save Frieght Success", UI.AllMessages())
+        Next
+        Assert.Equal("2", Scalar("Select count(*) From hman_freight_det Where reference_no = '" & refNo & "'"))
+
+        UI.OnDialog("frmUpdateBL", Sub(d) Click(d, "Button2"))
+        UI.Run(Sub() Click(f, "btSetAuto"))
+        Dim x = App.OpenFromMenu(Of frmMMAN_ex)(App.Main.MasterSeaCargoToolStripMenuItem1)
+        UI.Run(Sub()
+                   Assert.Equal("", Ctl(x, "txRefno").Text)
+                   x.Close()
+               End Sub)
+    End Sub
+
     ' Export side: a container's cargo type is stored as its code, as on the import side (issue 19,
     ' item 7).
     <Fact>
