@@ -240,7 +240,8 @@ Public Class Master_Car
 
     ''' <summary>
     ''' Writing to cells 2 and 4 below raises this event again for the same row, which repeats both
-    ''' lookups once more.
+    ''' lookups once more. A name already shown is not written again: Mono raises the event for an
+    ''' equal value too (.NET does not), and the handler would re-enter without end.
     ''' </summary>
     Private Sub DG_Unit_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG_Unit.CellValueChanged
         Dim str_sql As String
@@ -258,7 +259,7 @@ Public Class Master_Car
             ' If no province matches, the name cell keeps its previous value. If several rows
             ' matched, the last one would win.
             For Each dr In dt.Rows
-                DG_Unit.Rows(e.RowIndex).Cells(2).Value = dr("DESCR").ToString
+                If Not Object.Equals(DG_Unit.Rows(e.RowIndex).Cells(2).Value, dr("DESCR").ToString) Then DG_Unit.Rows(e.RowIndex).Cells(2).Value = dr("DESCR").ToString
             Next
             Conn.CloseConnection(SqlConn)
         End If
@@ -274,7 +275,7 @@ Public Class Master_Car
             dt = ds.Tables("country_code")
 
             For Each dr In dt.Rows
-                DG_Unit.Rows(e.RowIndex).Cells(4).Value = dr("country_name").ToString
+                If Not Object.Equals(DG_Unit.Rows(e.RowIndex).Cells(4).Value, dr("country_name").ToString) Then DG_Unit.Rows(e.RowIndex).Cells(4).Value = dr("country_name").ToString
             Next
             Conn.CloseConnection(SqlConn)
         End If

@@ -3,8 +3,8 @@ Imports ZenneLin
 ' Jobs 4, 6, 8 and 17: rows entered into the master and setup grids the way the grid takes typing
 ' (the cursor on the "*" row, an edit begun, the editing control's text or picked item, the edit
 ' ended and the cursor moved on), then saved with the form's Save button and read back from the
-' database. One test per shape of grid: plain text columns, combo columns, and Import File's
-' one-row header grid whose combo cells commit on each pick.
+' database. One test per shape of grid: plain text columns, combo columns, combo codes whose names
+' the form fills in, and Import File's one-row header grid whose combo cells commit on each pick.
 Public Class GridEntryTests
     Public Sub New()
         App.Start()
@@ -83,6 +83,29 @@ Public Class GridEntryTests
         Assert.Equal("P14AGENT", t.Rows(0)("shipagent_code"))
         Assert.Equal("11", t.Rows(0)("type_transport"))
         Assert.Equal("P14 PICKED", t.Rows(0)("vessel"))
+    End Sub
+
+    ' Car License: picking the province and country codes fills their name cells.
+    <Fact>
+    Public Sub LookupGridFillsNamesOfPickedCodes()
+        App.Exec("delete from CARLICENSE where CARLICENSENO = 'ZL24A'")
+        App.Exec("delete from RFPROVINCE where PROVINCE = 'Z4'")
+        App.Exec("delete from country where country_code = 'ZQ'")
+        App.Exec("insert into RFPROVINCE (PROVINCE, DESCR) values ('Z4', 'P24 PROVINCE')")
+        App.Exec("insert into country (country_code, country_name) values ('ZQ', 'P24 LAND')")
+        Dim frm = App.OpenFromMenu(Of Master_Car)(App.Main.CarLicenseToolStripMenuItem)
+        Dim g = frm.DG_Unit
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   frm.btn_New.PerformClick()
+                   TypeCell(g, g.CurrentCell.RowIndex, 0, "ZL24A")
+                   PickCell(g, g.CurrentCell.RowIndex, 1, "Z4" & Space(8) & "| P24 PROVINCE")
+                   PickCell(g, g.CurrentCell.RowIndex, 3, "ZQ" & Space(9) & "| P24 LAND")
+                   frm.btn_Csave.PerformClick()
+                   frm.Close()
+               End Sub, 60)
+        Assert.Equal("Update Success", UI.AllMessages())
+        Assert.Equal({"Z4", "P24 PROVINCE", "ZQ", "P24 LAND"}, App.Query("select PROVINCECODE, PROVINCEDESC, COUNTRYCODE, COUNTRYDESC from CARLICENSE where CARLICENSENO = 'ZL24A'").Rows(0).ItemArray)
     End Sub
 
     ' Import File's header grid: one imported row, whose combo cells commit on each pick.
