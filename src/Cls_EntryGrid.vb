@@ -48,6 +48,29 @@ Public Class Cls_EntryGrid
         BeginEdit(True)
     End Sub
 
+    ' Mono binds the grid again when its handle is made (its tab first shown) and makes its columns
+    ' anew: they keep the widths and hidden columns the form gave them before.
+    Protected Overrides Sub OnHandleCreated(ByVal e As EventArgs)
+        Dim cols() As DataGridViewColumn = Columns.Cast(Of DataGridViewColumn)().ToArray()
+        MyBase.OnHandleCreated(e)
+        For Each c As DataGridViewColumn In cols
+            If bMono AndAlso Columns.Contains(c.Name) AndAlso Columns(c.Name) IsNot c Then Columns(c.Name).Visible = c.Visible : Columns(c.Name).Width = c.Width
+        Next
+    End Sub
+
+    ' A click gives the grid the keyboard focus, which a closed message box leaves nowhere under Mono.
+    Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+        If bMono Then Focus()
+        MyBase.OnMouseDown(e)
+    End Sub
+
+    ' Escape on a new row left blank takes the row out, as on Windows.
+    Protected Overrides Function ProcessDataGridViewKey(ByVal e As KeyEventArgs) As Boolean
+        Dim bDone As Boolean = MyBase.ProcessDataGridViewKey(e)
+        If e.KeyCode = Keys.Escape AndAlso rwNew IsNot Nothing AndAlso rwNew.RowState = DataRowState.Added AndAlso IsBlank(rwNew) Then rwNew.Delete() : rwNew = Nothing
+        Return bDone
+    End Function
+
     Protected Overrides Sub OnCellEndEdit(ByVal e As DataGridViewCellEventArgs)
         MyBase.OnCellEndEdit(e)
         If Manager IsNot Nothing Then Manager.EndCurrentEdit()
