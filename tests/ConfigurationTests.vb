@@ -239,6 +239,50 @@ Public Class ConfigurationTests
         End Try
     End Sub
 
+    ' The NETBAY grid, on a tab not shown when the form opens: its first shown column is doc_code; a
+    ' new row left with Escape is not saved, a row typed is; after Save's message a click gives the
+    ' grid the keyboard again.
+    <Fact>
+    Public Sub ApplicantProfileNetbayGridTakesTypedRows()
+        Dim snap = Snapshot("profile_applicant", "backup_gateway_app", "xml_doc_path_app", "running_nb_app")
+        Try
+            Dim frm = OpenOnTab(Of Companyconfig)(App.Main.ApplicantProfileToolStripMenuItem, 1)
+            Dim g = frm.DG_Detail_nb
+            Assert.Equal("doc_code", UI.RunGet(Function() g.Columns.Cast(Of DataGridViewColumn).First(Function(c) c.Visible).DataPropertyName))
+            Dim leaveNewRow = Sub()
+                                  g.CurrentCell = g.Rows(g.NewRowIndex).Cells(1)
+                                  g.BeginEdit(True)
+                                  g.EditingControl.Text = "P24"
+                                  GetType(DataGridView).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, New Object() {Keys.Escape})
+                              End Sub
+            UI.ClearMessages()
+            UI.Run(Sub()
+                       frm.txt_userid_nb_app.Text = "P24NB"
+                       leaveNewRow()
+                   End Sub)
+            Dim r = UI.RunGet(Function() g.GetCellDisplayRectangle(1, 0, True))
+            FocusTests.ClickAt(g, r.X + 5, r.Y + 5)
+            UI.Run(Sub()
+                       GridEntryTests.TypeCell(g, g.NewRowIndex, 1, "CUSREP")
+                       GridEntryTests.TypeCell(g, g.CurrentCell.RowIndex, 3, "NB24")
+                       GridEntryTests.TypeCell(g, g.CurrentCell.RowIndex, 4, "5")
+                       frm.btn_save_nb.PerformClick()
+                   End Sub)
+            FocusTests.ClickAt(g, r.X + 5, r.Y + 5)
+            Assert.True(UI.RunGet(Function() g.ContainsFocus))
+            UI.Run(Sub()
+                       leaveNewRow()
+                       frm.btn_save_nb.PerformClick()
+                       frm.Close()
+                   End Sub)
+            Assert.Equal("Update Success | Update Success", UI.AllMessages())
+            Assert.Equal({"1", "CUSREP", "5"}, Values("select seq_no, doc_code, running from running_nb_app where mailbox = 'NB24'"))
+            Assert.Equal(0, App.Query("select * from running_nb_app where doc_code is null").Rows.Count)
+        Finally
+            Restore(snap)
+        End Try
+    End Sub
+
     ' The NETBAY tab's Close closes the form.
     <Fact>
     Public Sub ApplicantProfileNetbayCloseClosesTheForm()

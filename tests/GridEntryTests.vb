@@ -12,7 +12,7 @@ Public Class GridEntryTests
 
     ' Moves the cursor to a cell (a click, or Tab to the next cell), begins an edit, types the text
     ' and ends the edit.
-    Private Shared Sub TypeCell(ByVal grid As DataGridView, ByVal row As Integer, ByVal col As Integer, ByVal text As String)
+    Friend Shared Sub TypeCell(ByVal grid As DataGridView, ByVal row As Integer, ByVal col As Integer, ByVal text As String)
         grid.CurrentCell = grid.Rows(row).Cells(col)
         grid.BeginEdit(True)
         grid.EditingControl.Text = text
