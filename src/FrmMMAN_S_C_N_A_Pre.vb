@@ -80,6 +80,7 @@ Public Class FrmMMAN_S_C_N_A_Pre
     ''' customer. The boxes are then cleared and refilled from the shared arrays.
     ''' </summary>
     Private Sub FrmMMAN_S_C_N_A_Pre_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        FocusOnDropDown(Me)
         txt_carName.Text = ""
         cb_carType.Text = ""
         btn_list_Click(sender, e)

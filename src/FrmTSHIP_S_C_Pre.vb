@@ -88,6 +88,7 @@ Public Class FrmTSHIP_S_C_Pre
     End Sub
 
     Private Sub FrmMMAN_S_C_N_A_Pre_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+        FocusOnDropDown(Me)
         txt_carName.Text = ""
         cb_carType.Text = ""
         ' Runs the search with both filters blank, so every customer is listed. SetData must run

@@ -50,6 +50,7 @@ Public Class FrmUser
     End Sub
 
     Private Sub FrmUser_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         Call Setdata()
     End Sub
 

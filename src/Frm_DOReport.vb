@@ -158,6 +158,7 @@ Public Class Frm_DOReport
 
     End Function
     Private Sub Frm_Report_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         ' The built-in toolbar buttons are hidden because the buttons on this form do the paging,
         ' zoom, refresh and print.
         With crvDisplay

@@ -172,6 +172,7 @@ Public Class Frm_OpenReport
     End Function
 
     Private Sub Frm_Report_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         ' The viewer's own toolbar is hidden because the buttons on this form drive it. Each
         ' handler therefore updates lblPage itself.
         With crvDisplay

@@ -134,6 +134,7 @@ Public Class Frm_Report
     ''' print, refresh and zoom controls.
     ''' </summary>
     Private Sub Frm_Report_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+        FocusOnDropDown(Me)
         With crvDisplay
             .ShowGroupTreeButton = False
             .ShowCloseButton = False

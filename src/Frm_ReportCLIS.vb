@@ -114,6 +114,7 @@ Public Class Frm_ReportCLIS
     End Sub
 
     Private Sub Frm_Report_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         ' Only "1" (outward) and "2" (inward) choose a report file. Any other value leaves
         ' CurrentReports empty.
         If sCaseCLIS = "1" Then

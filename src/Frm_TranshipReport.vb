@@ -146,6 +146,7 @@ Public Class Frm_TranshipReport
     End Function
 
     Private Sub Frm_Report_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         With crvDisplay
             .ShowGroupTreeButton = False
             .ShowCloseButton = False

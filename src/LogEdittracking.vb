@@ -109,6 +109,7 @@ Public Class LogEdittracking
     End Sub
 
     Private Sub LogEdittracking_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
     End Sub
 
     ''' <summary>

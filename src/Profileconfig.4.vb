@@ -406,6 +406,7 @@ Partial Public Class Profileconfig
     End Sub
 
     Private Sub Profileconfig_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         ' Errors raised in the first phase of Set_DataGrid2 surface here, because that phase has
         ' no Try.
         Call Set_DataGrid2()

@@ -59,6 +59,7 @@ Public Class PupDupli
     End Sub
 
     Private Sub PupDupli_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         ' sStrPass must already hold the reference query when the form opens, since it is run
         ' as-is to fill the list.
         Set_Dropdown(sStrPass, "reference_no", cbRef, "reference_no", "reference_no")

@@ -9,6 +9,7 @@ Public Class Select_company
     Dim dt As New DataTable
 
     Private Sub Select_company_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
 
         Try
 

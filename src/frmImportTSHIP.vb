@@ -682,6 +682,7 @@ Public Class frmImportTSHIP
     End Sub
 
     Private Sub frmChg1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
         lsSelect.Items.Clear()
         lsTransit.Items.Clear()
         cbRefno.SelectedValue = ""

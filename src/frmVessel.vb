@@ -14,6 +14,10 @@ Public Class frmVessel
     Dim AnyData() As String
     Dim wItem As ListViewItem
 
+    Private Sub frmVessel_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FocusOnDropDown(Me)
+    End Sub
+
 #Region "Function"
 
     ''' <summary>
