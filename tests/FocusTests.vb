@@ -6,7 +6,7 @@ Imports ZenneLin
 Public Class FocusTests
 
     <Runtime.InteropServices.StructLayout(Runtime.InteropServices.LayoutKind.Explicit, Size:=192)>
-    Private Structure XButtonEvent
+    Friend Structure XButtonEvent
         <Runtime.InteropServices.FieldOffset(0)> Public type As Integer
         <Runtime.InteropServices.FieldOffset(16)> Public send_event As Integer
         <Runtime.InteropServices.FieldOffset(24)> Public display As IntPtr
@@ -21,17 +21,17 @@ Public Class FocusTests
         <Runtime.InteropServices.FieldOffset(84)> Public button As Integer
         <Runtime.InteropServices.FieldOffset(88)> Public same_screen As Integer
     End Structure
-    Private Declare Function XOpenDisplay Lib "libX11.so.6" (ByVal name As IntPtr) As IntPtr
-    Private Declare Function XDefaultRootWindow Lib "libX11.so.6" (ByVal display As IntPtr) As IntPtr
-    Private Declare Function XSendEvent Lib "libX11.so.6" (ByVal display As IntPtr, ByVal w As IntPtr, ByVal propagate As Integer, ByVal mask As IntPtr, ByRef ev As XButtonEvent) As Integer
-    Private Declare Function XFlush Lib "libX11.so.6" (ByVal display As IntPtr) As Integer
+    Friend Declare Function XOpenDisplay Lib "libX11.so.6" (ByVal name As IntPtr) As IntPtr
+    Friend Declare Function XDefaultRootWindow Lib "libX11.so.6" (ByVal display As IntPtr) As IntPtr
+    Friend Declare Function XSendEvent Lib "libX11.so.6" (ByVal display As IntPtr, ByVal w As IntPtr, ByVal propagate As Integer, ByVal mask As IntPtr, ByRef ev As XButtonEvent) As Integer
+    Friend Declare Function XFlush Lib "libX11.so.6" (ByVal display As IntPtr) As Integer
 
-    Private Shared display As IntPtr
-    Private Shared clock As Integer = 100000
+    Friend Shared display As IntPtr
+    Friend Shared clock As Integer = 100000
 
     ' A click of the left button at (x, y) of a control: press and release, as the X server hands them
     ' to the program (to the control's client window); then the time a person takes to look.
-    Private Shared Sub ClickAt(ByVal ctl As Control, ByVal x As Integer, ByVal y As Integer)
+    Friend Shared Sub ClickAt(ByVal ctl As Control, ByVal x As Integer, ByVal y As Integer)
         Dim win = UI.RunGet(Function()
                                 Dim hwndType = GetType(Control).Assembly.GetType("System.Windows.Forms.Hwnd")
                                 Dim hwnd = hwndType.GetMethod("ObjectFromHandle", BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, New Object() {ctl.Handle})
@@ -50,7 +50,7 @@ Public Class FocusTests
         Threading.Thread.Sleep(1500)
     End Sub
 
-    Private Shared Function Inner(ByVal cb As ComboBox, ByVal field As String) As Control
+    Friend Shared Function Inner(ByVal cb As ComboBox, ByVal field As String) As Control
         Return UI.RunGet(Function() CType(GetType(ComboBox).GetField(field, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(cb), Control))
     End Function
 
