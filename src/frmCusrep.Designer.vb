@@ -154,7 +154,6 @@ Partial Class frmCusrep
         Me.txShipId.Enabled = False
         Me.txShipId.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(222, Byte))
         Me.txShipId.FormattingEnabled = True
-        Me.txShipId.ItemHeight = 13
         Me.txShipId.Location = New System.Drawing.Point(130, 66)
         Me.txShipId.MaxDropDownItems = 5
         Me.txShipId.Name = "txShipId"
@@ -1036,7 +1035,6 @@ Partial Class frmCusrep
         Me.txBerthNo.DropDownWidth = 250
         Me.txBerthNo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(222, Byte))
         Me.txBerthNo.FormattingEnabled = True
-        Me.txBerthNo.ItemHeight = 13
         Me.txBerthNo.Location = New System.Drawing.Point(377, 40)
         Me.txBerthNo.MaxDropDownItems = 5
         Me.txBerthNo.Name = "txBerthNo"

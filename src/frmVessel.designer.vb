@@ -555,7 +555,6 @@ Partial Class frmVessel
         Me.txBerthNo.DropDownWidth = 250
         Me.txBerthNo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(222, Byte))
         Me.txBerthNo.FormattingEnabled = True
-        Me.txBerthNo.ItemHeight = 13
         Me.txBerthNo.Location = New System.Drawing.Point(110, 114)
         Me.txBerthNo.MaxDropDownItems = 5
         Me.txBerthNo.Name = "txBerthNo"

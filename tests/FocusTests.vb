@@ -31,7 +31,7 @@ Public Class FocusTests
 
     ' A click of the left button at (x, y) of a control: press and release, as the X server hands them
     ' to the program (to the control's client window); then the time a person takes to look.
-    Private Shared Sub ClickAt(ByVal ctl As Control, ByVal x As Integer, ByVal y As Integer)
+    Friend Shared Sub ClickAt(ByVal ctl As Control, ByVal x As Integer, ByVal y As Integer)
         Dim win = UI.RunGet(Function()
                                 Dim hwndType = GetType(Control).Assembly.GetType("System.Windows.Forms.Hwnd")
                                 Dim hwnd = hwndType.GetMethod("ObjectFromHandle", BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, New Object() {ctl.Handle})
@@ -50,7 +50,7 @@ Public Class FocusTests
         Threading.Thread.Sleep(1500)
     End Sub
 
-    Private Shared Function Inner(ByVal cb As ComboBox, ByVal field As String) As Control
+    Friend Shared Function Inner(ByVal cb As ComboBox, ByVal field As String) As Control
         Return UI.RunGet(Function() CType(GetType(ComboBox).GetField(field, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(cb), Control))
     End Function
 

@@ -1,0 +1,121 @@
+Imports System.Drawing
+Imports System.Reflection
+Imports ZenneLin
+
+' Issue 23: what the drop-down lists show and what is typed into them, with the mouse and keys of a
+' person: X button and key events sent to the program's own windows (FocusTests.ClickAt for clicks).
+Public Class ComboDrawTests
+
+    <Runtime.InteropServices.StructLayout(Runtime.InteropServices.LayoutKind.Explicit, Size:=192)>
+    Private Structure XKeyEvent
+        <Runtime.InteropServices.FieldOffset(0)> Public type As Integer
+        <Runtime.InteropServices.FieldOffset(16)> Public send_event As Integer
+        <Runtime.InteropServices.FieldOffset(24)> Public display As IntPtr
+        <Runtime.InteropServices.FieldOffset(32)> Public window As IntPtr
+        <Runtime.InteropServices.FieldOffset(40)> Public root As IntPtr
+        <Runtime.InteropServices.FieldOffset(56)> Public time As IntPtr
+        <Runtime.InteropServices.FieldOffset(80)> Public state As Integer
+        <Runtime.InteropServices.FieldOffset(84)> Public keycode As Integer
+        <Runtime.InteropServices.FieldOffset(88)> Public same_screen As Integer
+    End Structure
+    Private Declare Function XOpenDisplay Lib "libX11.so.6" (ByVal name As IntPtr) As IntPtr
+    Private Declare Function XDefaultRootWindow Lib "libX11.so.6" (ByVal display As IntPtr) As IntPtr
+    Private Declare Ansi Function XStringToKeysym Lib "libX11.so.6" (ByVal name As String) As IntPtr
+    Private Declare Function XKeysymToKeycode Lib "libX11.so.6" (ByVal display As IntPtr, ByVal keysym As IntPtr) As Integer
+    Private Declare Function XSendEvent Lib "libX11.so.6" (ByVal display As IntPtr, ByVal w As IntPtr, ByVal propagate As Integer, ByVal mask As IntPtr, ByRef ev As XKeyEvent) As Integer
+    Private Declare Function XFlush Lib "libX11.so.6" (ByVal display As IntPtr) As Integer
+
+    Private Shared display As IntPtr
+
+    ' Types a text into a combo box's text field as a keyboard does: each key pressed and let go, a
+    ' capital letter with Shift held down around it.
+    Private Shared Sub TypeInto(ByVal cb As ComboBox, ByVal text As String)
+        Dim tb = FocusTests.Inner(cb, "textbox_ctrl")
+        Dim win = UI.RunGet(Function()
+                                Dim hwndType = GetType(Control).Assembly.GetType("System.Windows.Forms.Hwnd")
+                                Dim hwnd = hwndType.GetMethod("ObjectFromHandle", BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, New Object() {tb.Handle})
+                                Return CType(hwndType.GetField("client_window", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(hwnd), IntPtr)
+                            End Function)
+        If display = IntPtr.Zero Then display = XOpenDisplay(IntPtr.Zero)
+        Dim shift = XKeysymToKeycode(display, XStringToKeysym("Shift_L"))
+        Dim send = Sub(t As Integer, code As Integer, state As Integer)
+                       Dim ev As New XKeyEvent With {.type = t, .send_event = 1, .display = display, .window = win, .root = XDefaultRootWindow(display),
+                                                     .time = New IntPtr(Environment.TickCount), .state = state, .keycode = code, .same_screen = 1}
+                       XSendEvent(display, win, 0, New IntPtr(If(t = 2, 1, 2)), ev)
+                       XFlush(display)
+                       Threading.Thread.Sleep(300)
+                   End Sub
+        For Each ch In text
+            Dim code = XKeysymToKeycode(display, XStringToKeysym(ch.ToString()))
+            Dim up = Char.IsUpper(ch)
+            If up Then send(2, shift, 0)
+            send(2, code, If(up, 1, 0))
+            send(3, code, If(up, 1, 0))
+            If up Then send(3, shift, 1)
+        Next
+        Threading.Thread.Sleep(1000)
+    End Sub
+
+    ' Manifest Schedule: the Berth No list opened with the mouse. Each row shows its berth (ink on the
+    ' row), so a berth can be picked by what it says.
+    <Fact>
+    Public Sub BerthListRowsShowTheirText()
+        App.Start()
+        Berth("ZDR1", "ZL DRAWN BERTH")
+        Dim f = App.OpenFromMenu(Of frmVessel)(App.Main.VesselScheduleToolStripMenuItem)
+        Dim cb = f.txBerthNo
+        FocusTests.ClickAt(cb, cb.Width - 8, cb.Height \ 2)
+        If Not UI.RunGet(Function() cb.DroppedDown) Then FocusTests.ClickAt(cb, cb.Width - 8, cb.Height \ 2)
+        Dim lb = FocusTests.Inner(cb, "listbox_ctrl")
+        Dim rows = UI.RunGet(Function() Math.Min(cb.Items.Count, cb.MaxDropDownItems))
+        Dim h = UI.RunGet(Function() cb.ItemHeight)
+        Dim shot = UI.RunGet(Function()
+                                 Dim r = lb.RectangleToScreen(lb.ClientRectangle)
+                                 Dim bmp As New Bitmap(r.Width, r.Height)
+                                 Graphics.FromImage(bmp).CopyFromScreen(r.Location, Point.Empty, r.Size)
+                                 Return bmp
+                             End Function)
+        Assert.True(rows > 0)
+        For i = 0 To rows - 1
+            ' Pixels of the row other than its background (the colour at its left edge).
+            Dim back = shot.GetPixel(1, i * h + 1)
+            Dim ink = 0
+            For y = i * h + 1 To i * h + h - 2
+                For x = 2 To shot.Width \ 2
+                    If shot.GetPixel(x, y) <> back Then ink += 1
+                Next
+            Next
+            Assert.True(ink > 10, "row " & i & " of the Berth No list is blank")
+        Next
+        UI.Run(Sub()
+                   cb.DroppedDown = False
+                   f.Close()
+               End Sub)
+    End Sub
+
+    ' Manifest Schedule: a callsign typed into the Callsign box on the keyboard (capitals with Shift),
+    ' the rest filled in and Save clicked. The schedule is saved under the callsign as typed.
+    <Fact>
+    Public Sub CallsignTypedWithShiftSavedAsTyped()
+        App.Start()
+        ShipAgent("ZLTYAG", "ZL TYPED AGENT", "0105500000744", "000003")
+        Callsign("QZCS1", "ZL TYPED STAR", "ZLTYAG")
+        Port("THZTA", "ZL TYPED PORT")
+        App.Exec("Delete From vessel_edi Where voyage = 'T501N'")
+        Dim f = App.OpenFromMenu(Of frmVessel)(App.Main.VesselScheduleToolStripMenuItem)
+        UI.Run(Sub() f.btnAdd.PerformClick())
+        FocusTests.ClickAt(FocusTests.Inner(f.cmbCallsign, "textbox_ctrl"), 5, 5)
+        TypeInto(f.cmbCallsign, "QZCS1")
+        Assert.Equal("QZCS1", UI.RunGet(Function() f.cmbCallsign.Text))
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   f.txVoy.Text = "T501N"
+                   TypeAndLeave(f.txPOD, "THZTA")
+                   PickFromList(f.cmbProcess, "Import")
+               End Sub)
+        FocusTests.ClickAt(f.btnSave, 10, 10)
+        Assert.Contains("Update Success", UI.AllMessages())
+        Assert.Equal("QZCS1", Scalar("Select callsign From vessel_edi Where voyage = 'T501N'"))
+        UI.Run(Sub() f.Close())
+    End Sub
+End Class
