@@ -80,7 +80,7 @@ Public Class Frm_DOReport
         With cbo
             ' Keys with codes below Space (such as Back, Tab, Enter, Escape) close the list, and
             ' any other key opens it, so typing shows matching items.
-            If e.KeyCode < Keys.Space Then .DroppedDown = False _
+            If e.KeyCode < Keys.Space Then CloseList(cbo) _
             Else If .DroppedDown = False Then .DroppedDown = True
         End With
     End Function

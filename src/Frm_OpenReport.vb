@@ -98,7 +98,7 @@ Public Class Frm_OpenReport
         With cbo
             ' Control key pressed
             If e.KeyCode < Keys.Space Then
-                .DroppedDown = False
+                CloseList(cbo)
             Else
 
                 If .DroppedDown = False Then

@@ -53,7 +53,7 @@ Public Class Frm_Report
                     .DroppedDown = True
                 End If
             Else
-                .DroppedDown = False
+                CloseList(cbo)
             End If
         End With
     End Function

@@ -42,7 +42,7 @@ Public Class Frm_ReportCLIS
                     .DroppedDown = True
                 End If
             Else  'ปุ่มลบ
-                .DroppedDown = False
+                CloseList(cbo)
             End If
         End With
     End Function

@@ -34,7 +34,7 @@ Public Class Frm_TGDSReport
     Private Function DDLshowlist(ByVal cbo As ComboBox, ByVal e As KeyEventArgs)
         With cbo
             If e.KeyCode < 32 Then
-                .DroppedDown = False
+                CloseList(cbo)
                 Exit Function
             End If
 

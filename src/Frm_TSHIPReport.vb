@@ -43,7 +43,7 @@ Public Class Frm_TSHIPReport
 
         With cbo
             If e.KeyCode < Keys.Space Then
-                .DroppedDown = False
+                CloseList(cbo)
                 Exit Function
             End If
 

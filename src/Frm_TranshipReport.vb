@@ -83,7 +83,7 @@ Public Class Frm_TranshipReport
             ' Key codes below 32, such as Backspace, Tab, Enter, Escape, Shift and Control, close
             ' the list. Any other key opens it.
             If e.KeyCode < 32 Then
-                .DroppedDown = False
+                CloseList(cbo)
             Else
                 If Not .DroppedDown = True Then
                     .DroppedDown = True

@@ -625,7 +625,7 @@ Public Class Master_Customer
             ' Key codes below 32, such as Enter, Tab, Escape and Backspace, close the list. Any
             ' other key opens it, so typing shows matches.
             If CInt(e.KeyCode) < 32 Then
-                .DroppedDown = False
+                CloseList(cbo)
             Else
                 If Not .DroppedDown Then .DroppedDown = True
             End If

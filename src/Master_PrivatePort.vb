@@ -289,7 +289,7 @@ Public Class Master_PrivatePort
             ' Keys below Space (Back 8, Tab 9, Enter 13, Escape 27) close the list; any other key
             ' opens it.
             If e.KeyCode < Keys.Space Then
-                .DroppedDown = False
+                CloseList(cbo)
             ElseIf Not .DroppedDown Then
                 .DroppedDown = True
             End If

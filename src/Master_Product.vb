@@ -435,7 +435,7 @@ Public Class Master_Product
             ' Key codes below 32 are control keys such as Enter, Tab and Escape, and they close
             ' the list. Any other key opens it.
             If e.KeyCode < 32 Then
-                .DroppedDown = False
+                CloseList(cbo)
             ElseIf Not .DroppedDown Then
                 .DroppedDown = True
             End If

@@ -365,7 +365,7 @@ Partial Public Class Profileconfig
             ' Keys below Space (Backspace 8, Tab 9, Enter 13, Escape 27) close the list. Any other
             ' key, arrows included, opens it if closed.
             If e.KeyCode < Keys.Space Then
-                .DroppedDown = False
+                CloseList(cbo)
             ElseIf .DroppedDown = False Then
                 .DroppedDown = True
             End If

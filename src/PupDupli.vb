@@ -142,7 +142,7 @@ Public Class PupDupli
             ' Control keys such as Enter, Escape, Tab or Backspace close the list; other keys open
             ' it.
             If e.KeyCode < Keys.Space Then
-                .DroppedDown = False
+                CloseList(cbo)
             Else
                 If .DroppedDown = False Then
                     .DroppedDown = True 'Then show the list on keydown

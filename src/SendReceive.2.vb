@@ -20,7 +20,7 @@ Partial Public Class SendReceive
             ' Key codes below 32 (Backspace, Tab, Enter, Escape, Shift, Ctrl) close the list.
             ' Space and every higher code open it.
             If e.KeyCode < 32 Then
-                .DroppedDown = False
+                CloseList(cbo)
             Else
                 If Not .DroppedDown Then
                     .DroppedDown = True

@@ -33,7 +33,7 @@ Partial Public Class Companyconfig
             ' Key codes below Space are control keys such as Enter, Tab, Escape and Backspace, so
             ' they close the list. Any printable key opens it if it is not already open.
             If e.KeyCode < Keys.Space Then
-                .DroppedDown = False
+                CloseList(cbo)
             ElseIf Not .DroppedDown Then
                 .DroppedDown = True
             End If

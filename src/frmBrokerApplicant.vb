@@ -62,7 +62,7 @@ Public Class FrmBrokerApplicant
             ' Command keys (codes below Space, such as Enter, Tab and Escape) close the list. Any
             ' other key opens it, so typing shows the choices.
             If e.KeyCode < Keys.Space Then ' Whether the key pressed is a command key.
-                .DroppedDown = False
+                CloseList(cbo)
             ElseIf Not .DroppedDown Then
                 .DroppedDown = True
             End If

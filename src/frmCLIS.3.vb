@@ -320,7 +320,7 @@ Partial Public Class frmCLIS
             ' Key codes below 32 (Back, Tab, Enter, Escape) close the list; any other key, Space
             ' included, opens it so typing shows the choices.
             If e.KeyCode < 32 Then
-                .DroppedDown = False
+                CloseList(cbo)
             ElseIf .DroppedDown = False Then
                 .DroppedDown = True
             End If

@@ -367,7 +367,7 @@ Partial Public Class frmCLIS_ex
             ' Key codes below 32 are control keys such as Backspace (8), Tab (9), Enter (13) and
             ' Escape (27), and they close the list. Every other key opens it.
             If e.KeyCode < 32 Then
-                .DroppedDown = False
+                CloseList(cbo)
             Else
                 If (.DroppedDown = False) Then .DroppedDown = True
             End If

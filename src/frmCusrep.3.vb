@@ -277,7 +277,7 @@ Partial Public Class frmCusrep
             ' Keys below Space (for example Back 8, Tab 9, Enter 13, Escape 27) close the list.
             ' Any printable key opens it if it is not already open.
             If e.KeyCode < Keys.Space Then
-                .DroppedDown = False
+                CloseList(cbo)
             ElseIf Not .DroppedDown Then
                 .DroppedDown = True
             End If

@@ -225,7 +225,7 @@ Partial Public Class frmCusrep_ex
             ' Key codes below 32 close the list and any other key opens it. The function sets no
             ' return value, so it returns Nothing.
             If e.KeyCode < 32 Then
-                .DroppedDown = False
+                CloseList(cbo)
             Else
                 If .DroppedDown = False Then
                     .DroppedDown = True

@@ -52,7 +52,7 @@ Partial Public Class frmDetailItem
             ' Keys below 32 close the list instead of opening it. Every other key opens it, so
             ' typing shows the choices.
             If e.KeyCode < 32 Then 'This handles any key lower than 32, include Backspace and Delete.
-                .DroppedDown = False 'Closes the dropdown.
+                CloseList(cbo) 'Closes the dropdown.
                 Exit Function
             End If
             If Not .DroppedDown Then 'If the list is not open.

@@ -219,7 +219,7 @@ Partial Public Class frmMMAN
             ' Keys below Space (Back, Tab, Enter, Escape and other control keys) close the list;
             ' any other key, arrows included, opens it.
             If e.KeyCode < Keys.Space Then
-                .DroppedDown = False
+                CloseList(cbo)
             Else
                 If .DroppedDown = False Then
                     .DroppedDown = True

@@ -238,7 +238,7 @@ Partial Public Class frmMMAN_ex
             ' Key codes below 32 (for example Back 8, Tab 9, Enter 13, Escape 27) close the list.
             ' Any other key opens it, so typing shows matches.
             If e.KeyCode < 32 Then
-                .DroppedDown = False
+                CloseList(cbo)
             ElseIf .DroppedDown = False Then
                 .DroppedDown = True
             End If

@@ -31,7 +31,7 @@ Public Class frmPermitDetail
         ' Key codes below 32 (Backspace, Tab, Enter, Shift, Ctrl, Escape) close the list, and any
         ' other key opens it while typing.
         If e.KeyCode < 32 Then
-            cb.DroppedDown = False
+            CloseList(cb)
         Else
             If Not cb.DroppedDown Then
                 cb.DroppedDown = True

@@ -137,7 +137,7 @@ Partial Public Class frmSHBE
             ' Ctrl, and they close the list; any other key, Space and the arrow keys included,
             ' opens it so matches show while typing.
             If e.KeyCode < 32 Then
-                .DroppedDown = False
+                CloseList(cbo)
             Else
                 ' The list is opened only when it is closed, so further keys leave an open list as
                 ' it is.

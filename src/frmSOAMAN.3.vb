@@ -217,7 +217,7 @@ Partial Public Class frmSOAMAN
             ' Key codes below Keys.Space (32), such as Enter, Tab, Backspace and Escape, close the
             ' list. Any other key opens it so typing browses the entries.
             If e.KeyCode < Keys.Space Then
-                .DroppedDown = False
+                CloseList(cbo)
             Else
                 If Not .DroppedDown Then
                     .DroppedDown = True

@@ -235,7 +235,7 @@ Partial Public Class frmSOAMAN_ex
     Private Function DDLshowlist(ByVal cbo As ComboBox, ByVal e As KeyEventArgs)
         With cbo
             If e.KeyCode < 32 Then
-                .DroppedDown = False
+                CloseList(cbo)
             ElseIf Not (.DroppedDown) Then
                 .DroppedDown = True
             End If

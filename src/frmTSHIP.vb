@@ -137,7 +137,7 @@ Partial Public Class frmTSHIP
             ' the list, and any other key opens it if it is closed.
             If e.KeyCode < System.Windows.Forms.Keys.Space Then
                 ' to hide  
-                .DroppedDown = False
+                CloseList(cbo)
 
             ElseIf .DroppedDown = False Then
                 ' to show  

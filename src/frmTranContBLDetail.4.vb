@@ -120,7 +120,7 @@ Partial Public Class frmTranContBLDetail
             ' Key codes below 32, such as Tab, Enter, Backspace and Escape, close the list. Any
             ' other key opens it so typing shows the choices.
             If e.KeyCode < 32 Then
-                .DroppedDown = False
+                CloseList(cbo)
             Else
                 If .DroppedDown = False Then
                     .DroppedDown = True

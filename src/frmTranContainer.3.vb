@@ -39,7 +39,7 @@ Partial Public Class frmTranContainer
     Private Function DDLshowlist(ByVal cbo As ComboBox, ByVal e As System.Windows.Forms.KeyEventArgs) '''' DDL for AutoComplete List
         With cbo
             If e.KeyCode < 32 Then
-                .DroppedDown = False
+                CloseList(cbo)
             Else
                 If Not .DroppedDown Then .DroppedDown = True
             End If

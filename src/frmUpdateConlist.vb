@@ -17,7 +17,7 @@ Public Class frmUpdateConlist
     Private Function DDLshowlist(ByVal cbo As ComboBox, ByVal e As KeyEventArgs)
         With cbo
             If e.KeyCode < 32 Then
-                .DroppedDown = False
+                CloseList(cbo)
             Else
                 If .DroppedDown = False Then
                     .DroppedDown = True

@@ -102,7 +102,7 @@ Public Class frmUpdateSDetail
             ' Key codes below 32 are control keys such as Tab, Enter, Shift, Ctrl and Esc, and
             ' they close the list. Any other key, including space and the arrows, opens it.
             If e.KeyCode < 32 Then
-                .DroppedDown = False
+                CloseList(cbo)
             Else
                 If .DroppedDown = False Then
                     .DroppedDown = True

@@ -56,7 +56,7 @@ Public Class frmVessel
     Private Function DDLshowlist(ByVal cbo As ComboBox, ByVal e As System.Windows.Forms.KeyEventArgs)
         With cbo
             If e.KeyCode < 32 Then
-                .DroppedDown = False
+                CloseList(cbo)
             Else
                 If Not .DroppedDown Then .DroppedDown = True
             End If

@@ -30,4 +30,18 @@ Module modFocus
             FocusOnDropDown(c)
         Next
     End Sub
+
+    ''' <summary>
+    ''' Closes a combo box's list and leaves the text typed in it, as on Windows. Under Mono the list,
+    ''' as it closes, puts the first item that starts with the typed text in the box, all selected, so
+    ''' the next key replaces it (the lists close on Shift, before a capital, and on Backspace).
+    ''' </summary>
+    Public Sub CloseList(ByVal cb As ComboBox)
+        Dim typed As String = cb.Text, at As Integer = cb.SelectionStart
+        cb.DroppedDown = False
+        If cb.Text <> typed Then
+            cb.Text = typed
+            cb.Select(at, 0)
+        End If
+    End Sub
 End Module
