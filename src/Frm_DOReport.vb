@@ -80,8 +80,8 @@ Public Class Frm_DOReport
         With cbo
             ' Keys with codes below Space (such as Back, Tab, Enter, Escape) close the list, and
             ' any other key opens it, so typing shows matching items.
-            If e.KeyCode < Keys.Space Then CloseList(cbo) _
-            Else If .DroppedDown = False Then .DroppedDown = True
+            If e.KeyCode < Keys.Space Then DropList(cbo, False) _
+            Else If .DroppedDown = False Then DropList(cbo, True)
         End With
     End Function
     ''' <summary>

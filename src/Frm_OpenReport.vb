@@ -98,11 +98,11 @@ Public Class Frm_OpenReport
         With cbo
             ' Control key pressed
             If e.KeyCode < Keys.Space Then
-                CloseList(cbo)
+                DropList(cbo, False)
             Else
 
                 If .DroppedDown = False Then
-                    .DroppedDown = True
+                    DropList(cbo, True)
                 End If
             End If
         End With

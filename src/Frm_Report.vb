@@ -50,10 +50,10 @@ Public Class Frm_Report
             If e.KeyCode >= 32 Then
                 If Not .DroppedDown Then
                     .DropDownHeight = 250
-                    .DroppedDown = True
+                    DropList(cbo, True)
                 End If
             Else
-                CloseList(cbo)
+                DropList(cbo, False)
             End If
         End With
     End Function

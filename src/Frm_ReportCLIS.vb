@@ -39,10 +39,10 @@ Public Class Frm_ReportCLIS
                 'ถ้า drop ไม่อยู่
                 If Not .DroppedDown Then
                     .DropDownHeight = 250
-                    .DroppedDown = True
+                    DropList(cbo, True)
                 End If
             Else  'ปุ่มลบ
-                CloseList(cbo)
+                DropList(cbo, False)
             End If
         End With
     End Function

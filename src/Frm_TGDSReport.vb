@@ -34,13 +34,13 @@ Public Class Frm_TGDSReport
     Private Function DDLshowlist(ByVal cbo As ComboBox, ByVal e As KeyEventArgs)
         With cbo
             If e.KeyCode < 32 Then
-                CloseList(cbo)
+                DropList(cbo, False)
                 Exit Function
             End If
 
             If Not .DroppedDown Then
                 .DropDownHeight = 250
-                .DroppedDown = True
+                DropList(cbo, True)
             End If
         End With
     End Function

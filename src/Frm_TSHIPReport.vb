@@ -43,13 +43,13 @@ Public Class Frm_TSHIPReport
 
         With cbo
             If e.KeyCode < Keys.Space Then
-                CloseList(cbo)
+                DropList(cbo, False)
                 Exit Function
             End If
 
             If Not .DroppedDown Then
                 .DropDownHeight = 250
-                .DroppedDown = True
+                DropList(cbo, True)
             End If
         End With
     End Function

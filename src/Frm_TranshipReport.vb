@@ -83,10 +83,10 @@ Public Class Frm_TranshipReport
             ' Key codes below 32, such as Backspace, Tab, Enter, Escape, Shift and Control, close
             ' the list. Any other key opens it.
             If e.KeyCode < 32 Then
-                CloseList(cbo)
+                DropList(cbo, False)
             Else
                 If Not .DroppedDown = True Then
-                    .DroppedDown = True
+                    DropList(cbo, True)
                 End If
             End If
         End With

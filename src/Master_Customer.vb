@@ -625,9 +625,9 @@ Public Class Master_Customer
             ' Key codes below 32, such as Enter, Tab, Escape and Backspace, close the list. Any
             ' other key opens it, so typing shows matches.
             If CInt(e.KeyCode) < 32 Then
-                CloseList(cbo)
+                DropList(cbo, False)
             Else
-                If Not .DroppedDown Then .DroppedDown = True
+                If Not .DroppedDown Then DropList(cbo, True)
             End If
         End With
     End Function

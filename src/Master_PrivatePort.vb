@@ -289,9 +289,9 @@ Public Class Master_PrivatePort
             ' Keys below Space (Back 8, Tab 9, Enter 13, Escape 27) close the list; any other key
             ' opens it.
             If e.KeyCode < Keys.Space Then
-                CloseList(cbo)
+                DropList(cbo, False)
             ElseIf Not .DroppedDown Then
-                .DroppedDown = True
+                DropList(cbo, True)
             End If
         End With
     End Function

@@ -435,9 +435,9 @@ Public Class Master_Product
             ' Key codes below 32 are control keys such as Enter, Tab and Escape, and they close
             ' the list. Any other key opens it.
             If e.KeyCode < 32 Then
-                CloseList(cbo)
+                DropList(cbo, False)
             ElseIf Not .DroppedDown Then
-                .DroppedDown = True
+                DropList(cbo, True)
             End If
         End With
     End Function

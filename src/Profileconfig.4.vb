@@ -365,9 +365,9 @@ Partial Public Class Profileconfig
             ' Keys below Space (Backspace 8, Tab 9, Enter 13, Escape 27) close the list. Any other
             ' key, arrows included, opens it if closed.
             If e.KeyCode < Keys.Space Then
-                CloseList(cbo)
+                DropList(cbo, False)
             ElseIf .DroppedDown = False Then
-                .DroppedDown = True
+                DropList(cbo, True)
             End If
         End With
 

@@ -142,10 +142,10 @@ Public Class PupDupli
             ' Control keys such as Enter, Escape, Tab or Backspace close the list; other keys open
             ' it.
             If e.KeyCode < Keys.Space Then
-                CloseList(cbo)
+                DropList(cbo, False)
             Else
                 If .DroppedDown = False Then
-                    .DroppedDown = True 'Then show the list on keydown
+                    DropList(cbo, True) 'Then show the list on keydown
                 End If
             End If
 

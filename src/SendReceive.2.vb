@@ -20,10 +20,10 @@ Partial Public Class SendReceive
             ' Key codes below 32 (Backspace, Tab, Enter, Escape, Shift, Ctrl) close the list.
             ' Space and every higher code open it.
             If e.KeyCode < 32 Then
-                CloseList(cbo)
+                DropList(cbo, False)
             Else
                 If Not .DroppedDown Then
-                    .DroppedDown = True
+                    DropList(cbo, True)
                 End If
             End If
         End With

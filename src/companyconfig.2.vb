@@ -33,9 +33,9 @@ Partial Public Class Companyconfig
             ' Key codes below Space are control keys such as Enter, Tab, Escape and Backspace, so
             ' they close the list. Any printable key opens it if it is not already open.
             If e.KeyCode < Keys.Space Then
-                CloseList(cbo)
+                DropList(cbo, False)
             ElseIf Not .DroppedDown Then
-                .DroppedDown = True
+                DropList(cbo, True)
             End If
         End With
     End Function

@@ -62,9 +62,9 @@ Public Class FrmBrokerApplicant
             ' Command keys (codes below Space, such as Enter, Tab and Escape) close the list. Any
             ' other key opens it, so typing shows the choices.
             If e.KeyCode < Keys.Space Then ' Whether the key pressed is a command key.
-                CloseList(cbo)
+                DropList(cbo, False)
             ElseIf Not .DroppedDown Then
-                .DroppedDown = True
+                DropList(cbo, True)
             End If
         End With
     End Function

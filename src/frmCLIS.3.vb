@@ -320,9 +320,9 @@ Partial Public Class frmCLIS
             ' Key codes below 32 (Back, Tab, Enter, Escape) close the list; any other key, Space
             ' included, opens it so typing shows the choices.
             If e.KeyCode < 32 Then
-                CloseList(cbo)
+                DropList(cbo, False)
             ElseIf .DroppedDown = False Then
-                .DroppedDown = True
+                DropList(cbo, True)
             End If
         End With
     End Function

@@ -367,9 +367,9 @@ Partial Public Class frmCLIS_ex
             ' Key codes below 32 are control keys such as Backspace (8), Tab (9), Enter (13) and
             ' Escape (27), and they close the list. Every other key opens it.
             If e.KeyCode < 32 Then
-                CloseList(cbo)
+                DropList(cbo, False)
             Else
-                If (.DroppedDown = False) Then .DroppedDown = True
+                If (.DroppedDown = False) Then DropList(cbo, True)
             End If
         End With
     End Function

@@ -277,9 +277,9 @@ Partial Public Class frmCusrep
             ' Keys below Space (for example Back 8, Tab 9, Enter 13, Escape 27) close the list.
             ' Any printable key opens it if it is not already open.
             If e.KeyCode < Keys.Space Then
-                CloseList(cbo)
+                DropList(cbo, False)
             ElseIf Not .DroppedDown Then
-                .DroppedDown = True
+                DropList(cbo, True)
             End If
         End With
     End Function

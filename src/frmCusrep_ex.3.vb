@@ -225,10 +225,10 @@ Partial Public Class frmCusrep_ex
             ' Key codes below 32 close the list and any other key opens it. The function sets no
             ' return value, so it returns Nothing.
             If e.KeyCode < 32 Then
-                CloseList(cbo)
+                DropList(cbo, False)
             Else
                 If .DroppedDown = False Then
-                    .DroppedDown = True
+                    DropList(cbo, True)
                 End If
             End If
         End With

@@ -52,11 +52,11 @@ Partial Public Class frmDetailItem
             ' Keys below 32 close the list instead of opening it. Every other key opens it, so
             ' typing shows the choices.
             If e.KeyCode < 32 Then 'This handles any key lower than 32, include Backspace and Delete.
-                CloseList(cbo) 'Closes the dropdown.
+                DropList(cbo, False) 'Closes the dropdown.
                 Exit Function
             End If
             If Not .DroppedDown Then 'If the list is not open.
-                .DroppedDown = True 'Show the list.
+                DropList(cbo, True) 'Show the list.
             End If
         End With
     End Function

@@ -219,10 +219,10 @@ Partial Public Class frmMMAN
             ' Keys below Space (Back, Tab, Enter, Escape and other control keys) close the list;
             ' any other key, arrows included, opens it.
             If e.KeyCode < Keys.Space Then
-                CloseList(cbo)
+                DropList(cbo, False)
             Else
                 If .DroppedDown = False Then
-                    .DroppedDown = True
+                    DropList(cbo, True)
                 End If
             End If
         End With

@@ -238,9 +238,9 @@ Partial Public Class frmMMAN_ex
             ' Key codes below 32 (for example Back 8, Tab 9, Enter 13, Escape 27) close the list.
             ' Any other key opens it, so typing shows matches.
             If e.KeyCode < 32 Then
-                CloseList(cbo)
+                DropList(cbo, False)
             ElseIf .DroppedDown = False Then
-                .DroppedDown = True
+                DropList(cbo, True)
             End If
         End With
     End Function

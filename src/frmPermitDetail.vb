@@ -31,10 +31,10 @@ Public Class frmPermitDetail
         ' Key codes below 32 (Backspace, Tab, Enter, Shift, Ctrl, Escape) close the list, and any
         ' other key opens it while typing.
         If e.KeyCode < 32 Then
-            CloseList(cb)
+            DropList(cb, False)
         Else
             If Not cb.DroppedDown Then
-                cb.DroppedDown = True
+                DropList(cb, True)
             End If
         End If
         cb = Nothing

@@ -137,11 +137,11 @@ Partial Public Class frmSHBE
             ' Ctrl, and they close the list; any other key, Space and the arrow keys included,
             ' opens it so matches show while typing.
             If e.KeyCode < 32 Then
-                CloseList(cbo)
+                DropList(cbo, False)
             Else
                 ' The list is opened only when it is closed, so further keys leave an open list as
                 ' it is.
-                If Not .DroppedDown Then .DroppedDown = True
+                If Not .DroppedDown Then DropList(cbo, True)
             End If
         End With
     End Function

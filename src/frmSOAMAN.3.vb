@@ -217,10 +217,10 @@ Partial Public Class frmSOAMAN
             ' Key codes below Keys.Space (32), such as Enter, Tab, Backspace and Escape, close the
             ' list. Any other key opens it so typing browses the entries.
             If e.KeyCode < Keys.Space Then
-                CloseList(cbo)
+                DropList(cbo, False)
             Else
                 If Not .DroppedDown Then
-                    .DroppedDown = True
+                    DropList(cbo, True)
                 End If
             End If
         End With

@@ -235,9 +235,9 @@ Partial Public Class frmSOAMAN_ex
     Private Function DDLshowlist(ByVal cbo As ComboBox, ByVal e As KeyEventArgs)
         With cbo
             If e.KeyCode < 32 Then
-                CloseList(cbo)
+                DropList(cbo, False)
             ElseIf Not (.DroppedDown) Then
-                .DroppedDown = True
+                DropList(cbo, True)
             End If
 
         End With

@@ -137,11 +137,11 @@ Partial Public Class frmTSHIP
             ' the list, and any other key opens it if it is closed.
             If e.KeyCode < System.Windows.Forms.Keys.Space Then
                 ' to hide  
-                CloseList(cbo)
+                DropList(cbo, False)
 
             ElseIf .DroppedDown = False Then
                 ' to show  
-                .DroppedDown = True
+                DropList(cbo, True)
 
             End If
 

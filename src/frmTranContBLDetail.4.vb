@@ -120,10 +120,10 @@ Partial Public Class frmTranContBLDetail
             ' Key codes below 32, such as Tab, Enter, Backspace and Escape, close the list. Any
             ' other key opens it so typing shows the choices.
             If e.KeyCode < 32 Then
-                CloseList(cbo)
+                DropList(cbo, False)
             Else
                 If .DroppedDown = False Then
-                    .DroppedDown = True
+                    DropList(cbo, True)
                 End If
             End If
         End With

@@ -39,9 +39,9 @@ Partial Public Class frmTranContainer
     Private Function DDLshowlist(ByVal cbo As ComboBox, ByVal e As System.Windows.Forms.KeyEventArgs) '''' DDL for AutoComplete List
         With cbo
             If e.KeyCode < 32 Then
-                CloseList(cbo)
+                DropList(cbo, False)
             Else
-                If Not .DroppedDown Then .DroppedDown = True
+                If Not .DroppedDown Then DropList(cbo, True)
             End If
         End With
     End Function

@@ -17,10 +17,10 @@ Public Class frmUpdateConlist
     Private Function DDLshowlist(ByVal cbo As ComboBox, ByVal e As KeyEventArgs)
         With cbo
             If e.KeyCode < 32 Then
-                CloseList(cbo)
+                DropList(cbo, False)
             Else
                 If .DroppedDown = False Then
-                    .DroppedDown = True
+                    DropList(cbo, True)
                 End If
             End If
         End With

@@ -102,10 +102,10 @@ Public Class frmUpdateSDetail
             ' Key codes below 32 are control keys such as Tab, Enter, Shift, Ctrl and Esc, and
             ' they close the list. Any other key, including space and the arrows, opens it.
             If e.KeyCode < 32 Then
-                CloseList(cbo)
+                DropList(cbo, False)
             Else
                 If .DroppedDown = False Then
-                    .DroppedDown = True
+                    DropList(cbo, True)
                 End If
             End If
         End With

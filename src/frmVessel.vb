@@ -56,9 +56,9 @@ Public Class frmVessel
     Private Function DDLshowlist(ByVal cbo As ComboBox, ByVal e As System.Windows.Forms.KeyEventArgs)
         With cbo
             If e.KeyCode < 32 Then
-                CloseList(cbo)
+                DropList(cbo, False)
             Else
-                If Not .DroppedDown Then .DroppedDown = True
+                If Not .DroppedDown Then DropList(cbo, True)
             End If
         End With
     End Function

@@ -31,15 +31,18 @@ Module modFocus
         Next
     End Sub
 
+    Private ReadOnly bMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+
     ''' <summary>
-    ''' Closes a combo box's list and leaves the text typed in it, as on Windows. Under Mono the list,
-    ''' as it closes, puts the first item that starts with the typed text in the box, all selected, so
-    ''' the next key replaces it (the lists close on Shift, before a capital, and on Backspace).
+    ''' Opens or closes a combo box's list and leaves the text typed in it, as on Windows. Under Mono the
+    ''' list, as it opens or closes, puts the first item that starts with the typed text in the box, all
+    ''' selected, so the next key replaces it (the lists close on Shift, before a capital, and on
+    ''' Backspace, and open on the next key).
     ''' </summary>
-    Public Sub CloseList(ByVal cb As ComboBox)
+    Public Sub DropList(ByVal cb As ComboBox, ByVal dropped As Boolean)
         Dim typed As String = cb.Text, at As Integer = cb.SelectionStart
-        cb.DroppedDown = False
-        If cb.Text <> typed Then
+        cb.DroppedDown = dropped
+        If bMono AndAlso typed <> "" AndAlso cb.Text <> typed AndAlso cb.Text.StartsWith(typed, StringComparison.CurrentCultureIgnoreCase) Then
             cb.Text = typed
             cb.Select(at, 0)
         End If

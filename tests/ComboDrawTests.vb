@@ -28,7 +28,7 @@ Public Class ComboDrawTests
     Private Shared display As IntPtr
 
     ' Types a text into a combo box's text field as a keyboard does: each key pressed and let go, a
-    ' capital letter with Shift held down around it.
+    ' capital letter with Shift held down around it, ControlChars.Back as Backspace.
     Private Shared Sub TypeInto(ByVal cb As ComboBox, ByVal text As String)
         Dim tb = FocusTests.Inner(cb, "textbox_ctrl")
         Dim win = UI.RunGet(Function()
@@ -46,7 +46,7 @@ Public Class ComboDrawTests
                        Threading.Thread.Sleep(300)
                    End Sub
         For Each ch In text
-            Dim code = XKeysymToKeycode(display, XStringToKeysym(ch.ToString()))
+            Dim code = XKeysymToKeycode(display, XStringToKeysym(If(ch = ControlChars.Back, "BackSpace", ch.ToString())))
             Dim up = Char.IsUpper(ch)
             If up Then send(2, shift, 0)
             send(2, code, If(up, 1, 0))
@@ -93,8 +93,9 @@ Public Class ComboDrawTests
                End Sub)
     End Sub
 
-    ' Manifest Schedule: a callsign typed into the Callsign box on the keyboard (capitals with Shift),
-    ' the rest filled in and Save clicked. The schedule is saved under the callsign as typed.
+    ' Manifest Schedule: a callsign typed into the Callsign box on the keyboard (capitals with Shift, a
+    ' wrong last key put right with Backspace), the rest filled in and Save clicked. The schedule is
+    ' saved under the callsign as typed.
     <Fact>
     Public Sub CallsignTypedWithShiftSavedAsTyped()
         App.Start()
@@ -105,7 +106,7 @@ Public Class ComboDrawTests
         Dim f = App.OpenFromMenu(Of frmVessel)(App.Main.VesselScheduleToolStripMenuItem)
         UI.Run(Sub() f.btnAdd.PerformClick())
         FocusTests.ClickAt(FocusTests.Inner(f.cmbCallsign, "textbox_ctrl"), 5, 5)
-        TypeInto(f.cmbCallsign, "QZCS1")
+        TypeInto(f.cmbCallsign, "QZCS2" & ControlChars.Back & "1")
         Assert.Equal("QZCS1", UI.RunGet(Function() f.cmbCallsign.Text))
         UI.ClearMessages()
         UI.Run(Sub()
