@@ -28,7 +28,7 @@ if [ -z "${DISPLAY:-}" ]; then
   # Xvfb picks a free display and writes its number once it is ready.
   Xvfb -displayfd 3 -screen 0 1280x1024x24 -nolisten tcp 3>"$work/display" >"$work/xvfb.log" 2>&1 & pids+=($!)
   for i in $(seq 1 100); do [ -s "$work/display" ] && break; sleep 0.1; done
-  export DISPLAY=":$(head -1 "$work/display")"
+  export DISPLAY=":$(head -1 "$work/display")" ownx=1
 fi
 
 # ZL_SQL_PORT lets several copies run side by side: the test folder's Config.csv then points at that port.
@@ -56,15 +56,23 @@ log="$work/xunit.log"
 (cd "$out" && exec mono "$runner" ZenneLin.Tests.dll -parallel none -noshadow -xml "$work/results.xml" "$@") >"$log" 2>&1 &
 xp=$!
 tail -n +1 -f --pid=$xp "$log" & tp=$!
-ended=0
+ended=0 crashed=0
 for i in $(seq 1 2400); do
   kill -0 $xp 2>/dev/null || break
   if [ -s "$work/results.xml" ] || grep -q "^  Finished: " "$log"; then ended=$((ended + 1)); fi
-  [ $ended -gt 120 ] && break
+  grep -q "Native Crash Reporting" "$log" && crashed=$((crashed + 1))
+  [ $ended -gt 120 ] || [ $crashed -gt 20 ] && break
   sleep 1
 done
 kill -0 $xp 2>/dev/null && { echo "mono did not end: stopped"; kill -9 $xp; }
 wait $xp $tp 2>/dev/null
+# The same libgdiplus fault (a heap the finalizer thread's font frees and the UI thread's text layout both
+# use) can also end Mono while the tests run: they then run once more, on a fresh database.
+if [ $crashed -gt 0 ] && ! grep -q "^  Finished: " "$log" && [ -z "${ZL_RERUN:-}" ]; then
+  echo "Mono crashed before the tests finished: running them once more"
+  cleanup; wait; [ -n "${ownx:-}" ] && unset DISPLAY
+  ZL_RERUN=1 exec bash "$0" "$@"
+fi
 python3 - "$work/results.xml" "$log" <<'PY'
 import os, sys, xml.etree.ElementTree as ET
 if os.path.exists(sys.argv[1]):
