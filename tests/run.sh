@@ -70,7 +70,7 @@ wait $xp $tp 2>/dev/null
 # use) can also end Mono while the tests run: they then run once more, on a fresh database.
 if [ $crashed -gt 0 ] && ! grep -q "^  Finished: " "$log" && [ -z "${ZL_RERUN:-}" ]; then
   echo "Mono crashed before the tests finished: running them once more"
-  cleanup; wait; [ -n "${ownx:-}" ] && unset DISPLAY
+  cleanup; wait; sleep 2; [ -n "${ownx:-}" ] && unset DISPLAY
   ZL_RERUN=1 exec bash "$0" "$@"
 fi
 python3 - "$work/results.xml" "$log" <<'PY'
