@@ -6,45 +6,27 @@ Imports ZenneLin
 ' person: X button and key events sent to the program's own windows (FocusTests.ClickAt for clicks).
 Public Class ComboDrawTests
 
-    <Runtime.InteropServices.StructLayout(Runtime.InteropServices.LayoutKind.Explicit, Size:=192)>
-    Private Structure XKeyEvent
-        <Runtime.InteropServices.FieldOffset(0)> Public type As Integer
-        <Runtime.InteropServices.FieldOffset(16)> Public send_event As Integer
-        <Runtime.InteropServices.FieldOffset(24)> Public display As IntPtr
-        <Runtime.InteropServices.FieldOffset(32)> Public window As IntPtr
-        <Runtime.InteropServices.FieldOffset(40)> Public root As IntPtr
-        <Runtime.InteropServices.FieldOffset(56)> Public time As IntPtr
-        <Runtime.InteropServices.FieldOffset(80)> Public state As Integer
-        <Runtime.InteropServices.FieldOffset(84)> Public keycode As Integer
-        <Runtime.InteropServices.FieldOffset(88)> Public same_screen As Integer
-    End Structure
-    Private Declare Function XOpenDisplay Lib "libX11.so.6" (ByVal name As IntPtr) As IntPtr
-    Private Declare Function XDefaultRootWindow Lib "libX11.so.6" (ByVal display As IntPtr) As IntPtr
     Private Declare Ansi Function XStringToKeysym Lib "libX11.so.6" (ByVal name As String) As IntPtr
-    Private Declare Function XKeysymToKeycode Lib "libX11.so.6" (ByVal display As IntPtr, ByVal keysym As IntPtr) As Integer
-    Private Declare Function XSendEvent Lib "libX11.so.6" (ByVal display As IntPtr, ByVal w As IntPtr, ByVal propagate As Integer, ByVal mask As IntPtr, ByRef ev As XKeyEvent) As Integer
-    Private Declare Function XFlush Lib "libX11.so.6" (ByVal display As IntPtr) As Integer
+    Friend Declare Function XKeysymToKeycode Lib "libX11.so.6" (ByVal display As IntPtr, ByVal keysym As IntPtr) As Byte
 
-    Private Shared display As IntPtr
+    ' A key pressed (type 2) or let go (3) in an X window, with the modifier state (1: Shift held).
+    Friend Shared Sub SendKey(ByVal win As IntPtr, ByVal t As Integer, ByVal code As Integer, ByVal state As Integer)
+        Dim display = FocusTests.display
+        Dim ev As New FocusTests.XButtonEvent With {.type = t, .send_event = 1, .display = display, .window = win, .root = FocusTests.XDefaultRootWindow(display),
+                                                    .time = New IntPtr(Environment.TickCount), .state = state, .button = code, .same_screen = 1}
+        FocusTests.XSendEvent(display, win, 0, New IntPtr(If(t = 2, 1, 2)), ev)
+        FocusTests.XFlush(display)
+        Threading.Thread.Sleep(300)
+    End Sub
 
     ' Types a text into a combo box's text field as a keyboard does: each key pressed and let go, a
     ' capital letter with Shift held down around it, ControlChars.Back as Backspace.
     Private Shared Sub TypeInto(ByVal cb As ComboBox, ByVal text As String)
-        Dim tb = FocusTests.Inner(cb, "textbox_ctrl")
-        Dim win = UI.RunGet(Function()
-                                Dim hwndType = GetType(Control).Assembly.GetType("System.Windows.Forms.Hwnd")
-                                Dim hwnd = hwndType.GetMethod("ObjectFromHandle", BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, New Object() {tb.Handle})
-                                Return CType(hwndType.GetField("client_window", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(hwnd), IntPtr)
-                            End Function)
-        If display = IntPtr.Zero Then display = XOpenDisplay(IntPtr.Zero)
+        Dim win = FocusTests.ClientWindow(FocusTests.Inner(cb, "textbox_ctrl"))
+        If FocusTests.display = IntPtr.Zero Then FocusTests.display = FocusTests.XOpenDisplay(IntPtr.Zero)
+        Dim display = FocusTests.display
         Dim shift = XKeysymToKeycode(display, XStringToKeysym("Shift_L"))
-        Dim send = Sub(t As Integer, code As Integer, state As Integer)
-                       Dim ev As New XKeyEvent With {.type = t, .send_event = 1, .display = display, .window = win, .root = XDefaultRootWindow(display),
-                                                     .time = New IntPtr(Environment.TickCount), .state = state, .keycode = code, .same_screen = 1}
-                       XSendEvent(display, win, 0, New IntPtr(If(t = 2, 1, 2)), ev)
-                       XFlush(display)
-                       Threading.Thread.Sleep(300)
-                   End Sub
+        Dim send = Sub(t As Integer, code As Integer, state As Integer) SendKey(win, t, code, state)
         For Each ch In text
             Dim code = XKeysymToKeycode(display, XStringToKeysym(If(ch = ControlChars.Back, "BackSpace", ch.ToString())))
             Dim up = Char.IsUpper(ch)

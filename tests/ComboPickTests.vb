@@ -4,21 +4,14 @@ Imports ZenneLin
 ' Issue 23: picks from drop-down lists with the mouse and the keyboard register as on Windows. The clicks
 ' and keys are X events sent to the program's windows (FocusTests' helpers).
 Public Class ComboPickTests
-    Private Declare Function XKeysymToKeycode Lib "libX11.so.6" (ByVal display As IntPtr, ByVal keysym As IntPtr) As Byte
-
     ' A key pressed and released (X keysym: Down FF54, Return FF0D); Mono hands it to the focused control.
     Private Shared Sub Press(ByVal ctl As Control, ByVal keysym As Integer)
         Dim win = UI.RunGet(Function() ctl.Handle)
         If FocusTests.display = IntPtr.Zero Then FocusTests.display = FocusTests.XOpenDisplay(IntPtr.Zero)
-        Dim d = FocusTests.display
-        FocusTests.clock += 1000
-        For Each t In {2, 3}
-            Dim ev As New FocusTests.XButtonEvent With {.type = t, .send_event = 1, .display = d, .window = win, .root = FocusTests.XDefaultRootWindow(d),
-                                                       .time = New IntPtr(FocusTests.clock + t), .button = XKeysymToKeycode(d, New IntPtr(keysym)), .same_screen = 1}
-            FocusTests.XSendEvent(d, win, 0, New IntPtr(If(t = 2, 1, 2)), ev)
-        Next
-        FocusTests.XFlush(d)
-        Threading.Thread.Sleep(1000)
+        Dim code = ComboDrawTests.XKeysymToKeycode(FocusTests.display, New IntPtr(keysym))
+        ComboDrawTests.SendKey(win, 2, code, 0)
+        ComboDrawTests.SendKey(win, 3, code, 0)
+        Threading.Thread.Sleep(700)
     End Sub
 
     ' Opens a combo's list with a click on its button and clicks the item at index.

@@ -29,14 +29,19 @@ Public Class FocusTests
     Friend Shared display As IntPtr
     Friend Shared clock As Integer = 100000
 
+    ' The X window Mono draws a control's inside in, which takes its mouse and keys.
+    Friend Shared Function ClientWindow(ByVal ctl As Control) As IntPtr
+        Return UI.RunGet(Function()
+                             Dim hwndType = GetType(Control).Assembly.GetType("System.Windows.Forms.Hwnd")
+                             Dim hwnd = hwndType.GetMethod("ObjectFromHandle", BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, New Object() {ctl.Handle})
+                             Return CType(hwndType.GetField("client_window", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(hwnd), IntPtr)
+                         End Function)
+    End Function
+
     ' A click of the left button at (x, y) of a control: press and release, as the X server hands them
     ' to the program (to the control's client window); then the time a person takes to look.
     Friend Shared Sub ClickAt(ByVal ctl As Control, ByVal x As Integer, ByVal y As Integer)
-        Dim win = UI.RunGet(Function()
-                                Dim hwndType = GetType(Control).Assembly.GetType("System.Windows.Forms.Hwnd")
-                                Dim hwnd = hwndType.GetMethod("ObjectFromHandle", BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, New Object() {ctl.Handle})
-                                Return CType(hwndType.GetField("client_window", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(hwnd), IntPtr)
-                            End Function)
+        Dim win = ClientWindow(ctl)
         Dim scr = UI.RunGet(Function() ctl.PointToScreen(New Drawing.Point(x, y)))
         If display = IntPtr.Zero Then display = XOpenDisplay(IntPtr.Zero)
         clock += 1000
