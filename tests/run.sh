@@ -67,9 +67,10 @@ done
 kill -0 $xp 2>/dev/null && { echo "mono did not end: stopped"; kill -9 $xp; }
 wait $xp $tp 2>/dev/null
 # The same libgdiplus fault (a heap the finalizer thread's font frees and the UI thread's text layout both
-# use) can also end Mono while the tests run: they then run once more, on a fresh database.
-if [ $crashed -gt 0 ] && ! grep -q "^  Finished: " "$log" && [ -z "${ZL_RERUN:-}" ]; then
-  echo "Mono crashed before the tests finished: running them once more"
+# use) can also end Mono while the tests run, as can a display it could not open: they then run once more,
+# on a fresh database.
+if ! grep -q "^  Finished: " "$log" && [ -z "${ZL_RERUN:-}" ]; then
+  echo "Mono ended before the tests finished: running them once more"
   cleanup; wait; sleep 2; [ -n "${ownx:-}" ] && unset DISPLAY
   ZL_RERUN=1 exec bash "$0" "$@"
 fi
