@@ -10,7 +10,6 @@
 Public Class Cls_EntryGrid
     Inherits DataGridView
 
-    Private Shared ReadOnly bMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
     ' The row that typing in the "*" row added, while the cursor stays on it.
     Private rwNew As DataRow
 
@@ -111,8 +110,6 @@ End Class
 
 Public Class Cls_EntryComboCell
     Inherits DataGridViewComboBoxCell
-
-    Private Shared ReadOnly bMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
 
     ' The toMember field of the first list row whose fromMember field reads as v; v itself when none does.
     Private Function Lookup(ByVal v As Object, ByVal fromMember As String, ByVal toMember As String) As Object

@@ -52,7 +52,8 @@ Module modFocus
         AddHandler cb.DropDown, Sub(s, e) If Control.MouseButtons = MouseButtons.Left AndAlso field("listbox_ctrl").GetValue(cb) Is Nothing AndAlso cb.Items.Count > 0 Then cb.DroppedDown = True
     End Sub
 
-    Private ReadOnly bMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+    ' True where the program runs under Mono, whose WinForms the mends here and in Cls_EntryGrid are for.
+    Friend ReadOnly bMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
 
     ''' <summary>
     ''' Opens or closes a combo box's list and leaves the text typed in it, as on Windows. Under Mono the
