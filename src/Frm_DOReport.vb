@@ -404,11 +404,11 @@ Public Class Frm_DOReport
                 hrow.wt_unit = dr("wt_unit").ToString
                 hrow.no_of_pkg = (dr("no_of_pkg").ToString)
                 SqlConn = Conn.OpenConnection("")
-                sSql2 = "Select * From unit Where unit_code = '" & QuoteText(dr("pkg_unit").ToString) & "'"
+                sSql2 = "Select * From RFPKG Where G_UNITC = '" & QuoteText(dr("pkg_unit").ToString) & "'"
                 ds1 = Conn.SelectDataset(sSql2, "unit", SqlConn)
                 dt1 = ds1.Tables("unit")
                 For Each dr1 As Object In dt1.Rows
-                    hrow.pkg_unit = dr1("unit_name").ToString
+                    hrow.pkg_unit = dr1("G_UNITN").ToString
                 Next
                 Conn.CloseConnection(SqlConn)
                 hrow.measurement = (dr("measurement").ToString)

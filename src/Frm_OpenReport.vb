@@ -365,14 +365,14 @@ Public Class Frm_OpenReport
                 SqlConn = Conn.OpenConnection("")
                 Dim runittset As New DataSet()
                 Dim runitable As New DataTable
-                rsSQLpo = "Select * From unit Where unit_code = '" & SqlText(Trim(rpkg_unit)) & "'"
+                rsSQLpo = "Select * From RFPKG Where G_UNITC = '" & SqlText(Trim(rpkg_unit)) & "'"
                 runittset = Conn.SelectDataset(rsSQLpo, "unit_name", SqlConn)
                 runitable = runittset.Tables("unit_name")
 
                 ' pkg_unit stays unset when the unit code has no match. With several matches the
                 ' last one wins.
                 For Each lorow In runitable.Rows
-                    vDoTest.pkg_unit = CType(lorow("unit_name").ToString, String)
+                    vDoTest.pkg_unit = CType(lorow("G_UNITN").ToString, String)
                 Next
 
                 Conn.CloseConnection(SqlConn)

@@ -468,6 +468,7 @@ Public Class Frm_TSHIPReport
                         hold_bl.pack_ex = ANyRow("Package").ToString
                         hold_bl.packU_ex = ANyRow("PackageUnit").ToString
                         hold_bl.GrossWeight_ex = ANyRow("GrossWeight").ToString
+                        hold_bl.GrossWeightU_ex = ANyRow("GrossWeightUnit").ToString
                         ' As with ArrivalDate, a blank or unparsable DepartureDate ends the whole
                         ' report build through the outer Catch.
                         hold_bl.DepartureDate_ex = CDate(ANyRow("DepartureDate").ToString).ToString("dd-MM-yyyy")

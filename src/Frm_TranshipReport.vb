@@ -339,13 +339,13 @@ Public Class Frm_TranshipReport
                 sqlConn = Conn.OpenConnection("")
                 Dim ds1 As New DataSet
                 Dim tb1 As New DataTable
-                Dim SSQL1 As String = "Select * From unit Where unit_code = '" & Replace(Trim(PkgUnit), "'", "''") & "'"
+                Dim SSQL1 As String = "Select * From RFPKG Where G_UNITC = '" & Replace(Trim(PkgUnit), "'", "''") & "'"
                 ds1 = Conn.SelectDataset(SSQL1, "unit_name", sqlConn)
                 tb1 = ds1.Tables("unit_name")
                 ' If the unit code has no match, pkg_unit stays unset. If it has several, the last
                 ' one wins.
                 For Each dr1 In tb1.Rows
-                    OpenReport.pkg_unit = dr1("unit_name").ToString
+                    OpenReport.pkg_unit = dr1("G_UNITN").ToString
                 Next
                 Conn.CloseConnection(sqlConn)
 

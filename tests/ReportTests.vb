@@ -27,7 +27,6 @@ Public Class ReportTests
                 "VALUES ('RPCU1', 'C', 'RPT CONSIGNEE', '12 RPT ROAD', 'RPT DISTRICT', 'RPT SUBPROVINCE', 'RPT PROVINCE', '10110', 'TH')",
             "INSERT INTO shipagent (shipagent_code, shipagent_name, tax_id, company_tax_id) VALUES ('RPSA1', 'RPT SHIP AGENT', 'RPTAX1', 'RPCOM1')",
             "INSERT INTO shipagent (shipagent_code, shipagent_name, tax_id, company_tax_id) VALUES ('RPSA2', 'RPT CONTAINER OPERATOR', 'RPTAX2', 'RPCOM2')",
-            "INSERT INTO unit (unit_code, unit_name) VALUES ('RPK', 'RPT PACKAGE')",
             "INSERT INTO port_lodgement (lodgement_code, lodgement_name) VALUES ('RS01', 'RPT SHED ONE')",
             "INSERT INTO port_lodgement (lodgement_code, lodgement_name) VALUES ('RS02', 'RPT SHED TWO')",
             "INSERT INTO container_material (material_code, material_name) VALUES ('Q', 'RPT STEEL')",
@@ -50,18 +49,20 @@ Public Class ReportTests
     ' container list rows of C1 (20') and C2 (40') that the DO and open-container reports read.
     Private Shared Sub Manifest(ByVal ref As String)
         Masters()
+        App.Exec("Delete From RFPKG Where G_UNITC = 'QK'")          ' package units are RFPKG codes, as MMAN picks them
+        App.Exec("INSERT INTO RFPKG (G_UNITC, G_UNITN) VALUES ('QK', 'RPT PACKAGE')")
         App.Exec("INSERT INTO hman_edi (reference_no, callsign, voyage, arrival_date, company_tax_no, container_opt_tax_id, received_ctrn_no, processing_indicator) " &
                  "VALUES ('" & ref & "', 'RPCS1', 'V01', '2024-03-05', 'RPCOM1', 'RPTAX2', '" & ref & "R', '23')")
         App.Exec("INSERT INTO hman_bl_edi (reference_no, seq_no, bl_no, marks_no, goods_desc, shipper_detail, consignee_code, consignee_all_desc, cnee_detail, " &
                  "notify_detail, applicant_detail, shipper_all_desc, notify_all_desc, applicant_all_desc, gwt, wt_unit, no_of_pkg, pkg_unit, measurement, " &
                  "measurement_unit, pol, port_of_discharge, delivery_place, shed_no, cargo_type, cargo_movment) " &
                  "VALUES ('" & ref & "', 1, '" & ref & "B1', 'MARK ONE', 'GOODS ONE', 'SHIPPER ONE', 'RPCU1', '', 'CNEE ONE', 'NOTIFY ONE', 'APPLICANT ONE', " &
-                 "'SHIPPER ONE ALL', 'NOTIFY ONE ALL', 'APPLICANT ONE ALL', 1500.5, 'KGM', 10, 'RPK', 2.5, 'MTQ', 'RPPOL', 'RPPOD', 'RPDEL', 'RS01', 'GEN', 'FC')")
+                 "'SHIPPER ONE ALL', 'NOTIFY ONE ALL', 'APPLICANT ONE ALL', 1500.5, 'KGM', 10, 'QK', 2.5, 'MTQ', 'RPPOL', 'RPPOD', 'RPDEL', 'RS01', 'GEN', 'FC')")
         App.Exec("INSERT INTO hman_bl_edi (reference_no, seq_no, bl_no, marks_no, goods_desc, shipper_detail, consignee_code, consignee_all_desc, cnee_detail, " &
                  "notify_detail, applicant_detail, shipper_all_desc, notify_all_desc, applicant_all_desc, gwt, wt_unit, no_of_pkg, pkg_unit, measurement, " &
                  "measurement_unit, pol, port_of_discharge, delivery_place, shed_no, cargo_type, cargo_movment) " &
                  "VALUES ('" & ref & "', 2, '" & ref & "B2', 'MARK TWO', 'GOODS TWO', 'SHIPPER TWO', '', 'CONSIGNEE TWO ALL', 'CNEE TWO', 'NOTIFY TWO', 'APPLICANT TWO', " &
-                 "'SHIPPER TWO ALL', 'NOTIFY TWO ALL', 'APPLICANT TWO ALL', 2.25, 'TNE', 20, 'RPK', 4, 'MTQ', 'RPPOL', 'RPPOD', 'THLCH', 'RS02', 'GEN', 'FC')")
+                 "'SHIPPER TWO ALL', 'NOTIFY TWO ALL', 'APPLICANT TWO ALL', 2.25, 'TNE', 20, 'QK', 4, 'MTQ', 'RPPOL', 'RPPOD', 'THLCH', 'RS02', 'GEN', 'FC')")
         For Each c In {"1|B1|3|1203|N", "2|B2|||N", "3|B2|||Y"}
             Dim p = c.Split("|"c)
             App.Exec("INSERT INTO hman_cont_det (reference_no, bl_no, seq_no, container_no, imo_class, un_no, rack_indicator) " &
@@ -198,7 +199,7 @@ Public Class ReportTests
             Assert.Equal("Cargo Manifest", cells(0)(7))
             Assert.Contains(cells, Function(r) r.Length > 0 AndAlso r(0) = "Vessel Name :   RPT VESSEL ONE")
             Dim b1 = cells.Single(Function(r) r.Length > 0 AndAlso r(0) = ref & "B1")
-            Assert.Equal({"10", "RPK", "GOODS ONE", "MARK ONE"}, b1.Skip(1).Take(4).ToArray())
+            Assert.Equal({"10", "QK", "GOODS ONE", "MARK ONE"}, b1.Skip(1).Take(4).ToArray())
             Assert.Equal(ref & "C1", b1(16))
             Dim b2 = cells.FindIndex(Function(r) r.Length > 0 AndAlso r(0) = ref & "B2")
             Assert.Equal(ref & "C2", cells(b2)(16))
@@ -512,8 +513,8 @@ Public Class ReportTests
                  "GrossWeight, GrossWeightUnit, ShippingMarks, OriginCountry, ShedNo) " &
                  "VALUES ('" & ref & "', '1', 1, 'HBL7', 'HBL8', '', '1', 'RPT MOTHER', 'RPPOD', '2024-06-09', 7, 'PK', 70, 'KGM', 'MARKS7', 'QZ', 'RS01')")
         App.Exec("INSERT INTO tship_exp_edi (ReferenceNo, ItemNo, Seq, bl_no, bl_no_im, mbl_no, VesselName, POL, DepartureDate, Package, PackageUnit, GrossWeight, " &
-                 "DestinationCountry, ShedNo) " &
-                 "VALUES ('" & ref & "', '1', 1, 'HBL8', 'HBL7', 'MBL8', 'RPT FEEDER', 'RPPOL', '2024-06-12', 7, 'PK', 70, 'QY', 'RS02')")
+                 "GrossWeightUnit, DestinationCountry, ShedNo) " &
+                 "VALUES ('" & ref & "', '1', 1, 'HBL8', 'HBL7', 'MBL8', 'RPT FEEDER', 'RPPOL', '2024-06-12', 7, 'PK', 70, 'KGM', 'QY', 'RS02')")
         App.Exec("INSERT INTO tship_bl_edi (ReferenceNo, ItemNo, TariffCode, StatisticalCode, GoodsDescEN, GoodsDescTH, InvoiceValueForeign, InvoiceCurrencyCode, Remark, active_status) " &
                  "VALUES ('" & ref & "', '1', '84713000', '000', 'LAPTOP', 'RPT TH DESC', 1234.5, 'USD', 'REMARK7', '1')")
         For Each permit In {"PERMIT1", "PERMIT2"}
@@ -548,8 +549,8 @@ Public Class ReportTests
             Assert.Equal("ใบตราส่งของถ่ายลำ (ปลายทาง) เลขที่ MBL8/HBL8", item.bl_no_ex)
             Assert.Equal({"RPPOD - RPT DISCHARGE PORT", "RS01 RPT SHED ONE", "QZ ( RPT ORIGIN LAND )", "09-06-2024"},
                          {item.POD_im, item.shedno_im, item.OriginCountry, item.ArrivalDate_im})
-            Assert.Equal({"RPPOL - RPT LOAD PORT", "RS02 RPT SHED TWO", "QY ( RPT DESTINATION LAND )", "12-06-2024"},
-                         {item.POL_ex, item.shedno_ex, item.DestinationCountry, item.DepartureDate_ex})
+            Assert.Equal({"RPPOL - RPT LOAD PORT", "RS02 RPT SHED TWO", "QY ( RPT DESTINATION LAND )", "12-06-2024", "KGM"},
+                         {item.POL_ex, item.shedno_ex, item.DestinationCountry, item.DepartureDate_ex, item.GrossWeightU_ex})
             Assert.Equal({"LAPTOP , RPT TH DESC", "000/C62", "REMARK7", "PERMIT1, PERMIT2"}, {item.GoodsDescEN, item.Statistic, item.Remark, item.ModeofTransport_ex})
 
             Dim export = ExcelFile(ref & "_Transshipment_Manifest.xls")
