@@ -118,7 +118,7 @@ Public Class LogEdittracking
     Private Sub cbRefno_DropDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbRefno.DropDown
         Dim qrySTR As String = ""
 
-        qrySTR = "Select RefNo From tblLogEditField Where DocType = '" & Replace(Trim$(cbDoctype.Text), "'", "''") & "' order by RefNo"
+        qrySTR = "Select Distinct RefNo From tblLogEditField Where DocType = '" & Replace(Trim$(cbDoctype.Text), "'", "''") & "' order by RefNo"
         Set_Dropdown(qrySTR, "RefNo", cbRefno, "RefNo", "RefNo")
     End Sub
 End Class

@@ -112,7 +112,7 @@ Partial Public Class SendReceive
                         SqlConn = Conn.OpenConnection("")
                         Try
                             strQuery = "Update response_file Set file_name = '" & rcvfileName & "',file_date = getdate(),doc_no = '" & DocumentNo & "'"
-                            strQuery = strQuery & ",doc_type = '" & fileType & "' where reference_no = '" & referenceNo & "' and doc_type = '" & fileType & "'"
+                            strQuery = strQuery & ",doc_type = '" & fileType & "' where reference_no = '" & referenceNo & "' and DepartID = '" & deptID & "' and doc_type = '" & fileType & "'"
                             Conn.Update_Insert_Delete_Data(strQuery, SqlConn)
                         Catch ex As Exception
                         End Try
@@ -153,7 +153,7 @@ Partial Public Class SendReceive
                         SqlConn = Conn.OpenConnection("")
                         Try
                             strQuery = "Update response_file Set file_name = '" & rcvfileName & "',file_date = getdate(),doc_no = '" & DocumentNo & "',DepartID = '" & deptID & "'"
-                            strQuery = strQuery & ",doc_type = '" & fileType & "' where reference_no = '" & referenceNo & "' and doc_type = '" & fileType & "'"
+                            strQuery = strQuery & ",doc_type = '" & fileType & "' where reference_no = '" & referenceNo & "' and DepartID = '" & deptID & "' and doc_type = '" & fileType & "'"
                             Conn.Update_Insert_Delete_Data(strQuery, SqlConn)
                         Catch ex As Exception
                         End Try
@@ -195,7 +195,7 @@ Partial Public Class SendReceive
                         SqlConn = Conn.OpenConnection("")
                         Try
                             strQuery = "Update response_file Set file_name = '" & rcvfileName & "',file_date = getdate(),doc_no = '" & DocumentNo & "'"
-                            strQuery = strQuery & ",doc_type = '" & fileType & "' where reference_no = '" & referenceNo & "' and doc_type = '" & fileType & "'"
+                            strQuery = strQuery & ",doc_type = '" & fileType & "' where reference_no = '" & referenceNo & "' and DepartID = '" & deptID & "' and doc_type = '" & fileType & "'"
                             Conn.Update_Insert_Delete_Data(strQuery, SqlConn)
                         Catch ex As Exception
                         End Try
@@ -237,7 +237,7 @@ Partial Public Class SendReceive
                         SqlConn = Conn.OpenConnection("")
                         Try
                             strQuery = "Update response_file Set file_name = '" & rcvfileName & "',file_date = getdate(),doc_no = '" & DocumentNo & "'"
-                            strQuery = strQuery & ",doc_type = '" & fileType & "' where reference_no = '" & referenceNo & "' and doc_type = '" & fileType & "'"
+                            strQuery = strQuery & ",doc_type = '" & fileType & "' where reference_no = '" & referenceNo & "' and DepartID = '" & deptID & "' and doc_type = '" & fileType & "'"
                             Conn.Update_Insert_Delete_Data(strQuery, SqlConn)
                         Catch ex As Exception
                         End Try
@@ -279,7 +279,7 @@ Partial Public Class SendReceive
                         SqlConn = Conn.OpenConnection("")
                         Try
                             strQuery = "Update response_file Set file_name = '" & rcvfileName & "',file_date = getdate(),doc_no = '" & DocumentNo & "'"
-                            strQuery = strQuery & ",doc_type = '" & fileType & "' where reference_no = '" & referenceNo & "' and doc_type = '" & fileType & "'"
+                            strQuery = strQuery & ",doc_type = '" & fileType & "' where reference_no = '" & referenceNo & "' and DepartID = '" & deptID & "' and doc_type = '" & fileType & "'"
                             Conn.Update_Insert_Delete_Data(strQuery, SqlConn)
                         Catch ex As Exception
                         End Try

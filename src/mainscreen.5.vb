@@ -77,6 +77,10 @@ Partial Public Class mainscreen
             txCallsign.Text = Trim(strArr(1))
         End If
     End Sub
+    Private Sub cbVessel_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbVessel.TextChanged
+        ' A changed or cleared name drops the picked call sign; Leave and LostFocus set it again from "name | call sign".
+        txCallsign.Text = ""
+    End Sub
     Private Sub btn_list_im_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_list_im.Click
         Dim QueryStr As String
 

@@ -593,7 +593,8 @@ Partial Public Class mainscreen
         Dim Arr_Port() As String
         ssql = ""
         ' For example, "VESSEL       | CALL" splits into "VESSEL       " and " CALL". If the text
-        ' has no "|", for example because it was typed instead of picked, nothing happens. A "|"
+        ' has no "|", for example because it was typed instead of picked, nothing happens here:
+        ' cbVessel_im_TextChanged has already cleared the call sign. A "|"
         ' inside a vessel name would move part of the name into element 1.
         Arr_Port = Split(cbVessel_im.Text, "|")
         Dim i As Integer = UBound(Arr_Port)
@@ -622,6 +623,10 @@ Partial Public Class mainscreen
             txCallsign_im.Text = Trim(Arr_Port(1))
         End If
 
+    End Sub
+    Private Sub cbVessel_im_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbVessel_im.TextChanged
+        ' A changed or cleared name drops the picked call sign; Leave and LostFocus set it again from "name | call sign".
+        txCallsign_im.Text = ""
     End Sub
 
     Private Sub cbIndicator_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbIndicator.Leave

@@ -120,7 +120,8 @@ Public Class MainscreenTests
         UI.Run(Sub() doc.Close())
     End Sub
 
-    ' Picking a vessel in the import combo shows its name and sets the import call-sign filter.
+    ' Picking a vessel in the import combo shows its name and sets the import call-sign filter; a name
+    ' typed over it drops the filter.
     <Fact>
     Public Sub ImportVesselPickSetsItsOwnCallsign()
         AddVesselAndAgent("P6CSVP", "P6 PICKED VESSEL", "P6AGVP", "P6 PICK AGENT", "0105500000063")
@@ -134,6 +135,11 @@ Public Class MainscreenTests
                    Fire(frm.cbVessel_im, "LostFocus")
                    Assert.Equal("P6CSVP", frm.txCallsign_im.Text)
                    Assert.Equal("P6 PICKED VESSEL", frm.cbVessel_im.Text)
+                   ' Another name typed over it no longer filters by the picked call sign.
+                   frm.cbVessel_im.Text = "P6 OTHER VESSEL"
+                   Fire(frm.cbVessel_im, "Leave")
+                   Fire(frm.cbVessel_im, "LostFocus")
+                   Assert.Equal("", frm.txCallsign_im.Text)
                    frm.Close()
                End Sub)
     End Sub

@@ -78,6 +78,12 @@ Public Class SendReceiveTests
         Dim m = App.Query("Select * from response_msg Where reference_no = '" & sRef & "' and DepartID = 'TCD'")
         Assert.Equal(1, m.Rows.Count)
         Assert.Equal({"MBL", "R", "P10BL0101", "REQUIRED", "GoodsShipment/PortOfLoading is required", "THBKK"}, P10.Cols(m.Rows(0), "doc_type", "msg_status", "doc_no", "msg_code", "msg_desc", "port_code"))
+        ' Each department's response_file row names that department's answer.
+        Dim rf = App.Query("Select * from response_file Where reference_no = '" & sRef & "' and doc_type = 'MBL'")
+        Assert.Equal(3, rf.Rows.Count)
+        For Each r As DataRow In rf.Rows
+            Assert.Equal(App.Query("Select file_name from response_msg Where reference_no = '" & sRef & "' and DepartID = '" & r("DepartID").ToString & "'").Rows(0)(0).ToString, r("file_name").ToString)
+        Next
 
         Dim t = AuditOkOpensTracking()
         Dim detail = Track(t, 3, 0, New DateTime(2025, 1, 20), sRef)

@@ -39,6 +39,7 @@ Public Class ViewTests
         App.Start()
         App.Exec("Insert Into tblLogEditField (DocType, RefNo, FieldNameEdit, OldData, NewData, LastUpdate, LastUser) Values ('CUSREP', 'P6LOG00000001', 'voyage', 'V1', 'V2', '2026-12-14 09:15:00', 'Administrator')")
         App.Exec("Insert Into tblLogEditField (DocType, RefNo, FieldNameEdit, OldData, NewData, LastUpdate, LastUser) Values ('CUSREP', 'P6LOG00000002', 'callsign', 'A', 'B', '2026-12-14 09:16:00', 'Administrator')")
+        App.Exec("Insert Into tblLogEditField (DocType, RefNo, FieldNameEdit, OldData, NewData, LastUpdate, LastUser) Values ('CUSREP', 'P6LOG00000002', 'vessel', 'C', 'D', '2026-12-14 09:16:00', 'Administrator')")
         Dim frm = App.OpenFromMenu(Of LogEdittracking)(App.Main.LogEditDataToolStripMenuItem)
         UI.ClearMessages()
         UI.Run(Sub()
@@ -46,6 +47,8 @@ Public Class ViewTests
                    Assert.Equal(0, frm.lst_header.Items.Count)
                    frm.cbDoctype.Text = "CUSREP"
                    Fire(frm.cbRefno, "DropDown")
+                   ' A reference with two logged fields is listed once.
+                   Assert.Equal(1, frm.cbRefno.Items.Cast(Of Object).Count(Function(i) frm.cbRefno.GetItemText(i) = "P6LOG00000002"))
                    frm.cbRefno.SelectedIndex = frm.cbRefno.FindStringExact("P6LOG00000001")
                    frm.btn_list.PerformClick()
                    Assert.Equal(1, frm.lst_header.Items.Count)
