@@ -124,8 +124,8 @@ Partial Public Class frmCusrep
                 sUpdateSql = sUpdateSql & "VALUES('CUSREP','" & SqlQuote(txRefno.Text) & "','" & sFieldEditName & "','" & SqlQuote(voyageTmp) & "','" & SqlQuote(txVoy.Text) & "','" & SqlQuote(sLoginUser) & "',getdate())"
                 Conn.Update_Insert_Delete_Data(sUpdateSql, sqlconn)
                 Dim sUpdateDet As String
-                ' Voyage goes only to cusrep_det_edi, and only when the old value was non-empty
-                ' and differs. The header update below never sets voyage.
+                ' cusrep_det_edi takes the voyage only when the old value was non-empty and
+                ' differs; the header update below always sets it.
                 sUpdateDet = "Update cusrep_det_edi Set voyage = '" & SqlQuote(txVoy.Text) & "'"
                 sUpdateDet = sUpdateDet & " Where reference_no = '" & SqlQuote(txRefno.Text) & "'"
                 Conn.Update_Insert_Delete_Data(sUpdateDet, sqlconn)
@@ -204,7 +204,7 @@ Partial Public Class frmCusrep
             ' Every header field is rewritten whether it changed or not. The success message
             ' reflects only this statement.
             sUpdateSql = "Update cusrep_edi Set received_ctrn_no = '" & SqlQuote(txRCVNO.Text) & "',shipagent_tax_id = '" & SqlQuote(txShipId.Text) & "'"
-            sUpdateSql = sUpdateSql & ",shipagent_branch = '" & SqlQuote(txShipBranch.Text) & "',user_id = '" & SqlQuote(txUserid.Text) & "',callsign = '" & SqlQuote(cbCallsign.Text) & "',vessel = '" & SqlQuote(txVessel.Text) & "'"
+            sUpdateSql = sUpdateSql & ",shipagent_branch = '" & SqlQuote(txShipBranch.Text) & "',user_id = '" & SqlQuote(txUserid.Text) & "',callsign = '" & SqlQuote(cbCallsign.Text) & "',voyage = '" & SqlQuote(txVoy.Text) & "',vessel = '" & SqlQuote(txVessel.Text) & "'"
             ' If any tonnage box is empty or non-numeric, SqlNumber throws here and the Catch
             ' shows the error. By then any log rows above have already been inserted.
             sUpdateSql = sUpdateSql & ",nationality = '" & SqlQuote(txNational.Text) & "',nrt = " & SqlNumber(txNet.Text) & ",grt = " & SqlNumber(txGross.Text) & " ,dwt = " & SqlNumber(txDead.Text)

@@ -106,9 +106,8 @@ Partial Public Class frmCusrep_ex
             If vyg = "" Then
 
             Else
-                ' Voyage is written only here, to every cusrep_det_edi row of the reference. The
-                ' header update below has no voyage column, so a voyage edit is saved only when
-                ' the stored value was non-empty and differs.
+                ' cusrep_det_edi takes the voyage only here, when the stored value was non-empty
+                ' and differs; the header update below always sets it.
                 If vyg = txVoy.Text Then
 
                 Else
@@ -206,7 +205,7 @@ Partial Public Class frmCusrep_ex
             ' The log rows above are already inserted before this statement runs. If SqlNum throws
             ' on an empty tonnage field, those rows stay and the header is not updated.
             sSQL = "Update cusrep_edi Set received_ctrn_no = '" & SqlStr(txRCVNO.Text) & "',shipagent_tax_id = '" & SqlStr(txShipId.Text) & "'"
-            sSQL = sSQL & ",shipagent_branch = '" & SqlStr(txShipBranch.Text) & "',user_id = '" & SqlStr(txUserid.Text) & "',callsign = '" & SqlStr(cbCallsign.Text) & "',vessel = '" & SqlStr(txVessel.Text) & "'"
+            sSQL = sSQL & ",shipagent_branch = '" & SqlStr(txShipBranch.Text) & "',user_id = '" & SqlStr(txUserid.Text) & "',callsign = '" & SqlStr(cbCallsign.Text) & "',voyage = '" & SqlStr(txVoy.Text) & "',vessel = '" & SqlStr(txVessel.Text) & "'"
             sSQL = sSQL & ",nationality = '" & SqlStr(txNational.Text) & "',nrt = " & SqlNum(txNet.Text) & ",grt = " & SqlNum(txGross.Text) & " ,dwt = " & SqlNum(txDead.Text)
             sSQL = sSQL & " Where reference_no = '" & SqlStr(txRefno.Text) & "'"
 

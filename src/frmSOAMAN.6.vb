@@ -336,9 +336,9 @@ Partial Public Class frmSOAMAN
             ' INSERT ... SELECT copies the header columns unchanged except seq_no, reference_no,
             ' last_user and last_update. If the source reference has no row, nothing is inserted.
             ssql = "Insert INTO mman_edi(seq_no,reference_no,voyage, callsign, arrival_date, shipagent_code, company_tax_no, shipagent_tax_id, port_of_discharge, "
-            ssql = ssql & "edi_user_id, last_user, last_update, active_status,received_ctrn_no,processing_indicator) "
+            ssql = ssql & "edi_user_id, last_user, last_update, active_status,received_ctrn_no,processing_indicator,berth_no,company_branch,shipagent_branch) "
             ssql = ssql & "select '" & iSeqNo.ToString & "','" & sRefNo & "',voyage, callsign, arrival_date, shipagent_code, company_tax_no, shipagent_tax_id, port_of_discharge, "
-            ssql = ssql & "edi_user_id, '" & Replace(sLoginUser, "'", "''") & "', getdate(), active_status,received_ctrn_no,processing_indicator "
+            ssql = ssql & "edi_user_id, '" & Replace(sLoginUser, "'", "''") & "', getdate(), active_status,received_ctrn_no,processing_indicator,berth_no,company_branch,shipagent_branch "
             ssql = ssql & " from mman_edi Where reference_no = '" & Replace(txRefNo.Text, "'", "''") & "'"
             bFlag = Conn.Update_Insert_Delete_Data(ssql, SqlConn)
 

@@ -336,9 +336,9 @@ Partial Public Class frmSOAMAN_ex
             End If
 
             sSql = "Insert INTO mman_edi(seq_no,reference_no,voyage, callsign, arrival_date, shipagent_code, company_tax_no, shipagent_tax_id, port_of_discharge, "
-            sSql &= "edi_user_id, last_user, last_update, active_status,received_ctrn_no,processing_indicator) "
+            sSql &= "edi_user_id, last_user, last_update, active_status,received_ctrn_no,processing_indicator,berth_no,company_branch,shipagent_branch) "
             sSql &= "select '" & partSeq.ToString & "','" & TekRefNo & "',voyage, callsign, arrival_date, shipagent_code, company_tax_no, shipagent_tax_id, port_of_discharge, "
-            sSql &= "edi_user_id, '" & sLoginUser & "', getdate(), active_status,received_ctrn_no,processing_indicator "
+            sSql &= "edi_user_id, '" & sLoginUser & "', getdate(), active_status,received_ctrn_no,processing_indicator,berth_no,company_branch,shipagent_branch "
             sSql &= " from mman_edi Where reference_no = '" & Replace(txRefNo.Text, "'", "''") & "'"
             checkDup = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
             ' Detail rows are copied only when the header insert has succeeded.

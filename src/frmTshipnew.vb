@@ -45,11 +45,11 @@ Partial Public Class frmTSHIP
 
             sSQLCopyApp = "Insert INTO tship_edi(ReferenceNo, ProcessingIndicator, TranshipmentType, ApplicantCode, ApplicantTaxno, ApplicantBranch, ApplicantNameEN, ApplicantNameTH, ApplicantAddress, ApplicantDistrict, ApplicantSubprovince, "
             sSQLCopyApp = sSQLCopyApp & "ApplicantProvince, ApplicantPostcode, ApplicantCountry, BrokerTaxno, BrokerBranch, GuaranteeMethod, GuaranteeType, GuaranteeBankCode, GuaranteeBankBranch, GuaranteeBankAccount, TotalDepositAmt, TaxIncentivesID, "
-            sSQLCopyApp = sSQLCopyApp & "BondedPort, SenderRegistrationID, active_status, last_user, last_update) "
+            sSQLCopyApp = sSQLCopyApp & "BondedPort, SenderRegistrationID, active_status, last_user, last_update, JOBNO) "
 
             sSQLCopyApp = sSQLCopyApp & "select '" & sNewRefno & "',ProcessingIndicator, TranshipmentType, ApplicantCode, ApplicantTaxno, ApplicantBranch, ApplicantNameEN, ApplicantNameTH, ApplicantAddress, ApplicantDistrict, ApplicantSubprovince, "
             sSQLCopyApp = sSQLCopyApp & "ApplicantProvince, ApplicantPostcode, ApplicantCountry, BrokerTaxno, BrokerBranch, GuaranteeMethod, GuaranteeType, GuaranteeBankCode, GuaranteeBankBranch, GuaranteeBankAccount, TotalDepositAmt, TaxIncentivesID, "
-            sSQLCopyApp = sSQLCopyApp & "BondedPort, '" & Replace(srep, "'", "''") & "','1','" & Replace(sLoginUser, "'", "''") & "', getdate() "
+            sSQLCopyApp = sSQLCopyApp & "BondedPort, '" & Replace(srep, "'", "''") & "','1','" & Replace(sLoginUser, "'", "''") & "', getdate(), JOBNO "
             sSQLCopyApp = sSQLCopyApp & " from tship_edi Where ReferenceNo = '" & Replace(Me.txRefno.Text, "'", "''") & "'"
 
             bl = Conn.Update_Insert_Delete_Data(sSQLCopyApp, SqlConn)
@@ -86,6 +86,12 @@ Partial Public Class frmTSHIP
                     End If
 
                 End If
+                Dim cmdPermit As New SqlCommand("Insert INTO tship_permit_edi(ReferenceNo, ItemNo, PermitNo, IssueDate, PermitIssueAuthority, LastEntry, last_user, last_update, active_status) " & _
+                    "Select @NewRef, ItemNo, PermitNo, IssueDate, PermitIssueAuthority, LastEntry, @LastUser, getdate(), active_status from tship_permit_edi Where ReferenceNo = @OldRef", SqlConn)
+                cmdPermit.Parameters.AddWithValue("@NewRef", sNewRefno)
+                cmdPermit.Parameters.AddWithValue("@LastUser", sLoginUser)
+                cmdPermit.Parameters.AddWithValue("@OldRef", Me.txRefno.Text)
+                cmdPermit.ExecuteNonQuery()
                 MsgBox("Copy Reference : " & Me.txRefno.Text & " To Reference : " & sNewRefno & " Completed")
                 gen.UpdaterefnoApp("TSHIP")
                 SetDataToUI(sNewRefno)

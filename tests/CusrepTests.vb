@@ -80,15 +80,18 @@ Public Class CusrepTests
         Assert.Contains("Update Success", UI.AllMessages())
         Assert.Equal("SGZCB", Scalar("Select next_port From cusrep_det_edi Where reference_no = '" & refNo & "'"))
 
-        ' Edit Header / Save Edit: a changed nationality is stored and logged with its old value.
+        ' Edit Header / Save Edit: a changed nationality is stored and logged with its old value; a changed
+        ' voyage reaches the header too.
         UI.ClearMessages()
         UI.Run(Sub()
                    f.btEditH.PerformClick()
                    f.txNational.Text = "SG"
+                   f.txVoy.Text = "C201X"
                    f.btSEdit.PerformClick()
                End Sub)
         Assert.Contains("Save Edit Success", UI.AllMessages())
         Assert.Equal("SG", Scalar("Select nationality From cusrep_edi Where reference_no = '" & refNo & "'"))
+        Assert.Equal("C201X", Scalar("Select voyage From cusrep_edi Where reference_no = '" & refNo & "'"))
         Assert.Equal("TH", Scalar("Select OldData From tblLogEditField Where DocType = 'CUSREP' and RefNo = '" & refNo & "' and FieldNameEdit = 'Nationality'"))
 
         ' Export: the flat file of the profile, two fixed-width records, the Thai master name in code page 874.
@@ -128,7 +131,7 @@ Public Class CusrepTests
             Assert.Contains("Export File Complete : 1  Port", UI.AllMessages())
             Dim rec = ReadFlat(edi)
             Assert.Equal(1, rec.Length)
-            Assert.Contains("C201S", rec(0))
+            Assert.Contains("C201X", rec(0))
             Assert.Contains(MASTER_TH, rec(0))
         Next
         UI.Run(Sub() f.Close())

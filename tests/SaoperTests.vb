@@ -133,13 +133,16 @@ Public Class SaoperTests
         Assert.Contains("<ReceivedControlNumber>ZLRCV0000001</ReceivedControlNumber>", IO.File.ReadAllText(xmls(0)))
         Assert.False(IO.File.Exists(flat))
 
-        ' Copy Ref.: a new reference with the header and its line, shown on the form.
+        ' Copy Ref.: a new reference with the header (berth and branches as an import leaves them) and its
+        ' line, shown on the form.
+        App.Exec("Update mman_edi Set berth_no = 'ZB1', company_branch = '000002', shipagent_branch = '000003' Where reference_no = '" & refNo & "'")
         UI.ClearMessages()
         UI.Run(Sub() f.btCopyRef.PerformClick())
         Assert.Contains("Completed", UI.AllMessages())
         Dim copyRef = Scalar("Select max(reference_no) From mman_edi Where callsign = 'ZLSA01'")
         Assert.NotEqual(refNo, copyRef)
         Assert.Equal("1", Scalar("Select count(*) From mman_bl_edi Where reference_no = '" & copyRef & "'"))
+        Assert.Equal("ZB1|000002|000003", Scalar("Select berth_no + '|' + company_branch + '|' + shipagent_branch From mman_edi Where reference_no = '" & copyRef & "'"))
         Assert.Equal(copyRef, UI.RunGet(Function() f.txRefNo.Text))
 
         ' Edit: the first reference picked again, Edit H / Save Edit changes its received control

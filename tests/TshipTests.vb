@@ -80,6 +80,7 @@ Public Class TshipTests
                                 Return frm.txRefno.Text
                             End Function)
         Assert.Equal(2, App.Query("Select * from tship_bl_edi Where ReferenceNo = '" & ref & "'").Rows.Count)
+        App.Exec("INSERT INTO tship_permit_edi (ReferenceNo, ItemNo, PermitNo) VALUES ('" & ref & "', '1', 'PMT-COPY')")
 
         UI.Run(Sub() Tship.Ctl(Of Button)(frm, "btCopyRef").PerformClick())
         Dim copy = UI.RunGet(Function() frm.txRefno.Text)
@@ -87,6 +88,8 @@ Public Class TshipTests
         Assert.Contains("Copy Reference : " & ref & " To Reference : " & copy & " Completed", UI.AllMessages())
         Assert.Equal("28", App.Query("Select ProcessingIndicator from tship_edi Where ReferenceNo = '" & copy & "'").Rows(0)(0).ToString)
         Assert.Equal(2, App.Query("Select * from tship_bl_edi Where ReferenceNo = '" & copy & "'").Rows.Count)
+        Assert.Equal("JOB-ZLT", UI.RunGet(Function() frm.txJobno.Text))
+        Assert.Equal(1, App.Query("Select * from tship_permit_edi Where ReferenceNo = '" & copy & "' and ItemNo = '1' and PermitNo = 'PMT-COPY'").Rows.Count)
 
         ' Deleting item 1 of the copy renumbers the second goods line to item 1.
         UI.Run(Sub()
