@@ -76,6 +76,14 @@ Partial Public Class frmMMAN
                     Cmd2 = Cmd2 & "container_no, container_status, rack_indicator, cargo_type,  imo_class, un_no, '" & SqlQuote(sLoginUser) & "',getdate(),last_entry,'Y' "
                     Cmd2 = Cmd2 & "from hman_cont_det Where reference_no = '" & SqlQuote(txRefno.Text) & "'"
                     bCheck = Conn.Update_Insert_Delete_Data(Cmd2, SqlConn)
+                    ' Freight rows are copied with them, under the same bl_no and seq_no.
+                    Dim cmdF As New SqlCommand("Insert INTO hman_freight_det(reference_no, voyage, callsign, arrival_date, bl_no, seq_no, item_no, total_freight, currency_total_freight, basic_freight, currency_basic_freight, baf, currency_baf, caf, currency_caf, " & _
+                        "thc_charge, currency_thc, cy_charge, currency_cy, cfs_charge, currency_cfs, last_user, last_update, active_status) Select @new_refno, voyage, callsign, arrival_date, bl_no, seq_no, item_no, total_freight, currency_total_freight, " & _
+                        "basic_freight, currency_basic_freight, baf, currency_baf, caf, currency_caf, thc_charge, currency_thc, cy_charge, currency_cy, cfs_charge, currency_cfs, @last_user, getdate(), 'Y' from hman_freight_det Where reference_no = @reference_no", SqlConn)
+                    cmdF.Parameters.AddWithValue("@new_refno", strRefno)
+                    cmdF.Parameters.AddWithValue("@last_user", sLoginUser)
+                    cmdF.Parameters.AddWithValue("@reference_no", txRefno.Text)
+                    cmdF.ExecuteNonQuery()
                 End If
                 ' This runs whenever the header insert returned True, whatever the bill and
                 ' container inserts returned.

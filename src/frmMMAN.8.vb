@@ -18,9 +18,14 @@ Partial Public Class frmMMAN
                 Conn.Update_Insert_Delete_Data(Sql, SqlConn)
                 Sql1 = "Delete From hman_cont_det where reference_no = '" & Replace(txRefno.Text, "'", "''") & "' and bl_no = '" & Replace(txBLNo.Text, "'", "''") & "'"
                 Conn.Update_Insert_Delete_Data(Sql1, SqlConn)
+                Dim cmd As New SqlCommand("Delete From hman_freight_det where reference_no = @reference_no and bl_no = @bl_no", SqlConn)
+                cmd.Parameters.AddWithValue("@reference_no", txRefno.Text)
+                cmd.Parameters.AddWithValue("@bl_no", txBLNo.Text)
+                cmd.ExecuteNonQuery()
                 MsgBox("Delete Success")
                 emptyDetail()
                 emptySDetail()
+                emptyFgroup()
                 UpdateSeqNo()
                 Set_DataGrid(txRefno.Text)
                 Conn.CloseConnection(SqlConn)
@@ -52,6 +57,22 @@ Partial Public Class frmMMAN
                 MsgBox("Save Frieght Success")
                 Conn.CloseConnection(SqlConn)
                 txFSeq.Text = "1"
+            Catch ex As Exception
+                MsgBox("Save Frieght Unsuccess : " & ex.ToString)
+            End Try
+        Else
+            Try
+                SqlConn = Conn.OpenConnection("")
+                Dim cmd As New SqlCommand("Update hman_freight_det Set total_freight = @p0, currency_total_freight = @p1, basic_freight = @p2, currency_basic_freight = @p3, baf = @p4, currency_baf = @p5, caf = @p6, currency_caf = @p7, " & _
+                    "thc_charge = @p8, currency_thc = @p9, cy_charge = @p10, currency_cy = @p11, cfs_charge = @p12, currency_cfs = @p13, last_user = @p14, last_update = getdate() where reference_no = @p15 and bl_no = @p16 and seq_no = @p17", SqlConn)
+                Dim aValue() As Object = {gen.FormatNumber(txFrieght.Text, "2"), cbCurrFrieght.Text, gen.FormatNumber(txBasic.Text, "2"), cbCurrBasic.Text, gen.FormatNumber(txBAF.Text, "2"), cbCurrBAF.Text, gen.FormatNumber(txCAF.Text, "2"), cbCurrCAF.Text, _
+                    gen.FormatNumber(txTHC.Text, "2"), cbCurrTHC.Text, gen.FormatNumber(txCY.Text, "2"), cbCurrCY.Text, gen.FormatNumber(txCFS.Text, "2"), cbCurrCFS.Text, sLoginUser, txRefno.Text, txBLNo.Text, txFSeq.Text}
+                For i As Integer = 0 To aValue.Length - 1
+                    cmd.Parameters.AddWithValue("@p" & i.ToString, aValue(i))
+                Next
+                cmd.ExecuteNonQuery()
+                MsgBox("Save Frieght Success")
+                Conn.CloseConnection(SqlConn)
             Catch ex As Exception
                 MsgBox("Save Frieght Unsuccess : " & ex.ToString)
             End Try

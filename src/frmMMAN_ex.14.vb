@@ -13,8 +13,8 @@ Partial Public Class frmMMAN_ex
 #End Region
 
     ''' <summary>
-    ''' Copies the header, bills of lading and containers of the reference in txRefno to a newly
-    ''' generated reference, then loads the new reference into the form.
+    ''' Copies the header, bills of lading, containers and freight of the reference in txRefno to a
+    ''' newly generated reference, then loads the new reference into the form.
     ''' </summary>
     Private Sub btCopyRef_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btCopyRef.Click
         Dim SQLString, NewRef As String
@@ -86,6 +86,14 @@ Partial Public Class frmMMAN_ex
 
                     contRxSQL = contRxSQL & "from hman_cont_det Where reference_no = '" & Replace(txRefno.Text, "'", "''") & "'"
                     Action = Conn.Update_Insert_Delete_Data(contRxSQL, SqlConn)
+                    ' Freight rows are copied with them, under the same bl_no and seq_no.
+                    Dim cmdF As New SqlCommand("Insert INTO hman_freight_det(reference_no, voyage, callsign, arrival_date, bl_no, seq_no, item_no, total_freight, currency_total_freight, basic_freight, currency_basic_freight, baf, currency_baf, caf, currency_caf, " & _
+                        "thc_charge, currency_thc, cy_charge, currency_cy, cfs_charge, currency_cfs, last_user, last_update, active_status) Select @new_refno, voyage, callsign, arrival_date, bl_no, seq_no, item_no, total_freight, currency_total_freight, " & _
+                        "basic_freight, currency_basic_freight, baf, currency_baf, caf, currency_caf, thc_charge, currency_thc, cy_charge, currency_cy, cfs_charge, currency_cfs, @last_user, getdate(), 'Y' from hman_freight_det Where reference_no = @reference_no", SqlConn)
+                    cmdF.Parameters.AddWithValue("@new_refno", NewRef)
+                    cmdF.Parameters.AddWithValue("@last_user", sLoginUser)
+                    cmdF.Parameters.AddWithValue("@reference_no", txRefno.Text)
+                    cmdF.ExecuteNonQuery()
                 End If
 
                 MsgBox("Copy Reference : " & txRefno.Text & " To Reference : " & NewRef & " Completed")

@@ -96,6 +96,40 @@ Public Class MmanTests
         Assert.Contains("Save Detail Success", UI.AllMessages())
     End Sub
 
+    ' Freight of a B/L as a person enters it: the B/L picked, Freight, every charge 0 USD but the total;
+    ' Save.
+    Private Sub SaveFreight(ByVal f As Form, ByVal bl As String, ByVal total As String)
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   ClickRow(Lv(f, "lsMMAN"), 1, bl)
+                   Click(f, "btFreight")
+                   For Each charge In New String() {"Frieght", "Basic", "BAF", "CAF", "THC", "CY", "CFS"}
+                       Ctl(f, "tx" & charge).Text = "0"
+                       Ctl(f, "cbCurr" & charge).Text = "USD"
+                   Next
+                   Ctl(f, "txFrieght").Text = total
+                   Click(f, "btFSave")
+                   Click(f, "btFClose")
+               End Sub)
+        Assert.Contains("Save Frieght Success", UI.AllMessages())
+    End Sub
+
+    ' A stored freight changed and saved again is stored; Copy Ref. copies the freight; Delete of the
+    ' copy's B/L deletes its freight (issue 29, item 8).
+    Private Sub FreightSavedAgainCopiedAndDeleted(ByVal f As Form, ByVal refNo As String, ByVal bl As String)
+        SaveFreight(f, bl, "75.25")
+        Dim freight = "Select count(*) From hman_freight_det Where total_freight = 75.25 and bl_no = '" & bl & "' and reference_no = '"
+        Assert.Equal("1", Scalar(freight & refNo & "'"))
+        UI.Run(Sub() Click(f, "btCopyRef"))
+        Dim copyRef = UI.RunGet(Function() Ctl(f, "txRefno").Text)
+        Assert.Equal("1", Scalar(freight & copyRef & "'"))
+        UI.Run(Sub()
+                   ClickRow(Lv(f, "lsMMAN"), 1, bl)
+                   Click(f, "btDel")
+               End Sub)
+        Assert.Equal("0", Scalar(freight & copyRef & "'"))
+    End Sub
+
     <Fact>
     Public Sub ImportMmanSavedAndReopenedFromMainscreen()
         Dim arrival As New Date(2031, 5, 3, 6, 0, 0)
@@ -566,8 +600,9 @@ Public Class MmanTests
                    g.Close()
                End Sub)
     End Sub
-    ' Freight saved on one B/L and then on the next: both are stored. Set Auto Data BL leaves no
-    ' reference behind for the export Master Sea Cargo opened next from the menu (issue 25).
+    ' Freight saved on one B/L and then on the next: both are stored, and the first is saved again,
+    ' copied and deleted (issue 29). Set Auto Data BL leaves no reference behind for the export Master
+    ' Sea Cargo opened next from the menu (issue 25).
     <Fact>
     Public Sub ImportMmanFreightOfTwoBLsAndSetAutoLeavesNoReference()
         Dim arrival As New Date(2031, 5, 14, 6, 0, 0)
@@ -577,20 +612,10 @@ Public Class MmanTests
         EnterBL(f, "ZMBL21201", "ZLMU2120101")
         EnterBL(f, "ZMBL21202", "ZLMU2120201")
         For Each bl In {"ZMBL21201", "ZMBL21202"}
-            UI.ClearMessages()
-            UI.Run(Sub()
-                       ClickRow(Lv(f, "lsMMAN"), 1, bl)
-                       Click(f, "btFreight")
-                       For Each charge In New String() {"Frieght", "Basic", "BAF", "CAF", "THC", "CY", "CFS"}
-                           Ctl(f, "tx" & charge).Text = "0"
-                           Ctl(f, "cbCurr" & charge).Text = "USD"
-                       Next
-                       Click(f, "btFSave")
-                       Click(f, "btFClose")
-                   End Sub)
-            Assert.Contains("Save Frieght Success", UI.AllMessages())
+            SaveFreight(f, bl, "0")
         Next
         Assert.Equal("2", Scalar("Select count(*) From hman_freight_det Where reference_no = '" & refNo & "'"))
+        FreightSavedAgainCopiedAndDeleted(f, refNo, "ZMBL21201")
 
         UI.OnDialog("frmUpdateBL", Sub(d) Click(d, "Button2"))
         UI.Run(Sub() Click(f, "btSetAuto"))
@@ -599,6 +624,19 @@ Public Class MmanTests
                    Assert.Equal("", Ctl(x, "txRefno").Text)
                    x.Close()
                End Sub)
+    End Sub
+
+    ' The same on the export side (issue 29, item 8).
+    <Fact>
+    Public Sub ExportMmanFreightSavedAgainCopiedAndDeleted()
+        Dim arrival As New Date(2031, 5, 20, 18, 0, 0)
+        Arrange("ZLMM20", 900220, "M220N", arrival, "22")
+        Dim x = App.OpenFromMenu(Of frmMMAN_ex)(App.Main.MasterSeaCargoToolStripMenuItem1)
+        Dim refNo = SaveHeader(x, arrival, "M220N")
+        EnterBL(x, "ZMBL22001", "ZLMU2200101")
+        SaveFreight(x, "ZMBL22001", "0")
+        FreightSavedAgainCopiedAndDeleted(x, refNo, "ZMBL22001")
+        UI.Run(Sub() x.Close())
     End Sub
 
     ' Export side: a container's cargo type is stored as its code, as on the import side (issue 19,
