@@ -92,11 +92,11 @@ Partial Public Class frmImportData
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmImportData))
         Me.Button2 = New System.Windows.Forms.Button
         Me.GroupBox3 = New System.Windows.Forms.GroupBox
-        Me.dghead = New System.Windows.Forms.DataGridView
+        Me.dghead = New Cls_EntryGrid
         Me.GroupBox2 = New System.Windows.Forms.GroupBox
-        Me.dgsdetail = New System.Windows.Forms.DataGridView
+        Me.dgsdetail = New Cls_EntryGrid
         Me.GroupBox1 = New System.Windows.Forms.GroupBox
-        Me.dgdetail = New System.Windows.Forms.DataGridView
+        Me.dgdetail = New Cls_EntryGrid
         Me.btSave = New System.Windows.Forms.Button
         Me.Label1 = New System.Windows.Forms.Label
         Me.btClose = New System.Windows.Forms.Button

@@ -5,7 +5,7 @@ Imports ZenneLin
 ' and keys are X events sent to the program's windows (FocusTests' helpers).
 Public Class ComboPickTests
     ' A key pressed and released (X keysym: Down FF54, Return FF0D); Mono hands it to the focused control.
-    Private Shared Sub Press(ByVal ctl As Control, ByVal keysym As Integer)
+    Friend Shared Sub Press(ByVal ctl As Control, ByVal keysym As Integer)
         Dim win = UI.RunGet(Function() ctl.Handle)
         If FocusTests.display = IntPtr.Zero Then FocusTests.display = FocusTests.XOpenDisplay(IntPtr.Zero)
         Dim code = ComboDrawTests.XKeysymToKeycode(FocusTests.display, New IntPtr(keysym))

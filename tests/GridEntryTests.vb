@@ -139,4 +139,30 @@ Public Class GridEntryTests
         Assert.Equal("P10V001", P10.Grid(f.dghead).Rows(0)(0))
         P10.Close(f)
     End Sub
+
+    ' Import File, the user's way (X events): Mode of Transport picked with the mouse, the Callsign cell
+    ' clicked and Down pressed, then Down on the last port. Save stores the pick and no blank rows, and
+    ' the next import shows its header row.
+    <Fact>
+    Public Sub ImportGridsTakeMousePickAndDown()
+        Dim f = P10.OpenImport()
+        P10.Import(f, 0, P10.Work("cusrep_flat.txt"), f.rbXML)
+        Dim cell = Function(g As DataGridView, c As Integer) UI.RunGet(Function() g.GetCellDisplayRectangle(c, 0, False))
+        Dim r = cell(f.dghead, 4)
+        FocusTests.ClickAt(f.dghead, r.X + 10, r.Y + r.Height \ 2)
+        FocusTests.ClickAt(f.dghead, r.Right - 8, r.Y + r.Height \ 2)
+        Dim cb = UI.RunGet(Function() CType(f.dghead.EditingControl, ComboBox))
+        FocusTests.ClickAt(FocusTests.Inner(cb, "listbox_ctrl"), 10, cb.ItemHeight * 2 + cb.ItemHeight \ 2 + 1)
+        For Each g In {f.dghead, f.dgdetail}
+            r = cell(g, 0)
+            FocusTests.ClickAt(g, r.X + 10, r.Y + r.Height \ 2)
+            ComboPickTests.Press(g, &HFF54)
+        Next
+        Dim sRef = P10.Save(f)
+        Assert.Equal("3", App.Query("Select transport_mode from cusrep_edi Where reference_no = '" & sRef & "'").Rows(0)(0))
+        Assert.Equal(1, App.Query("Select * from cusrep_det_edi Where reference_no = '" & sRef & "'").Rows.Count)
+        P10.Import(f, 0, P10.Work("cusrep_flat.txt"), f.rbXML)
+        Assert.False(UI.RunGet(Function() f.dghead.Rows(0).IsNewRow))
+        P10.Close(f)
+    End Sub
 End Class
