@@ -203,9 +203,9 @@ Partial Class Master_BerthNumber
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(487, 579)
+        Me.Controls.Add(Me.gbSearch)
         Me.Controls.Add(Me.GroupBox1)
         Me.Controls.Add(Me.DG_Berth)
-        Me.Controls.Add(Me.gbSearch)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "Master_BerthNumber"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen

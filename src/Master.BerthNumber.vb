@@ -161,6 +161,7 @@ Public Class Master_BerthNumber
                 index += 1
             Next
             ' Save looks up the changes by the table name "Customer", so both names must match.
+            If sSQLrec.Tables.Contains("Customer") Then sSQLrec.Tables.Remove("Customer")
             sSQLrec.Tables.Add(dt)
 
             With DG_Berth
@@ -267,9 +268,9 @@ Public Class Master_BerthNumber
                     ' intcount persists across clicks, so each Search continues after the previous
                     ' match. Any exception, such as running past the last row, resets it to 0 so
                     ' the next click starts again from the top.
-                    If Not IsDBNull(Me.DG_Berth.Rows(intcount).Cells(0).Value) Then
-                        If InStr(UCase(Me.DG_Berth.Rows(intcount).Cells(0).Value), UCase(txSearch.Text), CompareMethod.Text) > 0 Then
-                            DG_Berth.CurrentCell = DG_Berth.Item(0, intcount)
+                    If Not IsDBNull(Me.DG_Berth.Rows(intcount).Cells(1).Value) Then
+                        If InStr(UCase(Me.DG_Berth.Rows(intcount).Cells(1).Value), UCase(txSearch.Text), CompareMethod.Text) > 0 Then
+                            DG_Berth.CurrentCell = DG_Berth.Item(1, intcount)
                             intcount = intcount + 1
                             Exit For
                         End If
@@ -282,9 +283,9 @@ Public Class Master_BerthNumber
         ElseIf cbSearch.Text = "Name" Then
             For Each row As DataGridViewRow In DG_Berth.Rows
                 Try
-                    If Not IsDBNull(Me.DG_Berth.Rows(intcount).Cells(1).Value) Then
-                        If InStr(UCase(Me.DG_Berth.Rows(intcount).Cells(1).Value), UCase(txSearch.Text), CompareMethod.Text) > 0 Then
-                            DG_Berth.CurrentCell = DG_Berth.Item(1, intcount)
+                    If Not IsDBNull(Me.DG_Berth.Rows(intcount).Cells(2).Value) Then
+                        If InStr(UCase(Me.DG_Berth.Rows(intcount).Cells(2).Value), UCase(txSearch.Text), CompareMethod.Text) > 0 Then
+                            DG_Berth.CurrentCell = DG_Berth.Item(2, intcount)
                             intcount = intcount + 1
                             Exit For
                         End If

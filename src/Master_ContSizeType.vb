@@ -136,6 +136,7 @@ Public Class Master_ContSizeType
             FileNumb(0) = intSourceF
             FileClose(FileNumb)
 
+            If sSQLrec.Tables.Contains("Customer") Then sSQLrec.Tables.Remove("Customer")
             sSQLrec.Tables.Add(dt)
             Me.DG_Country.DataSource = sSQLrec.Tables("Customer")
 

@@ -103,21 +103,6 @@ Public Class Master_CurrencyCode
         col5.DataType = System.Type.GetType("System.String")
         dt.Columns.Add(col5)
 
-        ' Rows.Count - 2 skips the last grid row, the new-row entry line. With four data rows plus
-        ' that line, i runs 3, 2, 1. Cells are read by position, matching the column order of the
-        ' import table.
-        For i = DG_Currency.Rows.Count - 2 To 1 Step -1
-            dr = dt.NewRow()
-            dr("COUNTRY_CODE") = DG_Currency.Item(0, i).Value
-            dr("CURRENCY_CODE") = DG_Currency.Item(1, i).Value
-            dr("CURRENCY_DESC") = DG_Currency.Item(2, i).Value
-            dr("LAST_USER") = DG_Currency.Item(3, i).Value
-            dr("LAST_UPDATED") = DG_Currency.Item(4, i).Value
-            dr("INTEGER_DESC") = DG_Currency.Item(5, i).Value
-            dr("DECIMAL_DESC") = DG_Currency.Item(6, i).Value
-            dt.Rows.Add(dr)
-        Next
-
         PopupWait.Show()
 
 
@@ -190,8 +175,7 @@ Public Class Master_CurrencyCode
         changes = sSQLrec.GetChanges
         If Not changes Is Nothing Then
             ' Import path: every row of the imported table is in the Added state, so after the
-            ' delete the adapter inserts the whole list. This covers the kept grid rows as well as
-            ' the file rows.
+            ' delete the adapter inserts the whole list.
             If flagImport = True Then
                 Try
 

@@ -132,6 +132,7 @@ Public Class Master_PackUnit
             FileClose(FileToClose)
 
             '====================================================
+            If sSQLrec.Tables.Contains("Customer") Then sSQLrec.Tables.Remove("Customer")
             sSQLrec.Tables.Add(dt)
             Me.DG_Unit.DataSource = sSQLrec.Tables("Customer")
             flagImport = True

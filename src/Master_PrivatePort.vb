@@ -136,8 +136,7 @@ Public Class Master_PrivatePort
 
     Private Sub btn_del_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_del.Click
 
-        ' Matches on TaxNo, not SHNAME, so every port row with this tax number is removed.
-        Dim sql As String = "delete from tblPrivatePort where TaxNo = '" + SqlText(txt_taxno.Text) + "'"
+        Dim sql As String = "delete from tblPrivatePort where SHNAME = '" + SqlText(txt_code.Text) + "'"
 
         Try
             SqlConn = Conn.OpenConnection("")
@@ -229,8 +228,7 @@ Public Class Master_PrivatePort
                     SqlText(txt_name.Text) + "','" + SqlText(txt_code.Text) + "','" + SqlText(txt_xmluser.Text) + "','" + SqlText(txt_nswuserT.Text) + "','" + SqlText(txt_nswuserP.Text) + "','" + _exportFlg + "')"
 
                 Else
-                    ' TaxNo is not in the SET list, so an edited tax number is not written back.
-                    sSQL = "Update tblPrivatePort Set FULLNAME = '" + _
+                    sSQL = "Update tblPrivatePort Set TaxNo = '" + SqlText(txt_taxno.Text) + "',FULLNAME = '" + _
                     SqlText(txt_name.Text) + "',XMLUserID = '" + SqlText(txt_xmluser.Text) + "',NSWIDTest = '" + SqlText(txt_nswuserT.Text) + "',NSWIDProd = '" + SqlText(txt_nswuserP.Text) + "',ExportFlg = '" + _exportFlg + "' where SHNAME = '" + SqlText(txt_code.Text) + "'"
 
                 End If

@@ -108,6 +108,7 @@ Public Class Master_Province
 
 
         ' Save finds the imported table by the name "Customer".
+        If sSQLrec.Tables.Contains("Customer") Then sSQLrec.Tables.Remove("Customer")
         sSQLrec.Tables.Add(dt)
         DG_Country.DataSource = sSQLrec.Tables("Customer")
     

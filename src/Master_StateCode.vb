@@ -288,6 +288,8 @@ Public Class Master_StateCode
 
                 End If
             End While
+            file.Close()
+            sSQLrec.Clear()
             Set_DataGrid()
             PopupWait.Close()
             flagImport = True

@@ -124,6 +124,7 @@ Public Class Master_Unit
             FileClose(intFile)
             ' The save path looks up the imported rows by the table name "Customer", so the two
             ' names must stay the same.
+            If sSQLrec.Tables.Contains("Customer") Then sSQLrec.Tables.Remove("Customer")
             sSQLrec.Tables.Add(dt)
 
             DG_Unit.DataSource = sSQLrec.Tables("Customer")

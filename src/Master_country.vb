@@ -109,6 +109,7 @@ Public Class Master_country
 
             ' The table must be named "Customer" because Save reads changes.Tables("Customer") on
             ' the import path. Its rows are all new, so GetChanges returns every imported row.
+            If sSQLrec.Tables.Contains("Customer") Then sSQLrec.Tables.Remove("Customer")
             sSQLrec.Tables.Add(dt)
             DG_Country.DataSource = sSQLrec.Tables("Customer")
             flagImport = True

@@ -314,7 +314,7 @@ Partial Public Class Profileconfig
 
         ' No Where clause: every profile row is overwritten.
         sSQL_3 = "Update profile set cusrep_xml_file = '" & EscapeSqlText(txCUSREP.Text) & "' ,baplie_xml_file = '" & EscapeSqlText(txCLIS.Text) & "' ,mman_xml_file = '" & EscapeSqlText(txSAOMAN.Text) & "'" & _
-                ",hman_xml_file = '" & EscapeSqlText(txMMAN.Text) & "' ,cancel_xml_file = '" & EscapeSqlText(txCANMAN.Text) & "' ,shipagent_address = '" & EscapeSqlText(txt_address.Text) & "'" & _
+                ",hman_xml_file = '" & EscapeSqlText(txMMAN.Text) & "' ,cancel_xml_file = '" & EscapeSqlText(txCANMAN.Text) & "' ,shipagent_address = '" & EscapeSqlText(txt_address_nb.Text) & "'" & _
                 ",rmman_xml_file = '" & EscapeSqlText(txRMMAN.Text) & "',tship_xml_file = '" & EscapeSqlText(txTSHIP.Text) & "',tgds_xml_file = '" & EscapeSqlText(txTGDS.Text) & "'"
 
         SqlConn = Conn.OpenConnection("")

@@ -99,7 +99,7 @@ Partial Public Class Profileconfig
 
         ' There is no Where clause here either, so every row of profile is rewritten.
         SqlString_ = "Update profile set cusrep_xml_file = '" & QuoteSql(txCUSREP.Text) & "' ,baplie_xml_file = '" & QuoteSql(txCLIS.Text) & "' ,mman_xml_file = '" & QuoteSql(txSAOMAN.Text) & "'"
-        SqlString_ = SqlString_ & ",hman_xml_file = '" & QuoteSql(txMMAN.Text) & "' ,cancel_xml_file = '" & QuoteSql(txCANMAN.Text) & "' ,shipagent_address = '" & QuoteSql(txt_address.Text) & "',rmman_xml_file = '" & QuoteSql(txRMMAN.Text) & "',tship_xml_file = '" & QuoteSql(txTSHIP.Text) & "',tgds_xml_file = '" & QuoteSql(txTGDS.Text) & "'"
+        SqlString_ = SqlString_ & ",hman_xml_file = '" & QuoteSql(txMMAN.Text) & "' ,cancel_xml_file = '" & QuoteSql(txCANMAN.Text) & "' ,shipagent_address = '" & QuoteSql(txt_address_ts.Text) & "',rmman_xml_file = '" & QuoteSql(txRMMAN.Text) & "',tship_xml_file = '" & QuoteSql(txTSHIP.Text) & "',tgds_xml_file = '" & QuoteSql(txTGDS.Text) & "'"
 
         SqlConn = Conn.OpenConnection("")
         Flag = Conn.Update_Insert_Delete_Data(SqlString_, SqlConn)

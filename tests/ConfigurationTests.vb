@@ -108,7 +108,7 @@ Public Class ConfigurationTests
             UI.ClearMessages()
             Dim frm = OpenOnTab(Of Profileconfig)(App.Main.ProfileSettingToolStripMenuItem, 1)
             UI.Run(Sub()
-                       frm.txt_userid_nb.Text = "P6XMLNB" : frm.txShipCode_nb.Text = "P6NB" : frm.txt_tax_nb.Text = "0105500000072"
+                       frm.txt_userid_nb.Text = "P6XMLNB" : frm.txShipCode_nb.Text = "P6NB" : frm.txt_tax_nb.Text = "0105500000072" : frm.txt_address_nb.Text = "P6 NB ROAD"
                        frm.txt_pathsend_nb.Text = "P6\NB\Send\*.xml" : frm.txt_pathrecv_nb.Text = "P6\NB\Recv\"
                        frm.rbAudiFile_nb.Checked = True : frm.txt_audilog_nb.Text = "P6\NB\Audit\"
                        TypeGridRow(frm.DG_Detail_nb, DBNull.Value, "CUSREP", "P6 NB CUSREP", "NB61", 5, DBNull.Value, DBNull.Value)
@@ -117,6 +117,7 @@ Public Class ConfigurationTests
                    End Sub)
             Assert.Equal({"P6\NB\Send\*.xml", "P6XMLNB", "P6NB", "F", "P6\NB\Audit\"}, Values("select sent_path, xml_userid, shipagent_code, AudiFg, auditlog_path from backup_gateway where gateway = 'NETBAY'"))
             Assert.Equal({"1", "VSL", "Y", "5"}, Values("select seq_no, doc_type, active_status, running from running_nb where mailbox = 'NB61'"))
+            Assert.Equal("P6 NB ROAD", Values("select shipagent_address from profile")(0))
 
             ' Set Default.
             frm = OpenOnTab(Of Profileconfig)(App.Main.ProfileSettingToolStripMenuItem, 1)
@@ -137,7 +138,7 @@ Public Class ConfigurationTests
 
             frm = OpenOnTab(Of Profileconfig)(App.Main.ProfileSettingToolStripMenuItem, 2)
             UI.Run(Sub()
-                       frm.txt_userid_ts.Text = "P6XMLTS" : frm.txt_pathsend_ts.Text = "P6\TS\Send\*.xml"
+                       frm.txt_userid_ts.Text = "P6XMLTS" : frm.txt_pathsend_ts.Text = "P6\TS\Send\*.xml" : frm.txt_address_ts.Text = "P6 TS ROAD"
                        frm.rbAudiDB_ts.Checked = True : frm.txServer_ts.Text = "P6TSSRV"
                        frm.btn_save_ts.PerformClick()
                        frm.btTS.PerformClick()
@@ -145,6 +146,7 @@ Public Class ConfigurationTests
                    End Sub)
             Assert.Equal({"P6\TS\Send\*.xml", "D", "P6TSSRV", "1"}, Values("select sent_path, AudiFg, AudiServer, flag_default from backup_gateway where gateway = 'TRADESIAM'"))
             Assert.Equal("0", Values("select flag_default from backup_gateway where gateway = 'NETBAY'")(0))
+            Assert.Equal("P6 TS ROAD", Values("select shipagent_address from profile")(0))
             Assert.Equal({"P6\TS\Send\*.xml", "D", "P6TSSRV"}, Values("select sent_path, AudiFg, AudiServer from xml_doc_path"))
             Assert.Equal("Update Success | Update Success | Update Success", UI.AllMessages())
         Finally

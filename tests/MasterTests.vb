@@ -108,7 +108,7 @@ Public Class MasterTests
 
     <Fact>
     Public Sub PrivatePortAddsAndRefusesDuplicateShortName()
-        App.Exec("delete from tblPrivatePort where SHNAME = 'P7PORT'")
+        App.Exec("delete from tblPrivatePort where SHNAME like 'P7PORT%'")
         For i = 1 To 2
             Dim frm = App.OpenFromMenu(Of Master_PrivatePort)(App.Main.ท่าเรือเอกชนToolStripMenuItem)
             UI.ClearMessages()
@@ -125,6 +125,18 @@ Public Class MasterTests
         Next
         Assert.Contains("Duplicate Short Port Name = P7PORT. Not Save Data", UI.AllMessages())
         Assert.Equal({"0105550000077|P7 PRIVATE TERMINAL|1"}, App.Query("select TaxNo, FULLNAME, ExportFlg from tblPrivatePort where SHNAME = 'P7PORT'").Rows.Cast(Of DataRow)().Select(Function(r) String.Join("|", r.ItemArray)).ToArray())
+        ' A second port of the same tax number deleted, P7PORT's tax number edited: P7PORT stays, with its new number (issue 29, items 1, 2).
+        App.Exec("insert into tblPrivatePort (TaxNo, FULLNAME, SHNAME, ExportFlg) values ('0105550000077', 'P7 SECOND', 'P7PORT2', '0')")
+        Dim port = App.OpenFromMenu(Of Master_PrivatePort)(App.Main.ท่าเรือเอกชนToolStripMenuItem)
+        UI.Run(Sub()
+                   port.txt_taxno.Text = "0105550000077" : port.txt_code.Text = "P7PORT2" : port.btn_del.PerformClick()
+               End Sub)
+        Assert.Equal(1, Count("select * from tblPrivatePort where SHNAME = 'P7PORT'"))
+        UI.Run(Sub()
+                   port.txt_taxno.Text = "0105550000078" : port.txt_code.Text = "P7PORT" : port.txt_name.Text = "P7 PRIVATE TERMINAL" : port.btn_save.PerformClick()
+                   port.Close()
+               End Sub)
+        Assert.Equal({"0105550000078|P7PORT"}, App.Query("select TaxNo, SHNAME from tblPrivatePort where SHNAME like 'P7PORT%'").Rows.Cast(Of DataRow)().Select(Function(r) String.Join("|", r.ItemArray)).ToArray())
     End Sub
 
     <Fact>

@@ -12,7 +12,8 @@ Public Class ReferenceImportTests
     ' The folder RefData serves (its build puts the text files and the two ZIPs there).
     Private Shared ReadOnly RefFiles As String = Path.GetFullPath(Path.Combine(UI.AppDir, "..", "..", "..", "..", "stubs", "RefData", "bin", "Debug", "net48", "files"))
 
-    ' Opens form T from its menu item and imports: chosen Nothing downloads (the copy the program
+    ' Opens form T from its menu item and imports twice, as a person may (the second import takes the
+    ' place of the first; issue 29, items 3 and 5): chosen Nothing downloads (the copy the program
     ' keeps in its download folder is removed first, so a stale one cannot pass); otherwise chosen is
     ' what the file dialog would set. Save writes the grid (the text imports); the ZIP imports write
     ' at once. Returns the message texts. PopupWait must have shown (where the form uses it) and be
@@ -28,6 +29,7 @@ Public Class ReferenceImportTests
                    Dim wait = Global.ZenneLin.My.MyProject.Forms.PopupWait
                    AddHandler wait.VisibleChanged, Sub() If wait.Visible Then shown = True
                    UI.Field(Of TextBox)(frm, "txt_filename").Text = If(chosen, "")
+                   UI.Field(Of Button)(frm, "btn_Import").PerformClick()
                    UI.Field(Of Button)(frm, "btn_Import").PerformClick()
                    If save Then UI.Field(Of Button)(frm, "btn_Csave").PerformClick()
                End Sub)
@@ -111,7 +113,7 @@ Public Class ReferenceImportTests
 
     <Fact>
     Public Sub CurrencyCodeDownloads()
-        Import(Of Master_CurrencyCode)(App.Main.CurrencyCodeToolStripMenuItem, "Currency.txt", Nothing)
+        Assert.Equal("Update Success", Import(Of Master_CurrencyCode)(App.Main.CurrencyCodeToolStripMenuItem, "Currency.txt", Nothing))
         Assert.Equal({"EUR|EURO", "JPY|YEN", "SGD|SINGAPORE DOLLAR", "THB|BAHT", "USD|US DOLLAR"},
                      Rows("select CURRENCY_CODE, CURRENCY_DESC from CURRENCY order by CURRENCY_CODE"))
         Assert.Equal(Today, CDate(App.Query("select LAST_UPDATED from CURRENCY where CURRENCY_CODE = 'THB'").Rows(0)(0)))
@@ -159,6 +161,14 @@ Public Class ReferenceImportTests
                       "85171200|000|โทรศัพท์สำหรับเครือข่ายเซลลูลาร์|TELEPHONES FOR CELLULAR NETWORKS|C62|7/2562|2019-06-01|9999-12-31",
                       "85171200|001|โทรศัพท์มือถือแบบสมาร์ทโฟน|SMARTPHONES|C62|7/2562|2019-06-01|2029-12-31"},
                      Rows("select rtrim(TAR_CL), TAR_ST, THAIDESCR, rtrim(ENGDESCR), G_UNIT, rtrim(ANN_NO), STR_DATE, FIN_DATE from REFTRS order by TAR_CL, TAR_ST"))
+        ' Imported again after reopening: each row shown once (issue 29, item 4).
+        Dim frm = App.OpenFromMenu(Of Master_StateCode)(App.Main.TariffStatToolStripMenuItem)
+        Assert.Equal(4, UI.RunGet(Function()
+                                      frm.btn_Import.PerformClick()
+                                      Dim n = frm.DG_ISOType.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow)
+                                      frm.Close()
+                                      Return n
+                                  End Function))
     End Sub
 
     <Fact>
@@ -188,6 +198,18 @@ Public Class ReferenceImportTests
                       "B0002|ท่าเทียบเรือ B5|LAEM CHABANG PORT|THLCH|ชลบุรี|LCMT",
                       "B0003|ท่าเรือกรุงเทพ 22|BANGKOK PORT|THBKK|กรุงเทพมหานคร|PORT AUTHORITY OF THAILAND"},
                      Rows("select BerthNo, BerthName, BerthPortNm, BerthPortCode, Province, Owner from BerthNumber order by BerthNo"))
+        ' Search shows its panel in front and moves to the berth of the code given (issue 28, item 2).
+        Dim frm = App.OpenFromMenu(Of Master_BerthNumber)(App.Main.BerthNumberToolStripMenuItem1)
+        Dim found = UI.RunGet(Function()
+                                  frm.btSearch.PerformClick()
+                                  Dim front = frm.GetChildAtPoint(frm.gbSearch.Location + New Drawing.Size(20, 20)) Is frm.gbSearch
+                                  frm.cbSearch.Text = "Code" : frm.txSearch.Text = "B0003"
+                                  frm.btSearchGB.PerformClick()
+                                  Dim code = front & "|" & frm.DG_Berth.CurrentRow.Cells("BerthNo").Value.ToString()
+                                  frm.Close()
+                                  Return code
+                              End Function)
+        Assert.Equal("True|B0003", found)
     End Sub
 
     <Fact>
