@@ -268,9 +268,9 @@ Public Class Master_BerthNumber
                     ' intcount persists across clicks, so each Search continues after the previous
                     ' match. Any exception, such as running past the last row, resets it to 0 so
                     ' the next click starts again from the top.
-                    If Not IsDBNull(Me.DG_Berth.Rows(intcount).Cells(1).Value) Then
-                        If InStr(UCase(Me.DG_Berth.Rows(intcount).Cells(1).Value), UCase(txSearch.Text), CompareMethod.Text) > 0 Then
-                            DG_Berth.CurrentCell = DG_Berth.Item(1, intcount)
+                    If Not IsDBNull(Me.DG_Berth.Rows(intcount).Cells("BerthNo").Value) Then
+                        If InStr(UCase(Me.DG_Berth.Rows(intcount).Cells("BerthNo").Value), UCase(txSearch.Text), CompareMethod.Text) > 0 Then
+                            DG_Berth.CurrentCell = DG_Berth.Item("BerthNo", intcount)
                             intcount = intcount + 1
                             Exit For
                         End If
@@ -283,9 +283,9 @@ Public Class Master_BerthNumber
         ElseIf cbSearch.Text = "Name" Then
             For Each row As DataGridViewRow In DG_Berth.Rows
                 Try
-                    If Not IsDBNull(Me.DG_Berth.Rows(intcount).Cells(2).Value) Then
-                        If InStr(UCase(Me.DG_Berth.Rows(intcount).Cells(2).Value), UCase(txSearch.Text), CompareMethod.Text) > 0 Then
-                            DG_Berth.CurrentCell = DG_Berth.Item(2, intcount)
+                    If Not IsDBNull(Me.DG_Berth.Rows(intcount).Cells("BerthName").Value) Then
+                        If InStr(UCase(Me.DG_Berth.Rows(intcount).Cells("BerthName").Value), UCase(txSearch.Text), CompareMethod.Text) > 0 Then
+                            DG_Berth.CurrentCell = DG_Berth.Item("BerthName", intcount)
                             intcount = intcount + 1
                             Exit For
                         End If
