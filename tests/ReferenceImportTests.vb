@@ -44,6 +44,17 @@ Public Class ReferenceImportTests
     End Function
 
     ' A copy of a served file in a folder of its own, as a person would pick it.
+    ' Opens the form again, imports and returns the rows its grid shows.
+    Private Shared Function RowsAfterReimport(Of T As Form)(ByVal item As ToolStripMenuItem) As Integer
+        Dim frm = App.OpenFromMenu(Of T)(item)
+        Return UI.RunGet(Function()
+                             UI.Field(Of Button)(frm, "btn_Import").PerformClick()
+                             Dim n = UI.Field(Of DataGridView)(frm, "DG_ISOType").Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow)
+                             frm.Close()
+                             Return n
+                         End Function)
+    End Function
+
     Private Shared Function Chosen(ByVal name As String) As String
         Dim dir = Path.Combine(Path.GetTempPath(), "zl-p7-chosen")
         Directory.CreateDirectory(dir)
@@ -144,13 +155,7 @@ Public Class ReferenceImportTests
                       "85171200|00001|000|C|0.000|2.500|C62|7/2562|2019-06-01|2019-06-01|9999-12-31|โทรศัพท์สำหรับเครือข่ายเซลลูลาร์"},
                      Rows("select rtrim(TAR_CL), TAR_SE, PRIVILEGE, DUTY_CODE, AD_V, SPEC_DUTY, SPEC_CODE, rtrim(ANN_NO), ANN_DATE, STR_DATE, FIN_DATE, DESCR from REFDRT order by TAR_CL, TAR_SE"))
         ' Imported again after reopening: the grid's rows are removed and read anew, each shown once.
-        Dim frm = App.OpenFromMenu(Of Master_SeqTariff)(App.Main.TariffSeqToolStripMenuItem)
-        Assert.Equal(4, UI.RunGet(Function()
-                                      frm.btn_Import.PerformClick()
-                                      Dim n = frm.DG_ISOType.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow)
-                                      frm.Close()
-                                      Return n
-                                  End Function))
+        Assert.Equal(4, RowsAfterReimport(Of Master_SeqTariff)(App.Main.TariffSeqToolStripMenuItem))
     End Sub
 
     <Fact>
@@ -162,13 +167,7 @@ Public Class ReferenceImportTests
                       "85171200|001|โทรศัพท์มือถือแบบสมาร์ทโฟน|SMARTPHONES|C62|7/2562|2019-06-01|2029-12-31"},
                      Rows("select rtrim(TAR_CL), TAR_ST, THAIDESCR, rtrim(ENGDESCR), G_UNIT, rtrim(ANN_NO), STR_DATE, FIN_DATE from REFTRS order by TAR_CL, TAR_ST"))
         ' Imported again after reopening: each row shown once (issue 29, item 4).
-        Dim frm = App.OpenFromMenu(Of Master_StateCode)(App.Main.TariffStatToolStripMenuItem)
-        Assert.Equal(4, UI.RunGet(Function()
-                                      frm.btn_Import.PerformClick()
-                                      Dim n = frm.DG_ISOType.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow)
-                                      frm.Close()
-                                      Return n
-                                  End Function))
+        Assert.Equal(4, RowsAfterReimport(Of Master_StateCode)(App.Main.TariffStatToolStripMenuItem))
     End Sub
 
     <Fact>
