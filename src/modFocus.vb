@@ -36,18 +36,22 @@ Module modFocus
     ''' As on Windows, every pick in a combo box registers. Under Mono (whose ComboBox has a
     ''' listbox_ctrl) Text = "" keeps the old item selected, so picking it again changed nothing;
     ''' Return or Escape, which reach its text box as key presses, leave no item selected though the
-    ''' box shows one, and Return in an open list raises no SelectionChangeCommitted; and a click on
-    ''' a list that is empty until its DropDown handler fills it raises DropDown but opens no list.
+    ''' box shows one; Return in an open list and Up or Down in a closed box raise no
+    ''' SelectionChangeCommitted; and a click on a list that is empty until its DropDown handler
+    ''' fills it raises DropDown but opens no list.
     ''' </summary>
     Private Sub PickAsOnWindows(ByVal cb As ComboBox)
         Dim field = Function(name As String) GetType(ComboBox).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         If field("listbox_ctrl") Is Nothing Then Return
+        Dim commit = Sub() GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(cb, New Object() {EventArgs.Empty})
         AddHandler cb.TextChanged, Sub(s, e) If cb.Text = "" Then field("selected_index").SetValue(cb, -1)
         AddHandler cb.KeyPress, Sub(s, e) If e.KeyChar = ChrW(Keys.Return) OrElse e.KeyChar = ChrW(Keys.Escape) Then e.Handled = True
         AddHandler cb.PreviewKeyDown, Sub(s, e)
+                                          Dim was As Integer = cb.SelectedIndex
+                                          If (e.KeyCode = Keys.Up OrElse e.KeyCode = Keys.Down) AndAlso Not cb.DroppedDown Then cb.BeginInvoke(New MethodInvoker(Sub() If cb.SelectedIndex <> was Then commit()))
                                           If e.KeyCode <> Keys.Return OrElse Not cb.DroppedDown Then Return
                                           cb.DroppedDown = False
-                                          If cb.SelectedIndex <> -1 Then GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(cb, New Object() {EventArgs.Empty})
+                                          If cb.SelectedIndex <> -1 Then commit()
                                       End Sub
         AddHandler cb.DropDown, Sub(s, e) If Control.MouseButtons = MouseButtons.Left AndAlso field("listbox_ctrl").GetValue(cb) Is Nothing AndAlso cb.Items.Count > 0 Then cb.DroppedDown = True
     End Sub

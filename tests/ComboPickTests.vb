@@ -134,4 +134,30 @@ Public Class ComboPickTests
         Assert.Equal(want, Scalar("Select processing_indicator From vessel_edi Where callsign = 'ZLCP03'"))
         UI.Run(Sub() f.Close())
     End Sub
+    ' Login: a click in the company box's text (its list stays closed) and Down show the company; with
+    ' the user and password, OK logs in (the pick built the connection string, as on Windows).
+    <Fact>
+    Public Sub LoginCompanyTakenWithDownInTheClosedBox()
+        App.Start()
+        Dim saved = modGParam.StrConn, dlg As Select_company = Nothing
+        UI.OnDialog("Select_company", Sub(f) dlg = CType(f, Select_company))
+        modGParam.StrConn = ""
+        Dim shown = Threading.Tasks.Task.Run(Sub() UI.Run(Sub()
+                                                              Using d As New Select_company
+                                                                  d.ShowDialog()
+                                                              End Using
+                                                          End Sub))
+        While dlg Is Nothing : Threading.Thread.Sleep(200) : End While
+        FocusTests.ClickAt(FocusTests.Inner(dlg.cbCompany, "textbox_ctrl"), 40, 8)
+        Press(dlg.cbCompany, &HFF54)
+        Dim conn = modGParam.StrConn
+        modGParam.StrConn = saved
+        UI.Run(Sub()
+                   dlg.txUser.Text = App.User : dlg.txPassword.Text = App.Password
+                   dlg.btOk.PerformClick()
+               End Sub)
+        shown.Wait()
+        Assert.Equal(saved, conn)
+        Assert.True(modGParam.sFlaglog)
+    End Sub
 End Class
