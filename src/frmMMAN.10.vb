@@ -80,6 +80,7 @@ Partial Public Class frmMMAN
         ' A new line starts with movement code "O" selected.
         cbMovement.SelectedValue = "O"
         emptySDetail()
+        emptyFgroup()
     End Sub
 
     Private Sub txGross_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txGross.Leave

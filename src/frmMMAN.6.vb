@@ -300,9 +300,15 @@ Partial Public Class frmMMAN
                         Conn.CloseConnection(SqlConn)
 
                         If added = True Then
-                            sDetUpdate = "Delete From hman_cont_det where reference_no = '" & SqlStr(txRefno.Text) & "' and bl_no = '" & SqlStr(txBLNo.Text) & "'"
+                            sDetUpdate = "Delete From hman_cont_det where reference_no = '" & SqlStr(txRefno.Text) & "' and bl_no = '" & SqlStr(txBLNo_old.Text) & "'"
                             SqlConn = Conn.OpenConnection("")
                             Conn.Update_Insert_Delete_Data(sDetUpdate, SqlConn)
+                            ' The bill's freight lines follow a changed B/L number.
+                            Dim cmdF As New System.Data.SqlClient.SqlCommand("Update hman_freight_det Set bl_no = @bl_no where reference_no = @reference_no and bl_no = @bl_no_old", SqlConn)
+                            cmdF.Parameters.AddWithValue("@bl_no", txBLNo.Text)
+                            cmdF.Parameters.AddWithValue("@reference_no", txRefno.Text)
+                            cmdF.Parameters.AddWithValue("@bl_no_old", txBLNo_old.Text)
+                            cmdF.ExecuteNonQuery()
                             Conn.CloseConnection(SqlConn)
 
                             For sub_s As Integer = 0 To lsSubDet.Items.Count - 1

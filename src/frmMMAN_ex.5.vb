@@ -438,9 +438,15 @@ Partial Public Class frmMMAN_ex
                                 ' On the update path the container rows are always deleted and
                                 ' rewritten. With an empty list, this leaves the bill with no
                                 ' container rows.
-                                strSQLSubDeleteAll = "Delete From hman_cont_det where reference_no = '" & Replace(txRefno.Text, "'", "''") & "' and bl_no = '" & Replace(txBLNo.Text, "'", "''") & "'"
+                                strSQLSubDeleteAll = "Delete From hman_cont_det where reference_no = '" & Replace(txRefno.Text, "'", "''") & "' and bl_no = '" & Replace(txBLNo_old.Text, "'", "''") & "'"
                                 sqlConn = Conn.OpenConnection("")
                                 Conn.Update_Insert_Delete_Data(strSQLSubDeleteAll, sqlConn)
+                                ' The bill's freight lines follow a changed B/L number.
+                                Dim cmdF As New System.Data.SqlClient.SqlCommand("Update hman_freight_det Set bl_no = @bl_no where reference_no = @reference_no and bl_no = @bl_no_old", sqlConn)
+                                cmdF.Parameters.AddWithValue("@bl_no", txBLNo.Text)
+                                cmdF.Parameters.AddWithValue("@reference_no", txRefno.Text)
+                                cmdF.Parameters.AddWithValue("@bl_no_old", txBLNo_old.Text)
+                                cmdF.ExecuteNonQuery()
                                 Conn.CloseConnection(sqlConn)
 
                                 For k As Integer = 0 To lsSubDet.Items.Count - 1

@@ -81,6 +81,7 @@ Partial Public Class frmMMAN_ex
         Call Set_Dropdown(strquery, "cargo_movement", cbMovement, "CARGOMOVE_DESC", "CARGOMOVE_CODE")
         cbMovement.SelectedValue = "O"
         Call emptySDetail()
+        Call emptyFgroup()
     End Sub
 
     Private Sub txGross_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txGross.Leave

@@ -96,12 +96,12 @@ Public Class MmanTests
         Assert.Contains("Save Detail Success", UI.AllMessages())
     End Sub
 
-    ' Freight of a B/L as a person enters it: the B/L picked, Freight, every charge 0 USD but the total;
-    ' Save.
+    ' Freight of a B/L as a person enters it: the B/L picked (bl "": the one on screen), Freight, every
+    ' charge 0 USD but the total; Save.
     Private Sub SaveFreight(ByVal f As Form, ByVal bl As String, ByVal total As String)
         UI.ClearMessages()
         UI.Run(Sub()
-                   ClickRow(Lv(f, "lsMMAN"), 1, bl)
+                   If bl <> "" Then ClickRow(Lv(f, "lsMMAN"), 1, bl)
                    Click(f, "btFreight")
                    For Each charge In New String() {"Frieght", "Basic", "BAF", "CAF", "THC", "CY", "CFS"}
                        Ctl(f, "tx" & charge).Text = "0"
@@ -114,20 +114,37 @@ Public Class MmanTests
         Assert.Contains("Save Frieght Success", UI.AllMessages())
     End Sub
 
-    ' A stored freight changed and saved again is stored; Copy Ref. copies the freight; Delete of the
-    ' copy's B/L deletes its freight (issue 29, item 8).
+    ' A stored freight changed and saved again is stored; the freight of a B/L just added (Add, its
+    ' number, Freight, Save) is stored; the B/L renamed and saved keeps its one container and its freight
+    ' under the new number (issue 32); Copy Ref. copies the freight; Delete of the copy's B/L deletes its
+    ' freight (issue 29, item 8).
     Private Sub FreightSavedAgainCopiedAndDeleted(ByVal f As Form, ByVal refNo As String, ByVal bl As String)
         SaveFreight(f, bl, "75.25")
-        Dim freight = "Select count(*) From hman_freight_det Where total_freight = 75.25 and bl_no = '" & bl & "' and reference_no = '"
-        Assert.Equal("1", Scalar(freight & refNo & "'"))
-        UI.Run(Sub() Click(f, "btCopyRef"))
-        Dim copyRef = UI.RunGet(Function() Ctl(f, "txRefno").Text)
-        Assert.Equal("1", Scalar(freight & copyRef & "'"))
+        Dim freight = Function(ref As String, b As String) Scalar("Select count(*) From hman_freight_det Where total_freight = 75.25 and bl_no = '" & b & "' and reference_no = '" & ref & "'")
+        Assert.Equal("1", freight(refNo, bl))
+        UI.Run(Sub()
+                   Click(f, "btAdd")
+                   Ctl(f, "txBLNo").Text = bl & "N"
+               End Sub)
+        SaveFreight(f, "", "75.25")
+        Assert.Equal("1", freight(refNo, bl & "N"))
+        UI.ClearMessages()
         UI.Run(Sub()
                    ClickRow(Lv(f, "lsMMAN"), 1, bl)
+                   Ctl(f, "txBLNo").Text = bl & "R"
+                   Click(f, "btSave")
+               End Sub)
+        Assert.Contains("Save Detail Success", UI.AllMessages())
+        Assert.Equal({"0", "1"}, {freight(refNo, bl), freight(refNo, bl & "R")})
+        Assert.Equal("1", Scalar("Select count(*) From hman_cont_det Where reference_no = '" & refNo & "' and bl_no Like '" & bl & "%'"))
+        UI.Run(Sub() Click(f, "btCopyRef"))
+        Dim copyRef = UI.RunGet(Function() Ctl(f, "txRefno").Text)
+        Assert.Equal("1", freight(copyRef, bl & "R"))
+        UI.Run(Sub()
+                   ClickRow(Lv(f, "lsMMAN"), 1, bl & "R")
                    Click(f, "btDel")
                End Sub)
-        Assert.Equal("0", Scalar(freight & copyRef & "'"))
+        Assert.Equal("0", freight(copyRef, bl & "R"))
     End Sub
 
     <Fact>
