@@ -105,12 +105,12 @@ Public Class Cls_XMLTemplate
         ' The applicant branch is zero-padded to six digits, so "1" becomes "000001" and a blank
         ' branch becomes "000000".
         xmlK.AppendLine(String.Format("<Branch>{0}</Branch>", FullZero(Trim(Branch), 6)))
-        xmlK.AppendLine(String.Format("<EnglishName>{0}</EnglishName>", Trim(EnglishName.Replace("&", "&amp;"))))
-        xmlK.AppendLine(String.Format("<ThaiName>{0}</ThaiName>", Trim(ThaiName.Replace("&", "&amp;"))))
-        xmlK.AppendLine(String.Format("<StreetAndNumber>{0}</StreetAndNumber>", Trim(StreetAndNumber.Replace("&", "&amp;"))))
-        If trim(District) <> "" Then xmlK.AppendLine(String.Format("<District>{0}</District>", trim(District.Replace("&", "&amp;"))))
-        If trim(SubProvince) <> "" Then xmlK.AppendLine(String.Format("<SubProvince>{0}</SubProvince>", trim(SubProvince.Replace("&", "&amp;"))))
-        If trim(Province) <> "" Then xmlK.AppendLine(String.Format("<Province>{0}</Province>", Trim(Province.Replace("&", "&amp;"))))
+        xmlK.AppendLine(String.Format("<EnglishName>{0}</EnglishName>", ReplaceSPChar(Trim(EnglishName))))
+        xmlK.AppendLine(String.Format("<ThaiName>{0}</ThaiName>", ReplaceSPChar(Trim(ThaiName))))
+        xmlK.AppendLine(String.Format("<StreetAndNumber>{0}</StreetAndNumber>", ReplaceSPChar(Trim(StreetAndNumber))))
+        If trim(District) <> "" Then xmlK.AppendLine(String.Format("<District>{0}</District>", ReplaceSPChar(Trim(District))))
+        If trim(SubProvince) <> "" Then xmlK.AppendLine(String.Format("<SubProvince>{0}</SubProvince>", ReplaceSPChar(Trim(SubProvince))))
+        If trim(Province) <> "" Then xmlK.AppendLine(String.Format("<Province>{0}</Province>", ReplaceSPChar(Trim(Province))))
         xmlK.AppendLine(String.Format("<Postcode>{0}</Postcode>", Trim(Postcode)))
         xmlK.AppendLine(String.Format("<CountryCode>{0}</CountryCode>", Trim(CountryCode)))
         xmlK.AppendLine("</TranshipmentApplicant>")
@@ -672,8 +672,8 @@ Public Class Cls_XMLTemplate
         xmlK.AppendLine("<TranshipmentApplicant>")
         xmlK.AppendLine(String.Format("<TaxNumber>{0}</TaxNumber>", Trim(TaxNumber)))
         xmlK.AppendLine(String.Format("<Branch>{0}</Branch>", FullZero(Trim(Branch), 6)))
-        xmlK.AppendLine(String.Format("<EnglishName>{0}</EnglishName>", Trim(EnglishName.Replace("&", "&amp;"))))
-        xmlK.AppendLine(String.Format("<ThaiName>{0}</ThaiName>", Trim(ThaiName.Replace("&", "&amp;"))))
+        xmlK.AppendLine(String.Format("<EnglishName>{0}</EnglishName>", ReplaceSPChar(Trim(EnglishName))))
+        xmlK.AppendLine(String.Format("<ThaiName>{0}</ThaiName>", ReplaceSPChar(Trim(ThaiName))))
         xmlK.AppendLine("</TranshipmentApplicant>")
         If trim(TaxNumberb) <> "" Then
             xmlK.AppendLine("<Broker>")
@@ -893,7 +893,7 @@ Public Class Cls_XMLTemplate
 
         NewBLofImportExport.AppendLine("</Consignee>")
 
-        NewBLofImportExport.AppendLine(String.Format("<GoodsDescription>{0}</GoodsDescription>", Trim(GoodsDescription.Replace("&", "&amp;"))))
+        NewBLofImportExport.AppendLine(String.Format("<GoodsDescription>{0}</GoodsDescription>", ReplaceSPChar(Trim(GoodsDescription))))
 
         NewBLofImportExport.AppendLine("<Package>")
         NewBLofImportExport.AppendLine(String.Format("<Amount>{0}</Amount>", PkiAmount))
@@ -921,9 +921,9 @@ Public Class Cls_XMLTemplate
             NewBLofImportExport.AppendLine("</Quantity>")
         End If
 
-        ' CInt needs Foreign to hold a number. A blank field throws InvalidCastException, and a
-        ' value above 2147483647 throws OverflowException. Foreign and Baht are written as read.
-        If CInt(Foreign) > 0 Then
+        ' Val reads a blank or non-numeric Foreign field as zero, so the block is then left out.
+        ' Foreign and Baht are written as read.
+        If Val(Foreign) > 0 Then
             Quantity2 = Mid(Foreign, 1, 16) & "." & Mid(Foreign, 17, 2)
             NewBLofImportExport.AppendLine("<CIFValue>")
             NewBLofImportExport.AppendLine(String.Format("<Foreign>{0}</Foreign>", Foreign))
@@ -931,7 +931,7 @@ Public Class Cls_XMLTemplate
             NewBLofImportExport.AppendLine("</CIFValue>")
         End If
         ' Temp2, the 12 characters at 793, is written as RateofExchange next to the currency code.
-        If CurrencyCode <> "" Then
+        If Trim(CurrencyCode) <> "" Then
             NewBLofImportExport.AppendLine(String.Format("<CurrencyCode>{0}</CurrencyCode>", CurrencyCode))
             Quantity2 = Mid(Quantity2, 1, 7) & "." & Mid(Quantity2, 8, 5)
             NewBLofImportExport.AppendLine(String.Format("<RateofExchange>{0}</RateofExchange>", Temp2))

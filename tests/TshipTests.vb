@@ -68,6 +68,20 @@ Public Class TshipTests
         Assert.Equal("THQZ1", c("port_of_discharge").ToString)
     End Sub
 
+    ' An applicant name with angle brackets is escaped, so the XML is still written.
+    <Fact>
+    Public Sub ApplicantNameWithAngleBracketsIsEscapedInTheXml()
+        Tship.Arrange()
+        Dim ref = Tship.EnterTship("ZLTBL7")
+        App.Exec("Update tship_edi Set ApplicantNameEN = 'ZLT <APPLICANT> CO' Where ReferenceNo = '" & ref & "'")
+        Dim frm = CType(Tship.OpenFromMainscreen("TSHIP", ref), frmTSHIP)
+        UI.ClearMessages()
+        UI.Run(Sub() frm.btXML.PerformClick())
+        Assert.Contains("Export XML File To", UI.AllMessages())
+        Assert.Contains("<EnglishName>ZLT &lt;APPLICANT&gt; CO</EnglishName>", Tship.ReadXml("TSHIP", ref))
+        UI.Run(Sub() frm.Close())
+    End Sub
+
     <Fact>
     Public Sub CopyRefCopiesTheDeclarationAndDeleteRenumbersItems()
         Tship.Arrange()
