@@ -54,6 +54,8 @@ Public Class cls_generate
             strsql = "Select * from reference_no where active_status = 'Y' and doc_code = '" & SqlText(doccode) & "'"
             sSQLrec = Conn.SelectDataset(strsql, "reference_no", SqlConn)
             dt = sSQLrec.Tables("reference_no")
+            Pre_Running = 0
+            Pre_carrier = ""
             For Each dr In dt.Rows
                 Pre_Running = dr("running").ToString
                 Pre_carrier = dr("prefix").ToString
@@ -91,6 +93,8 @@ Public Class cls_generate
             strsql = "Select * from reference_no_app where active_status = 'Y' and doc_code = '" & SqlText(doccode) & "'"
             sSQLrec = Conn.SelectDataset(strsql, "reference_no", SqlConn)
             dt = sSQLrec.Tables("reference_no")
+            Pre_Running = 0
+            Pre_carrier = ""
             For Each dr In dt.Rows
                 Pre_Running = dr("running").ToString
                 Pre_carrier = dr("mailbox").ToString
@@ -176,6 +180,7 @@ Public Class cls_generate
     Public Function getSeqNo(ByVal tablename As String) As Integer
         Dim strsql As String
         SqlConn = Conn.OpenConnection("")
+        Try
         strsql = "Select max(seq_no) as seqno from " & tablename
         sSQLrec = Conn.SelectDataset(strsql, tablename, SqlConn)
         dt = sSQLrec.Tables(tablename)
@@ -186,7 +191,9 @@ Public Class cls_generate
                 Pre_seqno = dr("seqno").ToString
             End If
         Next
+        Finally
         Conn.CloseConnection(SqlConn)
+        End Try
         Return Pre_seqno
     End Function
 
