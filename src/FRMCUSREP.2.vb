@@ -43,7 +43,7 @@ Partial Public Class frmCusrep
     Private Function CleanInvalidXmlChars(ByVal [text] As String)
 
 
-        Dim _re As String = ("[^\x09\x0A\x0D\x20-\uD7FF\uE000-\uFFFD\u10000-u10FFFF]")
+        Dim _re As String = ("[\uD800-\uDBFF](?![\uDC00-\uDFFF])|(?<![\uD800-\uDBFF])[\uDC00-\uDFFF]|[^\x09\x0A\x0D\x20-\uD7FF\uE000-\uFFFD\uD800-\uDFFF]")
         ' Matched characters are deleted, not replaced, so the result can be shorter than the
         ' input.
         Return Regex.Replace([text], _re, "")
