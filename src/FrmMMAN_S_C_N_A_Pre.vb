@@ -57,7 +57,7 @@ Public Class FrmMMAN_S_C_N_A_Pre
             sSQLrec = Conn.SelectDataset(StrSql, "tblCustomer", SqlConn)
             dt = sSQLrec.Tables("tblCustomer")
             ' The list is cleared only after the query returns. If the query throws, the catch
-            ' just closes the connection and the old rows stay.
+            ' clears the list, shows the error and closes the connection.
             lsCustomer.Items.Clear()
             For Each dr In dt.Rows
                 ' The sub-item order must stay matched to the hidden columns. The S, C, N and T
@@ -71,6 +71,8 @@ Public Class FrmMMAN_S_C_N_A_Pre
             Next
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
+            lsCustomer.Items.Clear()
+            MsgBox(ex.Message)
             Conn.CloseConnection(SqlConn)
         End Try
     End Sub
