@@ -84,6 +84,7 @@ Public Class FrmTSHIP_S_C_Pre
 
         Catch ex As Exception
             Conn.CloseConnection((SqlConn))
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
