@@ -1052,7 +1052,7 @@ Public Class FrmUpdateVersion
                                     run(0) = dr("running").ToString
                                 ElseIf Trim(dr("doc_code").ToString) = "COMAN" Or Trim(dr("doc_code").ToString) = "SAOPER" Then
                                     cat_prefix(1) = dr("prefix").ToString.Replace("'", "''")
-                                    docCode(1) = dr("doc_code").ToString
+                                    docCode(1) = "COMAN"
                                     run(1) = dr("running").ToString
                                 ElseIf Trim(dr("doc_code").ToString) = "MMAN" Then
                                     cat_prefix(2) = dr("prefix").ToString.Replace("'", "''")
@@ -1060,7 +1060,7 @@ Public Class FrmUpdateVersion
                                     run(2) = dr("running").ToString
                                 ElseIf Trim(dr("doc_code").ToString) = "BAPLIE" Or Trim(dr("doc_code").ToString) = "CLIS" Then
                                     cat_prefix(3) = dr("prefix").ToString.Replace("'", "''")
-                                    docCode(3) = dr("doc_code").ToString
+                                    docCode(3) = "BAPLIE"
                                     run(3) = dr("running").ToString
                                 ElseIf Trim(dr("doc_code").ToString) = "CANCEL" Then
                                     cat_prefix(4) = dr("prefix").ToString.Replace("'", "''")
@@ -1138,7 +1138,7 @@ Public Class FrmUpdateVersion
                                     run(0) = dr("running").ToString
                                 ElseIf Trim(dr("doc_code").ToString) = "COMAN" Or Trim(dr("doc_code").ToString) = "SAOPER" Then
                                     Nb_prefix(1) = dr("mailbox").ToString.Replace("'", "''")
-                                    docCode(1) = dr("doc_code").ToString
+                                    docCode(1) = "COMAN"
                                     run(1) = dr("running").ToString
                                 ElseIf Trim(dr("doc_code").ToString) = "MMAN" Then
                                     Nb_prefix(2) = dr("mailbox").ToString.Replace("'", "''")
@@ -1146,7 +1146,7 @@ Public Class FrmUpdateVersion
                                     run(2) = dr("running").ToString
                                 ElseIf Trim(dr("doc_code").ToString) = "BAPLIE" Or Trim(dr("doc_code").ToString) = "CLIS" Then
                                     Nb_prefix(3) = dr("mailbox").ToString.Replace("'", "''")
-                                    docCode(3) = dr("doc_code").ToString
+                                    docCode(3) = "BAPLIE"
                                     run(3) = dr("running").ToString
                                 ElseIf Trim(dr("doc_code").ToString) = "CANCEL" Then
                                     Nb_prefix(4) = dr("mailbox").ToString.Replace("'", "''")
@@ -1214,7 +1214,7 @@ Public Class FrmUpdateVersion
                                     run(0) = dr("running").ToString
                                 ElseIf Trim(dr("doc_code").ToString) = "COMAN" Or Trim(dr("doc_code").ToString) = "SAOPER" Then
                                     mailbox(1) = dr("mailbox").ToString.Replace("'", "''")
-                                    docCode(1) = dr("doc_code").ToString
+                                    docCode(1) = "COMAN"
                                     run(1) = dr("running").ToString
                                 ElseIf Trim(dr("doc_code").ToString) = "MMAN" Then
                                     mailbox(2) = dr("mailbox").ToString.Replace("'", "''")
@@ -1222,7 +1222,7 @@ Public Class FrmUpdateVersion
                                     run(2) = dr("running").ToString
                                 ElseIf Trim(dr("doc_code").ToString) = "BAPLIE" Or Trim(dr("doc_code").ToString) = "CLIS" Then
                                     mailbox(3) = dr("mailbox").ToString.Replace("'", "''")
-                                    docCode(3) = dr("doc_code").ToString
+                                    docCode(3) = "BAPLIE"
                                     run(3) = dr("running").ToString
                                 ElseIf Trim(dr("doc_code").ToString) = "CANCEL" Then
                                     mailbox(4) = dr("mailbox").ToString.Replace("'", "''")
@@ -1289,22 +1289,26 @@ Public Class FrmUpdateVersion
                         ' and CLIS share run_bap.
                         ds = Conn.SelectDataset("Select * from reference_no where active_status = 'Y' ", "ref", SqlConn)
                         dt = ds.Tables("ref")
+                        Dim pre_com As String = ""
+                        Dim pre_men As String = ""
+                        Dim pre_bap As String = ""
+                        Dim pre_can As String = ""
                         For Each dr In dt.Rows
                             If Trim(dr("doc_code").ToString) = "CUSREP" Then
                                 run_vsl = dr("running").ToString
                                 docCode_vsl = dr("prefix").ToString.Replace("'", "''")
                             ElseIf Trim(dr("doc_code").ToString) = "COMAN" Or Trim(dr("doc_code").ToString) = "SAOPER" Then
                                 run_com = dr("running").ToString
-                                docCode_vsl = dr("prefix").ToString.Replace("'", "''")
+                                pre_com = dr("prefix").ToString.Replace("'", "''")
                             ElseIf Trim(dr("doc_code").ToString) = "MMAN" Then
                                 run_men = dr("running").ToString
-                                docCode_vsl = dr("prefix").ToString.Replace("'", "''")
+                                pre_men = dr("prefix").ToString.Replace("'", "''")
                             ElseIf Trim(dr("doc_code").ToString) = "BAPLIE" Or Trim(dr("doc_code").ToString) = "CLIS" Then
                                 run_bap = dr("running").ToString
-                                docCode_vsl = dr("prefix").ToString.Replace("'", "''")
+                                pre_bap = dr("prefix").ToString.Replace("'", "''")
                             ElseIf Trim(dr("doc_code").ToString) = "CANCEL" Then
                                 run_can = dr("running").ToString
-                                docCode_vsl = dr("prefix").ToString.Replace("'", "''")
+                                pre_can = dr("prefix").ToString.Replace("'", "''")
                             End If
                         Next
                         ' Only the running table of the detected gateway is updated. The other two
@@ -1316,49 +1320,49 @@ Public Class FrmUpdateVersion
                                 ' in unquoted as numbers.
                                 strsql = "Update running_cat Set running = " & run_vsl & ",prefix = '" & docCode_vsl & "' Where doc_code = 'CUSREP' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
-                                strsql = "Update running_cat Set running = " & run_com & ",prefix = '" & docCode_vsl & "' Where doc_code = 'COMAN' and active_status = 'Y'"
+                                strsql = "Update running_cat Set running = " & run_com & ",prefix = '" & pre_com & "' Where doc_code = 'COMAN' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
-                                strsql = "Update running_cat Set running = " & run_men & ",prefix = '" & docCode_vsl & "' Where doc_code = 'MMAN' and active_status = 'Y'"
+                                strsql = "Update running_cat Set running = " & run_men & ",prefix = '" & pre_men & "' Where doc_code = 'MMAN' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
-                                strsql = "Update running_cat Set running = " & run_bap & ",prefix = '" & docCode_vsl & "' Where doc_code = 'BAPLIE' and active_status = 'Y'"
+                                strsql = "Update running_cat Set running = " & run_bap & ",prefix = '" & pre_bap & "' Where doc_code = 'BAPLIE' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
-                                strsql = "Update running_cat Set running = " & run_com & ",prefix = '" & docCode_vsl & "' Where doc_code = 'SAOPER' and active_status = 'Y'"
+                                strsql = "Update running_cat Set running = " & run_com & ",prefix = '" & pre_com & "' Where doc_code = 'SAOPER' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
-                                strsql = "Update running_cat Set running = " & run_bap & ",prefix = '" & docCode_vsl & "' Where doc_code = 'CLIS' and active_status = 'Y'"
+                                strsql = "Update running_cat Set running = " & run_bap & ",prefix = '" & pre_bap & "' Where doc_code = 'CLIS' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
-                                strsql = "Update running_cat Set running = " & run_can & ",prefix = '" & docCode_vsl & "' Where doc_code = 'CANCEL' and active_status = 'Y'"
+                                strsql = "Update running_cat Set running = " & run_can & ",prefix = '" & pre_can & "' Where doc_code = 'CANCEL' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
 
                             Case "NB"
                                 strsql = "Update running_nb Set running = " & run_vsl & ",mailbox = '" & docCode_vsl & "' Where doc_code = 'CUSREP' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
-                                strsql = "Update running_nb Set running = " & run_com & ",mailbox = '" & docCode_vsl & "' Where doc_code = 'COMAN' and active_status = 'Y'"
+                                strsql = "Update running_nb Set running = " & run_com & ",mailbox = '" & pre_com & "' Where doc_code = 'COMAN' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
-                                strsql = "Update running_nb Set running = " & run_men & ",mailbox = '" & docCode_vsl & "' Where doc_code = 'MMAN' and active_status = 'Y'"
+                                strsql = "Update running_nb Set running = " & run_men & ",mailbox = '" & pre_men & "' Where doc_code = 'MMAN' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
-                                strsql = "Update running_nb Set running = " & run_bap & ",mailbox = '" & docCode_vsl & "' Where doc_code = 'BAPLIE' and active_status = 'Y'"
+                                strsql = "Update running_nb Set running = " & run_bap & ",mailbox = '" & pre_bap & "' Where doc_code = 'BAPLIE' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
-                                strsql = "Update running_nb Set running = " & run_com & ",mailbox = '" & docCode_vsl & "' Where doc_code = 'SAOPER' and active_status = 'Y'"
+                                strsql = "Update running_nb Set running = " & run_com & ",mailbox = '" & pre_com & "' Where doc_code = 'SAOPER' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
-                                strsql = "Update running_nb Set running = " & run_bap & ",mailbox = '" & docCode_vsl & "' Where doc_code = 'CLIS' and active_status = 'Y'"
+                                strsql = "Update running_nb Set running = " & run_bap & ",mailbox = '" & pre_bap & "' Where doc_code = 'CLIS' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
-                                strsql = "Update running_nb Set running = " & run_can & ",mailbox = '" & docCode_vsl & "' Where doc_code = 'CANCEL' and active_status = 'Y'"
+                                strsql = "Update running_nb Set running = " & run_can & ",mailbox = '" & pre_can & "' Where doc_code = 'CANCEL' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
 
                             Case "TS"
                                 strsql = "Update running_ts Set running = " & run_vsl & ",mailbox = '" & docCode_vsl & "' Where doc_code = 'CUSREP' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
-                                strsql = "Update running_ts Set running = " & run_com & ",mailbox = '" & docCode_vsl & "' Where doc_code = 'COMAN' and active_status = 'Y'"
+                                strsql = "Update running_ts Set running = " & run_com & ",mailbox = '" & pre_com & "' Where doc_code = 'COMAN' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
-                                strsql = "Update running_ts Set running = " & run_men & ",mailbox = '" & docCode_vsl & "' Where doc_code = 'MMAN' and active_status = 'Y'"
+                                strsql = "Update running_ts Set running = " & run_men & ",mailbox = '" & pre_men & "' Where doc_code = 'MMAN' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
-                                strsql = "Update running_ts Set running = " & run_bap & ",mailbox = '" & docCode_vsl & "' Where doc_code = 'BAPLIE' and active_status = 'Y'"
+                                strsql = "Update running_ts Set running = " & run_bap & ",mailbox = '" & pre_bap & "' Where doc_code = 'BAPLIE' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
-                                strsql = "Update running_ts Set running = " & run_com & ",mailbox = '" & docCode_vsl & "' Where doc_code = 'SAOPER' and active_status = 'Y'"
+                                strsql = "Update running_ts Set running = " & run_com & ",mailbox = '" & pre_com & "' Where doc_code = 'SAOPER' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
-                                strsql = "Update running_ts Set running = " & run_bap & ",mailbox = '" & docCode_vsl & "' Where doc_code = 'CLIS' and active_status = 'Y'"
+                                strsql = "Update running_ts Set running = " & run_bap & ",mailbox = '" & pre_bap & "' Where doc_code = 'CLIS' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
-                                strsql = "Update running_ts Set running = " & run_can & ",mailbox = '" & docCode_vsl & "' Where doc_code = 'CANCEL' and active_status = 'Y'"
+                                strsql = "Update running_ts Set running = " & run_can & ",mailbox = '" & pre_can & "' Where doc_code = 'CANCEL' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
                         End Select
                         message = "Step 35 : Completed "
@@ -1415,7 +1419,8 @@ Public Class FrmUpdateVersion
         Dim sSave As String
 
         Try
-            OLEconn = New SqlClient.SqlConnection()
+            OLEconn = New SqlClient.SqlConnection(StrConn)
+            OLEconn.Open()
 
             cmdNewTable = New SqlClient.SqlCommand(sStrsql, OLEconn)
             iUpFlag = cmdNewTable.ExecuteNonQuery
@@ -1442,6 +1447,7 @@ Public Class FrmUpdateVersion
             End If
 
         Finally
+            If OLEconn IsNot Nothing Then OLEconn.Close()
 
         End Try
 
@@ -1466,7 +1472,8 @@ Public Class FrmUpdateVersion
         ' This is a reference assignment, not a copy. An array with fewer than 18 entries must end
         ' with an empty one before its last index, or the loop reads past its end.
         arrField1 = arrField
-        OLEconn = New SqlClient.SqlConnection
+        OLEconn = New SqlClient.SqlConnection(StrConn)
+        OLEconn.Open()
 
         i = 0
 
@@ -1492,7 +1499,7 @@ Public Class FrmUpdateVersion
                             WriteAllDAtaToFile(sLogUpdate, sSave)
                         End If
                     Catch ex As Exception
-                        drstemp.Close()
+                        If drstemp IsNot Nothing Then drstemp.Close()
                         Try
                             ' The fallback for a column that could not be altered, typically one
                             ' the table does not have yet.
@@ -1555,6 +1562,7 @@ Public Class FrmUpdateVersion
             ' Indexes 0 to 17 cover the 18 slots that ArrayField returns.
             i = i + 1
         Loop Until i > 17
+        OLEconn.Close()
 
     End Function
 
