@@ -45,6 +45,7 @@ Public Class FrmUser
             Next
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
+            MsgBox(ex.ToString)
             Conn.CloseConnection(SqlConn)
         End Try
     End Sub
@@ -229,12 +230,14 @@ Public Class FrmUser
         array(10) = 4
         ld_len = Len(as_pwd)
         Select Case ld_len
+            Case 0
+                as_pwd += "abcdefghij"
             Case 1
-                as_pwd += "vwxyzabc"
+                as_pwd += "abcdefghi"
             Case 2
-                as_pwd += "vwxyzab"
+                as_pwd += "abcdefgh"
             Case 3
-                as_pwd += "vwxyza"
+                as_pwd += "abcdefg"
             Case 4
                 as_pwd += "pqrstu"
             Case 5
@@ -278,12 +281,14 @@ Public Class FrmUser
             li_shift = (Asc(Microsoft.VisualBasic.Mid(as_pwd, array(i), 1)) - array(i))
             ls_pwd = ls_pwd & Chr(li_shift)
         Next
-        If Mid(ls_pwd, 3, 8) = "vwxyzabc" Then
+        If Mid(ls_pwd, 1, 10) = "abcdefghij" Then
+            ls_pwd = ""
+        ElseIf Mid(ls_pwd, 2, 9) = "abcdefghi" Then
+            ls_pwd = Mid(ls_pwd, 1, 1)
+        ElseIf Mid(ls_pwd, 3, 8) = "abcdefgh" Then
             ls_pwd = Mid(ls_pwd, 1, 2)
-        ElseIf Mid(ls_pwd, 4, 7) = "vwxyzab" Then
+        ElseIf Mid(ls_pwd, 4, 7) = "abcdefg" Then
             ls_pwd = Mid(ls_pwd, 1, 3)
-        ElseIf Mid(ls_pwd, 5, 6) = "vwxyza" Then
-            ls_pwd = Mid(ls_pwd, 1, 4)
         ElseIf Mid(ls_pwd, 5, 6) = "pqrstu" Then
             ls_pwd = Mid(ls_pwd, 1, 4)
         ElseIf Mid(ls_pwd, 6, 5) = "klmno" Then

@@ -194,11 +194,11 @@ Public Class Select_company
 
         Select Case li_len
             Case 1
-                as_pwd = as_pwd + "vwxyzabc"
+                as_pwd = as_pwd + "abcdefghi"
             Case 2
-                as_pwd = as_pwd + "vwxyzab"
+                as_pwd = as_pwd + "abcdefgh"
             Case 3
-                as_pwd = as_pwd + "vwxyza"
+                as_pwd = as_pwd + "abcdefg"
             Case 4
                 as_pwd = as_pwd + "pqrstu"
             Case 5

@@ -65,6 +65,37 @@ Public Class ManagementTests
         UI.Run(Sub() frm.Close())
     End Sub
 
+    ' A password of one to three characters is saved, logs in, and shows unscrambled in the list.
+    <Fact>
+    Public Sub ShortPasswordSavesAndLogsIn()
+        Dim frm = App.OpenFromMenu(Of FrmUser)(App.Main.UserManagementToolStripMenuItem)
+        App.Exec("delete from users where user_id = 'p35short'")
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   frm.btn_add.PerformClick()
+                   frm.txt_user.Text = "p35short" : frm.txt_password.Text = "ab1"
+                   frm.txt_name.Text = "P35 Short" : frm.cb_role.Text = "user"
+                   frm.btn_save.PerformClick()
+               End Sub)
+        Assert.Equal("Update Success", UI.AllMessages())
+        Dim role = modGParam.sLoginRole, user = modGParam.sLoginUser
+        modGParam.sFlaglog = False
+        UI.OnDialog("Select_company", Sub(f) App.Login(CType(f, Select_company), "p35short", "ab1"))
+        UI.Run(Sub()
+                   Using d As New Select_company
+                       d.ShowDialog()
+                   End Using
+               End Sub)
+        Assert.True(modGParam.sFlaglog)
+        Assert.Equal("P35 Short", modGParam.sLoginUser)
+        modGParam.sLoginRole = role : modGParam.sLoginUser = user
+        UI.Run(Sub()
+                   PickUser(frm, "p35short")
+                   Assert.Equal("ab1", frm.txt_password.Text)
+                   frm.Close()
+               End Sub)
+    End Sub
+
     ' Delete with no user picked deletes nothing and says so.
     <Fact>
     Public Sub UserDeleteWithoutPickIsUnsuccessful()
