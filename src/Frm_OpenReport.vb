@@ -32,11 +32,11 @@ Public Class Frm_OpenReport
     Dim wItem As ListViewItem
     Dim indexUpdate As String = ""
     ''' <summary>
-    ''' These are the default layout paths. Button1_Click replaces them according to doCompany
+    ''' These are the default layout path and subreport name. Button1_Click replaces them according to doCompany
     ''' before every preview.
     ''' </summary>
     Dim CurrentReports As String = My.Application.Info.DirectoryPath & "\DOFormHA.rpt"
-    Dim CurrentSubReports As String = My.Application.Info.DirectoryPath & "\SubDOManifest.rpt"
+    Dim CurrentSubReports As String = "SubDOManifest.rpt"
 
     ''' <summary>
     ''' Reads key=value lines from DOINI into doServer, doDB, doUser, doPassword and doCompany.
@@ -65,7 +65,7 @@ Public Class Frm_OpenReport
                             ' itself contain "=". For example, "PW = a=b" gives "a=b" (first "="
                             ' at 4, Mid from 5 for 8-4=4 characters).
                             doServer = Trim(Mid(Trim(strData), InStr(1, Trim(strData), "=") + 1, Len(Trim(strData)) - InStr(1, Trim(strData), "=")))
-                            If sServer = "local" Then sServer = "(" & sServer & ")"
+                            If doServer = "local" Then doServer = "(" & doServer & ")"
                         Case "DB"
                             doDB = Trim(Mid(Trim(strData), InStr(1, Trim(strData), "=") + 1, Len(Trim(strData)) - InStr(1, Trim(strData), "=")))
                         Case "USER"
@@ -110,7 +110,7 @@ Public Class Frm_OpenReport
 
     Private Function Set_Dropdown(ByVal str_sql As String, ByVal table_name As String, ByVal cb_name As ComboBox, _
         ByVal display_name As String, ByVal value_name As String)
-        ' Errors are swallowed here; the connection is closed on both the success and failure
+        ' Errors are shown to the user here; the connection is closed on both the success and failure
         ' paths.
         Try
             SqlConn = Conn.OpenConnection("")
@@ -124,6 +124,7 @@ Public Class Frm_OpenReport
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MsgBox(ex.Message)
         End Try
     End Function
 
@@ -297,6 +298,7 @@ Public Class Frm_OpenReport
             rsSQL = "Select * From hman_edi where reference_no = '" & SqlText(sReferenceNo) & "'"
             sSQLrec = Conn.SelectDataset(rsSQL, "hman_edi", SqlConn)
             dt = sSQLrec.Tables("hman_edi")
+            Conn.CloseConnection(SqlConn)
             Dim mreference As String = ""
             Dim mcallsign As String = ""
             Dim mvoyage As String = ""
@@ -362,6 +364,7 @@ Public Class Frm_OpenReport
                 vDoTest.wt_unit = dr("wt_unit").ToString
                 vDoTest.no_of_pkg = CType(dr("no_of_pkg").ToString, Integer)
                 Dim rpkg_unit As String = dr("pkg_unit").ToString
+                Conn.CloseConnection(SqlConn)
                 SqlConn = Conn.OpenConnection("")
                 Dim runittset As New DataSet()
                 Dim runitable As New DataTable
@@ -460,6 +463,7 @@ Public Class Frm_OpenReport
 
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MsgBox(ex.Message)
         End Try
         ' The report is built even after a failure in the Try block, using whatever rows were
         ' collected up to that point.
@@ -471,6 +475,12 @@ Public Class Frm_OpenReport
         ' The subreport is looked up by the name set in Button1_Click, which must match the
         ' subreport's name inside the layout.
         crpOpenReport.Subreports.Item(CurrentSubReports).SetDataSource(vDonotSub)
+        If TypeOf crvDisplay.ReportSource Is ReportDocument Then
+            Dim oldReport As ReportDocument = CType(crvDisplay.ReportSource, ReportDocument)
+            crvDisplay.ReportSource = Nothing
+            oldReport.Close()
+            oldReport.Dispose()
+        End If
         crvDisplay.ReportSource = crpOpenReport
         crvDisplay.Show()
     End Sub
@@ -623,9 +633,9 @@ Public Class Frm_OpenReport
             Dim Index As Integer
             show_ddl = SetCursorDDL(rsSQL, "hman_bl_edi_", " and  delivery_place = '" & SqlText(cbDel.Text) & "'")
             Call Set_Dropdown(rsSQL, "hman_bl_edi", cbDel, "delivery_place", "delivery_place")
-            Index = cbBL.FindStringExact(show_ddl, 0)
+            Index = cbDel.FindStringExact(show_ddl, 0)
             If Index > 0 Then
-                cbBL.SelectedIndex = Index
+                cbDel.SelectedIndex = Index
             End If
         Else
             MsgBox("Please Choose Reference No Before Choose Place of Delivery")

@@ -58,6 +58,14 @@ Namespace CrystalDecisions.CrystalReports.Engine
             _subreports.Clear()
         End Sub
 
+        ' A closed report holds no layout or rows, as after the real engine's Close.
+        Public Sub Close()
+            _fileName = ""
+            TableNames.Clear()
+            TableData.Clear()
+            _subreports.Clear()
+        End Sub
+
         ' A list of row objects becomes the table named after the row class (Namespace_Class, as the
         ' real engine names a table made from a class); a DataTable keeps its own name; a DataSet
         ' gives each of its tables.
