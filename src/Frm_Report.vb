@@ -283,6 +283,7 @@ Public Class Frm_Report
             Dim sstr As String = "Select * From hman_edi where reference_no = '" & SqlText(sReferenceNo) & "'"
             sSQLrec = Conn.SelectDataset(sstr, "hman_edi", SqlConn)
             dt = sSQLrec.Tables("hman_edi")
+            Conn.CloseConnection(SqlConn)
 
             ' Each header row becomes one hman_ediRow. In each lookup below, the last matching row
             ' wins, and no match leaves the property unset.
@@ -425,6 +426,7 @@ Public Class Frm_Report
 
             sSQLrec = Conn.SelectDataset(str_sql, "hman_bl_edi", SqlConn)
             dt = sSQLrec.Tables("hman_bl_edi")
+            Conn.CloseConnection(SqlConn)
             ' When no bill row matches, the viewer keeps whatever report it showed before and no
             ' message is given.
             If dt.Rows.Count > 0 Then
@@ -596,12 +598,18 @@ Public Class Frm_Report
             ' The subreport is looked up by this exact name inside the loaded report.
             rpt.Subreports("SubCargoManifest.rpt").SetDataSource(dtC)
 
+            Dim oldRpt As ReportDocument = TryCast(crvDisplay.ReportSource, ReportDocument)
             crvDisplay.ReportSource = rpt
+            If oldRpt IsNot Nothing Then
+                oldRpt.Close()
+                oldRpt.Dispose()
+            End If
             crvDisplay.Show()
 
             Exit Sub
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MessageBox.Show(ex.Message, "ผลการตรวจสอบ", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Exit Sub
         End Try
     End Sub
@@ -874,6 +882,15 @@ Public Class Frm_Report
             System.Threading.Thread.CurrentThread.CurrentCulture = storeCulture
             MsgBox("Export Excel Report to Path : " & xlsSaveFileName & " Completed")
         Catch ex As Exception
+            If MyXLS IsNot Nothing Then
+                If MyWorkBook IsNot Nothing Then
+                    Try : MyWorkBook.Close(False) : Catch exClose As Exception : End Try
+                End If
+                Try : MyXLS.Quit() : Catch exQuit As Exception : End Try
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(MyXLS)
+                MyWorkBook = Nothing
+                MyXLS = Nothing
+            End If
             System.Threading.Thread.CurrentThread.CurrentCulture = storeCulture
             MsgBox("Export Excel Report to Path : " & xlsSaveFileName & " Failed")
         End Try
@@ -892,6 +909,7 @@ Public Class Frm_Report
         Dim sstr As String = "Select * From hman_edi where reference_no = '" & SqlText(sReferenceNo) & "'"
         sSQLrec = Conn.SelectDataset(sstr, "hman_edi", SqlConn)
         dt = sSQLrec.Tables("hman_edi")
+        Conn.CloseConnection(SqlConn)
 
         For Each dr In dt.Rows
 
@@ -963,6 +981,7 @@ Public Class Frm_Report
             SqlConn = Conn.OpenConnection("")
             rTB_A = Conn.SelectDataset(sSQL_1, "s_package", SqlConn)
             dataTb_A = rTB_A.Tables("s_package")
+            Conn.CloseConnection(SqlConn)
             For Each xrow As Object In dataTb_A.Rows
 
                 Dim rTB_B As New DataSet
@@ -1058,6 +1077,7 @@ Public Class Frm_Report
 
         sSQLrec = Conn.SelectDataset(sql_str, "hman_bl_edi", SqlConn)
         dt = sSQLrec.Tables("hman_bl_edi")
+        Conn.CloseConnection(SqlConn)
 
         ' cnt_unit is stored on each item but is not one of the columns written to the CSV.
         If dt.Rows.Count > 0 Then
@@ -1193,6 +1213,7 @@ Public Class Frm_Report
                 ' the container table here does not change which bill rows are walked. From this
                 ' line on, dt means the containers of the current BL only.
                 dt = sSQLrec.Tables("hman_cont_det")
+                Conn.CloseConnection(SqlConn)
                 Dim v_ro As Integer = 0
                 If dt.Rows.Count > 0 Then
                     For Each controw As Object In dt.Rows
@@ -1213,7 +1234,7 @@ Public Class Frm_Report
                             ' consignee_all_desc and still land in one cell. The unwrapped fields
                             ' (package count and unit, weight, units, IMO class, UN No.) must not
                             ' contain a comma, or every later column shifts.
-                            sb.Append(charcd + item.BLNo + charcd + "," & item.no_of_pkg.ToString & "," & item.pkg_unit & "," + charcd + item.goods_desc + charcd + "," + charcd + item.marks_no + charcd + "," + charcd + item.shipper_all_desc + charcd + "," + charcd + item.consignee_all_desc + charcd + "," + charcd + item.notify_all_desc + charcd + "," + charcd + item.applicant_all_desc + charcd + "," & item.gwt.ToString & "," & item.wt_unit & "," & item.measurement.ToString & "," & item.measurement_unit & "," + charcd + item.pol + charcd + "," + charcd + item.port_of_discharge + charcd + "," + charcd + item.delivery_place + charcd + "," + charcd + itema.container_no + charcd + "," & itema.imo_class & "," & itema.un_no)
+                            sb.Append(charcd + item.BLNo + charcd + "," & item.no_of_pkg.ToString & "," & item.pkg_unit & "," + charcd + item.goods_desc.Replace(charcd, charcd & charcd) + charcd + "," + charcd + item.marks_no.Replace(charcd, charcd & charcd) + charcd + "," + charcd + item.shipper_all_desc + charcd + "," + charcd + item.consignee_all_desc + charcd + "," + charcd + item.notify_all_desc + charcd + "," + charcd + item.applicant_all_desc + charcd + "," & item.gwt.ToString & "," & item.wt_unit & "," & item.measurement.ToString & "," & item.measurement_unit & "," + charcd + item.pol + charcd + "," + charcd + item.port_of_discharge + charcd + "," + charcd + item.delivery_place + charcd + "," + charcd + itema.container_no + charcd + "," & itema.imo_class & "," & itema.un_no)
                             sb.AppendLine()
                         Else
                             sb.Append(",,,,,,,,,,,,,,,," + charcd + itema.container_no + charcd + "," & itema.imo_class & "," & itema.un_no)
@@ -1223,7 +1244,7 @@ Public Class Frm_Report
                 Else
                     ' A BL with no container still gets one line. The trailing ",,," leaves the
                     ' last three columns empty so the row keeps 19 fields.
-                    sb.Append(charcd + item.BLNo + charcd + "," & item.no_of_pkg.ToString & "," & item.pkg_unit & "," + charcd + item.goods_desc + charcd + "," + charcd + item.marks_no + charcd + "," + charcd + item.shipper_all_desc + charcd + "," + charcd + item.consignee_all_desc + charcd + "," + charcd + item.notify_all_desc + charcd + "," + charcd + item.applicant_all_desc + charcd + "," & item.gwt.ToString & "," & item.wt_unit & "," & item.measurement.ToString & "," & item.measurement_unit & "," + charcd + item.pol + charcd + "," + charcd + item.port_of_discharge + charcd + "," + charcd + item.delivery_place + charcd + ",,,")
+                    sb.Append(charcd + item.BLNo + charcd + "," & item.no_of_pkg.ToString & "," & item.pkg_unit & "," + charcd + item.goods_desc.Replace(charcd, charcd & charcd) + charcd + "," + charcd + item.marks_no.Replace(charcd, charcd & charcd) + charcd + "," + charcd + item.shipper_all_desc + charcd + "," + charcd + item.consignee_all_desc + charcd + "," + charcd + item.notify_all_desc + charcd + "," + charcd + item.applicant_all_desc + charcd + "," & item.gwt.ToString & "," & item.wt_unit & "," & item.measurement.ToString & "," & item.measurement_unit & "," + charcd + item.pol + charcd + "," + charcd + item.port_of_discharge + charcd + "," + charcd + item.delivery_place + charcd + ",,,")
                     sb.AppendLine()
                 End If
 

@@ -246,6 +246,29 @@ Public Class ReportTests
         End Try
     End Sub
 
+    ' A goods description with an inch sign keeps it in its cell of the export.
+    <Fact>
+    Public Sub CargoManifestExportKeepsInchSign()
+        Const ref = "RPCM00000003"
+        Manifest(ref)
+        App.Exec("UPDATE hman_bl_edi SET goods_desc = 'PIPE 2"" DIA' WHERE bl_no = '" & ref & "B1'")
+        Dim xls = ExcelFile(ref & "_All_CargoManifest.xls")
+        Dim frm As Frm_Report = Nothing
+        Try
+            UI.Run(Sub()
+                       sReferenceNo = ref
+                       frm = Global.ZenneLin.My.MyProject.Forms.Frm_Report
+                       frm.Show()
+                       frm.ckAll.Checked = True
+                       frm.btExcel.PerformClick()
+                   End Sub)
+            Dim b1 = Sheet(xls).Single(Function(r) r.Length > 0 AndAlso r(0) = ref & "B1")
+            Assert.Equal({"PIPE 2"" DIA", "MARK ONE"}, b1.Skip(3).Take(2).ToArray())
+        Finally
+            UI.Run(Sub() If frm IsNot Nothing Then frm.Close())
+        End Try
+    End Sub
+
     ' ---- Frm_ReportCLIS: container list ------------------------------------------------------------
 
     <Fact>
