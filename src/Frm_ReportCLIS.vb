@@ -300,13 +300,14 @@ Public Class Frm_ReportCLIS
         Dim baplieBL As New List(Of baplie_bl_ediRow)
         Dim processing As String = ""
 
-        ' Any exception ends the data gathering without a message. The report below is still
+        ' Any exception ends the data gathering with a message. The report below is still
         ' loaded with the rows collected up to that point.
         Try
             SqlConn = Conn.OpenConnection("")
             Dim sSql As String = "Select * From baplie_edi where reference_no = '" & SqlQuote(sReferenceNo) & "'"
             sSQLrec = Conn.SelectDataset(sSql, "baplie_edi", SqlConn)
             dt = sSQLrec.Tables("baplie_edi")
+            Conn.CloseConnection(SqlConn)
 
             For Each dr In dt.Rows
                 Dim bap_h As New baplie_ediRow
@@ -395,6 +396,7 @@ Public Class Frm_ReportCLIS
             sSQLrec = Conn.SelectDataset(sSql_bldetail, "baplie_bl_edi", SqlConn)
 
             dt = sSQLrec.Tables("baplie_bl_edi")
+            Conn.CloseConnection(SqlConn)
             For Each dr In dt.Rows
                 ' As in the header loop, these locals hide the form fields, so the lookups below
                 ' leave the baplie_bl_edi table being iterated untouched.
@@ -465,6 +467,7 @@ Public Class Frm_ReportCLIS
                 For Each d In dt.Rows
                     data.container_type = Trim(d("CONTAINER_TYPE_DESC").ToString)
                 Next
+                Conn.CloseConnection(SqlConn)
 
                 sql = " Select * from container_status where seq_no = '" & SqlQuote(dr("container_status_seq").ToString) & "'"
                 SqlConn = Conn.OpenConnection("")
@@ -582,7 +585,8 @@ Public Class Frm_ReportCLIS
 
             Next
         Catch ex As Exception
-
+            Conn.CloseConnection(SqlConn)
+            MsgBox("Report Error : " & ex.Message)
         End Try
         ' The report file chosen in Load is loaded again on every preview.
         Dim rptDoc As New ReportDocument
@@ -1009,7 +1013,7 @@ Public Class Frm_ReportCLIS
             ' container. They take pod and delivery_place from that first row. With no rows the
             ' file holds only the totals line.
             If CntBL = 0 Then
-                bldet = ",,,,,Inward Container List"
+                bldet = ",,,,,Outward Container List"
                 If System.IO.File.Exists(CSVPath) Then
                     Wlog.AppendLog(CSVPath, bldet)
                 Else
@@ -1056,12 +1060,13 @@ Public Class Frm_ReportCLIS
                 size = port.container_length & "x" & port.container_weight & "x" & port.container_height
             End If
 
-            ' The operator name is wrapped in double quotes so that a comma inside it stays in one
-            ' cell. The other fields are written as they are. The column order must stay in step
+            ' The operator name and the remark are wrapped in double quotes so that a comma inside
+            ' them stays in one cell; quotes inside the remark are doubled. The other fields are
+            ' written as they are. The column order must stay in step
             ' with the heading line written above.
             detail = CntBL.ToString & "," & port.container_no & "," & size & "," & port.status & "," & port.container_material & "," & _
                  port.container_type & "," & port.gwt.ToString & "," & charcd & port.cnee_name & charcd + "," & port.imo_class & "," & _
-                  port.un_number & "," & port.reefer_temperature & "," & port.freetext_remark & "," & port.pol
+                  port.un_number & "," & port.reefer_temperature & "," & charcd & port.freetext_remark.Replace(charcd, charcd & charcd) & charcd & "," & port.pol
 
 
             If System.IO.File.Exists(CSVPath) Then
@@ -1095,9 +1100,10 @@ Public Class Frm_ReportCLIS
             Wlog.WriteLog(CSVPath, bldet)
         End If
 
+        Dim app As Microsoft.Office.Interop.Excel.Application = Nothing
+        Dim oldCI As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
         Try
-            Dim app As New Microsoft.Office.Interop.Excel.Application
-            Dim oldCI As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
+            app = New Microsoft.Office.Interop.Excel.Application
 
             ' Excel is driven under en-US culture while it opens the CSV and saves the workbook.
             ' oldCI is put back after the CSV is deleted.
@@ -1134,7 +1140,15 @@ Public Class Frm_ReportCLIS
             System.Threading.Thread.CurrentThread.CurrentCulture = oldCI
 
         Catch ex As Exception
-
+            System.Threading.Thread.CurrentThread.CurrentCulture = oldCI
+            If app IsNot Nothing Then
+                Try
+                    app.Quit()
+                Catch
+                End Try
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(app)
+            End If
+            Throw
         End Try
 
 
@@ -1290,9 +1304,10 @@ Public Class Frm_ReportCLIS
             Wlog.WriteLog(CSVPath, bldet)
         End If
 
+        Dim app As Microsoft.Office.Interop.Excel.Application = Nothing
+        Dim oldCI As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
         Try
-            Dim app As New Microsoft.Office.Interop.Excel.Application
-            Dim oldCI As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
+            app = New Microsoft.Office.Interop.Excel.Application
 
             System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-US")
             app.Visible = False
@@ -1318,7 +1333,15 @@ Public Class Frm_ReportCLIS
             System.Threading.Thread.CurrentThread.CurrentCulture = oldCI
 
         Catch ex As Exception
-
+            System.Threading.Thread.CurrentThread.CurrentCulture = oldCI
+            If app IsNot Nothing Then
+                Try
+                    app.Quit()
+                Catch
+                End Try
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(app)
+            End If
+            Throw
         End Try
 
 
@@ -1342,6 +1365,7 @@ Public Class Frm_ReportCLIS
         Dim sSql As String = "Select * From baplie_edi where reference_no = '" & SqlQuote(sReferenceNo) & "'"
         sSQLrec = Conn.SelectDataset(sSql, "baplie_edi", SqlConn)
         dt = sSQLrec.Tables("baplie_edi")
+        Conn.CloseConnection(SqlConn)
 
         For Each dr In dt.Rows
 
@@ -1409,9 +1433,10 @@ Public Class Frm_ReportCLIS
             sSQLrec = Conn.SelectDataset(sSql_bldetail, "baplie_bl_edi", SqlConn)
 
             dt = sSQLrec.Tables("baplie_bl_edi")
+            Conn.CloseConnection(SqlConn)
             ' An exception in this loop, for example from CDec on a non-numeric gwt, ends it.
-            ' listbaplie_bl_edi keeps the rows added before that point, and the export carries on
-            ' with them.
+            ' The connection is closed and the exception is passed on, so the export stops
+            ' with an error.
             For Each dr In dt.Rows
                 Dim ds_bl As New DataSet
                 Dim dt_bl As New DataTable
@@ -1474,6 +1499,7 @@ Public Class Frm_ReportCLIS
                 For Each d In dt_bl.Rows
                     bap_det.container_type = Trim(d("CONTAINER_TYPE_DESC").ToString)
                 Next
+                Conn.CloseConnection(SqlConn)
 
                 sql_bl = " Select * from container_status where seq_no = '" & SqlQuote(dr("container_status_seq").ToString) & "'"
                 SqlConn = Conn.OpenConnection("")
@@ -1572,7 +1598,8 @@ Public Class Frm_ReportCLIS
 
             Next
         Catch ex As Exception
-
+            Conn.CloseConnection(SqlConn)
+            Throw
         End Try
 
     End Sub

@@ -344,6 +344,31 @@ Public Class ReportTests
         End Try
     End Sub
 
+    ' The outward list is titled so, and a remark with a comma stays in its cell.
+    <Fact>
+    Public Sub ContainerListExportKeepsRemarkWithComma()
+        Const ref = "RPCL00000003"
+        ContainerList(ref)
+        App.Exec("UPDATE baplie_bl_edi SET freetext_remark = 'FRAGILE, KEEP DRY' WHERE container_no = '" & ref & "K1'")
+        Dim frm As Frm_ReportCLIS = Nothing
+        Try
+            UI.Run(Sub()
+                       sReferenceNo = ref
+                       sCaseCLIS = "1"
+                       frm = Global.ZenneLin.My.MyProject.Forms.Frm_ReportCLIS
+                       frm.Show()
+                       frm.ckAll.Checked = True
+                       frm.btPrev.PerformClick()
+                       frm.btExcel.PerformClick()
+                   End Sub)
+            Dim cells = Sheet(ExcelFile(ref & "_All_ContainerList.xls"))
+            Assert.Equal("Outward Container List", cells(0)(5))
+            Assert.Equal({"FRAGILE, KEEP DRY", "RPPOL"}, cells(5).Skip(11).ToArray())
+        Finally
+            UI.Run(Sub() If frm IsNot Nothing Then frm.Close())
+        End Try
+    End Sub
+
     ' ---- Frm_DOReport: delivery order ----------------------------------------------------------------
 
     <Fact>
