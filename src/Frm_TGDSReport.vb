@@ -239,6 +239,7 @@ Public Class Frm_TGDSReport
             Dim sql1 As String = "Select * From tgds_edi where ReferenceNo = '" & SqlText(sReferenceNo) & "'"
             sSQLrec = Conn.SelectDataset(sql1, "tgds_edi", SqlConn)
             dt = sSQLrec.Tables("tgds_edi")
+            Conn.CloseConnection(SqlConn)
             Dim dsn As DataSet
             Dim dtn As DataTable
             ' dr is the form-level field. It must stay the tgds_edi row for the whole iteration,
@@ -408,6 +409,7 @@ Public Class Frm_TGDSReport
             Else
                 ' With no bill-of-lading lines the report is not loaded, so the viewer keeps
                 ' whatever it showed before.
+                Conn.CloseConnection(SqlConn)
                 Exit Sub
             End If
 
@@ -420,7 +422,12 @@ Public Class Frm_TGDSReport
             ' data is not bound.
             rpt1.Database.Tables("ZenneLin_tgds_ediRow").SetDataSource(tgds_eili)
             rpt1.Database.Tables("ZenneLin_tgds_bl_ediRow").SetDataSource(tgds_im_eili)
+            Dim oldRpt As ReportDocument = TryCast(Me.crvDisplay.ReportSource, ReportDocument)
             Me.crvDisplay.ReportSource = rpt1
+            If oldRpt IsNot Nothing AndAlso oldRpt IsNot rpt1 Then
+                oldRpt.Close()
+                oldRpt.Dispose()
+            End If
             Me.crvDisplay.Show()
 
         Catch ex As Exception
