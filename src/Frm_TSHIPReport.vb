@@ -263,6 +263,7 @@ Public Class Frm_TSHIPReport
             Dim SQL As String = "Select * From tship_edi where ReferenceNo = '" & SqlText(sReferenceNo) & "'"
             sSQLrec = Conn.SelectDataset(SQL, "tship_edi", SqlConn)
             dt = sSQLrec.Tables("tship_edi")
+            Conn.CloseConnection(SqlConn)
             For Each dr In dt.Rows
                 Dim hman As New tship_ediRow
                 Dim sql_remark As String = ""
@@ -313,6 +314,7 @@ Public Class Frm_TSHIPReport
                 Dim ds As New DataSet
                 Dim dt As New DataTable
                 Dim Sqlremark As String = " Select * from tship_bl_edi where ReferenceNo = '" & SqlText(sReferenceNo) & "'"
+                Conn.CloseConnection(SqlConn)
                 SqlConn = Conn.OpenConnection("")
                 ds = Conn.SelectDataset(Sqlremark, "Remark", SqlConn)
                 dt = ds.Tables("Remark")
@@ -453,6 +455,7 @@ Public Class Frm_TSHIPReport
                     sql_remark_ex = "Select * From tship_exp_edi where ReferenceNo = '" & SqlText(sReferenceNo) & "' and ItemNo = '" & SqlText(hold_bl.item_no) & "' and Seq = " & seq & ""
                     ds = Conn.SelectDataset(sql_remark_ex, "hman_cont_det", SqlConn)
                     dt = ds.Tables("hman_cont_det")
+                    Conn.CloseConnection(SqlConn)
                     ' Reassigning ds and dt inside this loop does not disturb it, because For Each
                     ' keeps the rows collection it started with. With several exit rows, the last
                     ' row's values stay in hold_bl.
@@ -519,6 +522,7 @@ Public Class Frm_TSHIPReport
                         End If
                     Next
                     hold_bl.ModeofTransport_ex = permit
+                    Conn.CloseConnection(SqlConn)
 
                     remark_H_list.Add(hold_bl)
 
@@ -539,11 +543,17 @@ Public Class Frm_TSHIPReport
             ' Catch leaves the viewer as it was.
             myReport.Database.Tables("ZenneLin_tship_ediRow").SetDataSource(remark_list)
             myReport.Database.Tables("ZenneLin_tship_bl_edi").SetDataSource(remark_H_list)
+            Dim oldReport As ReportDocument = TryCast(crvDisplay.ReportSource, ReportDocument)
             crvDisplay.ReportSource = myReport
+            If oldReport IsNot Nothing Then
+                oldReport.Close()
+                oldReport.Dispose()
+            End If
             crvDisplay.Show()
 
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MsgBox("Report Error : " & ex.Message)
         End Try
 
     End Sub
