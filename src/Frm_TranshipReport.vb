@@ -24,7 +24,7 @@ Public Class Frm_TranshipReport
     ''' its Select Case keeps whatever values were set last.
     ''' </summary>
     Dim CurrentReports As String = My.Application.Info.DirectoryPath & "\DOFormHA.rpt"
-    Dim CurrentSubReports As String = My.Application.Info.DirectoryPath & "\SubDOManifest.rpt"
+    Dim CurrentSubReports As String = "SubDOManifest.rpt"
     Public FormSel1 As String
     Public FormSel2 As String
     Public FormSel3 As String
@@ -443,6 +443,7 @@ Public Class Frm_TranshipReport
 
         Catch ell As Exception
             Conn.CloseConnection(sqlConn)
+            MessageBox.Show(ell.Message, "ผลการตรวจสอบ", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
         'Set the report's datasource so it can display
         Dim objReportDoc As New CrystalDecisions.CrystalReports.Engine.ReportDocument
@@ -468,9 +469,11 @@ Public Class Frm_TranshipReport
         sqlConn = Conn.OpenConnection("")
         sSQLrec = Conn.SelectDataset(sSQL, table_name, sqlConn)
         dt = sSQLrec.Tables(table_name)
-        ' The query must return at least one row with a column named Show. With no rows, Rows(0)
-        ' throws, and nothing in this function catches it.
-        s = dt.Rows(0).Item("Show").ToString()
+        ' The query must return a column named Show. With no rows, an empty string is
+        ' returned.
+        If dt.Rows.Count > 0 Then
+            s = dt.Rows(0).Item("Show").ToString()
+        End If
         Conn.CloseConnection(sqlConn)
         Return s
     End Function
@@ -609,9 +612,9 @@ Public Class Frm_TranshipReport
             Dim S As String = ""
             S = SetCursorDDL(SQLSTR, "hman_bl_edi_", " and  delivery_place = '" & Replace(cbDel.Text, "'", "''") & "'")
             Set_Dropdown(SQLSTR, "hman_bl_edi", cbDel, "delivery_place", "delivery_place")
-            Dim searchIndex As Integer = cbBL.FindStringExact(S, 0)
+            Dim searchIndex As Integer = cbDel.FindStringExact(S, 0)
             If searchIndex > 0 Then
-                cbBL.SelectedIndex = searchIndex
+                cbDel.SelectedIndex = searchIndex
             End If
         Else
             MsgBox("Please Choose Reference No Before Choose Place of Delivery")

@@ -508,6 +508,32 @@ Public Class ReportTests
         End Try
     End Sub
 
+    ' A manifest saved without bills yet: the place of delivery list opens empty.
+    Private Shared Sub EmptyPlaceOfDeliveryList(Of T As {Form, New})(ByVal ref As String)
+        Masters()
+        App.Exec("INSERT INTO hman_edi (reference_no, callsign, voyage, arrival_date) VALUES ('" & ref & "', 'RPCS1', 'V01', '2024-03-05')")
+        Dim frm As T = Nothing
+        Try
+            UI.Run(Sub()
+                       sReferenceNo = ref
+                       frm = New T()
+                       frm.MdiParent = App.Main
+                       frm.Show()
+                       UI.Field(Of TextBox)(frm, "txRefno").Text = ref        ' as the Edit button's choice does
+                       UI.Field(Of RadioButton)(frm, "rbDel").Checked = True
+                       Raise(UI.Field(Of ComboBox)(frm, "cbDel"), "DropDown")
+                   End Sub)
+            Assert.Equal(0, UI.RunGet(Function() UI.Field(Of ComboBox)(frm, "cbDel").Items.Count))
+        Finally
+            UI.Run(Sub() If frm IsNot Nothing Then frm.Close())
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TranshipReportEmptyPlaceOfDeliveryList()
+        EmptyPlaceOfDeliveryList(Of Frm_TranshipReport)("RPTR00000002")
+    End Sub
+
     ' ---- Frm_TGDSReport: transition control (TGDS) -------------------------------------------------
 
     <Fact>
