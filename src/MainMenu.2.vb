@@ -28,8 +28,8 @@ Partial Public Class MainMenu
                         ' The value is everything after the first "=", trimmed, so "PW = a=b"
                         ' gives "a=b".
                         doServer = Trim(Mid(Trim(textline), InStr(1, Trim(textline), "=") + 1, Len(Trim(textline)) - InStr(1, Trim(textline), "=")))
-                        If StrComp(sServer, "local") = 0 Then
-                            sServer = "(" & sServer & ")"
+                        If StrComp(doServer, "local") = 0 Then
+                            doServer = "(" & doServer & ")"
                         End If
                     ElseIf StrComp(UCase(KeepOption), "DB") = 0 Then
                         doDB = Trim(Mid(Trim(textline), InStr(1, Trim(textline), "=") + 1, Len(Trim(textline)) - InStr(1, Trim(textline), "=")))
@@ -294,9 +294,10 @@ Partial Public Class MainMenu
             ' Catch ignores that error.
             strSqlAlter = "Alter Table hman_bl_edi Add container_opt_branch varchar(6)"
             Conn.Update_Insert_Delete_Data(strSqlAlter, SqlConn)
-            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
 
+        Finally
+            Conn.CloseConnection(SqlConn)
         End Try
 
         If doCompany <> "" Then
