@@ -484,7 +484,7 @@ Partial Public Class MainMenu
                 ElseIf i = 10 Then
                     Try
                         ' This ALTER logs its own result as "Step 10_1". The widenings that follow
-                        ' are logged only through the last one.
+                        ' log each failure on its own, but success only through the last one.
                         SqlStmt = "Alter Table callsign Add shipIMO_no varchar(10)"
                         Update_Result = Conn.Update_Insert_Delete_Data(SqlStmt, SqlConn)
                         Str = "Step 10_1 : Update Table callsign Field shipIMO_no Completed "
@@ -502,24 +502,42 @@ Partial Public Class MainMenu
                         End If
                     End Try
 
-                    ' These three widenings have empty catches, so a failure in any of them leaves
-                    ' no trace in the log.
+                    ' These three widenings log an Error line when they fail and log nothing when
+                    ' they succeed.
                     Try
                         SqlStmt = "Alter Table vessel_edi Alter Column user_id varchar(35)"
                         Update_Result = Conn.Update_Insert_Delete_Data(SqlStmt, SqlConn)
                     Catch ex As Exception
+                        Str = "Step 10_2 : Update Table vessel_edi Field user_id(varchar(35)) Error "
+                        If File.Exists(fileLog) Then
+                            Wlog.AppendLog(fileLog, Str)
+                        Else
+                            Wlog.WriteLog(fileLog, Str)
+                        End If
                     End Try
 
                     Try
                         SqlStmt = "Alter Table profile Alter Column xml_user_id varchar(35)"
                         Update_Result = Conn.Update_Insert_Delete_Data(SqlStmt, SqlConn)
                     Catch ex As Exception
+                        Str = "Step 10_3 : Update Table profile Field xml_user_id(varchar(35)) Error "
+                        If File.Exists(fileLog) Then
+                            Wlog.AppendLog(fileLog, Str)
+                        Else
+                            Wlog.WriteLog(fileLog, Str)
+                        End If
                     End Try
 
                     Try
                         SqlStmt = "Alter Table profile Alter Column tax_registration_no varchar(35)"
                         Update_Result = Conn.Update_Insert_Delete_Data(SqlStmt, SqlConn)
                     Catch ex As Exception
+                        Str = "Step 10_4 : Update Table profile Field tax_registration_no(varchar(35)) Error "
+                        If File.Exists(fileLog) Then
+                            Wlog.AppendLog(fileLog, Str)
+                        Else
+                            Wlog.WriteLog(fileLog, Str)
+                        End If
                     End Try
 
                     Try
