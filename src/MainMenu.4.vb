@@ -163,8 +163,8 @@ Partial Public Class MainMenu
             ' Step 0, index 5 logs Step 4, and index 0 logs nothing.
             For index = 0 To 8
 
-                ' Errors here are swallowed with no log line and no message, so a failed step
-                ' shows only as a missing Completed line.
+                ' Errors here are written to the log as an Error line with the index and the
+                ' exception message, and the loop goes on with the next step.
                 Try
                     If index = 0 Then
                         ''''''''''''''''''''''''''''''''''''''''' Insert running_cat Default ''''''''''''''''''''''''''''''''''''''''
@@ -173,7 +173,7 @@ Partial Public Class MainMenu
                         dt = ds.Tables("gw")
                         ' Only the first row is read, so with several default gateways the first
                         ' one returned wins. With no default row, Rows(0) throws, the inner Catch
-                        ' skips the rest of step 0, and nothing is written to the log for it.
+                        ' skips the rest of step 0 and writes an Error line to the log for it.
                         Gateway = dt.Rows(0).Item("gateway").ToString
 
                         Dim sRunning As String = ""
@@ -456,8 +456,16 @@ Partial Public Class MainMenu
                         End If
                     End If
 
-                Catch
-
+                Catch ex As Exception
+                    Activtity = "Index " & index & " : Error " & ex.Message
+                    Try
+                        If (File.Exists(strFileName)) Then
+                            Wlog.AppendLog(strFileName, Activtity)
+                        Else
+                            Wlog.WriteLog(strFileName, Activtity)
+                        End If
+                    Catch
+                    End Try
                 End Try
             Next
 
