@@ -2486,11 +2486,11 @@ Partial Public Class MainMenu
             dt = ds.Tables("profile_applicant")
             For Each dr In dt.Rows
                 If Trim(dr.Item("BrokerTaxno").ToString) = "" Then
-                    sqlStr = "Update profile_applicant Set brokerFlag = '0'"
+                    sqlStr = "Update profile_applicant Set brokerFlag = '0' Where ApplicantTaxno = '" & dr.Item("ApplicantTaxno").ToString.Replace("'", "''") & "'"
                     res = Conn.Update_Insert_Delete_Data(sqlStr, SqlConn)
 
                 Else
-                    sqlStr = "Update profile_applicant Set brokerFlag = '1'"
+                    sqlStr = "Update profile_applicant Set brokerFlag = '1' Where ApplicantTaxno = '" & dr.Item("ApplicantTaxno").ToString.Replace("'", "''") & "'"
                     res = Conn.Update_Insert_Delete_Data(sqlStr, SqlConn)
 
                 End If
