@@ -338,6 +338,7 @@ Partial Public Class MainMenu
         Dim sql As String
         Dim ds As New DataSet
         Dim dt As New DataTable
+        Dim failed As Boolean = False
         ' This overwrites the shared SqlConn with a new connection. If opening fails, the
         ' exception leaves the method before any rebuild runs.
         SqlConn = Conn.OpenConnection(StrConn)
@@ -348,18 +349,20 @@ Partial Public Class MainMenu
             sql = "ALTER INDEX ALL ON response_file REBUILD WITH (FILLFACTOR = 80, SORT_IN_TEMPDB = ON,STATISTICS_NORECOMPUTE = ON) "
             Call Conn.Update_Insert_Delete_Data(sql, SqlConn)
         Catch ex As Exception
-
+            failed = True
+            MessageBox.Show(ex.Message)
         End Try
         Try
             sql = "ALTER INDEX ALL ON response_msg REBUILD WITH (FILLFACTOR = 80, SORT_IN_TEMPDB = ON,STATISTICS_NORECOMPUTE = ON)"
             Call Conn.Update_Insert_Delete_Data(sql, SqlConn)
         Catch ex As Exception
-
+            failed = True
+            MessageBox.Show(ex.Message)
         End Try
-        ' Both Catch blocks discard the error, so the connection is closed and the completion
-        ' message appears whether or not either rebuild worked.
+        ' Each Catch block shows its error. The connection is closed either way, and the
+        ' completion message appears only when both rebuilds worked.
         Conn.CloseConnection(SqlConn)
-        MsgBox("Re - Build Index Response Completed")
+        If Not failed Then MsgBox("Re - Build Index Response Completed")
 
 
     End Sub
