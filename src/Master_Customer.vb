@@ -173,7 +173,7 @@ Public Class Master_Customer
         ' Re-queried every time the list opens. Each entry displays as "code | name", which the
         ' Leave handlers cut back to the code.
         sSQL = " Select country_code+' | '+country_name as Show,country_code from country"
-        Set_Dropdown(sSQL, "tblCountry", cb_country, "Show", "CountryCode")
+        Set_Dropdown(sSQL, "tblCountry", cb_country, "Show", "country_code")
 
     End Sub
 #End Region
@@ -222,6 +222,8 @@ Public Class Master_Customer
                 Conn.CloseConnection(SqlConn)
 
                 Set_DataGrid()
+            Else
+                Conn.CloseConnection(SqlConn)
             End If
 
         Catch ex As Exception
@@ -254,7 +256,7 @@ Public Class Master_Customer
             chktable = Conn.SelectData(strlong, "tblCustomer_cnt", SqlConn)
 
             ' A full label or its one-letter code in any case maps to the stored letter C, S, N or
-            ' A. Blank text stops the save before anything is written.
+            ' A. Any other text, blank included, stops the save before anything is written.
             If cb_type.Text = "Consignee" Then
                 type = "C"
             ElseIf cb_type.Text = "Shipper" Then
@@ -271,9 +273,9 @@ Public Class Master_Customer
                 type = "N"
             ElseIf UCase(cb_type.Text) = "A" Then
                 type = "A"
-            ElseIf Trim(cb_type.Text) = "" Then
+            Else
                 MsgBox("กรุณาป้อน Customer Type ก่อนบันทึก")
-
+                Conn.CloseConnection(SqlConn)
                 Exit Sub
             End If
 
@@ -497,14 +499,17 @@ Public Class Master_Customer
     End Sub
 
     ''' <summary>
-    ''' Saves first, then copies the fields for the document that opened the form. Only the first
+    ''' Saves first and stays open if nothing was saved, then copies the fields for the document
+    ''' that opened the form. Only the first
     ''' True flag is used, checked in the order shipper, consignee, notify, applicant. An exception
     ''' anywhere leaves the form open.
     ''' </summary>
     Private Sub btn_select_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_select.Click
 
         Try
+            flagupdate = False
             btn_save_Click(sender, e)
+            If flagupdate = False Then Exit Sub
 
             If sFlagshp = True Then
 
