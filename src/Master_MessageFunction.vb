@@ -33,6 +33,7 @@ Public Class Master_MessageFunction
             End With
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MessageBox.Show(ex.Message, "ZenneLin")
         End Try
 
     End Sub
@@ -60,7 +61,7 @@ Public Class Master_MessageFunction
 
         If Not changes Is Nothing Then
             Try
-                sSQLda.Update(changes.Tables("tblMessageFunction"))
+                sSQLda.Update(sSQLrec.Tables("tblMessageFunction"))
                 MsgBox("Update Success")
             Catch ex As SqlClient.SqlException
                 Dim Errstr As String = ""
@@ -75,11 +76,14 @@ Public Class Master_MessageFunction
                 End If
                 MessageBox.Show(Errstr, "ZenneLin")
                 Conn.CloseConnection(SqlConn)
+                Exit Sub
+            Catch ex As DBConcurrencyException
+                MessageBox.Show(ex.Message, "ZenneLin")
+                Conn.CloseConnection(SqlConn)
             End Try
         End If
         ' Fill adds rows to whatever the table already holds, so the data set is emptied first.
-        ' This runs after a failed save too, so unsaved edits are dropped and the grid shows the
-        ' table as stored.
+        ' This runs after a successful or conflicting save; a failed save keeps the edits.
         sSQLrec.Clear()
         Set_DataGrid()
     End Sub
