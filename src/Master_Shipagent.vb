@@ -83,6 +83,7 @@ Public Class Master_Shipagent
         Me.Close()
     End Sub
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
+        If DG_Shipagent.CurrentRow Is Nothing OrElse DG_Shipagent.CurrentRow.IsNewRow Then Exit Sub
         If MessageBox.Show("Do you want delete Callsign = " + Me.DG_Shipagent.Rows(DG_Shipagent.CurrentRow.Index).Cells(0).Value + " ? ", "Warning !!! ", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
             ' Removing a bound row only marks its DataRow as deleted. The database delete happens
             ' on Save.
@@ -99,7 +100,7 @@ Public Class Master_Shipagent
         changes = sSQLrec.GetChanges
         If Not changes Is Nothing Then
             Try
-                sSQLda.Update(changes.Tables("shipagent"))
+                sSQLda.Update(sSQLrec.Tables("shipagent"))
                 MsgBox("Update Success")
             Catch sqlex As SqlException
                 Dim sMsg As String = ""
@@ -115,6 +116,10 @@ Public Class Master_Shipagent
                     sMsg = "Other Error is Not Save"
                 End If
                 MessageBox.Show(sMsg, "ZenneLin")
+                Conn.CloseConnection(SqlConn)
+                Exit Sub
+            Catch dbex As DBConcurrencyException
+                MessageBox.Show(dbex.Message, "ZenneLin")
                 Conn.CloseConnection(SqlConn)
             End Try
         End If

@@ -71,6 +71,30 @@ Public Class MasterTests
         Assert.Equal(before, Count("select * from processing_indicator"))
     End Sub
 
+    ' A save refused for a duplicate key keeps the grid's rows; with the key put right, the next Save
+    ' stores it, and the row the refused save stored already is not sent again.
+    <Fact>
+    Public Sub ShipAgentRefusedSaveKeepsTheRows()
+        App.Exec("delete from shipagent where shipagent_code in ('P35SA0', 'P35SA1', 'P35SA2')")
+        App.Exec("insert into shipagent (shipagent_code, shipagent_name) values ('P35SA0', 'P35 AGENT')")
+        Dim frm = App.OpenFromMenu(Of Master_Shipagent)(App.Main.ShipAgentToolStripMenuItem)
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   AddGridRow(frm.DG_Shipagent, "P35SA1", "P35 AGENT ONE")
+                   AddGridRow(frm.DG_Shipagent, "P35SA0", "P35 AGENT TWO")
+                   frm.btn_Csave.PerformClick()
+               End Sub)
+        Assert.Equal("มีข้อมูล Duplicate ไม่สามารถบันทึกได้", UI.AllMessages())
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   CType(frm.DG_Shipagent.DataSource, DataTable).Select("shipagent_name = 'P35 AGENT TWO'")(0)("shipagent_code") = "P35SA2"
+                   frm.btn_Csave.PerformClick()
+                   frm.Close()
+               End Sub)
+        Assert.Equal("Update Success", UI.AllMessages())
+        Assert.Equal(2, Count("select * from shipagent where shipagent_code in ('P35SA1', 'P35SA2')"))
+    End Sub
+
     ' As frmMMAN's consignee button does: the shared flags name the party, Master_Customer opens as a
     ' dialog, and Select saves the customer and hands it back through con_array and sCusCode.
     <Fact>
