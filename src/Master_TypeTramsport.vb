@@ -33,13 +33,14 @@ Public Class Master_TypeTramsport
             Conn.CloseConnection(SqlConn)
             With DG_Transpot
                 ' Widths are set after binding because the columns only exist once the table is
-                ' bound. Any load failure is swallowed and leaves the grid empty.
+                ' bound. Any load failure is reported and leaves the grid empty.
                 .Columns(0).Width = 150
                 .Columns(1).Width = 250
 
             End With
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MessageBox.Show(ex.Message, "ZenneLin")
         End Try
     End Sub
 
@@ -68,7 +69,7 @@ Public Class Master_TypeTramsport
         If Not (changes Is Nothing) Then
             Try
                 'Update Database
-                sSQLda.Update(changes.Tables("tblTransportMode"))
+                sSQLda.Update(sSQLrec.Tables("tblTransportMode"))
                 MsgBox("Update Success")
             Catch ex As SqlException
 
@@ -90,10 +91,14 @@ Public Class Master_TypeTramsport
                 End If
                 MessageBox.Show(sMessage, "ZenneLin")
                 Conn.CloseConnection(SqlConn)
+                Exit Sub
+            Catch ex As System.Data.DBConcurrencyException
+                MessageBox.Show("Data was changed by another user. The grid is reloaded.", "ZenneLin")
+                Conn.CloseConnection(SqlConn)
             End Try
         End If
-        ' This runs after a failed save too, so unsaved edits are thrown away and the grid shows
-        ' the database again.
+        ' This runs after a successful save or a conflicting one, so the grid shows the database
+        ' again.
         sSQLrec.Clear()
         Call Set_DataGrid()
     End Sub
