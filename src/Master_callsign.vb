@@ -34,6 +34,7 @@ Public Class Master_callsign
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MessageBox.Show(ex.Message, "ZenneLin")
         End Try
         Return dg_col
     End Function
@@ -114,6 +115,7 @@ Public Class Master_callsign
 
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MessageBox.Show(ex.Message, "ZenneLin")
         End Try
 
     End Sub
@@ -134,6 +136,7 @@ Public Class Master_callsign
 
     End Sub
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
+        If DG_Callsign.CurrentRow.IsNewRow Then Exit Sub
         If MessageBox.Show("Do you want delete Callsign = " + DG_Callsign.Rows(DG_Callsign.CurrentRow.Index).Cells(0).Value + " ? ", "Warning !!! ", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
             ' Only marks the row deleted; the database changes on Save.
             CType(DG_Callsign.CurrentRow.DataBoundItem, DataRowView).Delete()
@@ -149,7 +152,7 @@ Public Class Master_callsign
         If Not changes Is Nothing Then
 
             Try
-                sSQLda.Update(changes.Tables("callsign"))
+                sSQLda.Update(sSQLrec.Tables("callsign"))
                 MsgBox("Update Success")
             Catch ex As SqlException
                 Dim str As String = ""
@@ -165,9 +168,13 @@ Public Class Master_callsign
                 End If
                 MessageBox.Show(str, "ZenneLin")
                 Conn.CloseConnection(SqlConn)
+                Exit Sub
+            Catch ex As DBConcurrencyException
+                MessageBox.Show(ex.Message, "ZenneLin")
+                Conn.CloseConnection(SqlConn)
             End Try
         End If
-        ' Runs after a failed update too, so unsaved edits are discarded on reload.
+        ' Runs after a successful or conflicting update or when nothing changed; a failed update keeps the edits.
         sSQLrec.Clear()
         GridStyle(DG_Callsign)
         Set_DataGrid()
@@ -194,6 +201,7 @@ Public Class Master_callsign
         Dim str_sqlI As String = " Select callsign, vessel, shipagent_code, type_transport, nationality, shipIMO_no, dwt, nrt, grt from callsign "
         Dim count As Integer
         SqlConn = Conn.OpenConnection("")
+        Try
         ds = Conn.SelectDataset(str_sqlI, "callsign", SqlConn)
         dt = ds.Tables("callsign")
         count = 0
@@ -212,7 +220,9 @@ Public Class Master_callsign
             End If
 
         Next
-        Conn.CloseConnection(SqlConn)
+        Finally
+            Conn.CloseConnection(SqlConn)
+        End Try
 
     End Sub
     Private Sub btSearchGB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btSearchGB.Click
