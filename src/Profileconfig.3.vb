@@ -18,6 +18,7 @@ Partial Public Class Profileconfig
         Dim dt1 As New DataTable
 
         SqlConn = Conn.OpenConnection(StrConn)
+        Try
 
         Dim strsql1 As String = " Select * from xml_doc_path"
         Dim strsqlcom As String = " Select * from profile"
@@ -55,7 +56,9 @@ Partial Public Class Profileconfig
             txRMMAN.Text = cSQLrec.Tables("tblcompany").Rows(0).Item("rmman_xml_file").ToString
 
         Next
-        Conn.CloseConnection(SqlConn)
+        Finally
+            Conn.CloseConnection(SqlConn)
+        End Try
 
         SqlConn = Conn.OpenConnection("")
         Dim sqlText As String = ""
