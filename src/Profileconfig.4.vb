@@ -11,7 +11,7 @@ Partial Public Class Profileconfig
 
 	''' <summary>
 	''' Fills the whole screen in two phases: gateway and profile settings first on one connection,
-	''' then the three numbering grids. The first phase is outside any Try, so a failure there
+	''' then the three numbering grids. The first phase has no Catch, so a failure there
 	''' reaches the form's Load.
 	''' </summary>
 	Private Sub Set_DataGrid2()
@@ -20,6 +20,7 @@ Partial Public Class Profileconfig
         Dim dr_data As DataRow
 
         SqlConn = Conn.OpenConnection(StrConn)
+        Try
 
         Dim str_sql As String = _
         " Select * from backup_gateway "
@@ -240,13 +241,15 @@ Partial Public Class Profileconfig
 
             End If
         Next
-        ' The connection is closed before the grids are filled; each grid opens its own.
-        Conn.CloseConnection(SqlConn)
+        Finally
+            ' The connection is closed before the grids are filled; each grid opens its own.
+            Conn.CloseConnection(SqlConn)
+        End Try
 
         'ตั้งค่า DG datagrid ของ Cat	
         Try
-            ' All three grids share one Try with an empty Catch. A failure at any step stops the
-            ' grids after it from being filled and shows no message.
+            ' All three grids share one Try and one Catch. A failure at any step stops the
+            ' grids after it from being filled and shows the error message.
             SqlConn = Conn.OpenConnection("")
             Dim strsql As String = _
              "Select seq_no, doc_code, doc_name, prefix, running, doc_type, " & _
@@ -315,6 +318,8 @@ Partial Public Class Profileconfig
                 .Columns(6).Visible = False
             End With
         Catch ex As Exception
+            Conn.CloseConnection(SqlConn)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     'ตั้งค่า dropdown ทั๊วไป
@@ -330,9 +335,12 @@ Partial Public Class Profileconfig
                 .ValueMember = value_name
             End With
             Conn.CloseConnection(SqlConn)
+            Return True
         Catch ex As Exception
             ' On failure the combo box keeps its previous binding.
             Conn.CloseConnection(SqlConn)
+            MessageBox.Show(ex.Message)
+            Return False
         End Try
     End Function
     'ตั้งค่า dropdown ทั๊วไป2
@@ -408,7 +416,7 @@ Partial Public Class Profileconfig
     Private Sub Profileconfig_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         FocusOnDropDown(Me)
         ' Errors raised in the first phase of Set_DataGrid2 surface here, because that phase has
-        ' no Try.
+        ' no Catch.
         Call Set_DataGrid2()
     End Sub
 
