@@ -88,6 +88,11 @@ Partial Public Class Profileconfig
 
         SqlConn = Conn.OpenConnection("")
         Flag = Conn.Update_Insert_Delete_Data(SqlString_, SqlConn)
+        If Flag = False Then
+            Conn.CloseConnection(SqlConn)
+            MsgBox("Update Failed", , )
+            Exit Sub
+        End If
 
 
         If chkTS.Checked = True Then
@@ -104,6 +109,10 @@ Partial Public Class Profileconfig
         SqlConn = Conn.OpenConnection("")
         Flag = Conn.Update_Insert_Delete_Data(SqlString_, SqlConn)
         Conn.CloseConnection(SqlConn)
+        If Flag = False Then
+            MsgBox("Update Failed", , )
+            Exit Sub
+        End If
         'ref_no
         SqlCmd = New SqlClient.SqlCommandBuilder(sSQLda_ts)
 
