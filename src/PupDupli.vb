@@ -85,17 +85,20 @@ Public Class PupDupli
         End If
 
         SqlConn = Conn.OpenConnection("")
-        sSQLrec = Conn.SelectDataset(sSQL, "POD", SqlConn)
-        dt = sSQLrec.Tables("POD")
-        If dt.Rows.Count > 0 Then
-            If sProcessing = "22" Then
-                txPOD.Text = dt.Rows(0)("pol").ToString
-            ElseIf sProcessing = "23" Then
-                txPOD.Text = dt.Rows(0)("port_of_discharge").ToString
-            End If
+        Try
+            sSQLrec = Conn.SelectDataset(sSQL, "POD", SqlConn)
+            dt = sSQLrec.Tables("POD")
+            If dt.Rows.Count > 0 Then
+                If sProcessing = "22" AndAlso dt.Columns.Contains("pol") Then
+                    txPOD.Text = dt.Rows(0)("pol").ToString
+                ElseIf sProcessing = "23" AndAlso dt.Columns.Contains("port_of_discharge") Then
+                    txPOD.Text = dt.Rows(0)("port_of_discharge").ToString
+                End If
 
-        End If
-        Conn.CloseConnection(SqlConn)
+            End If
+        Finally
+            Conn.CloseConnection(SqlConn)
+        End Try
     End Sub
 
     Private Sub btNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btNew.Click
@@ -125,6 +128,7 @@ Public Class PupDupli
 
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MsgBox(ex.Message)
         End Try
     End Function
 #End Region
