@@ -30,7 +30,7 @@ Public Class Select_company
             icnt = 0
 
             For Each sData In s
-                If icnt > 0 Then
+                If icnt > 0 AndAlso Trim(sData) <> "" Then
                     sbOut = Split(sData, "|")
                     sServer1(jcnt) = sbOut(1)
                     sDB1(jcnt) = sbOut(2)
@@ -48,6 +48,7 @@ Public Class Select_company
                 End If
             Next
         Catch ex As Exception
+            MsgBox("Cannot load company list from Config.csv : " & ex.Message)
         End Try
     End Sub
     Private Sub ReleaseComObject(ByRef Reference As Object)
@@ -117,12 +118,16 @@ Public Class Select_company
             Dim as_pwd As String = "Select * from users where user_id = '" & Replace(txUser.Text, "'", "''") & "' and password = '" & Replace(CStr(encrypt(txPassword.Text)), "'", "''") & "'"
 
             'Open connect database
-            While SqlConn.State <> ConnectionState.Open
+            If SqlConn.State <> ConnectionState.Open Then
                 Try
                     SqlConn = Conn.OpenConnection(StrConn)
                 Catch ex As Exception
                 End Try
-            End While
+            End If
+            If SqlConn Is Nothing OrElse SqlConn.State <> ConnectionState.Open Then
+                MsgBox("Cannot connect to database")
+                Exit Sub
+            End If
 
             'Create temp super user login
             If txUser.Text = "super" And txPassword.Text = "<SUPER_USER_PASSWORD>" Then

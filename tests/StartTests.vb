@@ -78,6 +78,24 @@ Public Class StartTests
         Assert.Equal({"กรุณาเลือก Company ก่อน Login เข้าระบบ", "กรุณาป้อนค่า User ID หรือ Password ก่อน Login เข้าระบบ", "ไม่พบ User ID หรือ Password นี้ในระบบ"}, UI.Messages.ToArray())
     End Sub
 
+    ' A Config.csv that ends with a line break, as an editor saves it, still lists its company.
+    <Fact>
+    Public Sub ConfigEndingWithLineBreakListsTheCompany()
+        App.Start()
+        Dim csv = IO.Path.Combine(UI.AppDir, "Config.csv"), text = IO.File.ReadAllText(csv)
+        IO.File.WriteAllText(csv, text & vbCrLf)
+        Try
+            Assert.Equal(1, UI.RunGet(Function()
+                                          Using d As New Select_company
+                                              d.Show()
+                                              Return d.cbCompany.Items.Count
+                                          End Using
+                                      End Function))
+        Finally
+            IO.File.WriteAllText(csv, text)
+        End Try
+    End Sub
+
     ' Without DOReport.ini the program ends before the login dialog.
     <Fact>
     Public Sub MissingDOReportIniEndsTheProgram()
