@@ -286,10 +286,12 @@ Partial Public Class SendReceive
                                 sSQL = "Select processing_indicator from baplie_edi Where reference_no = '" & Replace(docRef_M, "'", "''") & "'"
                             End If
 
-                            ds = Conn.SelectDataset(sSQL, "Process", SqlConn)
-                            dt = ds.Tables("Process")
-                            If dt.Rows.Count > 0 Then
-                                processing = dt.Rows.Item(0).Item("processing_indicator").ToString
+                            If sSQL <> "" Then
+                                ds = Conn.SelectDataset(sSQL, "Process", SqlConn)
+                                dt = ds.Tables("Process")
+                                If dt.Rows.Count > 0 Then
+                                    processing = dt.Rows.Item(0).Item("processing_indicator").ToString
+                                End If
                             End If
                             Conn.CloseConnection(SqlConn)
 
@@ -325,6 +327,9 @@ Partial Public Class SendReceive
             ' Closes the file handle when a record or query throws, so the file is not left open
             ' after the error is shown.
             FileClose(intFile)
+            If SqlConn IsNot Nothing AndAlso SqlConn.State <> ConnectionState.Closed Then
+                Conn.CloseConnection(SqlConn)
+            End If
             MsgBox(ex.ToString)
         End Try
     End Sub
