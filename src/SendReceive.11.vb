@@ -191,7 +191,7 @@ Partial Public Class SendReceive
                             ref_no = Trim(Mid(sTmp, 1, 13))
                             mToKen = Trim(Mid(sTmp, 47, 17))
                             Company = "CANMAN"
-                            comp_name = Trim(Mid(sTmp, 265, 35))
+                            comp_name = Trim(Mid(sTmp, 167, 35))
                             AnyData = New String() {"", ref_no, mToKen, Company, "", comp_name, "", "CANMAN", ""}
                             wItem = New ListViewItem(AnyData)
                             lst_header.Items.Add(wItem)
@@ -422,9 +422,9 @@ Partial Public Class SendReceive
             Dim pos As Integer = 0
             For Each fi In aryFi
 
-                ' The match is case-insensitive and looks at the full path. If out_path itself
-                ' contains VSED, every .xml file in it is deleted.
-                pos = InStr(fi.FullName, "VSED", CompareMethod.Text)
+                ' The match is case-insensitive and looks at the file name only, so a folder
+                ' name containing VSED does not match.
+                pos = InStr(fi.Name, "VSED", CompareMethod.Text)
                 If pos > 0 Then
                     Kill(fi.FullName)
                 End If
