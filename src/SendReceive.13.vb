@@ -328,6 +328,16 @@ Partial Public Class SendReceive
 
                 Dim XMlObj As eman.XML_Converter
 
+                SqlConn = Conn.OpenConnection("")
+
+                cmd = "select * from Profile "
+                ds = Conn.SelectDataset(cmd, "Profile", SqlConn)
+                dt = ds.Tables("Profile")
+                For Each dr In dt.Rows
+                    in_path = dr("cancel_xml_file").ToString()
+                Next
+                Conn.CloseConnection(SqlConn)
+
                 st_custom = ""
                 st_lcb = ""
                 st_pat = ""
@@ -365,16 +375,6 @@ Partial Public Class SendReceive
                     End If
                 End If
 
-                SqlConn = Conn.OpenConnection("")
-
-                cmd = "select * from Profile "
-                ds = Conn.SelectDataset(cmd, "Profile", SqlConn)
-                dt = ds.Tables("Profile")
-                For Each dr In dt.Rows
-                    in_path = dr("cancel_xml_file").ToString()
-                Next
-                Conn.CloseConnection(SqlConn)
-
                 XMlObj = New eman.XML_Converter
                 XMlObj.GenFlateToXML("CANCEL", in_path, out_path, st_custom, st_pat, st_lcb, st_MD, outp, strPrivatePort)
                 Call writeGrid(in_path, "CANMAN")
@@ -384,8 +384,8 @@ Partial Public Class SendReceive
 
     ''' <summary>
     ''' Each rebuild deletes every *.xml in out_path, including RMMAN and TSHIP output, then
-    ''' regenerates only the five types in CheckDestination, always in the order VSED, SAOPER, MMAN,
-    ''' CLIS, CMAN.
+    ''' regenerates TSHIP and RMMAN if ticked, followed by the five types in CheckDestination,
+    ''' always in the order VSED, SAOPER, MMAN, CLIS, CMAN.
     ''' </summary>
     Private Sub cbOPS_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbOPS.CheckedChanged
         If flag = True Then
@@ -397,6 +397,7 @@ Partial Public Class SendReceive
             Next
             lst_header.Items.Clear()
             lst_detail.Items.Clear()
+            RegenerateDepartureTypes()
             If chkVSED.Checked Then
                 CheckDestination("VSED")
             End If
@@ -480,6 +481,7 @@ Partial Public Class SendReceive
             Next
             lst_header.Items.Clear()
             lst_detail.Items.Clear()
+            RegenerateDepartureTypes()
             If chkVSED.Checked Then
                 CheckDestination("VSED")
             End If
@@ -517,6 +519,7 @@ Partial Public Class SendReceive
                 Next
                 lst_header.Items.Clear()
                 lst_detail.Items.Clear()
+                RegenerateDepartureTypes()
                 If chkVSED.Checked Then
                     CheckDestination("VSED")
                 End If
@@ -646,10 +649,9 @@ Partial Public Class SendReceive
             Dim ipos As Integer = 0
             For Each fi In aryFi
                 ipos = 0
-                ' CompareMethod.Text makes the match case-insensitive, and it tests the full path,
-                ' so a folder name containing RMMAN also matches. For example,
-                ' "C:\out\rmman_01.xml" is deleted.
-                ipos = InStr(fi.FullName, "RMMAN", CompareMethod.Text)
+                ' CompareMethod.Text makes the match case-insensitive, and it tests the file name
+                ' only. For example, "C:\out\rmman_01.xml" is deleted.
+                ipos = InStr(fi.Name, "RMMAN", CompareMethod.Text)
                 If ipos > 0 Then
                     Kill(fi.FullName)
                 End If
@@ -724,12 +726,16 @@ Partial Public Class SendReceive
 
                 Dim cusno As String = ""
 
-                cusno = lst_header.Items(0).SubItems(1).Text
+                If lst_header.Items.Count > 0 Then
+                    cusno = lst_header.Items(0).SubItems(1).Text
 
 
-                ' The TSHIP XML is produced through Gen_XmlFileList from the customs number, not
-                ' through XML_Converter, so the agency codes set above are not passed on.
-                Call Gen_XmlFileList(cusno, "TSHIP", in_path, out_path)
+                    ' The TSHIP XML is produced through Gen_XmlFileList from the customs number, not
+                    ' through XML_Converter, so the agency codes set above are not passed on.
+                    If Not Gen_XmlFileList(cusno, "TSHIP", in_path, out_path) Then
+                        MsgBox("The XML file could not be created.")
+                    End If
+                End If
 
             End If
         Else
@@ -750,9 +756,9 @@ Partial Public Class SendReceive
                 Dim ipos As Integer = 0
                 For Each fi In aryFi
                     ipos = 0
-                    ' Same case-insensitive full-path match as RMMAN, so only files whose path
+                    ' Same case-insensitive file-name match as RMMAN, so only files whose name
                     ' contains TSHIP are removed.
-                    ipos = InStr(fi.FullName, "TSHIP", CompareMethod.Text)
+                    ipos = InStr(fi.Name, "TSHIP", CompareMethod.Text)
                     If ipos > 0 Then
                         Kill(fi.FullName)
                     End If
@@ -767,6 +773,21 @@ Partial Public Class SendReceive
         End If
 
         flag = True
+    End Sub
+
+    Private Sub RegenerateDepartureTypes()
+        ' A type is rebuilt only when its own folder is the out_path just cleared, so a file that
+        ' was not deleted is not written twice. TSHIP comes first: it reads its customs number
+        ' from the first header row.
+        Dim sCleared As String = out_path
+        If chkTSHIP.Checked Then
+            ApplicantPath()
+            If out_path = sCleared Then chkTSHIP_CheckedChanged(chkTSHIP, EventArgs.Empty)
+        End If
+        If chkRMMAN.Checked Then
+            NormalPath()
+            If out_path = sCleared Then chkRMMAN_CheckedChanged(chkRMMAN, EventArgs.Empty)
+        End If
     End Sub
 
 

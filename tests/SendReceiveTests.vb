@@ -131,6 +131,41 @@ Public Class SendReceiveTests
         P10.Close(f)
     End Sub
 
+    ' A change manifest (RMMAN) ticked, then OPS: its XML is made again, now for OPS too.
+    <Fact>
+    Public Sub OpsTickedRemakesTheChangeManifestXml()
+        Const sRef = "P10RMOPS00001"
+        Dim sFlat = Path.Combine(UI.AppDir, "Txt", "RMMAN95.TXT")
+        P10.WriteLines(sFlat, {(sRef & "0105551000011000000").PadRight(187)})
+        Dim f = OpenSend()
+        Dim sOut = Path.Combine(UI.AppDir, "XML", "Out")
+        UI.Run(Sub() f.chkRMMAN.Checked = True)
+        Assert.Single(Directory.GetFiles(sOut, "ebxml_RMMAN_" & sRef & "_*"))
+        UI.Run(Sub() f.cbOPS.Checked = True)
+        Assert.Equal(2, Directory.GetFiles(sOut, "ebxml_RMMAN_" & sRef & "_*").Length)
+        UI.Run(Sub()
+                   f.cbOPS.Checked = False
+                   f.chkRMMAN.Checked = False
+               End Sub)
+        P10.Close(f)
+        File.Delete(sFlat)
+    End Sub
+
+    ' TSHIP or TGDS ticked while the applicant folder holds no flat file for it lists nothing.
+    <Fact>
+    Public Sub TshipOrTgdsWithNoFlatFileListsNothing()
+        Tship.Arrange()
+        File.Delete(Tship.Folder("TSHIP95.TXT"))
+        File.Delete(Tship.Folder("TGDS95.TXT"))
+        Dim f = App.OpenFromMenu(Of SendReceive)(App.Main.SendReceiveToolStripMenuItem)
+        For Each box In {f.chkTSHIP, f.chkTGDS}
+            UI.Run(Sub() box.Checked = True)
+            Assert.Equal(0, UI.RunGet(Function() f.lst_header.Items.Count))
+            UI.Run(Sub() box.Checked = False)
+        Next
+        P10.Close(f)
+    End Sub
+
     ' ---- steps ----
 
     Private Shared Function DataFile(ByVal sName As String) As String
