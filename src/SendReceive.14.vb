@@ -200,9 +200,13 @@ Partial Public Class SendReceive
                 writeGrid(in_path, "TGDS")
                 Dim sRefNo As String = ""
                 ' The reference number is column 1 of the first header row filled by writeGrid. An
-                ' empty list makes Items(0) throw.
-                sRefNo = lst_header.Items(0).SubItems(1).Text
-                Call Gen_XmlFileList(sRefNo, "TGDS", in_path, out_path)
+                ' empty list makes nothing.
+                If lst_header.Items.Count > 0 Then
+                    sRefNo = lst_header.Items(0).SubItems(1).Text
+                    If Not Gen_XmlFileList(sRefNo, "TGDS", in_path, out_path) Then
+                        MsgBox("The XML file could not be created.")
+                    End If
+                End If
             End If
 
         Else
@@ -220,9 +224,8 @@ Partial Public Class SendReceive
                 Dim file As System.IO.FileInfo
                 For Each file In arrFile
                     Dim s As Integer = 0
-                    ' The match is on the full path and ignores case, so a folder name containing
-                    ' "TGDS" matches every xml file in it.
-                    s = InStr(file.FullName, "TGDS", CompareMethod.Text)
+                    ' The match is on the file name only and ignores case.
+                    s = InStr(file.Name, "TGDS", CompareMethod.Text)
                     If s > 0 Then
                         Kill(file.FullName)
                     End If
@@ -294,19 +297,22 @@ Partial Public Class SendReceive
             chkPPort.Checked = False
             cbPPORT.Text = ""
 
-            ' This deletion has no Try, unlike the TGDS branch, so a missing out_path folder or a
-            ' locked file raises out of the handler.
-            Dim dir As System.IO.DirectoryInfo = New System.IO.DirectoryInfo(out_path)
-            Dim arrFile As System.IO.FileInfo() = dir.GetFiles("*.xml")
-            Dim file As System.IO.FileInfo
-            For Each file In arrFile
-                Dim s As Integer = 0
-                ' Matching "CANMAN" on the full path also catches any name containing "CANMANTS".
-                s = InStr(file.FullName, "CANMAN", CompareMethod.Text)
-                If s > 0 Then
-                    Kill(file.FullName)
-                End If
-            Next
+            ' As in the TGDS branch, errors from a missing out_path folder or a locked file are
+            ' dropped, and the lists are cleared anyway.
+            Try
+                Dim dir As System.IO.DirectoryInfo = New System.IO.DirectoryInfo(out_path)
+                Dim arrFile As System.IO.FileInfo() = dir.GetFiles("*.xml")
+                Dim file As System.IO.FileInfo
+                For Each file In arrFile
+                    Dim s As Integer = 0
+                    ' Matching "CANMAN" on the file name also catches any name containing "CANMANTS".
+                    s = InStr(file.Name, "CANMAN", CompareMethod.Text)
+                    If s > 0 Then
+                        Kill(file.FullName)
+                    End If
+                Next
+            Catch ex As Exception
+            End Try
             lst_header.Items.Clear()
             lst_detail.Items.Clear()
         End If
