@@ -60,6 +60,7 @@ Partial Public Class SendReceive
             Call Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Call Conn.CloseConnection(SqlConn)
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -116,10 +117,12 @@ Partial Public Class SendReceive
             End If
             ' sent_path holds a file pattern. Removing "*.xml" leaves the folder, for example
             ' "C:\out\*.xml" becomes "C:\out\".
+            If dtPath.Rows.Count = 0 Then MsgBox("xml_doc_path has no rows")
             out_path = pathsend.Replace("*.xml", "")
             Call Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Call Conn.CloseConnection(SqlConn)
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -226,6 +229,7 @@ Partial Public Class SendReceive
             Call Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Call Conn.CloseConnection(SqlConn)
+            MsgBox(ex.Message)
         End Try
     End Function 'Setdata_detail
 
@@ -262,7 +266,7 @@ Partial Public Class SendReceive
     End Sub
 
     ''' <summary>
-    ''' No exception is caught here. A missing folder or a failed Kill reaches btn_send_Click.
+    ''' Only a failed Kill is caught here. A missing folder reaches btn_send_Click.
     ''' </summary>
     Private Sub DeleteText()
         Dim sDw As New DataSet
@@ -291,7 +295,10 @@ Partial Public Class SendReceive
                 ' in the full path.
                 i = InStr(mfile.FullName, "CUSREP", CompareMethod.Text)
                 If i > 0 Then
-                    Kill(mfile.FullName)
+                    Try
+                        Kill(mfile.FullName)
+                    Catch ex As Exception
+                    End Try
                 End If
             Next
         End If
@@ -302,11 +309,17 @@ Partial Public Class SendReceive
                 ' The SAOMAN box removes files named with either SAOPER or COMAN.
                 i = InStr(mfile.FullName, "SAOPER", CompareMethod.Text)
                 If i > 0 Then
-                    Kill(mfile.FullName)
+                    Try
+                        Kill(mfile.FullName)
+                    Catch ex As Exception
+                    End Try
                 Else
                     i = InStr(mfile.FullName, "COMAN", CompareMethod.Text)
                     If i > 0 Then
-                        Kill(mfile.FullName)
+                        Try
+                            Kill(mfile.FullName)
+                        Catch ex As Exception
+                        End Try
                     End If
                 End If
             Next
@@ -317,7 +330,10 @@ Partial Public Class SendReceive
                 Dim i As Integer = 0
                 i = InStr(mfile.FullName, "MMAN", CompareMethod.Text)
                 If i > 0 Then
-                    Kill(mfile.FullName)
+                    Try
+                        Kill(mfile.FullName)
+                    Catch ex As Exception
+                    End Try
                 End If
             Next
         End If
@@ -327,12 +343,18 @@ Partial Public Class SendReceive
                 Dim i As Integer = 0
                 i = InStr(mfile.FullName, "CLIS", CompareMethod.Text)
                 If i > 0 Then
-                    Kill(mfile.FullName)
+                    Try
+                        Kill(mfile.FullName)
+                    Catch ex As Exception
+                    End Try
                 Else
                     ' The CLIS box also removes BAPLIE files.
                     i = InStr(mfile.FullName, "BAPLIE", CompareMethod.Text)
                     If i > 0 Then
-                        Kill(mfile.FullName)
+                        Try
+                            Kill(mfile.FullName)
+                        Catch ex As Exception
+                        End Try
                     End If
                 End If
             Next
@@ -345,7 +367,10 @@ Partial Public Class SendReceive
                 ' one exact name.
                 i = InStr(mfile.FullName, "CANCEL", CompareMethod.Text)
                 If i > 0 Then
-                    Kill(mfile.FullName)
+                    Try
+                        Kill(mfile.FullName)
+                    Catch ex As Exception
+                    End Try
                 End If
             Next
         End If
