@@ -20,6 +20,7 @@ Partial Public Class SendReceive
             ' Each row opens its own connection and closes it at the end of the iteration, so all
             ' inserts and the update for one row share that connection.
             SqlConn = Conn.OpenConnection("")
+            SQL = ""
             Dim docType As String
             ' Column 9 holds the document type. Only the seven codes tested below are handled, and
             ' each has its own target table and file tag.
@@ -497,10 +498,15 @@ Partial Public Class SendReceive
             End If
             ' Runs the single flag update built for this row, after all its response entries have
             ' been written.
-            Conn.Update_Insert_Delete_Data(SQL, SqlConn)
-            ' Closing here pairs with the open at the top of the loop, so no connection is held
-            ' across rows.
-            Conn.CloseConnection(SqlConn)
+            Try
+                If SQL <> "" Then
+                    Conn.Update_Insert_Delete_Data(SQL, SqlConn)
+                End If
+            Finally
+                ' Closing here pairs with the open at the top of the loop, so no connection is held
+                ' across rows.
+                Conn.CloseConnection(SqlConn)
+            End Try
         Next
     End Sub
 End Class
