@@ -78,6 +78,7 @@ Partial Public Class SendReceive
                         Dim ERROR_DATE As String = ""
                         Dim ERROR_DESC As String = ""
                         Dim ilocate, ilen As Integer
+                        g_receivedate = ""
 
                         fDoc = Mid(adr, adr.LastIndexOf("\") + 2, Len(adr) - (adr.LastIndexOf("\")))
 
@@ -90,7 +91,7 @@ Partial Public Class SendReceive
                                 clmsg = Trim(clmsg.Replace("<ErrorMessage>", "").Replace("</ErrorMessage>", ""))
                                 clmsg = Trim(clmsg.Replace("<DocumentDetails>", "").Replace("</DocumentDetails>", ""))
 
-                                If Not clmsg.IndexOf("<TransactionNo>") = -1 Then
+                                If Not clmsg.IndexOf("<TransactionNo>") = -1 AndAlso Not clmsg.IndexOf("</TransactionNo>") = -1 Then
                                     ' Mid is 1-based while IndexOf is 0-based, so the offset is
                                     ' the tag length plus one. "<TransactionNo>" is 15 characters,
                                     ' giving +16. For "<TransactionNo>ABC</TransactionNo>" the
@@ -102,14 +103,14 @@ Partial Public Class SendReceive
                                     TRANSACTION_NO = Mid(clmsg, ilocate, ilen - ilocate)
                                 End If
 
-                                If Not clmsg.IndexOf("<ReferenceNo>") = -1 Then
+                                If Not clmsg.IndexOf("<ReferenceNo>") = -1 AndAlso Not clmsg.IndexOf("</ReferenceNo>") = -1 Then
                                     ' "<ReferenceNo>" is 13 characters, so +14.
                                     ilocate = clmsg.IndexOf("<ReferenceNo>") + 14
                                     ilen = clmsg.IndexOf("</ReferenceNo>") + 1
                                     REFERENCE_NO = Mid(clmsg, ilocate, ilen - ilocate)
                                 End If
 
-                                If Not clmsg.IndexOf("<ErroType>") = -1 Then
+                                If Not clmsg.IndexOf("<ErroType>") = -1 AndAlso Not clmsg.IndexOf("</ErroType>") = -1 Then
                                     ' The tag is matched as spelled, "<ErroType>", which is 10
                                     ' characters, so +11. A file spelling it any other way leaves
                                     ' ERROR_TYPE empty.
@@ -118,14 +119,14 @@ Partial Public Class SendReceive
                                     ERROR_TYPE = Mid(clmsg, ilocate, ilen - ilocate)
                                 End If
 
-                                If Not clmsg.IndexOf("<ErrorItems>") = -1 Then
+                                If Not clmsg.IndexOf("<ErrorItems>") = -1 AndAlso Not clmsg.IndexOf("</ErrorItems>") = -1 Then
                                     ' "<ErrorItems>" is 12 characters, so +13.
                                     ilocate = clmsg.IndexOf("<ErrorItems>") + 13
                                     ilen = clmsg.IndexOf("</ErrorItems>") + 1
                                     ERROR_ITEM = Mid(clmsg, ilocate, ilen - ilocate)
                                 End If
 
-                                If Not clmsg.IndexOf("<ErrorDate>") = -1 Then
+                                If Not clmsg.IndexOf("<ErrorDate>") = -1 AndAlso Not clmsg.IndexOf("</ErrorDate>") = -1 Then
                                     ' "<ErrorDate>" is 11 characters, so +12.
                                     ilocate = clmsg.IndexOf("<ErrorDate>") + 12
                                     ilen = clmsg.IndexOf("</ErrorDate>") + 1
@@ -143,7 +144,7 @@ Partial Public Class SendReceive
                                     g_receivedate = g_year & "-" & g_month & "-" & g_day & " " & g_Hour & ":" & g_min & ":" & g_second
                                 End If
 
-                                If Not clmsg.IndexOf("<ErrorDescription>") = -1 Then
+                                If Not clmsg.IndexOf("<ErrorDescription>") = -1 AndAlso Not clmsg.IndexOf("</ErrorDescription>") = -1 Then
                                     ' "<ErrorDescription>" is 18 characters, so +19.
                                     ilocate = clmsg.IndexOf("<ErrorDescription>") + 19
                                     ilen = clmsg.IndexOf("</ErrorDescription>") + 1
@@ -191,6 +192,8 @@ Partial Public Class SendReceive
                                 End If
 
                                 Conn.CloseConnection(SqlConn)
+                                FileClose(fileNo)
+                                Kill(adr)
                                 ' One warning is shown per error file, and only after the insert
                                 ' and the flag update have run without an exception.
                                 MessageBox.Show("Response Error Schema Please Check By Error Schema Page.", "Warning!!!")
@@ -200,10 +203,9 @@ Partial Public Class SendReceive
                             End Try
                         End If
 
-                        ' The text file is deleted here whether the database steps succeeded or
-                        ' failed. Error files are never copied to the Back folder.
+                        ' The text file is deleted only after the database steps succeed; otherwise
+                        ' it stays for the next scan. Error files are never copied to the Back folder.
                         FileClose(fileNo)
-                        Kill(adr)
                     End If
                 End If
             Next
