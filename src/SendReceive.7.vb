@@ -1,4 +1,5 @@
 Imports System
+Imports System.Text.RegularExpressions
 Imports Microsoft.Win32
 
 Imports CrystalDecisions
@@ -175,12 +176,12 @@ Partial Public Class SendReceive
                         End If
 
                         SqlConn = Conn.OpenConnection("")
-                        ' This update filters only on reference and doc type, not DepartID, so
-                        ' every department's row for that reference is touched. Because each
+                        ' This update filters on reference, doc type and DepartID, so only this
+                        ' department's row for that reference is touched. Because each
                         ' message overwrites doc_no, the last message's DocumentNumber is what
                         ' remains.
                         strField = "Update response_file Set file_date = getdate(),doc_no = '" & DocumentNo & "'"
-                        strValue = strField & ",doc_type = '" & doc_type & "' where reference_no = '" & RefNo & "' and doc_type = '" & doc_type & "'"
+                        strValue = strField & ",doc_type = '" & doc_type & "' where reference_no = '" & RefNo & "' and doc_type = '" & doc_type & "' and DepartID = '" & Deptcode & "'"
                         Conn.Update_Insert_Delete_Data(strValue, SqlConn)
 
                         strField = "Insert Into response_msg(seq_no, file_name, created_date, doc_no, doc_type, port_code, item_no, msg_code, msg_desc, msg_status, response_no, reference_no, receive_ctrn_no,DepartID)values"
@@ -242,11 +243,12 @@ Partial Public Class SendReceive
                                 strIndicator = Replace(dr("processing_indicator").ToString, "'", "''")
                                 strDischarge = Replace(dr("port_of_discharge").ToString, "'", "''")
 
+                                ' A row with a null arrival_date is skipped, since no stored
+                                ' date could match it.
+                                If Not IsDBNull(dr("arrival_date")) Then
                                 strSQL2 = "Update vessel_edi Set received_ctrn_no = '" & ReceivedControlNumber & "' where voyage = '" & strVoyage & "' and callsign = '" & strCallsign & "' "
                                 ' The arrival date is rewritten as "yyyy-MM-dd HH:mm:ss" so it
-                                ' compares as a literal against the stored value. A null
-                                ' arrival_date makes CDate throw, which ends the whole reply in
-                                ' the outer Catch.
+                                ' compares as a literal against the stored value.
                                 strSQL2 = strSQL2 & "and arrival_date = '" & CDate(dr("arrival_date").ToString).ToString("yyyy-MM-dd HH:mm:ss") & "' and processing_indicator = '" & strIndicator & "' and port_of_discharge = '" & strDischarge & "'"
                                 Conn.Update_Insert_Delete_Data(strSQL2, SqlConn)
 
@@ -263,6 +265,7 @@ Partial Public Class SendReceive
                                 strSQL5 = "Update baplie_edi Set received_ctrn_no = '" & ReceivedControlNumber & "' where voyage = '" & strVoyage & "' and callsign = '" & strCallsign & "' "
                                 strSQL5 = strSQL5 & "and processing_indicator = '" & strIndicator & "' and arrival_date = '" & CDate(dr("arrival_date").ToString).ToString("yyyy-MM-dd HH:mm:ss") & "'"
                                 Conn.Update_Insert_Delete_Data(strSQL5, SqlConn)
+                                End If
                             Next
                         End If
                         Conn.CloseConnection(SqlConn)
@@ -276,7 +279,7 @@ Partial Public Class SendReceive
 
                         SqlConn = Conn.OpenConnection("")
                         strField = "Update response_file Set file_date = getdate(),doc_no = '" & DocumentNo & "'"
-                        strValue = strField & ",doc_type = '" & doc_type & "' where reference_no = '" & RefNo & "' and doc_type = '" & doc_type & "'"
+                        strValue = strField & ",doc_type = '" & doc_type & "' where reference_no = '" & RefNo & "' and doc_type = '" & doc_type & "' and DepartID = '" & Deptcode & "'"
                         Conn.Update_Insert_Delete_Data(strValue, SqlConn)
 
                         strField = "Insert Into response_msg(seq_no, file_name, created_date, doc_no, doc_type, port_code, item_no, msg_code, msg_desc, msg_status, response_no, reference_no, receive_ctrn_no,DepartID)values"
@@ -315,7 +318,7 @@ Partial Public Class SendReceive
 
                         SqlConn = Conn.OpenConnection("")
                         strField = "Update response_file Set file_date = getdate(),doc_no = '" & DocumentNo & "'"
-                        strValue = strField & ",doc_type = '" & doc_type & "' where reference_no = '" & RefNo & "' and doc_type = '" & doc_type & "'"
+                        strValue = strField & ",doc_type = '" & doc_type & "' where reference_no = '" & RefNo & "' and doc_type = '" & doc_type & "' and DepartID = '" & Deptcode & "'"
                         Conn.Update_Insert_Delete_Data(strValue, SqlConn)
 
                         strTxt = ""
@@ -332,9 +335,9 @@ Partial Public Class SendReceive
                             strTxt = Trim(strTxt.Replace("-", ""))
                         End If
                         strTxt = Replace(strTxt, "'", "''")
-                        ' This is a substring test on the whole message, so any word containing
-                        ' "RED" also sets RedStatus to 1 and msg_code to "RED".
-                        If InStr(UCase(strMessage), "RED") > 0 Then
+                        ' This tests for a word starting with "RED" in the message, so "RED" inside
+                        ' a word (REGISTERED) does not set RedStatus to 1 and msg_code to "RED".
+                        If Regex.IsMatch(strMessage, "\bRED", RegexOptions.IgnoreCase) Then
                             strRed = "1"
                             strTxt2 = "RED"
                         Else
@@ -374,7 +377,7 @@ Partial Public Class SendReceive
 
                         SqlConn = Conn.OpenConnection("")
                         strField = "Update response_file Set file_date = getdate(),doc_no = '" & DocumentNo & "'"
-                        strValue = strField & ",doc_type = '" & doc_type & "' where reference_no = '" & RefNo & "' and doc_type = '" & doc_type & "'"
+                        strValue = strField & ",doc_type = '" & doc_type & "' where reference_no = '" & RefNo & "' and doc_type = '" & doc_type & "' and DepartID = '" & Deptcode & "'"
                         Conn.Update_Insert_Delete_Data(strValue, SqlConn)
 
                         strField = "Insert Into response_msg(seq_no, file_name, created_date, doc_no, doc_type, port_code, item_no, msg_code, msg_desc, msg_status, response_no, reference_no, receive_ctrn_no,DepartID)values"
@@ -417,7 +420,7 @@ Partial Public Class SendReceive
 
                         SqlConn = Conn.OpenConnection("")
                         strField = "Update response_file Set file_date = getdate(),doc_no = '" & DocumentNo & "'"
-                        strValue = strField & ",doc_type = '" & doc_type & "' where reference_no = '" & RefNo & "' and doc_type = '" & doc_type & "'"
+                        strValue = strField & ",doc_type = '" & doc_type & "' where reference_no = '" & RefNo & "' and doc_type = '" & doc_type & "' and DepartID = '" & Deptcode & "'"
                         Conn.Update_Insert_Delete_Data(strValue, SqlConn)
 
                         strField = "Insert Into response_msg(seq_no, file_name, created_date, doc_no, doc_type, port_code, item_no, msg_code, msg_desc, msg_status, response_no, reference_no, receive_ctrn_no,DepartID)values"
