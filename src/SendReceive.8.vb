@@ -47,6 +47,7 @@ Partial Public Class SendReceive
                                 ")"
                         Conn.Update_Insert_Delete_Data(sql_msg, SqlConn)
                     Catch ex As Exception
+                        Throw
                     End Try
 
                 End If
@@ -113,6 +114,7 @@ Partial Public Class SendReceive
         Catch ex As Exception
 
             Conn.CloseConnection(SqlConn)
+            Throw
 
         End Try
     End Sub
@@ -167,6 +169,7 @@ Partial Public Class SendReceive
                         Conn.Update_Insert_Delete_Data(sql_msg, SqlConn)
 
                     Catch ex As Exception
+                        Throw
                     End Try
 
                 End If
@@ -190,6 +193,7 @@ Partial Public Class SendReceive
                     SqlConn = Conn.OpenConnection("")
                     If msg_type = "TSMR" Or msg_type = "TSME" Then
                         doc_type = "TSH"
+                        Conn.CloseConnection(SqlConn)
                         itmno = gen.getSeqNoString("response_msg " & " where doc_type = '" & doc_type & "'") + 1
 
                         SqlConn = Conn.OpenConnection("")
@@ -201,6 +205,7 @@ Partial Public Class SendReceive
 
                             Conn.Update_Insert_Delete_Data(sql_msg, SqlConn)
                         Catch ex As Exception
+                            Throw
                         End Try
 
                         sql_detail = "Insert response_msg(" &
@@ -222,6 +227,8 @@ Partial Public Class SendReceive
 
                         Conn.Update_Insert_Delete_Data(sql_err, SqlConn)
                         Conn.CloseConnection(SqlConn)
+                    Else
+                        Conn.CloseConnection(SqlConn)
 
                     End If
 
@@ -233,6 +240,7 @@ Partial Public Class SendReceive
         Catch ex As Exception
 
             Conn.CloseConnection(SqlConn)
+            Throw
 
 
         End Try
@@ -287,6 +295,7 @@ Partial Public Class SendReceive
                                 ")"
                         Conn.Update_Insert_Delete_Data(sql_msg, SqlConn)
                     Catch ex As Exception
+                        Throw
                     End Try
 
                 End If
@@ -352,6 +361,7 @@ Partial Public Class SendReceive
         Catch ex As Exception
 
             Conn.CloseConnection(SqlConn)
+            Throw
 
         End Try
     End Sub
@@ -406,6 +416,7 @@ Partial Public Class SendReceive
                         Conn.Update_Insert_Delete_Data(sql_msg, SqlConn)
 
                     Catch ex As Exception
+                        Throw
                     End Try
 
                 End If
@@ -429,6 +440,7 @@ Partial Public Class SendReceive
                     SqlConn = Conn.OpenConnection("")
                     If msg_type = "GDSR" Or msg_type = "GDSE" Then
                         doc_type = "TGD"
+                        Conn.CloseConnection(SqlConn)
                         itmno = gen.getSeqNoString("response_msg " & " where doc_type = '" & doc_type & "'") + 1
 
                         SqlConn = Conn.OpenConnection("")
@@ -440,6 +452,7 @@ Partial Public Class SendReceive
 
                             Conn.Update_Insert_Delete_Data(sql_msg, SqlConn)
                         Catch ex As Exception
+                            Throw
                         End Try
 
                         sql_detail = "Insert response_msg(" &
@@ -472,6 +485,7 @@ Partial Public Class SendReceive
         Catch ex As Exception
 
             Conn.CloseConnection(SqlConn)
+            Throw
 
 
         End Try
