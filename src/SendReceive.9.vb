@@ -98,6 +98,7 @@ Partial Public Class SendReceive
                         ' AuditDateTime.
                         strSQL_update = "Update tship_bl_edi Set label_status = 'U',AuditDateTime = '" & DateTransmit & "' Where ReferenceNo = '" & ReferenceNo & "'"
                         Conn.Update_Insert_Delete_Data(strSQL_update, SqlConn)
+                        Conn.CloseConnection(SqlConn)
                     End If
                 Next
             End If
@@ -136,13 +137,14 @@ Partial Public Class SendReceive
                 fileType = Mid(fileName, fileName.LastIndexOf(".") + 2)
                 If UCase(fileType) = "XML" Then
                     Dim xmlRecive As New XmlDocument
+                    DocType = ""
                     ' Clearing the resolver keeps external DTDs and entities from being fetched
                     ' while the reply loads.
                     xmlRecive.XmlResolver = Nothing
                     xmlRecive.Load(fileName)
                     Dim dataresP As XmlNodeList
                     Dim dataresC As XmlNodeList
-                    dataresP = xmlRecive.SelectNodes("/CustomsResponse/MessageHeader")
+                    dataresP = xmlRecive.SelectNodes("/ResponsePreManifest/MessageHeader")
                     If dataresP.Count > 0 Then 'Is XML Response Loading List
                         ActionCode = "P"
                         For Each nodeHead As XmlNode In dataresP
@@ -239,34 +241,34 @@ Partial Public Class SendReceive
                             strLine = Trim(strLine.Replace("<ErrorMessage>", "").Replace("</ErrorMessage>", ""))
                             strLine = Trim(strLine.Replace("<DocumentDetails>", "").Replace("</DocumentDetails>", ""))
 
-                            If strLine.IndexOf("<TransactionNo>") <> -1 Then
+                            If strLine.IndexOf("<TransactionNo>") <> -1 AndAlso strLine.IndexOf("</TransactionNo>") <> -1 Then
                                 ' Each tag is read only when it opens and closes on the same line.
                                 ' IndexOf is 0-based and Mid is 1-based, so tag length plus one is
                                 ' the first value character. For
                                 ' "<ReferenceNo>AB12</ReferenceNo>", index1 = 14 and index2 = 18,
                                 ' so Mid returns 4 characters, "AB12". The same rule holds for
-                                ' every tag below. With no closing tag, index2 becomes 0, the
-                                ' length goes negative and Mid throws.
+                                ' every tag below. A tag with no closing tag on the same line is
+                                ' skipped.
                                 index1 = strLine.IndexOf("<TransactionNo>") + 16
                                 index2 = strLine.IndexOf("</TransactionNo>") + 1
                                 V_errorID = Mid(strLine, index1, index2 - index1)
                             End If
-                            If strLine.IndexOf("<ReferenceNo>") <> -1 Then
+                            If strLine.IndexOf("<ReferenceNo>") <> -1 AndAlso strLine.IndexOf("</ReferenceNo>") <> -1 Then
                                 index1 = strLine.IndexOf("<ReferenceNo>") + 14
                                 index2 = strLine.IndexOf("</ReferenceNo>") + 1
                                 V_referenceNo = Mid(strLine, index1, index2 - index1)
                             End If
-                            If strLine.IndexOf("<ErroType>") <> -1 Then
+                            If strLine.IndexOf("<ErroType>") <> -1 AndAlso strLine.IndexOf("</ErroType>") <> -1 Then
                                 index1 = strLine.IndexOf("<ErroType>") + 11
                                 index2 = strLine.IndexOf("</ErroType>") + 1
                                 V_ErrorType = Mid(strLine, index1, index2 - index1)
                             End If
-                            If strLine.IndexOf("<ErrorItems>") <> -1 Then
+                            If strLine.IndexOf("<ErrorItems>") <> -1 AndAlso strLine.IndexOf("</ErrorItems>") <> -1 Then
                                 index1 = strLine.IndexOf("<ErrorItems>") + 13
                                 index2 = strLine.IndexOf("</ErrorItems>") + 1
                                 V_Errordescription = Mid(strLine, index1, index2 - index1)
                             End If
-                            If strLine.IndexOf("<ErrorDate>") <> -1 Then
+                            If strLine.IndexOf("<ErrorDate>") <> -1 AndAlso strLine.IndexOf("</ErrorDate>") <> -1 Then
                                 index1 = strLine.IndexOf("<ErrorDate>") + 12
                                 index2 = strLine.IndexOf("</ErrorDate>") + 1
                                 V_ErrorDate = Mid(strLine, index1, index2 - index1)
@@ -277,7 +279,7 @@ Partial Public Class SendReceive
                                 ' HH:mm:ss", from the same positional layout.
                                 MsgTime = YY_T & "-" & MM_T & "-" & DD_T & " " & HH_T & ":" & MI_T & ":" & SS_T
                             End If
-                            If strLine.IndexOf("<ErrorDescription>") <> -1 Then
+                            If strLine.IndexOf("<ErrorDescription>") <> -1 AndAlso strLine.IndexOf("</ErrorDescription>") <> -1 Then
                                 index1 = strLine.IndexOf("<ErrorDescription>") + 19
                                 index2 = strLine.IndexOf("</ErrorDescription>") + 1
                                 V_ErrorDesc = Mid(strLine, index1, index2 - index1)
