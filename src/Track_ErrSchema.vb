@@ -44,8 +44,8 @@ Public Class Track_ErrSchema
                 lst_error.Items.Add(wItem)
             Next
 
-        Catch
-
+        Catch ex As Exception
+            MsgBox(ex.ToString)
         End Try
     End Sub
 
@@ -95,9 +95,9 @@ Public Class Track_ErrSchema
             Else
                 If warr = "" Then
                     ' The start date counts from midnight and the end date through 23:59:59, so
-                    ' both days are included. CDate reads the dd/MM/yyyy text using the current
-                    ' culture.
-                    warr = " where errordate >= '" + Format(CDate(txt_sdate.Text), "yyyy-MM-dd") + " 00:00:00' and errordate <= '" + Format(CDate(txt_edate.Text), "yyyy-MM-dd") + " 23:59:59'"
+                    ' both days are included. The text is read day first, as d/M/yyyy, which also
+                    ' takes the dd/MM/yyyy the calendar writes.
+                    warr = " where errordate >= '" + Format(DateTime.ParseExact(txt_sdate.Text, "d/M/yyyy", Globalization.CultureInfo.CurrentCulture), "yyyy-MM-dd") + " 00:00:00' and errordate <= '" + Format(DateTime.ParseExact(txt_edate.Text, "d/M/yyyy", Globalization.CultureInfo.CurrentCulture), "yyyy-MM-dd") + " 23:59:59'"
                 Else
                     warr += " and errordate >= '" + Format(CDate(txt_sdate.Text), "yyyy-MM-dd") + " 00:00:00' and errordate <= '" + Format(CDate(txt_edate.Text), "yyyy-MM-dd") + " 23:59:59'"
                 End If
