@@ -45,6 +45,7 @@ Partial Public Class Companyconfig
         ' and WHERE.
         Dim str As String = str_sql + strWhere
         SqlConn = Conn.OpenConnection("")
+        Try
         sSQLrec = Conn.SelectDataset(str, table_name, SqlConn)
         dt = sSQLrec.Tables(table_name)
         If dt.Rows.Count > 0 Then
@@ -53,7 +54,9 @@ Partial Public Class Companyconfig
             show_name = dt.Rows(0).Item("Show").ToString
         End If
 
-        Conn.CloseConnection(SqlConn)
+        Finally
+            Conn.CloseConnection(SqlConn)
+        End Try
         Return show_name
     End Function
     Private Function Set_Dropdown(ByVal str_sql As String, ByVal table_name As String, ByVal cb_name As ComboBox, ByVal display_name As String, ByVal value_name As String)
