@@ -62,10 +62,11 @@ Public Class dw_auditlog
                             Conn.CloseConnection(modGParam.SqlConn)
                             ' Each log line is read as time:time:time:description:status. The
                             ' first three fields are joined back into the time because the time
-                            ' itself contains colons. A line with fewer than five fields throws,
-                            ' and the outer Catch then ends the whole read. A colon inside the
+                            ' itself contains colons. A line with fewer than five fields is
+                            ' skipped. A colon inside the
                             ' description moves part of it into the status field.
                             strArr = Split(str, ":")
+                            If UBound(strArr) < 4 Then Continue While
                             ReferenceAudilog = strArr(0) & ":" & strArr(1) & ":" & strArr(2)
                             StatusAudilog = strArr(4)
                             dataTrans = strArr(3)
@@ -81,10 +82,9 @@ Public Class dw_auditlog
                                 ' used.
                                 If InStr(1, Ref_No, prefixDoc & "_") > 0 Then
                                     Refno_pos = InStr(Refno_pos + 5, dataTrans, prefixDoc)
-                                    ' If there is no second occurrence, InStr gives 0. Mid does
-                                    ' not accept a start of 0, so the read ends in the outer
-                                    ' Catch.
-                                    Ref_No = Mid(dataTrans, Refno_pos, 13)
+                                    ' If there is no second occurrence, InStr gives 0 and no
+                                    ' reference is taken from the line.
+                                    If Refno_pos > 0 Then Ref_No = Mid(dataTrans, Refno_pos, 13) Else Ref_No = ""
                                 End If
                             Else
                                 Refno_pos = InStr(1, dataTrans, prefixMailbox)
@@ -92,7 +92,7 @@ Public Class dw_auditlog
                                     Ref_No = Mid(dataTrans, Refno_pos, 13)
                                     If InStr(1, Ref_No, prefixMailbox & "_") > 0 Then
                                         Refno_pos = InStr(Refno_pos + 5, dataTrans, prefixMailbox)
-                                        Ref_No = Mid(dataTrans, Refno_pos, 13)
+                                        If Refno_pos > 0 Then Ref_No = Mid(dataTrans, Refno_pos, 13) Else Ref_No = ""
                                     End If
                                 Else
                                     Ref_No = ""
@@ -114,9 +114,9 @@ Public Class dw_auditlog
                                 ActionAudilog = "Receive File"
                             End If
 
-                            ' Fname is not cleared between lines. A line with none of these
-                            ' markers keeps the value from the previous line, and a failed send
-                            ' can then reset a row in that earlier document's table.
+                            ' Fname is cleared for each line. A line with none of these
+                            ' markers has no document type and resets no send flag.
+                            Fname = ""
                             If InStr(1, dataTrans, "VSED") > 0 Then
                                 Fname = "CUSREP"
                             ElseIf InStr(1, dataTrans, "SAOPER") > 0 Then
@@ -313,7 +313,7 @@ Public Class dw_auditlog
                     prefixAudilog = dr("prefix").ToString()
                 Next
 
-                ' An error in this block stops the remaining rows without a message. The closes
+                ' An error in this block stops the remaining rows and shows a message. The closes
                 ' after End Try still run.
                 Try
                     ' The ID filter uses the same cutoff that file mode uses as a line count, so
@@ -330,8 +330,9 @@ Public Class dw_auditlog
                         dataTrans = wr("FileName").ToString
                         Ref_No = wr("Refno").ToString
                         ActionAudilog = wr("Action").ToString
-                        ' As in file mode, Fname carries over from the previous row when no marker
-                        ' matches.
+                        ' As in file mode, Fname is cleared for each row, so a row with no marker
+                        ' resets no send flag.
+                        Fname = ""
                         If InStr(1, dataTrans, "VSED") > 0 Then
                             Fname = "CUSREP"
                         ElseIf InStr(1, dataTrans, "SAOPER") > 0 Then
@@ -464,14 +465,17 @@ Public Class dw_auditlog
 
                     Next
                 Catch ex As Exception
+                    MsgBox(ex.ToString)
                 End Try
                 Conn.CloseConnection(modGParam.SqlConn)
                 Conn.CloseConnection(modGParam.SqlConn2)
 
             End If
         Catch ex As Exception
-            ' Closes the log file if the exception came while it was open, then shows the full
-            ' exception text.
+            ' Closes the database connections, and the log file if the exception came while it
+            ' was open, then shows the full exception text.
+            Conn.CloseConnection(modGParam.SqlConn)
+            If modGParam.SqlConn2 IsNot Nothing Then Conn.CloseConnection(modGParam.SqlConn2)
             FileClose(objWriter)
             MsgBox(ex.ToString)
         End Try

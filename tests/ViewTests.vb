@@ -116,4 +116,40 @@ Public Class ViewTests
             App.Exec("Update xml_doc_path Set AudiFg = '" & saved(0).ToString & "', AudiServer = '" & saved(1).ToString & "', AudiDB = '" & saved(2).ToString & "', AudiUser = '" & saved(3).ToString & "', AudiPass = '" & saved(4).ToString & "'")
         End Try
     End Sub
+
+    ' The audit log read from today's log file (AudiFg 'F'): a blank line, a line of four fields and a
+    ' file name with the prefix and an underscore do not end the read; the failed send after them is
+    ' listed and resets the document's sent flag.
+    <Fact>
+    Public Sub AuditLogFileReadsPastLinesItCannotRead()
+        App.Start()
+        Dim saved = App.Query("select AudiFg from xml_doc_path").Rows(0)(0).ToString
+        Dim savedPath = modGParam.pathaudilog
+        Dim sPrefix = App.Query("select prefix from reference_no where active_status = 'Y'").Rows.Cast(Of DataRow).Last()(0).ToString
+        Dim sRef = sPrefix & "261200061"
+        Dim sDir = IO.Path.Combine(UI.AppDir, "XML", "Audit", "P6F") & IO.Path.DirectorySeparatorChar
+        App.Exec("Update xml_doc_path Set AudiFg = 'F'")
+        Try
+            App.Exec("Insert Into hman_bl_edi (reference_no, label_status) Values ('" & sRef & "', 'S')")
+            IO.Directory.CreateDirectory(sDir)
+            IO.File.WriteAllLines(sDir & Today.ToString("yyyyMMdd") & ".log", {"", "10:00:00:SendFile MMAN_TCD.xml", "10:00:01:SendFile MMAN_" & sPrefix & "_1.xml:Success", "10:00:02:SendFile MMAN_TCD_" & sRef & ".xml:Failed"})
+            modGParam.pathaudilog = sDir : modGParam.c_lineAudilog = 0
+            UI.ClearMessages()
+            Dim refs = UI.RunGet(Function()
+                                     Dim frm As New dw_auditlog
+                                     frm.MdiParent = App.Main
+                                     frm.Show()
+                                     Dim r = frm.ls_transaction.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text & "|" & i.SubItems(4).Text).ToArray()
+                                     frm.Close()
+                                     Return r
+                                 End Function)
+            Assert.Equal({sRef & "|Failed"}, refs)
+            Assert.Equal("N", App.Query("select label_status from hman_bl_edi where reference_no = '" & sRef & "'").Rows(0)(0).ToString)
+            Assert.Equal("", UI.AllMessages())
+        Finally
+            modGParam.pathaudilog = savedPath
+            App.Exec("Update xml_doc_path Set AudiFg = '" & saved & "'")
+            App.Exec("Delete From hman_bl_edi where reference_no = '" & sRef & "'")
+        End Try
+    End Sub
 End Class
