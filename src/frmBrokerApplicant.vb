@@ -97,6 +97,7 @@ Public Class FrmBrokerApplicant
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MsgBox("Load Country List Failed : " + ex.Message)
         End Try
     End Function
 
@@ -171,12 +172,12 @@ Public Class FrmBrokerApplicant
         SqlConn = Conn.OpenConnection("")
         Dim str As String
 
-        str = " Select * from tblBroker_Applicant where ApplicantTaxno = '" & SqlStr(taxno) & "'"
+        str = " Select * from tblBroker_Applicant where BrokerTaxno = '" & SqlStr(sBroker) & "' and BrokerBranch = '" & SqlStr(sBrokerBn) & "' and ApplicantTaxno = '" & SqlStr(taxno) & "'"
 
         sSQLrec = Conn.SelectDataset(str, "tblBroker_Applicant", SqlConn)
         dt = sSQLrec.Tables("tblBroker_Applicant")
-        ' The lookup filters on ApplicantTaxno alone. If several rows match, the controls end up
-        ' holding the last one.
+        ' The lookup is limited to the current broker and branch. If several rows match, the
+        ' controls end up holding the last one.
         For Each dr In dt.Rows
             txTaxno.Text = dr("ApplicantTaxno").ToString
             ' The hidden txTaxno_old keeps the key as loaded, so save and delete can find the
@@ -243,19 +244,15 @@ Public Class FrmBrokerApplicant
 
             SqlConn = Conn.OpenConnection("")
             Dim gchk As Boolean
-            ' A non-empty txTaxno_old means a row was loaded from the list, so this is an edit.
-            ' setEmpty clears it, which makes the next save an insert.
+            ' A non-empty txTaxno_old means a row was loaded from the list or already saved, so
+            ' this is an edit. setEmpty clears it, which makes the next save an insert.
             If txTaxno_old.Text <> "" Then
-                ' An edit is saved as a delete of the row last loaded followed by a fresh insert.
+                ' An edit is saved as one update of the row last loaded.
                 ' This lets the applicant tax number itself be changed. The row is keyed by broker
                 ' tax number, broker branch and the old applicant tax number.
-                sSql = "Delete from tblBroker_Applicant Where BrokerTaxno = '" & SqlStr(sBroker) & "' and BrokerBranch = '" & SqlStr(sBrokerBn) & "' and ApplicantTaxno = '" & SqlStr(txTaxno_old.Text) & "' "
-                gchk = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
-
-                sSql = "Insert INTO tblBroker_Applicant(BrokerTaxno,BrokerBranch,ApplicantTaxno,ApplicantBranch,ApplicantNameEN,ApplicantNameTH"
-                sSql += ",ApplicantAddress,ApplicantDistrict,ApplicantSubprovince,ApplicantProvince,ApplicantPostcode,ApplicantCountry)"
-                sSql += "Values('" & SqlStr(sBroker) & "','" & SqlStr(sBrokerBn) & "','" & txTaxno_V & "','" & txBranch_V & "','" & txNameE_V & "','" & txNameT_V & "'"
-                sSql += ",'" & txAddress_V & "','" & txDistrict_V & "','" & txSubProvince_V & "','" & txProvince_V & "','" & txPostCode_V & "','" & cbCountry_V & "')"
+                sSql = "Update tblBroker_Applicant Set ApplicantTaxno = '" & txTaxno_V & "',ApplicantBranch = '" & txBranch_V & "',ApplicantNameEN = '" & txNameE_V & "',ApplicantNameTH = '" & txNameT_V & "'"
+                sSql += ",ApplicantAddress = '" & txAddress_V & "',ApplicantDistrict = '" & txDistrict_V & "',ApplicantSubprovince = '" & txSubProvince_V & "',ApplicantProvince = '" & txProvince_V & "',ApplicantPostcode = '" & txPostCode_V & "',ApplicantCountry = '" & cbCountry_V & "'"
+                sSql += " Where BrokerTaxno = '" & SqlStr(sBroker) & "' and BrokerBranch = '" & SqlStr(sBrokerBn) & "' and ApplicantTaxno = '" & SqlStr(txTaxno_old.Text) & "' "
 
             Else
                 sSql = "Insert INTO tblBroker_Applicant(BrokerTaxno,BrokerBranch,ApplicantTaxno,ApplicantBranch,ApplicantNameEN,ApplicantNameTH"
@@ -264,10 +261,10 @@ Public Class FrmBrokerApplicant
                 sSql += ",'" & txAddress_V & "','" & txDistrict_V & "','" & txSubProvince_V & "','" & txProvince_V & "','" & txPostCode_V & "','" & cbCountry_V & "')"
             End If
 
-            ' The success or failure message reflects only this last call. In the edit path, the
-            ' delete's result in gchk is overwritten here.
+            ' The success or failure message reflects the result of this call.
             gchk = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
             If gchk = True Then
+                txTaxno_old.Text = txTaxno.Text
                 MessageBox.Show("Update Data Successful", "Broker Applicant List")
             Else
                 MessageBox.Show("Update Data Failed", "Broker Applicant List")
@@ -275,8 +272,8 @@ Public Class FrmBrokerApplicant
 
             ' The grid is rebuilt after both success and failure, so it always shows what is
             ' stored for this broker.
-            Set_GridList()
             Conn.CloseConnection(SqlConn)
+            Set_GridList()
 
         End If
     End Sub
@@ -329,8 +326,11 @@ Public Class FrmBrokerApplicant
                     ' This deletes by the key last loaded (txTaxno_old), not by the tax number
                     ' shown in the confirmation text.
                     Sql = "Delete from tblBroker_Applicant Where BrokerTaxno = '" & SqlStr(sBroker) & "' and BrokerBranch = '" & SqlStr(sBrokerBn) & "' and ApplicantTaxno = '" & SqlStr(txTaxno_old.Text) & "' "
-                    Conn.Update_Insert_Delete_Data(Sql, SqlConn)
-                    MsgBox("Delete Completed")
+                    If Conn.Update_Insert_Delete_Data(Sql, SqlConn) = True Then
+                        MsgBox("Delete Completed")
+                    Else
+                        MsgBox("Delete Failed")
+                    End If
 
                 Catch ex As Exception
                     MsgBox("Delete Failed : " + ex.ToString)
