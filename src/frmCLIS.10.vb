@@ -9,6 +9,7 @@ Partial Public Class frmCLIS
         ' while an item is still selected.
         If lsCLIS.SelectedItems.Count > 0 Then
             SqlConn = Conn.OpenConnection("")
+            Try
             ' Sub-item 1 of the list row is the container number, and it is the key for both the
             ' detail row and the rack lines below.
             PosID = Me.lsCLIS.Items(e.ItemIndex).SubItems(1).Text
@@ -210,6 +211,9 @@ Partial Public Class frmCLIS
                 wItem = New ListViewItem(AnyData)
                 Me.lsSubDet.Items.Add(wItem)
             Next
+            Finally
+                Conn.CloseConnection(SqlConn)
+            End Try
         End If
 
     End Sub
