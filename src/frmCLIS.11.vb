@@ -150,7 +150,7 @@ Partial Public Class frmCLIS
                                 MsgBox("Container No. : " & supContainer_No & " Gross Weigth ไม่บันทึกค่า กรุณาแก้ไข")
                                 ' On every failed check the partly written file is removed, so no
                                 ' incomplete export is left behind.
-                                Kill(filename)
+                                If IO.File.Exists(filename) Then Kill(filename)
                                 Exit Sub
                             Else
                                 splusGwt = gen.FormatNumber(dr("gwt").ToString, "2")
@@ -172,7 +172,7 @@ Partial Public Class frmCLIS
 
                             If Trim(dr("wt_unit").ToString) = "" Then
                                 MsgBox("Container No. : " & supContainer_No & " Weight Unit is Null กรุณาแก้ไข")
-                                Kill(filename)
+                                If IO.File.Exists(filename) Then Kill(filename)
                                 Exit Sub
                             Else
                                 sWeightu2 = gen.FullSpace(dr("wt_unit").ToString, 3)
@@ -180,7 +180,7 @@ Partial Public Class frmCLIS
 
                             If Trim(dr("container_sizetype").ToString) = "" Then
                                 MsgBox("Container No. : " & supContainer_No & " Container Size&&Type ไม่บันทึกค่า กรุณาแก้ไข")
-                                Kill(filename)
+                                If IO.File.Exists(filename) Then Kill(filename)
                                 Exit Sub
                             Else
                                 sType = gen.FullSpace(dr("container_sizetype").ToString, 4)
@@ -192,7 +192,7 @@ Partial Public Class frmCLIS
 
                             If Trim(dr("pol").ToString) = "" Then
                                 MsgBox("Container No. : " & supContainer_No & " POL ไม่บันทึกค่า กรุณาแก้ไข")
-                                Kill(filename)
+                                If IO.File.Exists(filename) Then Kill(filename)
                                 Exit Sub
                             Else
                                 sPortLoading = gen.FullSpace(dr("pol").ToString, 5)
@@ -200,7 +200,7 @@ Partial Public Class frmCLIS
 
                             If Trim(dr("original_pol").ToString) = "" Then
                                 MsgBox("Container No. : " & supContainer_No & " Origin ไม่บันทึกค่า กรุณาแก้ไข")
-                                Kill(filename)
+                                If IO.File.Exists(filename) Then Kill(filename)
                                 Exit Sub
                             Else
                                 sDepartureToU = gen.FullSpace(dr("original_pol").ToString, 5)
@@ -208,7 +208,7 @@ Partial Public Class frmCLIS
 
                             If Trim(dr("pod").ToString) = "" Then
                                 MsgBox("Container No. : " & supContainer_No & " POD ไม่บันทึกค่า กรุณาแก้ไข")
-                                Kill(filename)
+                                If IO.File.Exists(filename) Then Kill(filename)
                                 Exit Sub
                             Else
                                 sPort = gen.FullSpace(dr("pod").ToString, 5)
@@ -221,7 +221,7 @@ Partial Public Class frmCLIS
 
                             If Trim(dr("container_opt_tax_id").ToString) = "" Then
                                 MsgBox("Container No. : " & supContainer_No & " Container Operator ไม่บันทึกค่า กรุณาแก้ไข")
-                                Kill(filename)
+                                If IO.File.Exists(filename) Then Kill(filename)
                                 Exit Sub
                             Else
                                 sTax_id = gen.FullSpace(dr("container_opt_tax_id").ToString, 13)
@@ -231,7 +231,7 @@ Partial Public Class frmCLIS
 
                             If Trim(dr("status").ToString) = "" Then
                                 MsgBox("Container No. : " & supContainer_No & " Container Status Code ไม่บันทึกค่า กรุณาแก้ไข")
-                                Kill(filename)
+                                If IO.File.Exists(filename) Then Kill(filename)
                                 Exit Sub
                             Else
                                 sStatus = gen.FullSpace(dr("status").ToString, 1)
@@ -276,7 +276,7 @@ Partial Public Class frmCLIS
 
                             If Trim(dr("shed_number").ToString) = "" Then
                                 MsgBox("Container No. : " & supContainer_No & " Shed No. ไม่บันทึกค่า กรุณาแก้ไข")
-                                Kill(filename)
+                                If IO.File.Exists(filename) Then Kill(filename)
                                 Exit Sub
                             Else
                                 sShed_No = gen.FullSpace(dr("shed_number").ToString, 4)
@@ -295,49 +295,49 @@ Partial Public Class frmCLIS
                         ' baplie_bl_edi row was found for the container.
                         If sTax_id = "" Then
                             MsgBox("Container No : " & supContainer_No & " กรุณาใส่ค่า Container Operator ก่อน Export Data ")
-                            Kill(filename)
+                            If IO.File.Exists(filename) Then Kill(filename)
                             Exit Sub
                         ElseIf sPortLoading = "" Then
                             MsgBox("Container No : " & supContainer_No & " กรุณาใส่ค่า POL ก่อน Export Data ")
-                            Kill(filename)
+                            If IO.File.Exists(filename) Then Kill(filename)
                             Exit Sub
                         ElseIf sDepartureToU = "" Then
                             MsgBox("Container No : " & supContainer_No & " กรุณาใส่ค่า Place Origin ก่อน Export Data ")
-                            Kill(filename)
+                            If IO.File.Exists(filename) Then Kill(filename)
                             Exit Sub
                         ElseIf sPort = "" Then
                             MsgBox("Container No : " & supContainer_No & " กรุณาใส่ค่า POD ก่อน Export Data ")
-                            Kill(filename)
+                            If IO.File.Exists(filename) Then Kill(filename)
                             Exit Sub
                         ElseIf sShed_No = "" Then
                             MsgBox("Container No : " & supContainer_No & " กรุณาใส่ค่า Shed No. ก่อน Export Data ")
-                            Kill(filename)
+                            If IO.File.Exists(filename) Then Kill(filename)
                             Exit Sub
                         ElseIf sType = "" Then
                             MsgBox("Container No : " & supContainer_No & " กรุณาใส่ค่า Container Size Type  ก่อน Export Data ")
-                            Kill(filename)
+                            If IO.File.Exists(filename) Then Kill(filename)
                             Exit Sub
                         ElseIf sStatus = "" Then
                             MsgBox("Container No : " & supContainer_No & " กรุณาใส่ค่า Container Status Code ก่อน Export Data ")
-                            Kill(filename)
+                            If IO.File.Exists(filename) Then Kill(filename)
                             Exit Sub
 
                         ElseIf szeroGwt = "" Then
                             MsgBox("Container No : " & supContainer_No & " กรุณาใส่ค่า Gross Weight ก่อน Export Data ")
-                            Kill(filename)
+                            If IO.File.Exists(filename) Then Kill(filename)
                             Exit Sub
                         ElseIf sWeightu2 = "" Then
                             MsgBox("Container No : " & supContainer_No & " กรุณาใส่ค่า Gross Weight Unit ก่อน Export Data ")
-                            Kill(filename)
+                            If IO.File.Exists(filename) Then Kill(filename)
                             Exit Sub
                         End If
 
                         ' Processing indicator "23" also requires a stowage position. The raw text
                         ' is compared, while the record uses the trimmed value.
                         If txProcessing.Text = "23" Then
-                            If sStorage_Space = "" Then
+                            If Trim(sStorage_Space) = "" Then
                                 MsgBox("Container No : " & supContainer_No & " Processing Indicator เป็น Import กรุณาใส่ค่า Stowage Position ก่อน Export Data ")
-                                Kill(filename)
+                                If IO.File.Exists(filename) Then Kill(filename)
                                 Exit Sub
                             End If
                         End If
@@ -358,10 +358,11 @@ Partial Public Class frmCLIS
                             Call Wlog.WriteLog(filename, i)
                         End If
                     Catch ex1 As Exception
-                        ' Any error for one container shows only its container number. The loop
-                        ' then goes on to the next checked item, so that container has no line in
-                        ' the file.
+                        ' Any error for one container shows only its container number, removes
+                        ' the file and stops the export.
                         MsgBox(supContainer_No)
+                        If IO.File.Exists(filename) Then Kill(filename)
+                        Exit Sub
                     End Try
                 End If
             Next

@@ -406,4 +406,34 @@ Public Class ClisTests
         Assert.Equal("0", Scalar("Select count(*) From baplie_rack_det Where reference_no = '" & refEx & "' and container_no = 'ZLCU3080102'"))
         UI.Run(Sub() x.Close())
     End Sub
+
+    ' Export EDI and Export PAT stop at a ticked container missing its weight unit, or on an import its
+    ' stowage position, though it is the first (no file yet) and another follows: no BAPLIE.txt.
+    <Fact>
+    Public Sub ExportEdiAndPatStopAtAContainerMissingAField()
+        Dim arrival As New Date(2031, 6, 18, 6, 0, 0)
+        Arrange("ZLCL09", 900309, "C309S", arrival, "23")
+        Dim f = App.OpenFromMenu(Of frmCLIS)(App.Main.ContainerListToolStripMenuItem1)
+        Dim refNo = SaveHeader(f, arrival, "C309S")
+        EnterContainer(f, "ZLCU3090101", New String()() {})
+        EnterContainer(f, "ZLCU3090102", New String()() {})
+        For Each fault In New String()() {New String() {"wt_unit", "Weight Unit is Null"}, New String() {"stowage_position", "Stowage Position"}}
+            App.Exec("Update baplie_bl_edi Set wt_unit = 'KGM', stowage_position = '0120304' Where reference_no = '" & refNo & "'")
+            App.Exec("Update baplie_bl_edi Set " & fault(0) & " = '' Where reference_no = '" & refNo & "' and container_no = 'ZLCU3090101'")
+            For Each button In New String() {"btExpEDI", "btExpPAT"}
+                Dim edi = EdiFile("BAPLIE.txt")
+                If IO.File.Exists(edi) Then IO.File.Delete(edi)
+                UI.ClearMessages()
+                UI.Run(Sub()
+                           Tick(Lv(f, "lsCLIS"), 1, "ZLCU3090101")
+                           Tick(Lv(f, "lsCLIS"), 1, "ZLCU3090102")
+                           Click(f, button)
+                       End Sub)
+                Assert.Contains(fault(1), UI.AllMessages())
+                Assert.DoesNotContain("Export File Complete", UI.AllMessages())
+                Assert.False(IO.File.Exists(edi), button & " left BAPLIE.txt")
+            Next
+        Next
+        UI.Run(Sub() f.Close())
+    End Sub
 End Class
