@@ -147,7 +147,7 @@ Partial Public Class frmCLIS
                             ' so no partial file is left for submission.
                             If Trim(dr("gwt").ToString) = "" Or dr("gwt").ToString = "0" Then
                                 MsgBox("Container No. : " & mblNo & " Gross Weigth ไม่บันทึกค่า กรุณาแก้ไข")
-                                Kill(DestFile)
+                                If File.Exists(DestFile) Then Kill(DestFile)
                                 Exit Sub
                             Else
                                 ' The weight is split at the decimal point. The integer part is
@@ -168,7 +168,7 @@ Partial Public Class frmCLIS
 
                             If Trim(dr("wt_unit").ToString) = "" Then
                                 MsgBox("Container No. : " & mblNo & " Weight Unit is Null กรุณาแก้ไข")
-                                Kill(DestFile)
+                                If File.Exists(DestFile) Then Kill(DestFile)
                                 Exit Sub
                             Else
                                 unitCode = gen.FullSpace((dr("wt_unit").ToString), 3)
@@ -176,7 +176,7 @@ Partial Public Class frmCLIS
 
                             If Trim(dr("container_sizetype").ToString) = "" Then
                                 MsgBox("Container No. : " & mblNo & " Container Size&&Type ไม่บันทึกค่า กรุณาแก้ไข")
-                                Kill(DestFile)
+                                If File.Exists(DestFile) Then Kill(DestFile)
                                 Exit Sub
                             Else
                                 ptypeCode = gen.FullSpace((dr("container_sizetype").ToString), 4)
@@ -188,7 +188,7 @@ Partial Public Class frmCLIS
 
                             If Trim(dr("pol").ToString) = "" Then
                                 MsgBox("Container No. : " & mblNo & " POL ไม่บันทึกค่า กรุณาแก้ไข")
-                                Kill(DestFile)
+                                If File.Exists(DestFile) Then Kill(DestFile)
                                 Exit Sub
                             Else
                                 slocCode = gen.FullSpace((dr("pol").ToString), 5)
@@ -196,7 +196,7 @@ Partial Public Class frmCLIS
 
                             If Trim(dr("original_pol").ToString) = "" Then
                                 MsgBox("Container No. : " & mblNo & " Origin ไม่บันทึกค่า กรุณาแก้ไข")
-                                Kill(DestFile)
+                                If File.Exists(DestFile) Then Kill(DestFile)
                                 Exit Sub
                             Else
                                 opRcode = gen.FullSpace((dr("original_pol").ToString), 5)
@@ -204,7 +204,7 @@ Partial Public Class frmCLIS
 
                             If Trim(dr("pod").ToString) = "" Then
                                 MsgBox("Container No. : " & mblNo & " POD ไม่บันทึกค่า กรุณาแก้ไข")
-                                Kill(DestFile)
+                                If File.Exists(DestFile) Then Kill(DestFile)
                                 Exit Sub
                             Else
                                 podCode = gen.FullSpace((dr("pod").ToString), 5)
@@ -219,7 +219,7 @@ Partial Public Class frmCLIS
 
                             If Trim(dr("container_opt_tax_id").ToString) = "" Then
                                 MsgBox("Container No. : " & mblNo & " Container Operator ไม่บันทึกค่า กรุณาแก้ไข")
-                                Kill(DestFile)
+                                If File.Exists(DestFile) Then Kill(DestFile)
                                 Exit Sub
                             Else
                                 catCode = gen.FullSpace((dr("container_opt_tax_id").ToString), 13)
@@ -229,7 +229,7 @@ Partial Public Class frmCLIS
 
                             If Trim(dr("status").ToString) = "" Then
                                 MsgBox("Container No. : " & mblNo & " Container Status Code ไม่บันทึกค่า กรุณาแก้ไข")
-                                Kill(DestFile)
+                                If File.Exists(DestFile) Then Kill(DestFile)
                                 Exit Sub
                             Else
                                 h_Remark = gen.FullSpace(dr("status").ToString, 1)
@@ -250,8 +250,8 @@ Partial Public Class frmCLIS
                             SqlConn = Conn.OpenConnection(StrConn)
                             ' Looks up the operator by its tax id. Trim removes the padding
                             ' FullSpace added to catCode. If no shipagent matches, Rows(0) throws.
-                            ' The inner Catch then shows only the container number and moves on to
-                            ' the next checked row without writing a line for it.
+                            ' The inner Catch then shows only the container number, removes the
+                            ' file and stops the export.
                             ds = Conn.SelectDataset("Select * from shipagent Where tax_id = '" & Replace(Trim(catCode), "'", "''") & "'", "shipcnee", SqlConn)
                             dt = ds.Tables("shipcnee")
                             Conn.CloseConnection(SqlConn)
@@ -271,7 +271,7 @@ Partial Public Class frmCLIS
                             dmgremark = gen.FullSpace(Mid(dmgremark, 1, 21), 21)
                             If Trim(dr("shed_number").ToString) = "" Then
                                 MsgBox("Container No. : " & mblNo & " Shed No. ไม่บันทึกค่า กรุณาแก้ไข")
-                                Kill(DestFile)
+                                If File.Exists(DestFile) Then Kill(DestFile)
                                 Exit Sub
                             Else
                                 fmp = gen.FullSpace(dr("shed_number").ToString, 4)
@@ -290,44 +290,44 @@ Partial Public Class frmCLIS
                         ' matched, the last row's values are the ones checked and written.
                         If catCode = "" Then
                             MsgBox("Container No : " & mblNo & " กรุณาใส่ค่า Container Operator ก่อน Export Data ")
-                            Kill(DestFile)
+                            If File.Exists(DestFile) Then Kill(DestFile)
                             Exit Sub
                         ElseIf slocCode = "" Then
                             MsgBox("Container No : " & mblNo & " กรุณาใส่ค่า POL ก่อน Export Data ")
-                            Kill(DestFile)
+                            If File.Exists(DestFile) Then Kill(DestFile)
                             Exit Sub
                         ElseIf opRcode = "" Then
                             MsgBox("Container No : " & mblNo & " กรุณาใส่ค่า Place Origin ก่อน Export Data ")
-                            Kill(DestFile)
+                            If File.Exists(DestFile) Then Kill(DestFile)
                             Exit Sub
                         ElseIf podCode = "" Then
                             MsgBox("Container No : " & mblNo & " กรุณาใส่ค่า POD ก่อน Export Data ")
-                            Kill(DestFile)
+                            If File.Exists(DestFile) Then Kill(DestFile)
                             Exit Sub
                         ElseIf fmp = "" Then
                             MsgBox("Container No : " & mblNo & " กรุณาใส่ค่า Shed No. ก่อน Export Data ")
-                            Kill(DestFile)
+                            If File.Exists(DestFile) Then Kill(DestFile)
                             Exit Sub
                         ElseIf ptypeCode = "" Then
                             MsgBox("Container No : " & mblNo & " กรุณาใส่ค่า Container Size Type  ก่อน Export Data ")
-                            Kill(DestFile)
+                            If File.Exists(DestFile) Then Kill(DestFile)
                             Exit Sub
                         ElseIf h_Remark = "" Then
                             MsgBox("Container No : " & mblNo & " กรุณาใส่ค่า Container Status Code ก่อน Export Data ")
-                            Kill(DestFile)
+                            If File.Exists(DestFile) Then Kill(DestFile)
                             Exit Sub
                         ElseIf wtomsr = "" Then
                             MsgBox("Container No : " & mblNo & " กรุณาใส่ค่า Gross Weight ก่อน Export Data ")
-                            Kill(DestFile)
+                            If File.Exists(DestFile) Then Kill(DestFile)
                             Exit Sub
                         ElseIf unitCode = "" Then
                             MsgBox("Container No : " & mblNo & " กรุณาใส่ค่า Gross Weight Unit ก่อน Export Data ")
-                            Kill(DestFile)
+                            If File.Exists(DestFile) Then Kill(DestFile)
                             Exit Sub
                         ElseIf txProcessing.Text = "23" Then
-                            If A1 = "" Then
+                            If Trim(A1) = "" Then
                                 MsgBox("Container No : " & mblNo & " Processing Indicator เป็น Import กรุณาใส่ค่า Stowage Position ก่อน Export Data ")
-                                Kill(DestFile)
+                                If File.Exists(DestFile) Then Kill(DestFile)
                                 Exit Sub
                             End If
                         End If
@@ -350,6 +350,8 @@ Partial Public Class frmCLIS
                         End If
                     Catch ex As Exception
                         MsgBox(mblNo)
+                        If File.Exists(DestFile) Then Kill(DestFile)
+                        Exit Sub
 
                     End Try
                 End If
@@ -441,6 +443,9 @@ Partial Public Class frmCLIS
                 Set_DataGrid(strrefno)
 
                 Conn.CloseConnection(SqlConn)
+            Else
+                Conn.CloseConnection(SqlConn)
+                MsgBox("Copy Reference : " & txRefNo.Text & " Failed ")
             End If
 
         Catch ex As Exception
