@@ -70,16 +70,23 @@ Partial Public Class frmCLIS
             listviewX = CType(x, ListViewItem)
             listviewY = CType(y, ListViewItem)
 
-            ' Nothing here is Decimal zero; TryParse only needs it as an output slot.
+            ' Nothing here is Decimal zero; TryParse only needs them as output slots.
             Dim xD As Decimal = Nothing
+            Dim yD As Decimal = Nothing
+            Dim xIsNum, yIsNum As Boolean
 
             ' Compare the two items
             Try
-                If Decimal.TryParse(listviewX.SubItems(ColumnToSort).Text, xD) Then
-                    ' Only x is tested as a number. If y is not numeric, CDec throws, the catch
-                    ' leaves compareResult at 0 and the pair counts as equal. Numeric compare
-                    ' sorts "9" before "10", which a plain text compare would reverse.
-                    compareResult = Decimal.Compare(CDec(listviewX.SubItems(ColumnToSort).Text), CDec(listviewY.SubItems(ColumnToSort).Text))
+                xIsNum = Decimal.TryParse(listviewX.SubItems(ColumnToSort).Text, xD)
+                yIsNum = Decimal.TryParse(listviewY.SubItems(ColumnToSort).Text, yD)
+                If xIsNum AndAlso yIsNum Then
+                    ' Both items are tested as numbers; a number sorts before plain text.
+                    ' Numeric compare sorts "9" before "10", which a plain text compare would reverse.
+                    compareResult = Decimal.Compare(xD, yD)
+                ElseIf xIsNum Then
+                    compareResult = -1
+                ElseIf yIsNum Then
+                    compareResult = 1
                 Else
                     compareResult = ObjectCompare.Compare(listviewX.SubItems(ColumnToSort).Text, listviewY.SubItems(ColumnToSort).Text)
                 End If
@@ -164,10 +171,12 @@ Partial Public Class frmCLIS
                 sBranchOld = dr("shipagent_branch").ToString
                 ' The loop keeps the values of the last matching row. If no row matches, every old
                 ' text value stays empty, so none of them is logged, and saDateOld keeps Date's
-                ' default value, so the arrival date check below always sees a change. An empty or
-                ' unparsable arrival_date makes CDate throw, which skips every log insert and the
-                ' update.
-                saDateOld = CDate(dr("arrival_date").ToString)
+                ' default value, so the arrival date check below always sees a change. An empty
+                ' arrival_date also keeps that default. An unparsable arrival_date makes CDate
+                ' throw, which skips every log insert and the update.
+                If Not IsDBNull(dr("arrival_date")) AndAlso dr("arrival_date").ToString <> "" Then
+                    saDateOld = CDate(dr("arrival_date").ToString)
+                End If
             Next
             sLogForm = ""
             sFieldEdit = ""
@@ -314,13 +323,16 @@ Partial Public Class frmCLIS
             Else
                 sql = " Select shipagent_code,shipagent_name ,shipagent_branch  from shipagent Where tax_id = '" & QuoteSql(txShipagentId.SelectedValue.ToString) & "'"
                 SqlConn = Conn.OpenConnection("")
+                Try
                 ds = Conn.SelectDataset(sql, "Type", SqlConn)
                 dt = ds.Tables("Type")
                 For Each row In dt.Rows
                     txShipagentName.Text = row("shipagent_name").ToString
                     txShipBranch.Text = row("shipagent_branch").ToString
                 Next
-                Conn.CloseConnection(SqlConn)
+                Finally
+                    Conn.CloseConnection(SqlConn)
+                End Try
             End If
         End If
     End Sub
@@ -335,13 +347,16 @@ Partial Public Class frmCLIS
             Else
                 sql = " Select shipagent_code,shipagent_name ,shipagent_branch  from shipagent Where tax_id = '" & QuoteSql(txShipagentId.SelectedValue.ToString) & "'"
                 SqlConn = Conn.OpenConnection("")
+                Try
                 ds = Conn.SelectDataset(sql, "Type", SqlConn)
                 dt = ds.Tables("Type")
                 For Each row In dt.Rows
                     txShipagentName.Text = row("shipagent_name").ToString
                     txShipBranch.Text = row("shipagent_branch").ToString
                 Next
-                Conn.CloseConnection(SqlConn)
+                Finally
+                    Conn.CloseConnection(SqlConn)
+                End Try
             End If
         End If
     End Sub
