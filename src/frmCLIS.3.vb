@@ -14,6 +14,7 @@ Partial Public Class frmCLIS
             Dim SqlString As String = "Select * From baplie_edi where reference_no = '" & refNo.Replace("'", "''") & "'"
 
             sSQLrec = Conn.SelectDataset(SqlString, "baplie_edi", modGParam.SqlConn)
+            Conn.CloseConnection(modGParam.SqlConn)
 
             dt = sSQLrec.Tables("baplie_edi")
             For Each dr In dt.Rows
@@ -38,6 +39,7 @@ Partial Public Class frmCLIS
                 ' tried.
                 If dt_Name.Rows.Count = 0 Then
                     SqlString_Name = " Select * from shipagent where shipagent_code = '" & dr("shipagent_code").ToString.Replace("'", "''") & "'"
+                    Conn.CloseConnection(modGParam.SqlConn)
                     modGParam.SqlConn = Conn.OpenConnection("")
                     sSQLrec_Name = Conn.SelectDataset(SqlString_Name, "shipagent", modGParam.SqlConn)
                     dt_Name = sSQLrec_Name.Tables("shipagent")
@@ -99,6 +101,7 @@ Partial Public Class frmCLIS
             SqlString = "Select * From baplie_bl_edi where reference_no = '" & refNo.Replace("'", "''") & "' order by CAST(seq_no AS int)"
 
             sSQLrec = Conn.SelectDataset(SqlString, "baplie_bl_edi", modGParam.SqlConn)
+            Conn.CloseConnection(modGParam.SqlConn)
 
             dt = sSQLrec.Tables("baplie_bl_edi")
             lsCLIS.Items.Clear()
@@ -128,6 +131,7 @@ Partial Public Class frmCLIS
                 modGParam.SqlConn = Conn.OpenConnection("")
                 sSQLrec_cts = Conn.SelectDataset(SqlString0, "container_status", modGParam.SqlConn)
                 dt_cts = sSQLrec_cts.Tables("container_status")
+                container_status_desc = ""
                 For Each dr0 In dt_cts.Rows
                     container_status_desc = dr0("STATUS_DESC").ToString
                 Next
@@ -441,7 +445,7 @@ Partial Public Class frmCLIS
             Dim strSQL1 As String
 
             strSQL = " Select CONTAINER_ACTION_DESC as Show,CONTAINER_ACTION_CODE  from container_action "
-            strSQL1 = " Where CONTAINER_ACTION_CODE = '" & cbContAction.SelectedValue.ToString.Replace("'", "''") & "'"
+            strSQL1 = " Where CONTAINER_ACTION_CODE = '" & Convert.ToString(cbContAction.SelectedValue).Replace("'", "''") & "'"
 
             strTmp = ""
             ' The current item's description is read before Set_Dropdown rebinds the list, because
@@ -476,7 +480,7 @@ Partial Public Class frmCLIS
             Dim strSQL1 As String
 
             strSQL = " Select material_name as Show,material_code  from container_material "
-            strSQL1 = " Where material_code = '" & cbContMeter.SelectedValue.ToString.Replace("'", "''") & "'"
+            strSQL1 = " Where material_code = '" & Convert.ToString(cbContMeter.SelectedValue).Replace("'", "''") & "'"
 
             strTmp = ""
             strTmp = SetCursorDDL(strSQL, "tbl_Port", strSQL1)
@@ -504,7 +508,7 @@ Partial Public Class frmCLIS
             Dim strSQL1 As String
 
             strSQL = " Select STATUS_DESC as Show,STATUS,seq_no  from container_status "
-            strSQL1 = " Where seq_no = '" & cbContStatus.SelectedValue.ToString.Replace("'", "''") & "'"
+            strSQL1 = " Where seq_no = '" & Convert.ToString(cbContStatus.SelectedValue).Replace("'", "''") & "'"
 
             strTmp = ""
             strTmp = SetCursorDDL(strSQL, "tbl_Port", strSQL1)
@@ -532,7 +536,7 @@ Partial Public Class frmCLIS
             Dim strSQL1 As String
 
             strSQL = " Select CONTAINER_TYPE_DESC as Show ,CONTAINER_TYPE_CODE  from container_type "
-            strSQL1 = " Where CONTAINER_TYPE_CODE = '" & cbContType.SelectedValue.ToString.Replace("'", "''") & "'"
+            strSQL1 = " Where CONTAINER_TYPE_CODE = '" & Convert.ToString(cbContType.SelectedValue).Replace("'", "''") & "'"
 
             strTmp = ""
             strTmp = SetCursorDDL(strSQL, "tbl_Port", strSQL1)
@@ -613,7 +617,7 @@ Partial Public Class frmCLIS
         Dim sSQLrec As New DataSet
         Dim dt As New DataTable
         If cbOperator.Text <> "" Then
-            If IsDBNull(cbOperator.SelectedValue) Or cbOperator.SelectedValue.ToString = Nothing Then
+            If cbOperator.SelectedValue Is Nothing OrElse IsDBNull(cbOperator.SelectedValue) OrElse cbOperator.SelectedValue.ToString = Nothing Then
                 Exit Sub
             End If
             sSQL = " Select shipagent_code,shipagent_name ,shipagent_branch  from shipagent Where tax_id = '" & cbOperator.SelectedValue.ToString.Replace("'", "''") & "'"
