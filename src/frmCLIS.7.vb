@@ -183,6 +183,7 @@ Partial Public Class frmCLIS
                 wItem = New ListViewItem(AnyData)
                 lsSubDet.Items.Add(wItem)
             Next
+            Conn.CloseConnection(SqlConn)
         End If
     End Sub
 
@@ -246,7 +247,7 @@ Partial Public Class frmCLIS
             txISOType.Text = ""
         Else
             strSQLstring = ""
-            strSQLstring = " Select ISOType_Code from ISOType where ISOType_Code = '" & Replace(cbISOType.SelectedValue.ToString, "'", "''") & "'"
+            strSQLstring = " Select ISOType_Code from ISOType where ISOType_Code = '" & Replace(Convert.ToString(cbISOType.SelectedValue), "'", "''") & "'"
             Call Set_Dropdown2(strSQLstring, "ISOType", cbISOType, "ISOType_Code")
 
         End If
@@ -350,8 +351,8 @@ Partial Public Class frmCLIS
 
     End Sub
     ''' <summary>
-    ''' This is the same build as cbISOType_LostFocus, but only 20' and 40' map to a length code
-    ''' here.
+    ''' This is the same build as cbISOType_LostFocus, with the same length codes when a type is
+    ''' set.
     ''' </summary>
     Private Sub cbLen_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbLen.LostFocus
 
@@ -368,6 +369,24 @@ Partial Public Class frmCLIS
                     LenCode = "2"
                 Case "40'"
                     LenCode = "4"
+                Case "10'"
+                    LenCode = "1"
+                Case "30'"
+                    LenCode = "3"
+                Case "24'"
+                    LenCode = "B"
+                Case "24'6''"
+                    LenCode = "C"
+                Case "41'"
+                    LenCode = "G"
+                Case "43'"
+                    LenCode = "H"
+                Case "45'"
+                    LenCode = "L"
+                Case "48'"
+                    LenCode = "M"
+                Case "49'"
+                    LenCode = "N"
             End Select
             high = cbHigh.Text
             Select Case high

@@ -279,6 +279,9 @@ Public Class ClisTests
                    Ctl(f, "txStowage").Text = "0120304"
                    TypeAndLeave(Ctl(f, "cbContSizeType"), "45")
                    Ctl(f, "cbContSizeType").Text = "45G1"
+                   ' An ISO type not in its list is left as typed, with no error.
+                   TypeAndLeave(Ctl(f, "cbISOType"), "Z9")
+                   Assert.Equal("Z9", Ctl(f, "cbISOType").Text)
                End Sub)
         Dim m = UI.Messages.ToArray()
         Assert.Equal("Container No : ZLCU3040101 Duplicate In Data Please Check !!!!", m(0))
