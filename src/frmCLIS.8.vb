@@ -86,13 +86,31 @@ Partial Public Class frmCLIS
             cbContSizeType.Text = getLen & getW & cbISOType.Text
         ElseIf cbISOType.Text = "" And cbHigh.Text <> "" And cbLen.Text <> "" Then
             getLen = "" : getW = "" : ConSizeType = ""
-            ' Without an ISO type only 20' and 40' are encoded. Any other length gives an empty
-            ' first character, e.g. "45" in cbLen yields "E00" for 9'6'' with a wide width.
+            ' Without an ISO type the same length codes are used. A length outside the list gives an
+            ' empty first character, e.g. "45" in cbLen yields "E00" for 9'6'' with a wide width.
             Select Case cbLen.Text
+                Case "10'"
+                    getLen = "1"
                 Case "20'"
                     getLen = "2"
+                Case "30'"
+                    getLen = "3"
                 Case "40'"
                     getLen = "4"
+                Case "24'"
+                    getLen = "B"
+                Case "24'6''"
+                    getLen = "C"
+                Case "41'"
+                    getLen = "G"
+                Case "43'"
+                    getLen = "H"
+                Case "45'"
+                    getLen = "L"
+                Case "48'"
+                    getLen = "M"
+                Case "49'"
+                    getLen = "N"
             End Select
             Select Case cbHigh.Text
                 Case "8'"
@@ -385,7 +403,7 @@ Partial Public Class frmCLIS
             txISOType.Text = ""
             Exit Sub
         End If
-        If IsDBNull(cbISOType.SelectedValue) Or cbISOType.SelectedValue.ToString = Nothing Then
+        If cbISOType.SelectedValue Is Nothing OrElse IsDBNull(cbISOType.SelectedValue) OrElse cbISOType.SelectedValue.ToString = Nothing Then
             Exit Sub
         End If
 
@@ -516,7 +534,7 @@ Partial Public Class frmCLIS
             txStatus_seq.Text = ""
             Exit Sub
         End If
-        If IsDBNull(cbContStatus.SelectedValue) Or cbContStatus.SelectedValue.ToString = Nothing Then
+        If cbContStatus.SelectedValue Is Nothing OrElse IsDBNull(cbContStatus.SelectedValue) OrElse cbContStatus.SelectedValue.ToString = Nothing Then
             Exit Sub
         End If
 
