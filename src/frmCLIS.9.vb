@@ -41,7 +41,7 @@ Partial Public Class frmCLIS
             ' sub-items. No match returns Nothing, so .Index throws and the Catch below retries
             ' from the top of the list.
             iIndex = lsCLIS.FindItemWithText(Trim(txSContainer.Text), True, iIndexS).Index
-            If iIndex > 0 Then
+            If iIndex >= 0 Then
                 If Trim(txContainerNo.Text) <> "" Then
                     iIndex_n = lsCLIS.FindItemWithText(Trim(txContainerNo.Text)).Index
                     lsCLIS.Items.Item(iIndex_n).Selected = False
@@ -61,7 +61,7 @@ Partial Public Class frmCLIS
             End If
             Try
                 iIndex = lsCLIS.FindItemWithText(Trim(txSContainer.Text), True, 0).Index
-                If iIndex > 0 Then
+                If iIndex >= 0 Then
                     If Trim(txContainerNo.Text) <> "" Then
                         Dim iIndex_n_ As Integer
                         iIndex_n_ = lsCLIS.FindItemWithText(Trim(txContainerNo.Text)).Index
@@ -101,6 +101,7 @@ Partial Public Class frmCLIS
             SqlConn = Conn.OpenConnection("")
             sql = "Select * from baplie_bl_edi where reference_no = '" & SqlText(txRefNo.Text) & "' and container_no = '" & SqlText(sContNo) & "'"
             ds = Conn.SelectDataset(sql, "SelBL", SqlConn)
+            Conn.CloseConnection(SqlConn)
             dt = ds.Tables("SelBL")
             ' If several rows match, the last row's values stay in the boxes. If none match, the
             ' boxes keep the previous container's values.
@@ -240,6 +241,7 @@ Partial Public Class frmCLIS
             Next
             sql = "Select * from baplie_rack_det where reference_no = '" & SqlText(txRefNo.Text) & "' and container_no = '" & SqlText(sContNo) & "'"
             ds = Conn.SelectDataset(sql, "Selcont", SqlConn)
+            Conn.CloseConnection(SqlConn)
             dt = ds.Tables("Selcont")
             ' Cleared whether or not rows come back, so a container with no rack lines shows an
             ' empty list.
@@ -263,7 +265,7 @@ Partial Public Class frmCLIS
             MsgBox("กรุณาเลือก Detail ในการ Export ข้อมูลด้วย")
         Else
             ' sXML stays True while btExport_Click runs. It is reset below even when the export
-            ' fails, because the Try swallows every error.
+            ' fails, because the Try catches every error.
             sXML = True
             Call btExport_Click(sender, e)
             Dim xcmdc As DataSet
@@ -299,10 +301,12 @@ Partial Public Class frmCLIS
 
                 Creater.GenFlateToXML("CLIS", in_path, xpath, xadd, xdoc, xinvo, xbool, "", "")
                 ' The flat file is deleted only after GenFlateToXML returns. If the conversion
-                ' throws, Kill is skipped, the file stays and no message is shown.
+                ' throws, Kill is skipped, the file stays and the error message is shown.
                 Kill(in_path)
                 MsgBox("Export XML File To : " & xpath & " Already")
             Catch ex As Exception
+                Conn.CloseConnection(SqlConn)
+                MsgBox(ex.Message)
             End Try
             sXML = False
         End If
@@ -326,7 +330,7 @@ Partial Public Class frmCLIS
             ' An unknown container returns Nothing, so .Index throws, the error is swallowed and
             ' the selection is left as it was.
             i = lsCLIS.FindItemWithText(Cont).Index
-            If i > 0 Then
+            If i >= 0 Then
                 If Trim(Cont) <> "" Then
                     ilp = lsCLIS.FindItemWithText(Trim(Cont)).Index
                     lsCLIS.Items.Item(ilp).Selected = False
