@@ -182,6 +182,7 @@ Partial Public Class frmCLIS_ex
             sql = "Select * from baplie_rack_det where reference_no = '" & Replace(txRefNo.Text, "'", "''") & "' and container_no = '" & Replace(Container_No, "'", "''") & "'"
             ds = Conn.SelectDataset(sql, "Selcont", SqlConn)
             dt = ds.Tables("Selcont")
+            Conn.CloseConnection(SqlConn)
             ' Cleared so the rack list shows only the selected container's racks.
             lsSubDet.Items.Clear()
 
