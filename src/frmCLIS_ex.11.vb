@@ -156,7 +156,7 @@ Partial Public Class frmCLIS_ex
                             '------------------Gross Weight ---------------------------
                             If Trim(dr.Item("gwt").ToString) = "" OrElse dr.Item("gwt").ToString = "0" Then
                                 MsgBox("Container No. : " & CntrNo & " Gross Weigth ไม่บันทึกค่า กรุณาแก้ไข")
-                                Kill(sPath)
+                                If File.Exists(sPath) Then Kill(sPath)
                                 Exit Sub
                             End If
                             GWt = gen.FormatNumber(dr.Item("gwt").ToString, "2")
@@ -177,14 +177,14 @@ Partial Public Class frmCLIS_ex
                             '------------------Weight Unit---------------------------
                             If Trim(dr.Item("wt_unit").ToString) = "" Then
                                 MsgBox("Container No. : " & CntrNo & " Weight Unit is Null กรุณาแก้ไข")
-                                Kill(sPath)
+                                If File.Exists(sPath) Then Kill(sPath)
                                 Exit Sub
                             End If
                             WtUnit = gen.FullSpace(dr.Item("wt_unit").ToString, 3)
                             '-----------------Container Size&&Type----------------------------
                             If Trim(dr.Item("container_sizetype").ToString) = "" Then
                                 MsgBox("Container No. : " & CntrNo & " Container Size&&Type ไม่บันทึกค่า กรุณาแก้ไข")
-                                Kill(sPath)
+                                If File.Exists(sPath) Then Kill(sPath)
                                 Exit Sub
                             End If
                             CntrSzT = gen.FullSpace(dr.Item("container_sizetype").ToString, 4)
@@ -195,21 +195,21 @@ Partial Public Class frmCLIS_ex
                             '------------------POL---------------------------
                             If Trim(dr.Item("pol").ToString) = "" Then
                                 MsgBox("Container No. : " & CntrNo & " POL ไม่บันทึกค่า กรุณาแก้ไข")
-                                Kill(sPath)
+                                If File.Exists(sPath) Then Kill(sPath)
                                 Exit Sub
                             End If
                             POL = gen.FullSpace(dr.Item("pol").ToString, 5)
                             '------------------Origin---------------------------
                             If Trim(dr.Item("original_pol").ToString) = "" Then
                                 MsgBox("Container No. : " & CntrNo & " Origin ไม่บันทึกค่า กรุณาแก้ไข")
-                                Kill(sPath)
+                                If File.Exists(sPath) Then Kill(sPath)
                                 Exit Sub
                             End If
                             OrgPol = gen.FullSpace(dr.Item("original_pol").ToString, 5)
                             '------------------POD--------------------------
                             If Trim(dr.Item("pod").ToString) = "" Then
                                 MsgBox("Container No. : " & CntrNo & " POD ไม่บันทึกค่า กรุณาแก้ไข")
-                                Kill(sPath)
+                                If File.Exists(sPath) Then Kill(sPath)
                                 Exit Sub
                             End If
                             POD = gen.FullSpace(dr.Item("pod").ToString, 5)
@@ -224,7 +224,7 @@ Partial Public Class frmCLIS_ex
                             '------------Container Opt----------------------------
                             If Trim(dr.Item("container_opt_tax_id").ToString) = "" Then
                                 MsgBox("Container No. : " & CntrNo & " Container Operator ไม่บันทึกค่า กรุณาแก้ไข")
-                                Kill(sPath)
+                                If File.Exists(sPath) Then Kill(sPath)
                                 Exit Sub
                             End If
                             CntrOPR = gen.FullSpace(dr.Item("container_opt_tax_id").ToString, 13)
@@ -233,7 +233,7 @@ Partial Public Class frmCLIS_ex
                             '------------Container Status----------------------------
                             If Trim(dr.Item("status").ToString) = "" Then
                                 MsgBox("Container No. : " & CntrNo & " Container Status Code ไม่บันทึกค่า กรุณาแก้ไข")
-                                Kill(sPath)
+                                If File.Exists(sPath) Then Kill(sPath)
                                 Exit Sub
                             End If
                             CntrStsCod = gen.FullSpace(dr.Item("status").ToString, 1)
@@ -276,7 +276,7 @@ Partial Public Class frmCLIS_ex
 
                             If Trim(dr.Item("shed_number").ToString) = "" Then
                                 MsgBox("Container No. : " & CntrNo & " Shed No. ไม่บันทึกค่า กรุณาแก้ไข")
-                                Kill(sPath)
+                                If File.Exists(sPath) Then Kill(sPath)
                                 Exit Sub
                             End If
 
@@ -294,62 +294,62 @@ Partial Public Class frmCLIS_ex
                         ' no baplie_bl_edi row matched the container.
                         If CntrOPR = "" Then
                             MsgBox("Container No : " & CntrNo & " กรุณาใส่ค่า Container Operator ก่อน Export Data ")
-                            Kill(sPath)
+                            If File.Exists(sPath) Then Kill(sPath)
                             Exit Sub
                         End If
 
                         If POL = "" Then
                             MsgBox("Container No : " & CntrNo & " กรุณาใส่ค่า POL ก่อน Export Data ")
-                            Kill(sPath)
+                            If File.Exists(sPath) Then Kill(sPath)
                             Exit Sub
                         End If
 
                         If OrgPol = "" Then
                             MsgBox("Container No : " & CntrNo & " กรุณาใส่ค่า Place Origin ก่อน Export Data ")
-                            Kill(sPath)
+                            If File.Exists(sPath) Then Kill(sPath)
                             Exit Sub
                         End If
 
                         If POD = "" Then
                             MsgBox("Container No : " & CntrNo & " กรุณาใส่ค่า POD ก่อน Export Data ")
-                            Kill(sPath)
+                            If File.Exists(sPath) Then Kill(sPath)
                             Exit Sub
                         End If
 
                         If ShedNo = "" Then
                             MsgBox("Container No : " & CntrNo & " กรุณาใส่ค่า Shed No. ก่อน Export Data ")
-                            Kill(sPath)
+                            If File.Exists(sPath) Then Kill(sPath)
                             Exit Sub
                         End If
 
                         If CntrSzT = "" Then
                             MsgBox("Container No : " & CntrNo & " กรุณาใส่ค่า Container Size Type  ก่อน Export Data ")
-                            Kill(sPath)
+                            If File.Exists(sPath) Then Kill(sPath)
                             Exit Sub
                         End If
 
                         If CntrStsCod = "" Then
                             MsgBox("Container No : " & CntrNo & " กรุณาใส่ค่า Container Status Code ก่อน Export Data ")
-                            Kill(sPath)
+                            If File.Exists(sPath) Then Kill(sPath)
                             Exit Sub
                         End If
 
                         If GWtInt = "" Then
                             MsgBox("Container No : " & CntrNo & " กรุณาใส่ค่า Gross Weight ก่อน Export Data ")
-                            Kill(sPath)
+                            If File.Exists(sPath) Then Kill(sPath)
                             Exit Sub
                         End If
 
                         If WtUnit = "" Then
                             MsgBox("Container No : " & CntrNo & " กรุณาใส่ค่า Gross Weight Unit ก่อน Export Data ")
-                            Kill(sPath)
+                            If File.Exists(sPath) Then Kill(sPath)
                             Exit Sub
                         End If
 
-                        If txProcessing.Text = "23" Then
-                            If StwPos = "" Then
+                        If ProcessInd = "23" Then
+                            If Trim(StwPos) = "" Then
                                 MsgBox("Container No : " & CntrNo & " Processing Indicator เป็น Import กรุณาใส่ค่า Stowage Position ก่อน Export Data ")
-                                Kill(sPath)
+                                If File.Exists(sPath) Then Kill(sPath)
                                 Exit Sub
                             End If
                         End If
@@ -381,7 +381,9 @@ Partial Public Class frmCLIS_ex
                         End If
 
                     Catch ex As Exception
-                        MsgBox(CntrNo)
+                        MsgBox("Container No. : " & CntrNo & " " & ex.Message)
+                        If File.Exists(sPath) Then Kill(sPath)
+                        Exit Sub
                     End Try
                 End If
             Next
