@@ -149,7 +149,7 @@ Partial Public Class frmCLIS_ex
                                     MsgBox("Container No. : " & strcontainer & " Gross Weigth ไม่บันทึกค่า กรุณาแก้ไข")
                                     ' Deleting the file discards lines already written for earlier
                                     ' containers, so a failed export leaves no partial file.
-                                    Kill(strBk)
+                                    If System.IO.File.Exists(strBk) Then Kill(strBk)
                                     Exit Sub
                                 Else
                                     Dim strFormat As String
@@ -175,14 +175,14 @@ Partial Public Class frmCLIS_ex
                                 End If
                                 If Trim(dr("wt_unit").ToString) = "" Then
                                     MsgBox("Container No. : " & strcontainer & " Weight Unit is Null กรุณาแก้ไข")
-                                    Kill(strBk)
+                                    If System.IO.File.Exists(strBk) Then Kill(strBk)
                                     Exit Sub
                                 Else
                                     sttMat = gen.FullSpace(dr("wt_unit").ToString, 3)
                                 End If
                                 If Trim(dr("container_sizetype").ToString) = "" Then
                                     MsgBox("Container No. : " & strcontainer & " Container Size&&Type ไม่บันทึกค่า กรุณาแก้ไข")
-                                    Kill(strBk)
+                                    If System.IO.File.Exists(strBk) Then Kill(strBk)
                                     Exit Sub
                                 End If
                                 sttTrand = gen.FullSpace(dr("container_sizetype").ToString, 4)
@@ -190,19 +190,19 @@ Partial Public Class frmCLIS_ex
                                 sttStPos = gen.FullSpace(Trim(dr("stowage_position").ToString), 7)
                                 If Trim(dr("pol").ToString) = "" Then
                                     MsgBox("Container No. : " & strcontainer & " POL ไม่บันทึกค่า กรุณาแก้ไข")
-                                    Kill(strBk)
+                                    If System.IO.File.Exists(strBk) Then Kill(strBk)
                                     Exit Sub
                                 End If
                                 sttPol = gen.FullSpace(dr("pol").ToString, 5)
                                 If Trim(dr("original_pol").ToString) = "" Then
                                     MsgBox("Container No. : " & strcontainer & " Origin ไม่บันทึกค่า กรุณาแก้ไข")
-                                    Kill(strBk)
+                                    If System.IO.File.Exists(strBk) Then Kill(strBk)
                                     Exit Sub
                                 End If
                                 sttOPol = gen.FullSpace(dr("original_pol").ToString, 5)
                                 If Trim(dr("pod").ToString) = "" Then
                                     MsgBox("Container No. : " & strcontainer & " POD ไม่บันทึกค่า กรุณาแก้ไข")
-                                    Kill(strBk)
+                                    If System.IO.File.Exists(strBk) Then Kill(strBk)
                                     Exit Sub
                                 End If
                                 sttPod = gen.FullSpace(dr("pod").ToString, 5)
@@ -212,14 +212,14 @@ Partial Public Class frmCLIS_ex
                                 sttDelivery = gen.FullSpace(dr("delivery_place").ToString, 5)
                                 If Trim(dr("container_opt_tax_id").ToString) = "" Then
                                     MsgBox("Container No. : " & strcontainer & " Container Operator ไม่บันทึกค่า กรุณาแก้ไข")
-                                    Kill(strBk)
+                                    If System.IO.File.Exists(strBk) Then Kill(strBk)
                                     Exit Sub
                                 End If
                                 sttStAgent = gen.FullSpace(dr("container_opt_tax_id").ToString, 13)
                                 sttTemp = gen.FullSpace(dr("container_material").ToString, 1)
                                 If Trim(dr("status").ToString) = "" Then
                                     MsgBox("Container No. : " & strcontainer & " Container Status Code ไม่บันทึกค่า กรุณาแก้ไข")
-                                    Kill(strBk)
+                                    If System.IO.File.Exists(strBk) Then Kill(strBk)
                                     Exit Sub
                                 End If
                                 sttStatus = gen.FullSpace(dr("status").ToString, 1)
@@ -260,7 +260,7 @@ Partial Public Class frmCLIS_ex
                                 sttLstAgent = gen.FullSpace(Mid(sttLstAgent, 1, 21), 21)
                                 If Trim(dr("shed_number").ToString) = "" Then
                                     MsgBox("Container No. : " & strcontainer & " Shed No. ไม่บันทึกค่า กรุณาแก้ไข")
-                                    Kill(strBk)
+                                    If System.IO.File.Exists(strBk) Then Kill(strBk)
                                     Exit Sub
                                 End If
                                 sttImpExp = gen.FullSpace(dr("shed_number").ToString, 4)
@@ -274,55 +274,55 @@ Partial Public Class frmCLIS_ex
                             ' values are already padded and so are never empty here.
                             If sttStAgent = "" Then
                                 MsgBox("Container No : " & strcontainer & " กรุณาใส่ค่า Container Operator ก่อน Export Data ")
-                                Kill(strBk)
+                                If System.IO.File.Exists(strBk) Then Kill(strBk)
                                 Exit Sub
                             End If
                             If sttPol = "" Then
                                 MsgBox("Container No : " & strcontainer & " กรุณาใส่ค่า POL ก่อน Export Data ")
-                                Kill(strBk)
+                                If System.IO.File.Exists(strBk) Then Kill(strBk)
                                 Exit Sub
                             End If
                             If sttOPol = "" Then
                                 MsgBox("Container No : " & strcontainer & " กรุณาใส่ค่า Place Origin ก่อน Export Data ")
-                                Kill(strBk)
+                                If System.IO.File.Exists(strBk) Then Kill(strBk)
                                 Exit Sub
                             End If
                             If sttPod = "" Then
                                 MsgBox("Container No : " & strcontainer & " กรุณาใส่ค่า POD ก่อน Export Data ")
-                                Kill(strBk)
+                                If System.IO.File.Exists(strBk) Then Kill(strBk)
                                 Exit Sub
                             End If
                             If sttImpExp = "" Then
                                 MsgBox("Container No : " & strcontainer & " กรุณาใส่ค่า Shed No. ก่อน Export Data ")
-                                Kill(strBk)
+                                If System.IO.File.Exists(strBk) Then Kill(strBk)
                                 Exit Sub
                             End If
                             If sttTrand = "" Then
                                 MsgBox("Container No : " & strcontainer & " กรุณาใส่ค่า Container Size Type  ก่อน Export Data ")
-                                Kill(strBk)
+                                If System.IO.File.Exists(strBk) Then Kill(strBk)
                                 Exit Sub
                             End If
                             If sttStatus = "" Then
                                 MsgBox("Container No : " & strcontainer & " กรุณาใส่ค่า Container Status Code ก่อน Export Data ")
-                                Kill(strBk)
+                                If System.IO.File.Exists(strBk) Then Kill(strBk)
                                 Exit Sub
                             End If
                             If sttGweigt = "" Then
                                 MsgBox("Container No : " & strcontainer & " กรุณาใส่ค่า Gross Weight ก่อน Export Data ")
-                                Kill(strBk)
+                                If System.IO.File.Exists(strBk) Then Kill(strBk)
                                 Exit Sub
                             End If
                             If sttMat = "" Then
                                 MsgBox("Container No : " & strcontainer & " กรุณาใส่ค่า Gross Weight Unit ก่อน Export Data ")
-                                Kill(strBk)
+                                If System.IO.File.Exists(strBk) Then Kill(strBk)
                                 Exit Sub
                             End If
-                            ' This compares the raw processing text with "23", not with the
-                            ' EXPORT/IMPORT words used above.
-                            If txProcessing.Text = "23" Then
-                                If sttStPos = "" Then
+                            ' This compares the processing code set from the EXPORT/IMPORT words
+                            ' above with "23".
+                            If sttProcess = "23" Then
+                                If Trim(sttStPos) = "" Then
                                     MsgBox("Container No : " & strcontainer & " Processing Indicator เป็น Import กรุณาใส่ค่า Stowage Position ก่อน Export Data ")
-                                    Kill(strBk)
+                                    If System.IO.File.Exists(strBk) Then Kill(strBk)
                                     Exit Sub
                                 End If
                             End If
@@ -341,9 +341,11 @@ Partial Public Class frmCLIS_ex
                                 Wlog.WriteLog(strBk, strFileheader)
                             End If
                         Catch ex As Exception
-                            ' An exception for one container shows only its number, and the loop
-                            ' goes on to the next checked item.
-                            MsgBox(strcontainer)
+                            ' An exception for one container shows its number and the error, and
+                            ' the export stops with no partial file.
+                            MsgBox(strcontainer & " " & ex.Message)
+                            If System.IO.File.Exists(strBk) Then Kill(strBk)
+                            Exit Sub
                         End Try
                     End If
                 Next
@@ -422,6 +424,9 @@ Partial Public Class frmCLIS_ex
                 Call SetDataToUI(sttNewRef)
                 Call Set_DataGrid(sttNewRef)
                 Conn.CloseConnection(SqlConn)
+            Else
+                Conn.CloseConnection(SqlConn)
+                MsgBox("Copy Reference : " & txRefNo.Text & " Failed ")
             End If
         Catch ex As Exception
             ' Rows already written under the new reference are deleted from all three tables. This

@@ -439,4 +439,40 @@ Public Class ClisTests
         Next
         UI.Run(Sub() f.Close())
     End Sub
+
+    ' Export EDI and Export PAT stop, with no file, on a container whose operator is not in the
+    ' ship agent master, and Copy Ref. copies a list without racks (issue 35).
+    <Fact>
+    Public Sub ExportClisStopsOnAContainerItCannotWrite()
+        Dim arrival As New Date(2031, 6, 18, 18, 0, 0)
+        Arrange("ZLCL09", 900309, "C309N", arrival, "22")
+        Dim x = App.OpenFromMenu(Of frmCLIS_ex)(App.Main.ContainerListToolStripMenuItem2)
+        Dim refNo = SaveHeader(x, arrival, "C309N")
+        EnterContainer(x, "ZLCU3090101", New String()() {})
+        UI.Run(Sub()
+                   ClickRow(Lv(x, "lsCLIS"), 1, "ZLCU3090101")
+                   Ctl(x, "cbOperator").Text = "0105599999909"
+                   Click(x, "btSave")
+               End Sub)
+        For Each button In New String() {"btExpEDI", "btExpPAT"}
+            Dim edi = EdiFile("BAPLIE.txt")
+            If IO.File.Exists(edi) Then IO.File.Delete(edi)
+            UI.ClearMessages()
+            UI.Run(Sub()
+                       Tick(Lv(x, "lsCLIS"), 1, "ZLCU3090101")
+                       Click(x, button)
+                   End Sub)
+            Assert.DoesNotContain("Export File Complete", UI.AllMessages())
+            Assert.Contains("ZLCU3090101", UI.AllMessages())
+            Assert.False(IO.File.Exists(edi), button)
+        Next
+
+        UI.ClearMessages()
+        UI.Run(Sub() Click(x, "btCopyRef"))
+        Assert.Contains("Completed", UI.AllMessages())
+        Dim copyRef = UI.RunGet(Function() Ctl(x, "txRefNo").Text)
+        Assert.NotEqual(refNo, copyRef)
+        Assert.Equal("ZLCU3090101", Scalar("Select container_no From baplie_bl_edi Where reference_no = '" & copyRef & "'"))
+        UI.Run(Sub() x.Close())
+    End Sub
 End Class
