@@ -205,6 +205,7 @@ Label7:
             Else
                 sSQL = " Select shipagent_code,shipagent_name ,shipagent_branch  from shipagent Where tax_id = '" & SqlText(txShipagentId.SelectedValue.ToString) & "'"
                 SqlConn = Conn.OpenConnection("")
+                Try
                 dsA = Conn.SelectDataset(sSQL, "Type", SqlConn)
                 dtA = dsA.Tables("Type")
                 For Each drA In dtA.Rows
@@ -213,7 +214,9 @@ Label7:
                     txShipBranch.Text = drA("shipagent_branch").ToString
 
                 Next
-                Conn.CloseConnection(SqlConn)
+                Finally
+                    Conn.CloseConnection(SqlConn)
+                End Try
             End If
         End If
     End Sub
@@ -232,6 +235,7 @@ Label7:
             Else
                 sSQL = " Select shipagent_code,shipagent_name ,shipagent_branch  from shipagent Where tax_id = '" & SqlText(txShipagentId.SelectedValue.ToString) & "'"
                 SqlConn = Conn.OpenConnection("")
+                Try
                 dsA = Conn.SelectDataset(sSQL, "Type", SqlConn)
                 dtA = dsA.Tables("Type")
                 For Each drA In dtA.Rows
@@ -240,7 +244,9 @@ Label7:
                     txShipBranch.Text = drA("shipagent_branch").ToString
 
                 Next
-                Conn.CloseConnection(SqlConn)
+                Finally
+                    Conn.CloseConnection(SqlConn)
+                End Try
             End If
         End If
     End Sub
@@ -350,12 +356,16 @@ Label7:
             Dim listviewX As ListViewItem = CType(x, ListViewItem)
             Dim listviewY As ListViewItem = CType(y, ListViewItem)
             Dim dm As Decimal = 0
+            Dim dmY As Decimal = 0
             Try
-                ' Only x is tested. If x parses and y does not, CDec throws, the Catch swallows it
-                ' and the items compare as equal. Numeric comparison puts "9" before "10"; text
-                ' comparison would put "10" first.
-                If Decimal.TryParse(listviewX.SubItems(ColumnToSort).Text, dm) Then
-                    compareResult = Decimal.Compare(CDec(listviewX.SubItems(ColumnToSort).Text), CDec(listviewY.SubItems(ColumnToSort).Text))
+                ' Both values are tested. Numbers sort before text. Numeric comparison puts "9"
+                ' before "10"; text comparison would put "10" first.
+                Dim xIsNum As Boolean = Decimal.TryParse(listviewX.SubItems(ColumnToSort).Text, dm)
+                Dim yIsNum As Boolean = Decimal.TryParse(listviewY.SubItems(ColumnToSort).Text, dmY)
+                If xIsNum AndAlso yIsNum Then
+                    compareResult = Decimal.Compare(dm, dmY)
+                ElseIf xIsNum OrElse yIsNum Then
+                    compareResult = If(xIsNum, -1, 1)
                 Else
                     compareResult = ObjectCompare.Compare(listviewX.SubItems(ColumnToSort).Text, listviewY.SubItems(ColumnToSort).Text)
                 End If
