@@ -75,7 +75,7 @@ Partial Public Class frmCLIS_ex
     ''' &amp; "B" becomes "AB".
     ''' </summary>
     Private Function CleanInvalidXmlChars(ByVal text As String)
-        Dim re As String = "[^\x09\x0A\x0D\x20-\uD7FF\uE000-\uFFFD\u10000-u10FFFF]"
+        Dim re As String = "[^\x09\x0A\x0D\x20-\uD7FF\uE000-\uFFFD\uD800-\uDFFF]|[\uD800-\uDBFF](?![\uDC00-\uDFFF])|(?<![\uD800-\uDBFF])[\uDC00-\uDFFF]"
         Return System.Text.RegularExpressions.Regex.Replace(text, re, "")
     End Function
 
