@@ -57,6 +57,7 @@ Partial Public Class frmCLIS_ex
             Dim wSql As String = "Select * From baplie_edi where reference_no = '" & Replace(refNo, "'", "''") & "'"
             sSQLrec = Conn.SelectDataset(wSql, "baplie_edi", SqlConn)
             dt = sSQLrec.Tables("baplie_edi")
+            Conn.CloseConnection(SqlConn)
 
             For Each dr In dt.Rows
                 Dim str As String = ""
@@ -90,6 +91,7 @@ Partial Public Class frmCLIS_ex
                 ' shipagent code.
                 If dt.Rows.Count = 0 Then
                     sSql = " Select * from shipagent where shipagent_code = '" & Replace(dr("shipagent_code").ToString, "'", "''") & "'"
+                    Conn.CloseConnection(SqlConn)
                     SqlConn = Conn.OpenConnection("")
                     ds = Conn.SelectDataset(sSql, "shipagent", SqlConn)
                     dt = ds.Tables("shipagent")
@@ -153,6 +155,7 @@ Partial Public Class frmCLIS_ex
 
             sSQLrec = Conn.SelectDataset(wSql, "baplie_bl_edi", SqlConn)
             dt = sSQLrec.Tables("baplie_bl_edi")
+            Conn.CloseConnection(SqlConn)
 
             lsCLIS.Items.Clear()
 
@@ -179,6 +182,7 @@ Partial Public Class frmCLIS_ex
                 ds = Conn.SelectDataset(sSql3, "container_status", SqlConn)
                 dt4 = ds.Tables("container_status")
 
+                cntstatus = ""
                 ' If several statuses share this seq_no, the last description is shown.
                 For Each dr4 In dt4.Rows
                     cntstatus = dr4("STATUS_DESC").ToString
@@ -482,7 +486,7 @@ Partial Public Class frmCLIS_ex
             strShow = ""
             ' The description of the current value is read before Set_Dropdown rebinds the list,
             ' because rebinding drops the selection.
-            strShow = SetCursorDDL(str_sql, "tbl_Port", " Where CONTAINER_ACTION_CODE = '" & Replace(cbContAction.SelectedValue.ToString(), "'", "''") & "'")
+            strShow = SetCursorDDL(str_sql, "tbl_Port", " Where CONTAINER_ACTION_CODE = '" & Replace(Convert.ToString(cbContAction.SelectedValue), "'", "''") & "'")
 
             Set_Dropdown(str_sql, "container_action", cbContAction, "Show", "CONTAINER_ACTION_CODE")
             intIndexcbContAction = cbContAction.FindStringExact(strShow, If(cbContAction.Items.Count > 2, 1, -1))
@@ -506,7 +510,7 @@ Partial Public Class frmCLIS_ex
         Else
             str_sql = " Select material_name as Show,material_code  from container_material "
             strShow = ""
-            strShow = SetCursorDDL(str_sql, "tbl_Port", " Where material_code = '" & Replace(cbContMeter.SelectedValue.ToString(), "'", "''") & "'")
+            strShow = SetCursorDDL(str_sql, "tbl_Port", " Where material_code = '" & Replace(Convert.ToString(cbContMeter.SelectedValue), "'", "''") & "'")
 
             Set_Dropdown(str_sql, "container_material", cbContMeter, "Show", "material_code")
             intIndexcbContMeter = cbContMeter.FindStringExact(strShow, If(cbContMeter.Items.Count > 2, 1, -1))
@@ -528,7 +532,7 @@ Partial Public Class frmCLIS_ex
         Else
             str_sql = " Select STATUS_DESC as Show,STATUS,seq_no  from container_status "
             strShow = ""
-            strShow = SetCursorDDL(str_sql, "tbl_Port", " Where seq_no = '" & Replace(cbContStatus.SelectedValue.ToString(), "'", "''") & "'")
+            strShow = SetCursorDDL(str_sql, "tbl_Port", " Where seq_no = '" & Replace(Convert.ToString(cbContStatus.SelectedValue), "'", "''") & "'")
 
             Set_Dropdown(str_sql, "container_status", cbContStatus, "Show", "seq_no")
             intIndexcbContStatus = cbContStatus.FindStringExact(strShow, If(cbContStatus.Items.Count > 2, 1, -1))
@@ -550,7 +554,7 @@ Partial Public Class frmCLIS_ex
         Else
             str_sql = " Select CONTAINER_TYPE_DESC as Show ,CONTAINER_TYPE_CODE  from container_type "
             strShow = ""
-            strShow = SetCursorDDL(str_sql, "tbl_Port", " Where CONTAINER_TYPE_CODE = '" & Replace(cbContType.SelectedValue.ToString(), "'", "''") & "'")
+            strShow = SetCursorDDL(str_sql, "tbl_Port", " Where CONTAINER_TYPE_CODE = '" & Replace(Convert.ToString(cbContType.SelectedValue), "'", "''") & "'")
 
             Set_Dropdown(str_sql, "container_type", cbContType, "Show", "CONTAINER_TYPE_CODE")
             intIndexcbContType = cbContType.FindStringExact(strShow, If(cbContType.Items.Count > 2, 1, -1))
@@ -612,7 +616,7 @@ Partial Public Class frmCLIS_ex
         Dim ds As New DataSet
         Dim dt As New DataTable
         If cbOperator.Text <> "" Then
-            If IsDBNull(cbOperator.SelectedValue) Or cbOperator.SelectedValue.ToString = vbNullString Then
+            If IsDBNull(cbOperator.SelectedValue) OrElse Convert.ToString(cbOperator.SelectedValue) = vbNullString Then
 
             Else
                 strSql = " Select shipagent_code,shipagent_name ,shipagent_branch  from shipagent Where tax_id = '" & Replace(cbOperator.SelectedValue.ToString(), "'", "''") & "'"
