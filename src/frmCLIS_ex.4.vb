@@ -263,9 +263,9 @@ Partial Public Class frmCLIS_ex
             Exit Sub
         End If
         If txSDSeq.Text = "" Then
-            ' A new line gets the number after the current row count, e.g. three lines listed
-            ' gives "4".
-            txSDSeq.Text = lsSubDet.Items.Count + 1
+            ' A new line gets the number after the highest sequence listed, e.g. lines 1, 2 and 4
+            ' give "5".
+            txSDSeq.Text = NextSubSeq()
             ' Column order is blank, reference, container, rack, weight, description, sequence;
             ' the SubItems indexes in the edit branch rely on this same order.
             AnyData = New String() {"", txRefNo.Text, txContainerNo.Text, txRackNo.Text, txtContWt.Text, txRackDesc.Text, txSDSeq.Text}
@@ -294,6 +294,13 @@ Partial Public Class frmCLIS_ex
         txSDSeq.Text = ""
 
     End Sub
+    Private Function NextSubSeq() As Integer
+        Dim maxSeq As Integer = 0
+        For Each item As ListViewItem In lsSubDet.Items
+            If Val(item.SubItems(6).Text) > maxSeq Then maxSeq = CInt(Val(item.SubItems(6).Text))
+        Next
+        Return maxSeq + 1
+    End Function
     Private Sub btnDelSub_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelSub.Click
         ' Only the first selected line is removed.
         If lsSubDet.SelectedItems.Count > 0 Then

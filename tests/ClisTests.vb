@@ -62,6 +62,12 @@ Public Class ClisTests
                    Ctl(f, "txCommodity").Text = "CANNED TUNA"
                    Click(f, "btRackDetail")
                    For Each r In racks
+                       If r.Length = 1 Then
+                           ' A rack number alone: that line is picked and deleted.
+                           SelectRow(Lv(f, "lsSubDet"), 3, r(0))
+                           Click(f, "btnDelSub")
+                           Continue For
+                       End If
                        Ctl(f, "txRackNo").Text = r(0)
                        Ctl(f, "txtContWt").Text = r(1)
                        Ctl(f, "txRackDesc").Text = r(2)
@@ -407,6 +413,10 @@ Public Class ClisTests
         EnterContainer(x, "ZLCU3080102", New String()() {})
         Assert.Equal("2", Scalar("Select count(*) From baplie_rack_det Where reference_no = '" & refEx & "'"))
         Assert.Equal("0", Scalar("Select count(*) From baplie_rack_det Where reference_no = '" & refEx & "' and container_no = 'ZLCU3080102'"))
+
+        ' A middle rack line deleted before another is added: each keeps a sequence of its own (issue 35).
+        EnterContainer(x, "ZLCU3080103", {New String() {"R1", "1", "A"}, New String() {"R2", "2", "B"}, New String() {"R3", "3", "C"}, New String() {"R2"}, New String() {"R4", "4", "D"}})
+        Assert.Equal("3", Scalar("Select count(distinct seq_no) From baplie_rack_det Where reference_no = '" & refEx & "' and container_no = 'ZLCU3080103'"))
         UI.Run(Sub() x.Close())
     End Sub
 
