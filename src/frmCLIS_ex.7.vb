@@ -194,6 +194,7 @@ Partial Public Class frmCLIS_ex
             SelStr = "Select * from baplie_rack_det where reference_no = '" & Replace(txRefNo.Text, "'", "''") & "' and container_no = '" & Replace(SelVoy, "'", "''") & "'"
             ds = Conn.SelectDataset(SelStr, "Selcont", SqlConn)
             dt = ds.Tables("Selcont")
+            Conn.CloseConnection(SqlConn)
             lsSubDet.Items.Clear()
             For Each dr In dt.Rows
                 ' The first column is left blank. Columns 3 to 6 (rack no, weight, description,
@@ -250,7 +251,7 @@ Partial Public Class frmCLIS_ex
     Private Sub cbISOType_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbISOType.Leave
         If cbISOType.Text = "" Then
             txISOType.Text = ""
-        Else
+        ElseIf cbISOType.SelectedValue IsNot Nothing Then
             Dim dataSql As String = ""
             dataSql = " Select ISOType_Code from ISOType where ISOType_Code = '" & Replace(cbISOType.SelectedValue.ToString, "'", "''") & "'"
             ' Reload the list with only ISOType_Code selected so the box text goes back to the
@@ -354,17 +355,35 @@ Partial Public Class frmCLIS_ex
     End Sub
 
     Private Sub cbLen_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbLen.LostFocus
-        ' On leaving the length box, only 20' and 40' give a length character when an ISO type is
-        ' set.
+        ' On leaving the length box, the length character follows the same table as the ISO type
+        ' handler when an ISO type is set.
         If cbISOType.Text <> "" And cbHigh.Text <> "" And cbLen.Text <> "" Then
             Dim iso As String = ""
             Dim Code1 As String = ""
             Dim Code2 As String = ""
             Select Case cbLen.Text
+                Case "10'"
+                    iso = CStr("1")
                 Case "20'"
                     iso = CStr("2")
+                Case "30'"
+                    iso = CStr("3")
                 Case "40'"
                     iso = CStr("4")
+                Case "24'"
+                    iso = CStr("B")
+                Case "24'6''"
+                    iso = CStr("C")
+                Case "41'"
+                    iso = CStr("G")
+                Case "43'"
+                    iso = CStr("H")
+                Case "45'"
+                    iso = CStr("L")
+                Case "48'"
+                    iso = CStr("M")
+                Case "49'"
+                    iso = CStr("N")
             End Select
             Select Case cbHigh.Text
                 Case "8'"
