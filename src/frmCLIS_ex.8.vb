@@ -238,7 +238,7 @@ Partial Public Class frmCLIS_ex
 
         If cbISOType.Text <> "" Then
             ' A null or empty selected value keeps the current description.
-            If IsDBNull(cbISOType.SelectedValue) = True Or cbISOType.SelectedValue.ToString() = Nothing Then
+            If IsDBNull(cbISOType.SelectedValue) = True OrElse cbISOType.SelectedValue Is Nothing OrElse cbISOType.SelectedValue.ToString() = Nothing Then
 
             Else
                 ' Single quotes are doubled because the value is concatenated into the SQL text.
@@ -372,7 +372,7 @@ Partial Public Class frmCLIS_ex
 
 
         If cbContStatus.Text <> "" Then
-            If IsDBNull(cbContStatus.SelectedValue) = True Or cbContStatus.SelectedValue.ToString() = Nothing Then
+            If IsDBNull(cbContStatus.SelectedValue) = True OrElse cbContStatus.SelectedValue Is Nothing OrElse cbContStatus.SelectedValue.ToString() = Nothing Then
 
             Else
                 xSql = " Select STATUS,seq_no from container_status " & _
