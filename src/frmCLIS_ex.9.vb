@@ -48,7 +48,7 @@ Partial Public Class frmCLIS_ex
             ' wrap-around search in the Catch.
             rX = lsCLIS.FindItemWithText(Trim(txSContainer.Text), True, nI).Index
 
-            If rX > 0 Then
+            If rX >= 0 Then
                 If Trim(txContainerNo.Text) <> "" Then
                     rY = lsCLIS.FindItemWithText(Trim(txContainerNo.Text)).Index
                     lsCLIS.Items(rY).Selected = False
@@ -71,7 +71,7 @@ Partial Public Class frmCLIS_ex
                 ' this also finds nothing, its exception shows the not-found message.
                 rX = lsCLIS.FindItemWithText(Trim(txSContainer.Text), True, 0).Index
 
-                If rX > 0 Then
+                If rX >= 0 Then
                     If Trim(txContainerNo.Text) <> "" Then
                         rY = lsCLIS.FindItemWithText(Trim(txContainerNo.Text)).Index
                         lsCLIS.Items(rY).Selected = False
@@ -105,6 +105,7 @@ Partial Public Class frmCLIS_ex
             sSQL = "Select * from baplie_bl_edi where reference_no = '" & Replace(txRefNo.Text, "'", "''") & "' and container_no = '" & Replace(bl_no, "'", "''") & "'"
             ds = Conn.SelectDataset(sSQL, "SelBL", SqlConn)
             dt = ds.Tables("SelBL")
+            Conn.CloseConnection(SqlConn)
             For Each dr In dt.Rows
                 txContainerNo.Text = dr("container_no").ToString
                 txPOD.Text = dr("pod").ToString
@@ -234,8 +235,10 @@ Partial Public Class frmCLIS_ex
                 Conn.CloseConnection(SqlConn)
             Next
             sSQL = "Select * from baplie_rack_det where reference_no = '" & Replace(txRefNo.Text, "'", "''") & "' and container_no = '" & Replace(bl_no, "'", "''") & "'"
+            SqlConn = Conn.OpenConnection("")
             ds = Conn.SelectDataset(sSQL, "Selcont", SqlConn)
             dt = ds.Tables("Selcont")
+            Conn.CloseConnection(SqlConn)
 
             ' Clear first so the rack lines of the previously viewed container do not pile up. The
             ' leading empty string fills the first column.
@@ -298,7 +301,8 @@ Partial Public Class frmCLIS_ex
             Kill(in_path)
             MsgBox("Export XML File To : " & sPath1 & " Already")
         Catch ex As Exception
-
+            Conn.CloseConnection(SqlConn)
+            MsgBox(ex.Message)
         End Try
         sXML = False
     End Sub
@@ -320,7 +324,7 @@ Partial Public Class frmCLIS_ex
             ' Both lookups use the same text, so rY equals rX and the row is deselected and then
             ' selected again. A container not in the list is ignored silently.
             rX = lsCLIS.FindItemWithText(Cont).Index
-            If rX > 0 Then
+            If rX >= 0 Then
                 If Trim(Cont) <> "" Then
                     rY = lsCLIS.FindItemWithText(Trim(Cont)).Index
                     lsCLIS.Items(rY).Selected = False
