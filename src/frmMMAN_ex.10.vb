@@ -385,7 +385,7 @@ Partial Public Class frmMMAN_ex
         ' From xml spec valid chars: 
         ' #x9 | #xA | #xD | [#x20-#xD7FF] | [#xE000-#xFFFD] | [#x10000-#x10FFFF] '
         ' any Unicode character, excluding the surrogate blocks, FFFE, and FFFF. '
-        Dim re As String = "[^\x09\x0A\x0D\x20-\uD7FF\uE000-\uFFFD\u10000-u10FFFF]"
+        Dim re As String = "[^\x09\x0A\x0D\x20-\uD7FF\uE000-\uFFFD\uD800-\uDFFF]|[\uD800-\uDBFF](?![\uDC00-\uDFFF])|(?<![\uD800-\uDBFF])[\uDC00-\uDFFF]"
         ' Characters matched by the class are removed, not escaped, so the result can be shorter
         ' than the input.
         Return System.Text.RegularExpressions.Regex.Replace(text, re, "")
