@@ -57,6 +57,11 @@ Partial Public Class Profileconfig
         ' connection SqlConn held at that point.
         SqlConn = Conn.OpenConnection("")
         sResult = Conn.Update_Insert_Delete_Data(sDBvalue, SqlConn)
+        If sResult = False Then
+            Conn.CloseConnection(SqlConn)
+            MsgBox("Update Failed", , )
+            Exit Sub
+        End If
 
         If chkCAT.Checked Then
             ' This UPDATE has no Where clause, so every row of xml_doc_path gets these paths and
@@ -82,6 +87,10 @@ Partial Public Class Profileconfig
         SqlConn = Conn.OpenConnection("")
         sResult = Conn.Update_Insert_Delete_Data(sSQL_3, SqlConn)
         Conn.CloseConnection(SqlConn)
+        If sResult = False Then
+            MsgBox("Update Failed", , )
+            Exit Sub
+        End If
 
         ' The command builder must be attached to sSQLda before Update below. It generates the
         ' insert, update and delete commands from the adapter's select command.
@@ -305,6 +314,11 @@ Partial Public Class Profileconfig
         End If
         SqlConn = Conn.OpenConnection("")
         sResult = Conn.Update_Insert_Delete_Data(sDBvalue, SqlConn)
+        If sResult = False Then
+            Conn.CloseConnection(SqlConn)
+            MsgBox("Update Failed", , )
+            Exit Sub
+        End If
         If chkNB.Checked Then
             ' Runs only when the NETBAY box is ticked. Like the CAT version, it has no Where
             ' clause and overwrites every xml_doc_path row.
@@ -320,6 +334,10 @@ Partial Public Class Profileconfig
         SqlConn = Conn.OpenConnection("")
         sResult = Conn.Update_Insert_Delete_Data(sSQL_3, SqlConn)
         Conn.CloseConnection(SqlConn)
+        If sResult = False Then
+            MsgBox("Update Failed", , )
+            Exit Sub
+        End If
 
         Dim myCmdBuilder As SqlClient.SqlCommandBuilder = New SqlClient.SqlCommandBuilder(sSQLda_nb)
         ' Nothing here means no pending edits in sSQLrec_nb, so the grid defaults and the write to
