@@ -248,11 +248,11 @@ Partial Public Class frmCLIS
             txRackDesc.Select()
             Exit Sub
         End If
-        ' An empty txSDSeq means a new line. Its sequence is the current row count plus one, e.g.
-        ' 3 rows gives "4". A filled txSDSeq means the row at indexUpdate is edited instead, and
-        ' that index must point at an existing row.
+        ' An empty txSDSeq means a new line. Its sequence is one past the highest listed, e.g.
+        ' lines 1, 2 and 4 give "5". A filled txSDSeq means the row at indexUpdate is edited
+        ' instead, and that index must point at an existing row.
         If txSDSeq.Text = "" Then
-            txSDSeq.Text = lsSubDet.Items.Count + 1
+            txSDSeq.Text = NextSubSeq()
             ' Column 0 is left blank. The order here must match SubItems 1 to 6 used in the edit
             ' branch.
             AnyData = {"", txRefNo.Text, txContainerNo.Text, txRackNo.Text, txtContWt.Text, txRackDesc.Text, txSDSeq.Text}
@@ -278,6 +278,13 @@ Partial Public Class frmCLIS
         txRackDesc.Text = ""
         txSDSeq.Text = ""
     End Sub
+    Private Function NextSubSeq() As Integer
+        Dim maxSeq As Integer = 0
+        For Each item As ListViewItem In lsSubDet.Items
+            If Val(item.SubItems(6).Text) > maxSeq Then maxSeq = CInt(Val(item.SubItems(6).Text))
+        Next
+        Return maxSeq + 1
+    End Function
 
     ''' <summary>
     ''' This only removes the first selected row from the list. No database row is touched here.
