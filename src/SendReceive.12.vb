@@ -113,9 +113,9 @@ Partial Public Class SendReceive
             For Each check_file In files
                 Dim rs As Integer = 0
                 ' InStr is 1-based and returns 0 when the key is absent. The match ignores case
-                ' and covers the full path, so a folder name containing the key makes every XML in
-                ' out_path match.
-                rs = InStr(check_file.FullName, "SAOPER", CompareMethod.Text)
+                ' and covers the file name only, so a folder name containing the key does not
+                ' match.
+                rs = InStr(check_file.Name, "SAOPER", CompareMethod.Text)
                 If rs > 0 Then
                     Kill(check_file.FullName)
                 End If
@@ -219,7 +219,7 @@ Partial Public Class SendReceive
             Dim check_file As FileInfo
             For Each check_file In files
                 Dim rs As Integer = 0
-                rs = InStr(check_file.FullName, "MMAN", CompareMethod.Text)
+                rs = InStr(check_file.Name, "MMAN", CompareMethod.Text)
                 If rs > 0 Then
                     Kill(check_file.FullName)
                 End If
@@ -320,7 +320,7 @@ Partial Public Class SendReceive
             Dim check_file As FileInfo
             For Each check_file In files
                 Dim rs As Integer = 0
-                rs = InStr(check_file.FullName, "CLIS", CompareMethod.Text)
+                rs = InStr(check_file.Name, "CLIS", CompareMethod.Text)
                 If rs > 0 Then
                     Kill(check_file.FullName)
                 End If
@@ -423,8 +423,8 @@ Partial Public Class SendReceive
             Dim check_file As FileInfo
             For Each check_file In files
                 Dim rs As Integer = 0
-                ' Deletes only files whose full path contains "CANMAN", ignoring case.
-                rs = InStr(check_file.FullName, "CANMAN", CompareMethod.Text)
+                ' Deletes only files whose name contains "CANMAN", ignoring case.
+                rs = InStr(check_file.Name, "CANMAN", CompareMethod.Text)
                 If rs > 0 Then
                     Kill(check_file.FullName)
                 End If
