@@ -24,7 +24,7 @@ Public Class Frm_DOReport
     ''' Default layout until Preview picks one by company.
     ''' </summary>
     Dim CurrentReports As String = My.Application.Info.DirectoryPath & "\DOFormHA.rpt"
-    Dim CurrentSubReports As String = My.Application.Info.DirectoryPath & "\SubDOManifest.rpt"
+    Dim CurrentSubReports As String = "SubDOManifest.rpt"
 
     ''' <summary>
     ''' This reads KEY=VALUE lines. The key is compared case-insensitively, and the value is
@@ -536,8 +536,8 @@ Public Class Frm_DOReport
     End Sub
     ''' <summary>
     ''' strWhere is appended straight after str_sql, so str_sql must end inside a WHERE clause with
-    ''' no ORDER BY. The query must also return a column aliased Show and at least one row, because
-    ''' Rows(0) throws on an empty table.
+    ''' no ORDER BY. The query must also return a column aliased Show. With no rows, an empty
+    ''' string is returned.
     ''' </summary>
     Private Function SetCursorDDL(ByVal str_sql As String, ByVal table_name As String, ByVal strWhere As String)
         Dim Value As String = ""
@@ -546,7 +546,9 @@ Public Class Frm_DOReport
         SqlConn = Conn.OpenConnection("")
         sSQLrec = Conn.SelectDataset(str_sql1, table_name, SqlConn)
         dt = sSQLrec.Tables(table_name)
-        Value = dt.Rows(0)("Show").ToString
+        If dt.Rows.Count > 0 Then
+            Value = dt.Rows(0)("Show").ToString
+        End If
         Conn.CloseConnection(SqlConn)
         Return Value
     End Function

@@ -534,6 +534,11 @@ Public Class ReportTests
         EmptyPlaceOfDeliveryList(Of Frm_TranshipReport)("RPTR00000002")
     End Sub
 
+    <Fact>
+    Public Sub DOReportEmptyPlaceOfDeliveryList()
+        EmptyPlaceOfDeliveryList(Of Frm_DOReport)("RPDO00000003")
+    End Sub
+
     ' ---- Frm_TGDSReport: transition control (TGDS) -------------------------------------------------
 
     <Fact>
