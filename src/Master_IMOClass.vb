@@ -40,6 +40,7 @@ Public Class Master_IMOClass
     End Sub
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
+        If DG_Transpot.CurrentRow Is Nothing OrElse DG_Transpot.CurrentRow.IsNewRow Then Exit Sub
         CType(DG_Transpot.CurrentRow.DataBoundItem, DataRowView).Delete()
 
     End Sub
@@ -54,7 +55,7 @@ Public Class Master_IMOClass
         Dim ErrText As String
         If Not (changes Is Nothing) Then
             Try
-                sSQLda.Update(changes.Tables("tblTransportMode"))
+                sSQLda.Update(sSQLrec.Tables("tblTransportMode"))
                 MsgBox("Update Success")
             Catch Err
                 ErrText = ""
@@ -75,10 +76,13 @@ Public Class Master_IMOClass
                 End If
                 MessageBox.Show(ErrText, "ZenneLin")
                 Conn.CloseConnection(SqlConn)
+                Exit Sub
+            Catch dbex As DBConcurrencyException
+                MessageBox.Show("Data was changed by another user. The grid is reloaded.", "ZenneLin")
+                Conn.CloseConnection(SqlConn)
             End Try
         End If
-        ' Without Clear, Fill would append the rows again; edits that failed to save are discarded
-        ' too.
+        ' Without Clear, Fill would append the rows again; a refused save has kept the edits.
         sSQLrec.Clear()
         Set_DataGrid()
     End Sub

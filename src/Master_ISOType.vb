@@ -179,6 +179,7 @@ Public Class Master_ISOType
     End Sub
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
+        If DG_ISOType.CurrentRow Is Nothing OrElse DG_ISOType.CurrentRow.IsNewRow Then Exit Sub
         CType(DG_ISOType.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
@@ -221,10 +222,11 @@ Public Class Master_ISOType
                     End If
                     MessageBox.Show(strError, "ZenneLin")
                     Conn.CloseConnection(sqlConn)
+                    Exit Sub
                 End Try
             Else
                 Try
-                    sSQLda.Update(changes.Tables("ISOType"))
+                    sSQLda.Update(sSQLrec.Tables("ISOType"))
                     MsgBox("Update Success")
                 Catch xSql As SqlException
                     Dim strError As String = ""
@@ -241,6 +243,10 @@ Public Class Master_ISOType
                         strError = "Other Error is Not Save"
                     End If
                     MessageBox.Show(strError, "ZenneLin")
+                    Conn.CloseConnection(sqlConn)
+                    Exit Sub
+                Catch dbex As DBConcurrencyException
+                    MessageBox.Show("Data was changed by another user. The grid is reloaded.", "ZenneLin")
                     Conn.CloseConnection(sqlConn)
                 End Try
 

@@ -147,6 +147,7 @@ Public Class Master_PackUnit
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
         'ลบ grid
+        If DG_Unit.CurrentRow Is Nothing OrElse DG_Unit.CurrentRow.IsNewRow Then Exit Sub
         CType(DG_Unit.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
@@ -175,10 +176,11 @@ Public Class Master_PackUnit
                     End If
                     MessageBox.Show(Merr, "ZenneLin")
                     Conn.CloseConnection(modGParam.SqlConn)
+                    Exit Sub
                 End Try
             Else
                 Try
-                    sSQLda.Update(changes.Tables("tblUnit"))
+                    sSQLda.Update(sSQLrec.Tables("tblUnit"))
                     MsgBox("Update Success")
                 Catch Oex As SqlException
                     Dim Merr As String = ""
@@ -192,6 +194,10 @@ Public Class Master_PackUnit
                         Merr = "Other Error is Not Save"
                     End If
                     MessageBox.Show(Merr, "ZenneLin")
+                    Conn.CloseConnection(modGParam.SqlConn)
+                    Exit Sub
+                Catch dbex As DBConcurrencyException
+                    MessageBox.Show("Data was changed by another user. The grid is reloaded.", "ZenneLin")
                     Conn.CloseConnection(modGParam.SqlConn)
                 End Try
 

@@ -41,6 +41,7 @@ Public Class Master_ProcessingIndicator
 
     Private Sub btn_Cdel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
         ' The row is only marked for deletion until Save.
+        If DG_Processing.CurrentRow Is Nothing OrElse DG_Processing.CurrentRow.IsNewRow Then Exit Sub
         CType(DG_Processing.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
@@ -52,7 +53,7 @@ Public Class Master_ProcessingIndicator
         changes = sSQLrec.GetChanges
         If Not (changes Is Nothing) Then
             Try
-                sSQLda.Update(changes.Tables("tblProcessIndicator"))
+                sSQLda.Update(sSQLrec.Tables("tblProcessIndicator"))
                 MsgBox("Update Success")
             Catch ex As SqlClient.SqlException
                 Dim Mess As String = ""
@@ -69,10 +70,14 @@ Public Class Master_ProcessingIndicator
                 End If
                 MessageBox.Show(Mess, "ZenneLin")
                 Conn.CloseConnection(modGParam.SqlConn)
+                Exit Sub
+            Catch dbex As DBConcurrencyException
+                MessageBox.Show("Data was changed by another user. The grid is reloaded.", "ZenneLin")
+                Conn.CloseConnection(modGParam.SqlConn)
             End Try
         End If
-        ' Clearing before the reload keeps the refill from adding to rows already held; after a
-        ' failed save this also drops the unsaved edits and shows the database as it stands.
+        ' Clearing before the reload keeps the refill from adding to rows already held; a refused
+        ' save has kept the unsaved edits.
         sSQLrec.Clear()
         Call Set_DataGrid()
     End Sub

@@ -122,6 +122,7 @@ Public Class Master_Province
     End Sub
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
+        If DG_Country.CurrentRow Is Nothing OrElse DG_Country.CurrentRow.IsNewRow Then Exit Sub
         CType(DG_Country.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
@@ -166,10 +167,11 @@ Public Class Master_Province
                     End If
                     MessageBox.Show(msg, "ZenneLin")
                     Conn.CloseConnection(SqlConn)
+                    Exit Sub
                 End Try
             Else
                 Try
-                    sSQLda.Update(changes.Tables("country"))
+                    sSQLda.Update(sSQLrec.Tables("country"))
                     MsgBox("Update Success")
 
                 Catch SQLE As SqlException
@@ -183,6 +185,10 @@ Public Class Master_Province
                         msg = "Other Error is Not Save"
                     End If
                     MessageBox.Show(msg, "ZenneLin")
+                    Conn.CloseConnection(SqlConn)
+                    Exit Sub
+                Catch dbex As DBConcurrencyException
+                    MessageBox.Show("Data was changed by another user. The grid is reloaded.", "ZenneLin")
                     Conn.CloseConnection(SqlConn)
                 End Try
             End If

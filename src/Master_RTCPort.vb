@@ -163,6 +163,7 @@ Public Class Master_RTCPort
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
         ' On a bound grid, removing the row marks it Deleted, so the next Save issues a DELETE.
+        If DG_RTCPort.CurrentRow Is Nothing OrElse DG_RTCPort.CurrentRow.IsNewRow Then Exit Sub
         CType(DG_RTCPort.CurrentRow.DataBoundItem, DataRowView).Delete()
 
 
@@ -209,13 +210,15 @@ Public Class Master_RTCPort
                     End If
                     MessageBox.Show(sMsgError, "ZenneLin")
                     Conn.CloseConnection(SqlConn)
+                    PopupWait.Close()
+                    Exit Sub
                 End Try
                 PopupWait.Close()
             Else
                 PopupWait.Show()
                 Try
                     ' Sends only the edited, added and deleted rows of the loaded table.
-                    sSQLda.Update(changes.Tables("tblPort"))
+                    sSQLda.Update(sSQLrec.Tables("tblPort"))
                     MsgBox("Update Success")
 
                 Catch ex As SqlClient.SqlException
@@ -231,6 +234,11 @@ Public Class Master_RTCPort
                         sMsgError = "Other Error is Not Save"
                     End If
                     MessageBox.Show(sMsgError, "ZenneLin")
+                    Conn.CloseConnection(SqlConn)
+                    PopupWait.Close()
+                    Exit Sub
+                Catch dbex As DBConcurrencyException
+                    MessageBox.Show("Data was changed by another user. The grid is reloaded.", "ZenneLin")
                     Conn.CloseConnection(SqlConn)
 
                 End Try

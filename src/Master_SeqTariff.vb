@@ -367,6 +367,7 @@ Public Class Master_SeqTariff
     End Sub
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
+        If DG_ISOType.CurrentRow Is Nothing OrElse DG_ISOType.CurrentRow.IsNewRow Then Exit Sub
         CType(DG_ISOType.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
@@ -378,7 +379,7 @@ Public Class Master_SeqTariff
             If flagImport = True Then
             Else
                 Try
-                    sSQLda.Update(changes.Tables("REFDRT"))
+                    sSQLda.Update(sSQLrec.Tables("REFDRT"))
                     MsgBox("Update Success")
                 Catch sqlEx As SqlClient.SqlException
                     Dim strErr As String = ""
@@ -392,6 +393,10 @@ Public Class Master_SeqTariff
                         strErr = "Other Error is Not Save"
                     End If
                     MessageBox.Show(strErr, "ZenneLin")
+                    Conn.CloseConnection(SqlConn)
+                    Exit Sub
+                Catch dbex As DBConcurrencyException
+                    MessageBox.Show("Data was changed by another user. The grid is reloaded.", "ZenneLin")
                     Conn.CloseConnection(SqlConn)
                 End Try
             End If

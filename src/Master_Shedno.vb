@@ -155,6 +155,7 @@ Public Class Master_Shedno
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
         ' Removing a bound row marks its record deleted. The database changes only when Save is
         ' clicked.
+        If DG_RTCShed.CurrentRow Is Nothing OrElse DG_RTCShed.CurrentRow.IsNewRow Then Exit Sub
         CType(DG_RTCShed.CurrentRow.DataBoundItem, DataRowView).Delete()
 
     End Sub
@@ -203,10 +204,11 @@ Public Class Master_Shedno
 
                     MessageBox.Show(errstr, "ZenneLin")
                     Conn.CloseConnection(SqlConn)
+                    Exit Sub
                 End Try
             Else
                 Try
-                    sSQLda.Update(changes.Tables("tblPort"))
+                    sSQLda.Update(sSQLrec.Tables("tblPort"))
                     MsgBox("Update Success")
                 Catch ex2 As SqlClient.SqlException
                     Dim errstr As String
@@ -224,6 +226,10 @@ Public Class Master_Shedno
                     End If
 
                     MessageBox.Show(errstr, "ZenneLin")
+                    Conn.CloseConnection(SqlConn)
+                    Exit Sub
+                Catch dbex As DBConcurrencyException
+                    MessageBox.Show("Data was changed by another user. The grid is reloaded.", "ZenneLin")
                     Conn.CloseConnection(SqlConn)
                 End Try
             End If

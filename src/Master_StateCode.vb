@@ -304,6 +304,7 @@ Public Class Master_StateCode
     End Sub
 
     Private Sub btn_Cdel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_Cdel.Click
+        If DG_ISOType.CurrentRow Is Nothing OrElse DG_ISOType.CurrentRow.IsNewRow Then Exit Sub
         CType(DG_ISOType.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
@@ -317,7 +318,7 @@ Public Class Master_StateCode
                 MsgBox("Update Success")
             Else
                 Try
-                    sSQLda.Update(changes.Tables("REFTRS"))
+                    sSQLda.Update(sSQLrec.Tables("REFTRS"))
                     MsgBox("Update Success")
                 Catch ex As SqlException
                     Dim msgStr As String = ""
@@ -331,6 +332,10 @@ Public Class Master_StateCode
                         msgStr = "Other Error is Not Save"
                     End If
                     MessageBox.Show(msgStr, "ZenneLin")
+                    Conn.CloseConnection(SqlConn)
+                    Exit Sub
+                Catch dbex As DBConcurrencyException
+                    MessageBox.Show("Data was changed by another user. The grid is reloaded.", "ZenneLin")
                     Conn.CloseConnection(SqlConn)
                 End Try
             End If

@@ -65,7 +65,7 @@ Public Class Master_Tariff
         changes = sSQLrec.GetChanges
         If Not changes Is Nothing Then
             Try
-                sSQLda.Update(changes.Tables("REFTRC"))
+                sSQLda.Update(sSQLrec.Tables("REFTRC"))
                 MsgBox("Update Success")
             Catch ex As SqlException
                 Dim msg_str = ""
@@ -80,6 +80,9 @@ Public Class Master_Tariff
                 End If
                 MessageBox.Show(msg_str, "ZenneLin")
                 Exit Sub
+            Catch dbex As DBConcurrencyException
+                MessageBox.Show("Data was changed by another user. The grid is reloaded.", "ZenneLin")
+                Conn.CloseConnection(SqlConn)
             End Try
         End If
         sSQLrec.Clear()

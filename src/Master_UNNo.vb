@@ -42,6 +42,7 @@ Public Class Master_UNNo
     End Sub
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
+        If DG_Transpot.CurrentRow Is Nothing OrElse DG_Transpot.CurrentRow.IsNewRow Then Exit Sub
         CType(DG_Transpot.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
@@ -54,7 +55,7 @@ Public Class Master_UNNo
         changes = sSQLrec.GetChanges()
         If Not (changes Is Nothing) Then
             Try
-                sSQLda.Update(changes.Tables("tblTransportMode"))
+                sSQLda.Update(sSQLrec.Tables("tblTransportMode"))
                 MsgBox("Update Success")
             Catch SQLexc As SqlClient.SqlException
                 Dim sError As String = ""
@@ -71,11 +72,15 @@ Public Class Master_UNNo
                 End If
                 MessageBox.Show(sError, "ZenneLin")
                 Conn.CloseConnection(SqlConn)
+                Exit Sub
+            Catch dbex As DBConcurrencyException
+                MessageBox.Show("Data was changed by another user. The grid is reloaded.", "ZenneLin")
+                Conn.CloseConnection(SqlConn)
             End Try
         Else
             MsgBox("Update Success")
         End If
-        ' The reload shows what the database holds, so edits that failed to save are dropped here.
+        ' The reload shows what the database holds; a refused save has kept the edits.
         sSQLrec.Clear()
         Call Set_DataGrid()
     End Sub

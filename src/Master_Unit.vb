@@ -141,6 +141,7 @@ Public Class Master_Unit
     End Sub
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
+        If DG_Unit.CurrentRow Is Nothing OrElse DG_Unit.CurrentRow.IsNewRow Then Exit Sub
         CType(DG_Unit.CurrentRow.DataBoundItem, DataRowView).Delete()
 
     End Sub
@@ -182,12 +183,13 @@ Public Class Master_Unit
                     End If
                     MessageBox.Show(msg, "ZenneLin")
                     Conn.CloseConnection(SqlConn)
+                    Exit Sub
                 Finally
 
                 End Try
             Else
                 Try
-                    sSQLda.Update(changes.Tables("tblUnit"))
+                    sSQLda.Update(sSQLrec.Tables("tblUnit"))
                     MsgBox("Update Success")
 
                 Catch ex As SqlException
@@ -202,6 +204,10 @@ Public Class Master_Unit
                         msg = "Other Error is Not Save"
                     End If
                     MessageBox.Show(msg, "ZenneLin")
+                    Conn.CloseConnection(SqlConn)
+                    Exit Sub
+                Catch dbex As DBConcurrencyException
+                    MessageBox.Show("Data was changed by another user. The grid is reloaded.", "ZenneLin")
                     Conn.CloseConnection(SqlConn)
                 Finally
 

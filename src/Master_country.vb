@@ -123,6 +123,7 @@ Public Class Master_country
     End Sub
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
+        If DG_Country.CurrentRow Is Nothing OrElse DG_Country.CurrentRow.IsNewRow Then Exit Sub
         CType(DG_Country.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
@@ -158,11 +159,12 @@ Public Class Master_country
                     End If
                     MessageBox.Show(ErrorMessage, "ZenneLin")
                     Conn.CloseConnection(SqlConn)
+                    Exit Sub
                 End Try
 
             Else
                 Try
-                    sSQLda.Update(changes.Tables("country"))
+                    sSQLda.Update(sSQLrec.Tables("country"))
                     MsgBox("Update Success", MsgBoxStyle.OkOnly)
                 Catch exSql As SqlException
                     Dim ErrorMessage As String = ""
@@ -174,6 +176,10 @@ Public Class Master_country
                         ErrorMessage = "Other Error is Not Save"
                     End If
                     MessageBox.Show(ErrorMessage, "ZenneLin")
+                    Conn.CloseConnection(SqlConn)
+                    Exit Sub
+                Catch dbex As DBConcurrencyException
+                    MessageBox.Show("Data was changed by another user. The grid is reloaded.", "ZenneLin")
                     Conn.CloseConnection(SqlConn)
                 End Try
             End If
