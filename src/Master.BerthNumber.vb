@@ -177,6 +177,7 @@ Public Class Master_BerthNumber
     End Sub
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
+        If DG_Berth.CurrentRow Is Nothing OrElse DG_Berth.CurrentRow.IsNewRow Then Exit Sub
         CType(DG_Berth.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
@@ -198,6 +199,8 @@ Public Class Master_BerthNumber
                 Try
                     SqlConn = Conn.OpenConnection("")
                     Conn.Update_Insert_Delete_Data(sql, SqlConn)
+                    ' Updating the copy leaves every row Added after a refused save, so the next Save
+                    ' deletes the table again and sends the whole list.
                     sSQLda.Update(changes.Tables("Customer"))
 
                     Conn.CloseConnection(SqlConn)
@@ -219,11 +222,12 @@ Public Class Master_BerthNumber
                     End If
                     MessageBox.Show(SQLx, "ZenneLin")
                     Conn.CloseConnection(SqlConn)
+                    Exit Sub
                 End Try
             Else
 
                 Try
-                    sSQLda.Update(changes.Tables("BerthNumber"))
+                    sSQLda.Update(sSQLrec.Tables("BerthNumber"))
                     MsgBox("Update Success")
                 Catch ex As SqlException
                     Dim SQLx As String
@@ -236,6 +240,10 @@ Public Class Master_BerthNumber
                         SQLx = "Other Error is Not Save"
                     End If
                     MessageBox.Show(SQLx, "ZenneLin")
+                    Conn.CloseConnection(SqlConn)
+                    Exit Sub
+                Catch ex As DBConcurrencyException
+                    MessageBox.Show(ex.Message, "ZenneLin")
                     Conn.CloseConnection(SqlConn)
                 End Try
             End If

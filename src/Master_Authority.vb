@@ -78,8 +78,8 @@ Public Class Master_Authority
     End Sub
 
     Private Sub btn_Cdel_Click(sender As System.Object, e As System.EventArgs) Handles btn_Cdel.Click
-        ' Removes the row from the bound table. The database changes only when Save runs, and this
-        ' throws when there is no current row.
+        ' Removes the row from the bound table. The database changes only when Save runs.
+        If DG_Transpot.CurrentRow Is Nothing OrElse DG_Transpot.CurrentRow.IsNewRow Then Exit Sub
         CType(DG_Transpot.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
@@ -91,7 +91,18 @@ Public Class Master_Authority
         ' Returns Nothing when nothing changed.
         changes = sSQLrec.GetChanges()
         If Not (changes Is Nothing) Then
-            sSQLda.Update(changes.Tables("tblAuthority"))
+            Try
+                sSQLda.Update(sSQLrec.Tables("tblAuthority"))
+            Catch ex As SqlException
+                ' A refused save keeps the edits, to be fixed and saved again.
+                MessageBox.Show(ex.Message, "ZenneLin")
+                Exit Sub
+            Catch ex As DBConcurrencyException
+                MessageBox.Show(ex.Message, "ZenneLin")
+                sSQLrec.Clear()
+                Call Set_DataGrid()
+                Exit Sub
+            End Try
         End If
 
         MessageBox.Show("Update Success", "ZenneLin")

@@ -108,6 +108,7 @@ Public Class Master_BankCode
     End Sub
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
         ' Removing a bound row deletes its DataRow; the database changes only on Save.
+        If DG_Transpot.CurrentRow Is Nothing OrElse DG_Transpot.CurrentRow.IsNewRow Then Exit Sub
         CType(DG_Transpot.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
@@ -118,7 +119,18 @@ Public Class Master_BankCode
 
         changes = sSQLrec.GetChanges
         If changes IsNot Nothing Then
-            sSQLda.Update(changes.Tables("tblBank"))
+            Try
+                sSQLda.Update(sSQLrec.Tables("tblBank"))
+            Catch ex As SqlException
+                ' A refused save keeps the edits, to be fixed and saved again.
+                MessageBox.Show(ex.Message, "ZenneLin")
+                Exit Sub
+            Catch ex As DBConcurrencyException
+                MessageBox.Show(ex.Message, "ZenneLin")
+                sSQLrec.Clear()
+                Call Set_DataGrid()
+                Exit Sub
+            End Try
         End If
 
         ' This message also shows when there were no changes.

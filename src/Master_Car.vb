@@ -139,6 +139,7 @@ Public Class Master_Car
     Private Sub btn_Cdel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
         ' The removed row is saved at once, so a confirmed delete reaches the database without
         ' pressing Save.
+        If DG_Unit.CurrentRow Is Nothing OrElse DG_Unit.CurrentRow.IsNewRow Then Exit Sub
         If MessageBox.Show("ต้องการลบทะเบียน : " + DG_Unit.Rows(DG_Unit.CurrentRow.Index).Cells(0).Value + " ใช่หรือไม่", "Warning!!!", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
             CType(DG_Unit.CurrentRow.DataBoundItem, DataRowView).Delete()
             btn_Csave_Click(sender, e)
@@ -156,7 +157,7 @@ Public Class Master_Car
 
         If Not (changes Is Nothing) Then
             Try
-                sSQLda.Update(changes.Tables("tblUnit"))
+                sSQLda.Update(sSQLrec.Tables("tblUnit"))
                 MessageBox.Show("Update Success", "Goods Transition")
 
             Catch sSQLexp As SqlException
@@ -172,10 +173,14 @@ Public Class Master_Car
                 End If
                 MessageBox.Show(strError, "Goods Transition")
                 Conn.CloseConnection(SqlConn)
+                Exit Sub
+            Catch sDBexp As DBConcurrencyException
+                MessageBox.Show(sDBexp.Message, "Goods Transition")
+                Conn.CloseConnection(SqlConn)
             End Try
         End If
-        ' This runs even when the update failed, so rejected edits are dropped and the grid shows
-        ' only what the database holds.
+        ' This runs after success, a conflicting update or no changes; a refused save returns
+        ' above and keeps the edits.
         sSQLrec.Clear()
         GridStyle(DG_Unit)
         Set_DataGrid()

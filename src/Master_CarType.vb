@@ -194,6 +194,7 @@ Public Class Master_CarType
     End Sub
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
+        If DG_Country.CurrentRow Is Nothing OrElse DG_Country.CurrentRow.IsNewRow Then Exit Sub
         CType(DG_Country.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
@@ -208,6 +209,8 @@ Public Class Master_CarType
                 Try
                     SqlConn = Conn.OpenConnection("")
                     Conn.Update_Insert_Delete_Data(Delcmd, SqlConn)
+                    ' Updating the copy leaves every row Added after a refused save, so the next Save
+                    ' deletes the table again and sends the whole list.
                     sSQLda.Update(changes.Tables("Customer"))
                     Conn.CloseConnection(SqlConn)
                     MsgBox("Update Success")
@@ -224,10 +227,11 @@ Public Class Master_CarType
                     End If
                     MessageBox.Show(msg, "ZenneLin")
                     Conn.CloseConnection(SqlConn)
+                    Exit Sub
                 End Try
             Else
                 Try
-                    sSQLda.Update(changes.Tables("CarType"))
+                    sSQLda.Update(sSQLrec.Tables("CarType"))
                     MsgBox("Update Success")
                 Catch ex As SqlException
                     Dim msg As String = ""
@@ -239,6 +243,10 @@ Public Class Master_CarType
                         msg = "Other Error is Not Save"
                     End If
                     MessageBox.Show(msg, "ZenneLin")
+                    Conn.CloseConnection(SqlConn)
+                    Exit Sub
+                Catch ex As DBConcurrencyException
+                    MessageBox.Show(ex.Message, "ZenneLin")
                     Conn.CloseConnection(SqlConn)
                 End Try
             End If

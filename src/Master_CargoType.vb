@@ -45,6 +45,7 @@ Public Class Master_CargoType
     End Sub
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
+        If DG_Transpot.CurrentRow Is Nothing OrElse DG_Transpot.CurrentRow.IsNewRow Then Exit Sub
         CType(DG_Transpot.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
@@ -57,12 +58,11 @@ Public Class Master_CargoType
         If Not changes Is Nothing Then
             Dim ex As SqlException
             Try
-                sSQLda.Update(changes.Tables("tblTransportMode"))
+                sSQLda.Update(sSQLrec.Tables("tblTransportMode"))
                 MsgBox("Update Success")
             Catch ex
                 msg = ""
-                ' Only SqlException is caught here. The first phrase found in the upper-cased
-                ' message picks the text shown.
+                ' The first phrase found in the upper-cased message picks the text shown.
                 If InStr(UCase(ex.Message), "DUPLICATE", CompareMethod.Text) > 0 Then
                     msg = "มีข้อมูล Duplicate ไม่สามารถบันทึกได้"
                 ElseIf InStr(UCase(ex.Message), "CANNOT INSERT THE VALUE NULL", CompareMethod.Text) > 0 Then
@@ -74,10 +74,14 @@ Public Class Master_CargoType
                 End If
                 MessageBox.Show(msg, "ZenneLin")
                 Conn.CloseConnection(SqlConn)
+                Exit Sub
+            Catch dbex As DBConcurrencyException
+                MessageBox.Show(dbex.Message, "ZenneLin")
+                Conn.CloseConnection(SqlConn)
             End Try
         End If
-        ' Runs after success or failure, so unsaved edits are dropped and the grid reloads from
-        ' the database.
+        ' Runs after success, a conflicting update or no changes, and the grid reloads from the
+        ' database. A refused save returns above and keeps the edits.
         sSQLrec.Clear()
         Set_DataGrid()
     End Sub

@@ -56,6 +56,7 @@ Public Class Master_ConAction
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
 
         ' Delete Row from dataGrid
+        If DG_Transpot.CurrentRow Is Nothing OrElse DG_Transpot.CurrentRow.IsNewRow Then Exit Sub
         CType(DG_Transpot.CurrentRow.DataBoundItem, DataRowView).Delete()
 
     End Sub
@@ -68,9 +69,7 @@ Public Class Master_ConAction
         changes = sSQLrec.GetChanges
         If Not changes Is Nothing Then
             Try
-                ' Only the GetChanges copy is updated, so sSQLrec is cleared and reloaded
-                ' afterwards.
-                sSQLda.Update(changes.Tables("tblTransportMode"))
+                sSQLda.Update(sSQLrec.Tables("tblTransportMode"))
                 MsgBox("Update Success")
             Catch ex As SqlException
 
@@ -89,12 +88,14 @@ Public Class Master_ConAction
 
                 MessageBox.Show(msg_str, "ZenneLin")
                 Conn.CloseConnection(SqlConn)
-                GoTo OUT
+                Exit Sub
+            Catch ex As DBConcurrencyException
+                MessageBox.Show(ex.Message, "ZenneLin")
+                Conn.CloseConnection(SqlConn)
 
             End Try
 
         End If
-OUT:
         sSQLrec.Clear()
         Call Set_DataGrid()
 

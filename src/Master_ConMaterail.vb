@@ -56,6 +56,7 @@ Public Class Master_ConMaterail
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
 
         ' Delete Row from dataGrid
+        If DG_Transpot.CurrentRow Is Nothing OrElse DG_Transpot.CurrentRow.IsNewRow Then Exit Sub
         CType(DG_Transpot.CurrentRow.DataBoundItem, DataRowView).Delete()
 
     End Sub
@@ -69,7 +70,7 @@ Public Class Master_ConMaterail
         changes = sSQLrec.GetChanges
         If Not changes Is Nothing Then
             Try
-                sSQLda.Update(changes.Tables("tblTransportMode"))
+                sSQLda.Update(sSQLrec.Tables("tblTransportMode"))
                 MsgBox("Update Success")
             Catch ex As SqlException
 
@@ -88,13 +89,15 @@ Public Class Master_ConMaterail
 
                 MessageBox.Show(msg_str, "ZenneLin")
                 Conn.CloseConnection(SqlConn)
-                GoTo OUT
+                Exit Sub
+            Catch ex As DBConcurrencyException
+                MessageBox.Show(ex.Message, "ZenneLin")
+                Conn.CloseConnection(SqlConn)
 
             End Try
 
         End If
-' This is reached after success, failure or no changes, and the reload discards unsaved edits.
-OUT:
+        ' Reached after success, a conflicting update or no changes; a refused save keeps the edits.
         sSQLrec.Clear()
         Call Set_DataGrid()
 

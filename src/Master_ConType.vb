@@ -47,6 +47,7 @@ Public Class Master_ConType
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
         ' Removing a bound row marks its DataRow deleted. The database sees the delete only on
         ' Save.
+        If DG_Transpot.CurrentRow Is Nothing OrElse DG_Transpot.CurrentRow.IsNewRow Then Exit Sub
         CType(DG_Transpot.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
@@ -60,7 +61,7 @@ Public Class Master_ConType
         changes = sSQLrec.GetChanges
         If Not (changes Is Nothing) Then
             Try
-                sSQLda.Update(changes.Tables("tblTransportMode"))
+                sSQLda.Update(sSQLrec.Tables("tblTransportMode"))
                 MsgBox("Update Success")
 
             Catch Excp As SqlClient.SqlException
@@ -76,10 +77,13 @@ Public Class Master_ConType
                 End If
                 MessageBox.Show(msg, "ZenneLin")
                 Conn.CloseConnection(modGParam.SqlConn)
+                Exit Sub
+            Catch Excp As DBConcurrencyException
+                MessageBox.Show(Excp.Message, "ZenneLin")
+                Conn.CloseConnection(modGParam.SqlConn)
             End Try
         End If
-        ' Clearing first stops Fill from adding the reloaded rows onto those already held. This
-        ' also runs after a failed save, so unsaved edits are dropped.
+        ' Clearing first stops Fill from adding the reloaded rows onto those already held.
         sSQLrec.Clear()
         Set_DataGrid()
     End Sub

@@ -151,6 +151,7 @@ Public Class Master_ContSizeType
     End Sub
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
+        If DG_Country.CurrentRow Is Nothing OrElse DG_Country.CurrentRow.IsNewRow Then Exit Sub
         CType(DG_Country.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
@@ -168,6 +169,8 @@ Public Class Master_ContSizeType
 
                     Call Conn.Update_Insert_Delete_Data(sSQLC, modGParam.SqlConn)
 
+                    ' Updating the copy leaves every row Added after a refused save, so the next Save
+                    ' deletes the table again and sends the whole list.
                     sSQLda.Update(changes.Tables("Customer"))
 
                     Conn.CloseConnection(modGParam.SqlConn)
@@ -185,11 +188,12 @@ Public Class Master_ContSizeType
                     End If
                     MessageBox.Show(strErrorMessage, "ZenneLin")
                     Conn.CloseConnection(modGParam.SqlConn)
+                    Exit Sub
                 End Try
             Else
                 Try
 
-                    sSQLda.Update(changes.Tables("REFCTC"))
+                    sSQLda.Update(sSQLrec.Tables("REFCTC"))
                     MsgBox("Update Success")
                 Catch ex As SqlException
                     Dim strErrorMessage As String = ""
@@ -201,6 +205,10 @@ Public Class Master_ContSizeType
                         strErrorMessage = "Other Error is Not Save"
                     End If
                     MessageBox.Show(strErrorMessage, "ZenneLin")
+                    Conn.CloseConnection(modGParam.SqlConn)
+                    Exit Sub
+                Catch ex As DBConcurrencyException
+                    MessageBox.Show(ex.Message, "ZenneLin")
                     Conn.CloseConnection(modGParam.SqlConn)
                 End Try
 

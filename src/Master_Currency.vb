@@ -64,7 +64,7 @@ Public Class Master_Currency
         changes = sSQLrec.GetChanges
         If Not changes Is Nothing Then
             Try
-                sSQLda.Update(changes.Tables("tblExchangeRateIM"))
+                sSQLda.Update(sSQLrec.Tables("tblExchangeRateIM"))
                 MsgBox("Update Success")
             Catch ex As SqlException
                 Dim msg_str = ""
@@ -79,6 +79,8 @@ Public Class Master_Currency
                 End If
                 MessageBox.Show(msg_str, "ZenneLin")
                 Exit Sub
+            Catch ex As DBConcurrencyException
+                MessageBox.Show(ex.Message, "ZenneLin")
             End Try
         End If
         sSQLrec.Clear()

@@ -163,6 +163,7 @@ Public Class Master_CurrencyCode
 
 
     Private Sub btn_Cdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cdel.Click
+        If DG_Currency.CurrentRow Is Nothing OrElse DG_Currency.CurrentRow.IsNewRow Then Exit Sub
         CType(DG_Currency.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
@@ -181,6 +182,8 @@ Public Class Master_CurrencyCode
 
                     SqlConn = Conn.OpenConnection("")
                     Conn.Update_Insert_Delete_Data(strDelete, SqlConn)
+                    ' Updating the copy leaves every row Added after a refused save, so the next Save
+                    ' deletes the table again and sends the whole list.
                     sSQLda.Update(changes.Tables("Customer"))
                     Conn.CloseConnection(SqlConn)
                     MsgBox("Update Success")
@@ -199,10 +202,11 @@ Public Class Master_CurrencyCode
                     End If
                     MessageBox.Show(strErr_Msg, "ZenneLin")
                     Conn.CloseConnection(SqlConn)
+                    Exit Sub
                 End Try
             Else
                 Try
-                    sSQLda.Update(changes.Tables("tblCurrency"))
+                    sSQLda.Update(sSQLrec.Tables("tblCurrency"))
                     MsgBox("Update Success")
                 Catch ex As SqlClient.SqlException
 
@@ -216,6 +220,10 @@ Public Class Master_CurrencyCode
                         strErr_Msg = "Other Error is Not Save"
                     End If
                     MessageBox.Show(strErr_Msg, "ZenneLin")
+                    Conn.CloseConnection(SqlConn)
+                    Exit Sub
+                Catch ex As DBConcurrencyException
+                    MessageBox.Show(ex.Message, "ZenneLin")
                     Conn.CloseConnection(SqlConn)
                 End Try
             End If
