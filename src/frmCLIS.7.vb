@@ -364,30 +364,7 @@ Partial Public Class frmCLIS
             Dim high As String
             Dim width As String
             len = cbLen.Text
-            Select Case len
-                Case "20'"
-                    LenCode = "2"
-                Case "40'"
-                    LenCode = "4"
-                Case "10'"
-                    LenCode = "1"
-                Case "30'"
-                    LenCode = "3"
-                Case "24'"
-                    LenCode = "B"
-                Case "24'6''"
-                    LenCode = "C"
-                Case "41'"
-                    LenCode = "G"
-                Case "43'"
-                    LenCode = "H"
-                Case "45'"
-                    LenCode = "L"
-                Case "48'"
-                    LenCode = "M"
-                Case "49'"
-                    LenCode = "N"
-            End Select
+            LenCode = conLenToCode(len, 1)
             high = cbHigh.Text
             Select Case high
                 Case "8'"

@@ -88,30 +88,7 @@ Partial Public Class frmCLIS
             getLen = "" : getW = "" : ConSizeType = ""
             ' Without an ISO type the same length codes are used. A length outside the list gives an
             ' empty first character, e.g. "45" in cbLen yields "E00" for 9'6'' with a wide width.
-            Select Case cbLen.Text
-                Case "10'"
-                    getLen = "1"
-                Case "20'"
-                    getLen = "2"
-                Case "30'"
-                    getLen = "3"
-                Case "40'"
-                    getLen = "4"
-                Case "24'"
-                    getLen = "B"
-                Case "24'6''"
-                    getLen = "C"
-                Case "41'"
-                    getLen = "G"
-                Case "43'"
-                    getLen = "H"
-                Case "45'"
-                    getLen = "L"
-                Case "48'"
-                    getLen = "M"
-                Case "49'"
-                    getLen = "N"
-            End Select
+            getLen = conLenToCode(cbLen.Text, 1)
             Select Case cbHigh.Text
                 Case "8'"
                     If txW.Text = "8" Then

@@ -361,30 +361,7 @@ Partial Public Class frmCLIS_ex
             Dim iso As String = ""
             Dim Code1 As String = ""
             Dim Code2 As String = ""
-            Select Case cbLen.Text
-                Case "10'"
-                    iso = CStr("1")
-                Case "20'"
-                    iso = CStr("2")
-                Case "30'"
-                    iso = CStr("3")
-                Case "40'"
-                    iso = CStr("4")
-                Case "24'"
-                    iso = CStr("B")
-                Case "24'6''"
-                    iso = CStr("C")
-                Case "41'"
-                    iso = CStr("G")
-                Case "43'"
-                    iso = CStr("H")
-                Case "45'"
-                    iso = CStr("L")
-                Case "48'"
-                    iso = CStr("M")
-                Case "49'"
-                    iso = CStr("N")
-            End Select
+            iso = conLenToCode(cbLen.Text, 1)
             Select Case cbHigh.Text
                 Case "8'"
                     If txW.Text = "8" Then
