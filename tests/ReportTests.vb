@@ -275,6 +275,7 @@ Public Class ReportTests
     Public Sub ContainerListShowsContainersAndExportsExcel()
         Const ref = "RPCL00000001"
         ContainerList(ref)
+        App.Exec("UPDATE baplie_bl_edi SET freetext_remark = 'FRAGILE, KEEP DRY' WHERE container_no = '" & ref & "K1'")
         Dim xls = ExcelFile(ref & "_All_ContainerList.xls")
         Dim frm As Frm_ReportCLIS = Nothing
         Try
@@ -305,8 +306,9 @@ Public Class ReportTests
             UI.Run(Sub() frm.btExcel.PerformClick())
             Assert.Contains("Export Excel Completed In Path : " & xls, UI.AllMessages())
             Dim cells = Sheet(xls)
+            Assert.Equal("Outward Container List", cells(0)(5))
             Assert.Equal("Seq", cells(4)(0))
-            Assert.Equal({"1", ref & "K1", "20x8x9'6''", "RPT FULL", "RPT STEEL", "RPT DRY", "12000", "RPT CONTAINER OPERATOR", "3", "1203", "", "FRAGILE", "RPPOL"}, cells(5))
+            Assert.Equal({"1", ref & "K1", "20x8x9'6''", "RPT FULL", "RPT STEEL", "RPT DRY", "12000", "RPT CONTAINER OPERATOR", "3", "1203", "", "FRAGILE, KEEP DRY", "RPPOL"}, cells(5))
             Assert.Equal(ref & "K2", cells(6)(1))
             Assert.Equal("Total CONTAINER = 2", cells(7)(0))
         Finally
@@ -339,31 +341,6 @@ Public Class ReportTests
             Assert.Equal("CONTAINER NO.", cells(5)(0))
             Assert.Equal({ref & "K2", "1"}, cells(6).Take(2).ToArray())
             Assert.Equal("Total CONTAINER = 1", cells(7)(0))
-        Finally
-            UI.Run(Sub() If frm IsNot Nothing Then frm.Close())
-        End Try
-    End Sub
-
-    ' The outward list is titled so, and a remark with a comma stays in its cell.
-    <Fact>
-    Public Sub ContainerListExportKeepsRemarkWithComma()
-        Const ref = "RPCL00000003"
-        ContainerList(ref)
-        App.Exec("UPDATE baplie_bl_edi SET freetext_remark = 'FRAGILE, KEEP DRY' WHERE container_no = '" & ref & "K1'")
-        Dim frm As Frm_ReportCLIS = Nothing
-        Try
-            UI.Run(Sub()
-                       sReferenceNo = ref
-                       sCaseCLIS = "1"
-                       frm = Global.ZenneLin.My.MyProject.Forms.Frm_ReportCLIS
-                       frm.Show()
-                       frm.ckAll.Checked = True
-                       frm.btPrev.PerformClick()
-                       frm.btExcel.PerformClick()
-                   End Sub)
-            Dim cells = Sheet(ExcelFile(ref & "_All_ContainerList.xls"))
-            Assert.Equal("Outward Container List", cells(0)(5))
-            Assert.Equal({"FRAGILE, KEEP DRY", "RPPOL"}, cells(5).Skip(11).ToArray())
         Finally
             UI.Run(Sub() If frm IsNot Nothing Then frm.Close())
         End Try

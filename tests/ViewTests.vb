@@ -102,20 +102,25 @@ Public Class ViewTests
             App.Exec("Insert Into tblAudilog (MailBox, ActionDate, Status, FileName, Refno, Action) Values ('AAAA', '2026-12-14 10:00:00', 'Success', 'MMAN_P6AUD00000001_TCD.xml', 'P6AUD00000001', 'Send File')")
             App.Exec("Insert Into tblAudilog (MailBox, ActionDate, Status, FileName, Refno, Action) Values ('AAAA', '2026-12-14 10:01:00', 'Failed', 'MMAN_P6AUD00000002_TCD.xml', 'P6AUD00000002', 'Send File')")
             App.Exec("Insert Into tblAudilog (MailBox, ActionDate, Status, FileName, Refno, Action) Values ('ZZZZ', '2026-12-14 10:02:00', 'Success', 'MMAN_P6AUD00000003_TCD.xml', 'P6AUD00000003', 'Send File')")
-            Dim refs = UI.RunGet(Function()
-                                     Dim frm As New dw_auditlog
-                                     frm.MdiParent = App.Main
-                                     frm.Show()
-                                     Dim r = frm.ls_transaction.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text & "|" & i.SubItems(4).Text).ToArray()
-                                     frm.Close()
-                                     Return r
-                                 End Function)
+            Dim refs = AuditLogRows()
             Assert.Equal({"P6AUD00000001|Success", "P6AUD00000002|Failed"}, refs)
             Assert.Equal("N", App.Query("select label_status from hman_bl_edi where reference_no = 'P6AUD00000002'").Rows(0)(0).ToString)
         Finally
             App.Exec("Update xml_doc_path Set AudiFg = '" & saved(0).ToString & "', AudiServer = '" & saved(1).ToString & "', AudiDB = '" & saved(2).ToString & "', AudiUser = '" & saved(3).ToString & "', AudiPass = '" & saved(4).ToString & "'")
         End Try
     End Sub
+
+    ' Opens the audit log form as Send & Receive does and gives its rows as "reference|status".
+    Private Function AuditLogRows() As String()
+        Return UI.RunGet(Function()
+                             Dim frm As New dw_auditlog
+                             frm.MdiParent = App.Main
+                             frm.Show()
+                             Dim r = frm.ls_transaction.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text & "|" & i.SubItems(4).Text).ToArray()
+                             frm.Close()
+                             Return r
+                         End Function)
+    End Function
 
     ' The audit log read from today's log file (AudiFg 'F'): a blank line, a line of four fields and a
     ' file name with the prefix and an underscore do not end the read; the failed send after them is
@@ -135,14 +140,7 @@ Public Class ViewTests
             IO.File.WriteAllLines(sDir & Today.ToString("yyyyMMdd") & ".log", {"", "10:00:00:SendFile MMAN_TCD.xml", "10:00:01:SendFile MMAN_" & sPrefix & "_1.xml:Success", "10:00:02:SendFile MMAN_TCD_" & sRef & ".xml:Failed"})
             modGParam.pathaudilog = sDir : modGParam.c_lineAudilog = 0
             UI.ClearMessages()
-            Dim refs = UI.RunGet(Function()
-                                     Dim frm As New dw_auditlog
-                                     frm.MdiParent = App.Main
-                                     frm.Show()
-                                     Dim r = frm.ls_transaction.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text & "|" & i.SubItems(4).Text).ToArray()
-                                     frm.Close()
-                                     Return r
-                                 End Function)
+            Dim refs = AuditLogRows()
             Assert.Equal({sRef & "|Failed"}, refs)
             Assert.Equal("N", App.Query("select label_status from hman_bl_edi where reference_no = '" & sRef & "'").Rows(0)(0).ToString)
             Assert.Equal("", UI.AllMessages())
