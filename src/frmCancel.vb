@@ -87,9 +87,8 @@ Public Class frmCancel
                 txCallsign.Text = dr("callsign").ToString()
                 txVoy.Text = dr("voyage").ToString()
 
-                ' CDate throws on an empty or unreadable arrival_date; the Catch then only closes
-                ' the connection, so fields set before this line keep the new values and later
-                ' ones keep the old.
+                ' CDate throws on an empty or unreadable arrival_date; the Catch then clears the
+                ' form and shows the error.
                 dtpArrival.Value = CDate(dr("arrival_date").ToString())
                 txBerthNo.Text = dr("Berth_no").ToString()
 
@@ -155,6 +154,8 @@ Public Class frmCancel
 
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            emptyData()
+            MsgBox(ex.ToString)
         End Try
     End Sub
 
@@ -233,6 +234,8 @@ Public Class frmCancel
 
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            lsCancel.Items.Clear()
+            MsgBox(ex.ToString)
         End Try
     End Sub
 
@@ -288,6 +291,7 @@ Public Class frmCancel
     ''' insert nothing. btExport relies on this when it calls this handler first.
     ''' </summary>
     Private Sub btSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btSave.Click
+        Dim RowsWritten As Boolean = False
         Try
             If txRefNo.Text = "" Then
                 Dim ContOpt As String = ""
@@ -300,8 +304,8 @@ Public Class frmCancel
                 Dim Wstatus As Boolean = False
                 Dim txRefCancel As String = ""
 
-                ' The number is generated before the inserts, but Updaterefno runs only after a
-                ' successful insert, so a failed save does not use up a number.
+                ' The number is generated before the inserts, but Updaterefno runs only once a
+                ' line is written, so a save that writes nothing does not use up a number.
                 txRefCancel = gen.GenerateRefno("CANCEL", cbDoctype.Text)
                 SqlConn = Conn.OpenConnection("")
                 ' Cancel-all and VSED write a single row with seq_no 1 and blank operator, BL and
@@ -367,6 +371,9 @@ Public Class frmCancel
                                 SQLStr += Now.ToString("yyyy-MM-dd HH:mm:ss") & "','N','" & SqlText(txBerthNo.Text) & "')" '=== new ===
 
                                 Wstatus = Conn.Update_Insert_Delete_Data(SQLStr, SqlConn)
+                                If Wstatus = True Then
+                                    RowsWritten = True
+                                End If
 
                             End If
                         Next
@@ -376,7 +383,7 @@ Public Class frmCancel
 
                 ' Wstatus holds the result of the last insert executed. With no checked lines it
                 ' stays False, no row is written and the failure message is shown.
-                If Wstatus = True Then
+                If Wstatus = True Or RowsWritten = True Then
                     txRefNo.Text = txRefCancel
                     gen.Updaterefno("CANCEL")
                 End If
@@ -393,6 +400,10 @@ Public Class frmCancel
         Catch ex As Exception
             MsgBox(ex.ToString)
             Conn.CloseConnection(SqlConn)
+            ' Lines already written keep their number, so the next save takes a new one.
+            If RowsWritten = True Then
+                gen.Updaterefno("CANCEL")
+            End If
         End Try
     End Sub
 
@@ -400,6 +411,9 @@ Public Class frmCancel
         ' Saves first so that txRefNo holds the cancellation number used as the first field of
         ' every record.
         btSave_Click(sender, e)
+        If txRefNo.Text = "" Then
+            Exit Sub
+        End If
         Dim RefMa As String
         Dim RcnNo As String
         Dim ComTax As String
@@ -658,7 +672,7 @@ Public Class frmCancel
             ' FindItemWithText returns Nothing when there is no match, and reading Index then
             ' throws, which sends control to the Catch.
             listRow = Me.lsCancel.FindItemWithText(txBlSearch.Text, True, intRow).Index
-            If listRow > 0 Then
+            If listRow >= 0 Then
                 If intRow1 > 0 Then
                     lsCancel.Items(intRow1).Selected = False
                 End If
@@ -675,7 +689,7 @@ Public Class frmCancel
                     lsCancel.Items(intRow - 1).Selected = False
                     Dim listRow As Integer
                     listRow = Me.lsCancel.FindItemWithText(txBlSearch.Text, True, 0).Index
-                    If listRow > 0 Then
+                    If listRow >= 0 Then
                         If intRow1 > 0 Then
                             lsCancel.Items(intRow1).Selected = False
                         End If
