@@ -179,6 +179,8 @@ Public Class frmCancelTranship
             Conn.CloseConnection(sqlconn)
         Catch ex As Exception
             Conn.CloseConnection(sqlconn)
+            EmptryData()
+            MsgBox(ex.ToString)
         End Try
     End Sub
 
@@ -298,6 +300,9 @@ Public Class frmCancelTranship
         ' Saves first so that an unsaved screen gets a reference number before the record is
         ' built. After the first save this inserts nothing.
         btSave_Click(sender, e)
+        If Trim(txRefNo.Text) = "" Then
+            Exit Sub
+        End If
         Dim sPath As String = ""
         Dim sPathXmlFile As String = ""
         Dim sPathTxtFile As String = ""
@@ -338,6 +343,8 @@ Public Class frmCancelTranship
 
         Catch ex As Exception
             Conn.CloseConnection(sqlconn)
+            MsgBox(ex.ToString)
+            Exit Sub
         End Try
         refnom = "" : RCNNo = "" : ComTaxNo = "" : ComBranch = "" : ShipagentId = "" : ShipBranch = "" : POD = ""
         refno = "" : Doctype = "" : sReject = "" : UserId = ""
