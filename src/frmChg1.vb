@@ -97,7 +97,7 @@ Public Class frmChg1
                     r_str = Conn.SelectData("Select * From baplie_bl_edi Where reference_no = '" & Replace(sReferenceNo, "'", "''") & "' and container_no = '" & Replace(sContNo, "'", "''") & "' ", "cnt", SqlConn)
 
                     If r_str > 0 Then
-
+                        Conn.CloseConnection(SqlConn)
                     Else
 
                         ' The new seq_no is one above the target's current maximum. For example, a
@@ -254,6 +254,7 @@ Public Class frmChg1
             S = " Select * from callsign where callsign = '" & Replace(dr("callsign").ToString(), "'", "''") & "'"
             Ds = Conn.SelectDataset(S, "Callsign", SqlConn)
             Dt = Ds.Tables("Callsign")
+            vessel = ""
 
             For Each r In Dt.Rows
                 vessel = r("vessel").ToString()
@@ -296,6 +297,7 @@ Public Class frmChg1
             wItem = New ListViewItem(AnyData)
             lsSelect.Items.Add(wItem)
         Next
+        Conn.CloseConnection(SqlConn)
 
     End Sub
 
@@ -414,6 +416,7 @@ Public Class frmChg1
 
         sSQLrec = Conn.SelectDataset(str_sql, "t", SqlConn)
         dt = sSQLrec.Tables("t")
+        Conn.CloseConnection(SqlConn)
 
         sContNo = ""
         pol = ""
