@@ -97,7 +97,7 @@ Public Class frmChg2
 
                     ichk = Conn.SelectData("Select * From hman_bl_edi Where reference_no = '" & SqlText(sReferenceNo) & "' and bl_no = '" & SqlText(sBLNo) & "' ", "cnt", SqlConn)
                     If ichk > 0 Then
-
+                        Conn.CloseConnection(SqlConn)
                     Else
                         sSqlchk = "Select max(seq_no) as maxs From hman_bl_edi Where reference_no = '" & SqlText(sReferenceNo) & "' "
                         Dim asp As New DataSet
@@ -196,12 +196,12 @@ Public Class frmChg2
             If sCaseSelect = "VSED" Then
                 ' Uses SelectedValue, the bare callsign, not the "callsign | vessel" display text.
                 ' This relies on the combo being bound to a matching row.
-                sWhere += " and cusrep_edi.Callsign = '" & SqlText(cbCallsign.SelectedValue.ToString) & "'"
+                sWhere += " and cusrep_edi.Callsign = '" & SqlText(Convert.ToString(cbCallsign.SelectedValue)) & "'"
             Else
                 If sWhere = "" Then
-                    sWhere += " Where Callsign = '" & SqlText(cbCallsign.SelectedValue.ToString) & "'"
+                    sWhere += " Where Callsign = '" & SqlText(Convert.ToString(cbCallsign.SelectedValue)) & "'"
                 Else
-                    sWhere += " and Callsign = '" & SqlText(cbCallsign.SelectedValue.ToString) & "'"
+                    sWhere += " and Callsign = '" & SqlText(Convert.ToString(cbCallsign.SelectedValue)) & "'"
                 End If
             End If
         End If
@@ -237,6 +237,7 @@ Public Class frmChg2
 
         sSql = sStr & sWhere
         SqlConn = Conn.OpenConnection("")
+        Try
         sSQLrec = Conn.SelectDataset(sSql, sCaseSelect, SqlConn)
         dt = sSQLrec.Tables(sCaseSelect)
         lsSelect.Items.Clear()
@@ -250,6 +251,7 @@ Public Class frmChg2
             sSqlc = " Select * from callsign where callsign = '" & SqlText(dr("callsign").ToString) & "'"
             asp = Conn.SelectDataset(sSqlc, "Callsign", SqlConn)
             ds = asp.Tables("Callsign")
+            sVesle = ""
             For Each myrow In ds.Rows
                 sVesle = myrow("vessel").ToString
             Next
@@ -286,6 +288,9 @@ Public Class frmChg2
             wItem = New ListViewItem(AnyData)
             lsSelect.Items.Add(wItem)
         Next
+        Finally
+            Conn.CloseConnection(SqlConn)
+        End Try
     End Sub
 
     Private Sub frmChg1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -394,6 +399,7 @@ Public Class frmChg2
             wItem = New ListViewItem(AnyData)
             lsUpdate.Items.Add(wItem)
         Next
+        Conn.CloseConnection(SqlConn)
     End Sub
     Private Sub btSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btSelect.Click
         Dim i As Integer
