@@ -188,6 +188,7 @@ Public Class frmChgCLIS
                     gen.Updaterefno("RMMAN")
                 End If
                 Conn.CloseConnection(SqlConn)
+                If bComplete = False Then Exit Sub
             Else
                 Conn.CloseConnection(SqlConn)
             End If
@@ -288,12 +289,14 @@ Public Class frmChgCLIS
             End If
         Else
             If cbCallsign.Text <> "" Then
+                Dim sCallsign As String = Trim(Split(cbCallsign.Text, "|")(0))
+                If cbCallsign.SelectedValue IsNot Nothing Then sCallsign = cbCallsign.SelectedValue.ToString
                 If sQr = "" Then
                     ' SelectedValue is the bare callsign, so the " | vessel" display text never
                     ' reaches the filter.
-                    sQr = sQr + " and baplie_edi.callsign = '" & SqlText(cbCallsign.SelectedValue.ToString) & "'"
+                    sQr = sQr + " and baplie_edi.callsign = '" & SqlText(sCallsign) & "'"
                 Else
-                    sQr = sQr + " and baplie_edi.callsign = '" & SqlText(cbCallsign.SelectedValue.ToString) & "'"
+                    sQr = sQr + " and baplie_edi.callsign = '" & SqlText(sCallsign) & "'"
                 End If
             End If
             If txVoy.Text <> "" Then
@@ -345,6 +348,7 @@ Public Class frmChgCLIS
             dsVessel = Conn.SelectDataset(sSQLrecVessel, "Callsign", SqlConn)
             dtVessel = dsVessel.Tables("Callsign")
 
+            vessel = ""
             For Each rowvessel In dtVessel.Rows
                 vessel = rowvessel("vessel").ToString
             Next
