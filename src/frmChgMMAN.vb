@@ -103,6 +103,7 @@ Public Class frmChgMMAN
                     Dim ds2 As New DataSet
                     Dim dt2 As New DataTable
                     Dim sql1 As String = " Select * from profile "
+                    Conn.CloseConnection(SqlConn)
                     SqlConn = Conn.OpenConnection("")
                     ds1 = Conn.SelectDataset(sql1, "profile", SqlConn)
                     dt1 = ds1.Tables("profile")
@@ -160,6 +161,7 @@ Public Class frmChgMMAN
 
                 sRefNo = gen.GenerateRefno("RMMAN", "")
 
+                Conn.CloseConnection(SqlConn)
                 SqlConn = Conn.OpenConnection("")
                 Dim sqlcmd As String = ""
                 sqlcmd = "Insert INTO rmman_edi(reference_no, doctype, received_ctrn_no, company_tax_no, company_branch, shipagent_tax_no, shipagent_branch, callsign, vessel, voyage, arrival_date, " & _
@@ -178,6 +180,7 @@ Public Class frmChgMMAN
             Else
                 Conn.CloseConnection(SqlConn)
             End If
+            If Trim(sReferenceNo) = "" Then Exit Sub
 
             For i As Integer = 0 To Me.lsUpdate.Items.Count - 1
 
@@ -198,7 +201,7 @@ Public Class frmChgMMAN
                     ' The container operator tax number and branch come from the manifest header,
                     ' where the last matching row wins, and are read again for every ticked bill.
                     sql = " Select  * from hman_edi " & _
-                    "Where reference_no = '" & SqlText(lsSelect.SelectedItems(0).SubItems(1).Text) & "'"
+                    "Where reference_no = '" & SqlText(lsUpdate.Items(i).SubItems(1).Text) & "'"
                     ds = Conn.SelectDataset(sql, "detail", SqlConn)
                     dt = ds.Tables("detail")
                     For Each drh In dt.Rows
@@ -232,11 +235,13 @@ Public Class frmChgMMAN
                         If operator_branch = "" Then
                             operator_branch = "000000"
                         End If
+                        Conn.CloseConnection(SqlConn)
                         SqlConn = Conn.OpenConnection("")
                         sqlcmd = "Insert INTO rmman_edi_det(reference_no,seq_no,doctype,operator_tax_no,operator_branch,bl_no,last_entry,last_user,last_update,label_status)values"
                         sqlcmd = sqlcmd + "('" & SqlText(sReferenceNo) & "'," & seq.ToString & ",'" & sType & "','" & SqlText(operator_taxid) & "','" & SqlText(operator_branch) & "','" & SqlText(bl_no) & "','N','" & SqlText(sLoginUser) & "',getdate(),'N')"
                         bCorrect = Conn.Update_Insert_Delete_Data(sqlcmd, SqlConn)
                     End If
+                    Conn.CloseConnection(SqlConn)
 
                 End If
 
@@ -343,6 +348,7 @@ Public Class frmChgMMAN
             Dim sql_c As String = " Select * from callsign where callsign = '" & SqlText(dr.Item("callsign").ToString) & "'"
             ds_c = Conn.SelectDataset(sql_c, "Callsign", SqlConn)
             dt_c = ds_c.Tables("Callsign")
+            vessel = ""
             For Each dr_c In dt_c.Rows
                 vessel = dr_c.Item("vessel").ToString
             Next
@@ -385,6 +391,7 @@ Public Class frmChgMMAN
             lsSelect.Items.Add(wItem)
 
         Next
+        Conn.CloseConnection(SqlConn)
     End Sub
     Private Sub frmChg1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         FocusOnDropDown(Me)
@@ -537,6 +544,7 @@ Public Class frmChgMMAN
             lsUpdate.Items.Add(wItem)
 
         Next
+        Conn.CloseConnection(SqlConn)
     End Sub
 
     ''' <summary>
