@@ -92,9 +92,9 @@ Public Class frmChgSAOPER
                 Dim sXMLUserID As String = ""
                 Dim sReferNo As String = ""
                 Dim ms_sql2 As String = ""
-                ' Expects a manifest row selected in lsSelect; SubItems(1) is the Reference No
-                ' column.
-                Dim sSQL As String = "Select * from mman_edi Where reference_no = '" & SqlQuote(lsSelect.SelectedItems(0).SubItems(1).Text) & "'"
+                ' SubItems(1) of a checked operator is the manifest it was listed from, which
+                ' stays set when List has cleared the selection in lsSelect.
+                Dim sSQL As String = "Select * from mman_edi Where reference_no = '" & SqlQuote(lsUpdate.CheckedItems(0).SubItems(1).Text) & "'"
                 SqlConn = Conn.OpenConnection("")
 
                 ds = Conn.SelectDataset(sSQL, "Cusrep", SqlConn)
@@ -113,6 +113,7 @@ Public Class frmChgSAOPER
                     Dim ms_sql As String = ""
 
                     ms_sql = " Select * from profile "
+                    Conn.CloseConnection(SqlConn)
                     SqlConn = Conn.OpenConnection("")
                     sds = Conn.SelectDataset(ms_sql, "profile", SqlConn)
                     sdt = sds.Tables("profile")
@@ -159,6 +160,7 @@ Public Class frmChgSAOPER
                 ' GenerateRefno is called once per header, before the insert.
                 sRefno = gen.GenerateRefno("RMMAN", "")
 
+                Conn.CloseConnection(SqlConn)
                 SqlConn = Conn.OpenConnection("")
                 strsql = ""
                 strsql = "Insert INTO rmman_edi(reference_no, doctype, received_ctrn_no, company_tax_no, company_branch, shipagent_tax_no, shipagent_branch, callsign, vessel, voyage, arrival_date, "
@@ -174,6 +176,7 @@ Public Class frmChgSAOPER
                     gen.Updaterefno("RMMAN")
                 End If
                 Conn.CloseConnection(SqlConn)
+                If bResult = False Then Exit Sub
             Else
                 Conn.CloseConnection(SqlConn)
             End If
@@ -226,6 +229,7 @@ Public Class frmChgSAOPER
                         ' branches.
                         If sOperatorBranch = "" Then sOperatorBranch = "000000"
 
+                        Conn.CloseConnection(SqlConn)
                         SqlConn = Conn.OpenConnection("")
                         strsql = "Insert INTO rmman_edi_det(reference_no,seq_no,doctype,operator_tax_no,operator_branch,NOHBL,last_entry,last_user,last_update,label_status)values"
                         ' sRefnum, the No of HBL cell, goes in unquoted as a number, so that cell
@@ -234,6 +238,7 @@ Public Class frmChgSAOPER
                         bResult = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
 
                     End If
+                    Conn.CloseConnection(SqlConn)
                 End If
             Next
             ' Clears the mode before closing, and only after the detail loop has run.
@@ -359,6 +364,7 @@ Public Class frmChgSAOPER
             wItem = New ListViewItem(AnyData)
             lsSelect.Items.Add(wItem)
         Next
+        Conn.CloseConnection(SqlConn)
     End Sub
 
     Private Sub frmChg1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -449,11 +455,12 @@ Public Class frmChgSAOPER
     Private Sub SetGrid(ByVal ReferenceNo As String)
         ' Only rows with label_status 'A' are listed. The cast sorts seq_no as a number, so "10"
         ' follows "9".
-        sStr = "Select * from mman_bl_edi where reference_no = '" & SqlQuote(ReferenceNo) & "' and label_status = 'A' order by CAST(seq_no AS int)"
+        Dim sGridSQL As String = "Select * from mman_bl_edi where reference_no = '" & SqlQuote(ReferenceNo) & "' and label_status = 'A' order by CAST(seq_no AS int)"
 
         SqlConn = Conn.OpenConnection("")
-        sSQLrec = Conn.SelectDataset(sStr, "t", SqlConn)
+        sSQLrec = Conn.SelectDataset(sGridSQL, "t", SqlConn)
         dt = sSQLrec.Tables("t")
+        Conn.CloseConnection(SqlConn)
 
         Dim sSeq As String = ""
         Dim sRefNo As String = ""
