@@ -133,6 +133,7 @@ Public Class frmChgVSED
                     ' Every profile row is read and the last one wins for company tax number,
                     ' branch and xml_user_id.
                     vSql = " Select * from profile "
+                    Conn.CloseConnection(SqlConn)
                     SqlConn = Conn.OpenConnection("")
                     ds3 = Conn.SelectDataset(vSql, "profile", SqlConn)
                     dt3 = ds3.Tables("profile")
@@ -177,6 +178,7 @@ Public Class frmChgVSED
                 ' the header insert succeeds.
                 Refno2 = gen.GenerateRefno("RMMAN", "")
 
+                Conn.CloseConnection(SqlConn)
                 SqlConn = Conn.OpenConnection("")
                 sSql = ""
                 bExValue = False
@@ -192,6 +194,7 @@ Public Class frmChgVSED
                     ' Storing the new number in sReferenceNo makes any later click skip creation.
                     sReferenceNo = Refno2
                     gen.Updaterefno("RMMAN")
+                    Conn.CloseConnection(SqlConn)
                     SqlConn = Conn.OpenConnection("")
                     ' The header always gets exactly one detail row, seq_no 1, with last_entry and
                     ' label_status set to N.
@@ -278,6 +281,7 @@ Public Class frmChgVSED
 
             Dim drSql As Object
 
+            Vessel = ""
             For Each drSql In dtSql.Rows
                 Vessel = drSql("vessel").ToString
             Next
@@ -317,6 +321,7 @@ Public Class frmChgVSED
             wItem = New ListViewItem(AnyData)
             lsSelect.Items.Add(wItem)
         Next
+        Conn.CloseConnection(SqlConn)
     End Sub
 
     Private Sub frmChg1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
