@@ -56,6 +56,7 @@ Partial Public Class frmCusrep
             If T2.Rows.Count = 0 Then
                 ssql = " Select * from shipagent where shipagent_code = '" & Replace(dr("shipagent_code").ToString(), "'", "''") & "'"
 
+                Conn.CloseConnection(SqlConn)
                 SqlConn = Conn.OpenConnection("")
                 Tds2 = Conn.SelectDataset(ssql, "shipagent", SqlConn)
                 T2 = Tds2.Tables("shipagent")
