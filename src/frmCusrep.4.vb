@@ -196,7 +196,7 @@ Partial Public Class frmCusrep
             sTmp = ""
             ' The key comes from SelectedValue because the text may be the description, not the
             ' code.
-            sTmp = SetCursorDDL(strSelect, "tbl_Port", " Where processing_indicator = '" & EscapeSqlText(cbProcess.SelectedValue.ToString) & "'")
+            sTmp = SetCursorDDL(strSelect, "tbl_Port", " Where processing_indicator = '" & EscapeSqlText(Convert.ToString(cbProcess.SelectedValue)) & "'")
 
             Call Set_Dropdown(strSelect, "tblprocessing_indicator", cbProcess, "Show", "processing_indicator")
 
@@ -223,7 +223,7 @@ Partial Public Class frmCusrep
         Else
             strSelect = " Select message_function+' | '+message_desc as Show,message_function  from message_function "
             sTmp = ""
-            sTmp = SetCursorDDL(strSelect, "tbl_Port", " Where message_function = '" & EscapeSqlText(cbMessage.SelectedValue.ToString) & "'")
+            sTmp = SetCursorDDL(strSelect, "tbl_Port", " Where message_function = '" & EscapeSqlText(Convert.ToString(cbMessage.SelectedValue)) & "'")
 
             Call Set_Dropdown(strSelect, "message_function", cbMessage, "Show", "message_function")
 
@@ -249,7 +249,7 @@ Partial Public Class frmCusrep
         Else
             strSelect = " Select trans_code+' | '+trans_desc as Show,trans_code  from mode_of_transport "
             sTmp = ""
-            sTmp = SetCursorDDL(strSelect, "tbl_Port", " Where trans_code = '" & EscapeSqlText(cbModTran.SelectedValue.ToString) & "'")
+            sTmp = SetCursorDDL(strSelect, "tbl_Port", " Where trans_code = '" & EscapeSqlText(Convert.ToString(cbModTran.SelectedValue)) & "'")
 
             Call Set_Dropdown(strSelect, "mode_of_transport", cbModTran, "Show", "trans_code")
 
@@ -279,7 +279,7 @@ Partial Public Class frmCusrep
         Else
             strSelect = " Select type_of_transport+' | '+type_desc as Show,type_of_transport  from type_of_transport "
             sTmp = ""
-            sTmp = SetCursorDDL(strSelect, "tbl_Port", " Where type_of_transport = '" & EscapeSqlText(cbTypeTran.SelectedValue.ToString) & "'")
+            sTmp = SetCursorDDL(strSelect, "tbl_Port", " Where type_of_transport = '" & EscapeSqlText(Convert.ToString(cbTypeTran.SelectedValue)) & "'")
 
             Call Set_Dropdown(strSelect, "type_of_transport", cbTypeTran, "Show", "type_of_transport")
 
@@ -345,7 +345,7 @@ Partial Public Class frmCusrep
             Exit Sub
         End If
         ' Stops on DBNull or an empty value, which can occur while the list is being bound.
-        If IsDBNull(cbTypeTran.SelectedValue) = True Or cbTypeTran.SelectedValue.ToString = Nothing Then
+        If IsDBNull(cbTypeTran.SelectedValue) = True OrElse cbTypeTran.SelectedValue Is Nothing OrElse cbTypeTran.SelectedValue.ToString = Nothing Then
             Exit Sub
 
         Else
