@@ -78,9 +78,9 @@ Partial Public Class frmCusrep
                 Exit Sub
             End If
             ' Message Function is rejected only when both its text is empty and its selected value
-            ' is DBNull.
+            ' is DBNull or Nothing.
             If cbMessage.Text = "" Then
-                If IsDBNull(cbMessage.SelectedValue) = True Then
+                If IsDBNull(cbMessage.SelectedValue) = True OrElse cbMessage.SelectedValue Is Nothing Then
                     MsgBox("กรุณาใส่ค่า Message Function ก่อน Export Data")
                     cbMessage.Select()
                     Exit Sub
@@ -282,7 +282,7 @@ Partial Public Class frmCusrep
         Set_Dropdown2(strsql, "BerthNumber", txBerthNo, "BerthNo")
     End Sub
     Private Sub txGWeight_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txGWeight.LostFocus
-        If txGWeight.Text <> "" Then
+        If txGWeight.Text <> "" AndAlso IsNumeric(txGWeight.Text) Then
             ' The weight is shown with group separators and three decimals; "1234.5" becomes
             ' "1,234.500". The export later reformats it with two decimals.
             txGWeight.Text = CDec(txGWeight.Text).ToString("##,##0.000")
@@ -347,6 +347,7 @@ Partial Public Class frmCusrep
             Kill(in_path)
             MsgBox("Export XML File To : " & OutPath & " Already")
         Catch ex As Exception
+            MsgBox(ex.ToString)
         End Try
         ' The flag is reset outside the Try, so the next plain export shows its messages again.
         sXML = False
