@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Globalization
 
 Partial Public Class frmCusrep
     Inherits System.Windows.Forms.Form
@@ -109,11 +110,11 @@ Partial Public Class frmCusrep
             ' width or reordering a field shifts every later column.
             P_VESSEL_NAME = gen.FullSpace(Trim(txVessel.Text), 35)
             P_CAPTAIN = gen.FullSpace(Trim(txMaster.Text), 35)
-            ' Custom date formats use the current culture's calendar, so the year digits follow
-            ' the machine's regional settings.
-            ST_Date = dtpBerth.Value.ToString("yyyyMMdd")   'ETB
+            ' Dates are formatted with the invariant culture, so the year digits are Gregorian
+            ' whatever the machine's regional settings.
+            ST_Date = dtpBerth.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture)   'ETB
             '********************************
-            SH_Date = dtpArrival.Value.ToString("yyyyMMdd") 'ETA
+            SH_Date = dtpArrival.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture) 'ETA
             ' HH is the 24-hour clock, so the time is always four digits, hours then minutes.
             ST_Time = dtpArrival.Value.ToString("HHmm")
 
@@ -325,9 +326,9 @@ Partial Public Class frmCusrep
             P_AGENT_REF = gen.FullSpace("", 8)
             P_VESSEL_NAME = gen.FullSpace(Trim(txVessel.Text), 35)
             P_CAPTAIN = gen.FullSpace(Trim(txMaster.Text), 35)
-            ST_Date = dtpBerth.Value.ToString("yyyyMMdd")   'ETB
+            ST_Date = dtpBerth.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture)   'ETB
             '********************************
-            SH_Date = dtpArrival.Value.ToString("yyyyMMdd") 'ETA
+            SH_Date = dtpArrival.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture) 'ETA
             ST_Time = dtpArrival.Value.ToString("HHmm")
 
             P_PLATFORM1 = gen.FullSpace(txPOD.Text, 5)
