@@ -78,6 +78,9 @@ Partial Public Class frmCusrep
             Dim sFieldEditName As String
             sUpdateSql = ""
             sFieldEditName = ""
+            Dim sNrtNum As String = SqlNumber(txNet.Text)
+            Dim sGrtNum As String = SqlNumber(txGross.Text)
+            Dim sDwtNum As String = SqlNumber(txDead.Text)
             ' An empty old value writes no log row for the first six fields, so filling a blank
             ' field is not logged. A changed non-empty value logs old and new.
             If received_ctrn_noTmp = "" Then
@@ -205,9 +208,9 @@ Partial Public Class frmCusrep
             ' reflects only this statement.
             sUpdateSql = "Update cusrep_edi Set received_ctrn_no = '" & SqlQuote(txRCVNO.Text) & "',shipagent_tax_id = '" & SqlQuote(txShipId.Text) & "'"
             sUpdateSql = sUpdateSql & ",shipagent_branch = '" & SqlQuote(txShipBranch.Text) & "',user_id = '" & SqlQuote(txUserid.Text) & "',callsign = '" & SqlQuote(cbCallsign.Text) & "',voyage = '" & SqlQuote(txVoy.Text) & "',vessel = '" & SqlQuote(txVessel.Text) & "'"
-            ' If any tonnage box is empty or non-numeric, SqlNumber throws here and the Catch
-            ' shows the error. By then any log rows above have already been inserted.
-            sUpdateSql = sUpdateSql & ",nationality = '" & SqlQuote(txNational.Text) & "',nrt = " & SqlNumber(txNet.Text) & ",grt = " & SqlNumber(txGross.Text) & " ,dwt = " & SqlNumber(txDead.Text)
+            ' If any tonnage box is empty or non-numeric, SqlNumber throws before the log rows
+            ' and the Catch shows the error, so nothing is written.
+            sUpdateSql = sUpdateSql & ",nationality = '" & SqlQuote(txNational.Text) & "',nrt = " & sNrtNum & ",grt = " & sGrtNum & " ,dwt = " & sDwtNum
             sUpdateSql = sUpdateSql & " Where reference_no = '" & SqlQuote(txRefno.Text) & "'"
             bbreturn = Conn.Update_Insert_Delete_Data(sUpdateSql, sqlconn)
             If bbreturn = True Then
