@@ -71,10 +71,10 @@ Partial Public Class frmCusrep_ex
                 txVessel.Select()
                 Exit Sub
             End If
-            ' This blocks only when the text is empty and the selected value is DBNull. An empty
-            ' text with a non-null value passes.
+            ' This blocks only when the text is empty and the selected value is Nothing or DBNull.
+            ' An empty text with a non-null value passes.
             If cbMessage.Text = "" Then
-                If IsDBNull(cbMessage.SelectedValue) Then
+                If cbMessage.SelectedValue Is Nothing OrElse IsDBNull(cbMessage.SelectedValue) Then
                     MsgBox("กรุณาใส่ค่า Message Function ก่อน Export Data")
                     cbMessage.Select()
                     Exit Sub
@@ -266,10 +266,11 @@ Partial Public Class frmCusrep_ex
     End Sub
 
     Private Sub txGWeight_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txGWeight.LostFocus
-        If txGWeight.Text <> "" Then
+        Dim gw As Decimal
+        If txGWeight.Text <> "" AndAlso Decimal.TryParse(txGWeight.Text, gw) Then
             ' A value of 1234.5 shows as "1,234.500" with comma grouping. The export later
             ' reformats this text.
-            txGWeight.Text = CDec(txGWeight.Text).ToString("##,##0.000")
+            txGWeight.Text = gw.ToString("##,##0.000")
         End If
     End Sub
 
@@ -324,7 +325,7 @@ Partial Public Class frmCusrep_ex
             Kill(in_path)
             MsgBox("Export XML File To : " & pathOut & " Already")
         Catch ex As Exception
-
+            MsgBox(ex.ToString)
         End Try
         sXML = False
     End Sub
