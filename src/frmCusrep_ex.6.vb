@@ -124,11 +124,14 @@ Partial Public Class frmCusrep_ex
                 End If
 
                 modGParam.SqlConn = Conn.OpenConnection(modGParam.StrConn)
-                ' Single quotes in the tax id are doubled so the value stays inside the SQL string
-                ' literal.
-                ds = Conn.SelectDataset("Select * from shipagent Where tax_id = '" & Replace(Trim(txShipId.Text), "'", "''") & "'", "ship", modGParam.SqlConn)
-                dt = ds.Tables("ship")
-                Conn.CloseConnection(modGParam.SqlConn)
+                Try
+                    ' Single quotes in the tax id are doubled so the value stays inside the SQL string
+                    ' literal.
+                    ds = Conn.SelectDataset("Select * from shipagent Where tax_id = '" & Replace(Trim(txShipId.Text), "'", "''") & "'", "ship", modGParam.SqlConn)
+                    dt = ds.Tables("ship")
+                Finally
+                    Conn.CloseConnection(modGParam.SqlConn)
+                End Try
 
                 COLHO = gen.FullSpace("4", 1)
                 ' Only the first matching agent is used. If no agent has this tax id, Rows(0)
