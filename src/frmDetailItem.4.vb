@@ -13,16 +13,16 @@ Partial Public Class frmDetailItem
 
             Sqlt = " Select G_UNITC+' | '+G_UNITN as Show,G_UNITC  from RFPKG "
 
-            Call Set_Dropdown(Sqlt, "unit", cbPUnit_ex, "Show", "unit_code")
+            Call Set_Dropdown(Sqlt, "unit", cbPUnit_ex, "Show", "G_UNITC")
         Else
             Sqlt = " Select G_UNITC+' | '+G_UNITN as Show,G_UNITC  from RFPKG "
 
             Dim a As String = ""
             Dim b As Integer
             ' Every value placed in a SQL literal in this form has its single quotes doubled so it
-            ' stays inside the quotes, e.g. O'K becomes 'O''K'. Here the whole text goes into the
-            ' WHERE clause, not only the part before the bar.
-            a = SetCursorDDL(Sqlt, "unit_", " Where G_UNITC = '" & Replace(cbPUnit_ex.Text, "'", "''") & "'")
+            ' stays inside the quotes, e.g. O'K becomes 'O''K'. Here only the part before the bar
+            ' goes into the WHERE clause.
+            a = SetCursorDDL(Sqlt, "unit_", " Where G_UNITC = '" & Replace(Split(cbPUnit_ex.Text, "|")(0), "'", "''") & "'")
             Call Set_Dropdown(Sqlt, "unit", cbPUnit_ex, "Show", "G_UNITC")
             ' FindStringExact starts after index 1 and wraps round, and returns -1 when nothing
             ' matches. Because of the b > 0 test, only a match at index 1 or later is selected; a
@@ -85,7 +85,7 @@ Partial Public Class frmDetailItem
         Dim Sqlt As String = ""
         If (cbPUnit_im.Text = "") Then
             Sqlt = " Select G_UNITC+' | '+G_UNITN as Show,G_UNITC  from RFPKG "
-            Call Set_Dropdown(Sqlt, "unit", cbPUnit_im, "Show", "unit_code")
+            Call Set_Dropdown(Sqlt, "unit", cbPUnit_im, "Show", "G_UNITC")
         Else
             Sqlt = " Select G_UNITC+' | '+G_UNITN as Show,G_UNITC  from RFPKG "
 
