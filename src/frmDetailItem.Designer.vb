@@ -346,7 +346,7 @@ Partial Class frmDetailItem
         Me.cbNUnit_im.FormattingEnabled = True
         Me.cbNUnit_im.Items.AddRange(New Object() {"KGM", "TNE", "GRM", "CTM"})
         Me.cbNUnit_im.Location = New System.Drawing.Point(359, 273)
-        Me.cbNUnit_im.MaxLength = 2
+        Me.cbNUnit_im.MaxLength = 3
         Me.cbNUnit_im.Name = "cbNUnit_im"
         Me.cbNUnit_im.Size = New System.Drawing.Size(54, 21)
         Me.cbNUnit_im.TabIndex = 24
@@ -371,7 +371,7 @@ Partial Class frmDetailItem
         Me.cbGUnit_im.FormattingEnabled = True
         Me.cbGUnit_im.Items.AddRange(New Object() {"KGM", "TNE", "GRM", "CTM"})
         Me.cbGUnit_im.Location = New System.Drawing.Point(359, 250)
-        Me.cbGUnit_im.MaxLength = 2
+        Me.cbGUnit_im.MaxLength = 3
         Me.cbGUnit_im.Name = "cbGUnit_im"
         Me.cbGUnit_im.Size = New System.Drawing.Size(54, 21)
         Me.cbGUnit_im.TabIndex = 20
@@ -751,7 +751,7 @@ Partial Class frmDetailItem
         Me.cbNUnit_ex.FormattingEnabled = True
         Me.cbNUnit_ex.Items.AddRange(New Object() {"KGM", "TNE", "GRM", "CTM"})
         Me.cbNUnit_ex.Location = New System.Drawing.Point(364, 254)
-        Me.cbNUnit_ex.MaxLength = 2
+        Me.cbNUnit_ex.MaxLength = 3
         Me.cbNUnit_ex.Name = "cbNUnit_ex"
         Me.cbNUnit_ex.Size = New System.Drawing.Size(54, 21)
         Me.cbNUnit_ex.TabIndex = 51
@@ -776,7 +776,7 @@ Partial Class frmDetailItem
         Me.cbGUnit_ex.FormattingEnabled = True
         Me.cbGUnit_ex.Items.AddRange(New Object() {"KGM", "TNE", "GRM", "CTM"})
         Me.cbGUnit_ex.Location = New System.Drawing.Point(364, 231)
-        Me.cbGUnit_ex.MaxLength = 2
+        Me.cbGUnit_ex.MaxLength = 3
         Me.cbGUnit_ex.Name = "cbGUnit_ex"
         Me.cbGUnit_ex.Size = New System.Drawing.Size(54, 21)
         Me.cbGUnit_ex.TabIndex = 47
