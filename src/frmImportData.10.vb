@@ -183,8 +183,6 @@ Partial Public Class frmImportData
                     Conn.CloseConnection(SqlConn)
 
 
-                    SqlConn = Conn.OpenConnection(StrConn)
-
                     rowx(2) = ""
                     rowx(3) = vessel_type
 
