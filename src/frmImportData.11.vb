@@ -36,6 +36,7 @@ Partial Public Class frmImportData
                 Dim shipagent_code As String = ""
 
                 modGParam.SqlConn = Conn.OpenConnection(modGParam.StrConn)
+                Dim headConn = modGParam.SqlConn
                 ' Doubling single quotes keeps the typed value inside the SQL string literal.
                 ds = Conn.SelectDataset("Select * from callsign Where callsign = '" & Replace(Convert.ToString(dghead.Rows(0).Cells(0).Value), "'", "''") & "'", "callsign", modGParam.SqlConn)
                 dt = ds.Tables("callsign")
@@ -79,7 +80,7 @@ Partial Public Class frmImportData
                     Next
                 End If
                 ' The connection is closed whether or not a callsign row was found.
-                Conn.CloseConnection(modGParam.SqlConn)
+                Conn.CloseConnection(headConn)
 
             ElseIf e.ColumnIndex = 2 Then
                 modGParam.SqlConn = Conn.OpenConnection(modGParam.StrConn)
