@@ -141,7 +141,7 @@ Partial Public Class frmImportData
 
                     SqlConn = Conn.OpenConnection(StrConn)
 
-                    XmlNodeList2 = XmlDoc.SelectNodes("/CustomsShipAgentOperator/DocumentControl/CompanyInfo")
+                    XmlNodeList2 = XmlNode.SelectNodes("CompanyInfo")
                     For Each XmlNode2 In XmlNodeList2
                         If Conn.SelectData("Select * from shipagent Where tax_id = '" & Replace(XmlNode2.Item("TaxNumber").InnerText, "'", "''") & "'", "shipagent", SqlConn) > 0 Then
                             rows(4) = XmlNode2.Item("TaxNumber").InnerText
@@ -162,11 +162,9 @@ Partial Public Class frmImportData
 
                         End If
 
-                        Conn.CloseConnection(SqlConn)
-
                     Next
 
-                    XmlNodeList2 = XmlDoc.SelectNodes("/CustomsShipAgentOperator/DocumentControl/ShipAgentInfo")
+                    XmlNodeList2 = XmlNode.SelectNodes("ShipAgentInfo")
                     For Each XmlNode2 In XmlNodeList2
                         If Conn.SelectData("Select * from shipagent Where tax_id = '" & Replace(XmlNode2.Item("TaxNumber").InnerText, "'", "''") & "'", "shipagent", SqlConn) > 0 Then
                             rows(6) = XmlNode2.Item("TaxNumber").InnerText
@@ -179,11 +177,12 @@ Partial Public Class frmImportData
                             MsgBox("Tax ID = " & XmlNode2.Item("TaxNumber").InnerText & " ไม่มีอยู่ใน Master Shipagent กรุณาบันทึกก่อนทำการ Import")
                             ' This leaves the whole import, so no grid is filled and the rows
                             ' gathered so far are dropped.
+                            Conn.CloseConnection(SqlConn)
                             Exit Sub
                         End If
-                        Conn.CloseConnection(SqlConn)
 
                     Next
+                    Conn.CloseConnection(SqlConn)
 
                     ' A midnight time is appended so the cell holds a date-time string.
                     rows(8) = (XmlNode.Item("BerthDate").InnerText & " 00:00:00")
@@ -229,9 +228,8 @@ Partial Public Class frmImportData
 
                             End If
 
-                            Conn.CloseConnection(SqlConn)
-
                         Next
+                        Conn.CloseConnection(SqlConn)
 
                         rows(2) = XmlNode.Item("NumberOfHouse").InnerText
                         rows(3) = XmlNode.Item("NumberOfContainers").InnerText
