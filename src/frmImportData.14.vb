@@ -42,12 +42,15 @@ Partial Public Class frmImportData
                 CallSign = ""
 
                 SqlConn = Conn.OpenConnection(StrConn)
-                ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
-                dt = ds.Tables("profile")
-                ' At least one profile row with flag '1' must exist, because Rows(0) throws on an
-                ' empty table. Only the first such row supplies the user id.
-                AUID = dt.Rows(0).Item("xml_user_id").ToString
-                Conn.CloseConnection(SqlConn)
+                Try
+                    ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
+                    dt = ds.Tables("profile")
+                    ' At least one profile row with flag '1' must exist, because Rows(0) throws on an
+                    ' empty table. Only the first such row supplies the user id.
+                    AUID = dt.Rows(0).Item("xml_user_id").ToString
+                Finally
+                    Conn.CloseConnection(SqlConn)
+                End Try
 
                 ' Columns are filled by position through drH(n). Inserting or reordering a column
                 ' shifts every index below, and the editable-column settings after binding.
@@ -214,7 +217,7 @@ Partial Public Class frmImportData
                     drH(3) = ""
 
                     SqlConn = Conn.OpenConnection(StrConn)
-                    Dim dgcShip As XmlNodeList = xmlD.SelectNodes("/CustomsMasterSeaCargoManifest/DocumentControl/ShipAgentInfo")
+                    Dim dgcShip As XmlNodeList = DocH.SelectNodes("ShipAgentInfo")
                     ' With several agents, the last one processed decides drH(4), drH(5) and
                     ' TaxSac.
                     For Each Sac As Object In dgcShip
@@ -234,9 +237,8 @@ Partial Public Class frmImportData
                             drH(5) = "000000"
                             TaxSac = Sac.Item("TaxNumber").InnerText
                         End If
-                        Conn.CloseConnection(SqlConn)
                     Next
-                    dgcShip = xmlD.SelectNodes("/CustomsMasterSeaCargoManifest/DocumentControl/ContainerOperatorInfo")
+                    dgcShip = DocH.SelectNodes("ContainerOperatorInfo")
                     ' With several operators, the last one processed decides drH(6) and drH(7).
                     For Each Sac As Object In dgcShip
                         If Conn.SelectData("Select * from shipagent Where tax_id = '" + Sac.Item("TaxNumber").InnerText.Replace("'", "''") + "'", "shipagent", SqlConn) > 0 Then
@@ -251,8 +253,8 @@ Partial Public Class frmImportData
                             drH(6) = Sac.Item("TaxNumber").InnerText
                             drH(7) = "000000"
                         End If
-                        Conn.CloseConnection(SqlConn)
                     Next
+                    Conn.CloseConnection(SqlConn)
 
                     If Not DocH.Item("BerthDate") Is Nothing Then
                         ' A midnight time is appended so the berth column holds a date-and-time
