@@ -178,10 +178,10 @@ Partial Public Class frmImportData
                     drow(3) = ""
 
                     SqlConn = Conn.OpenConnection(StrConn)
-                    list_c = xmldoc.SelectNodes("/CustomsContainerList/DocumentControl/ShipAgentInfo")
+                    list_c = item.SelectNodes("ShipAgentInfo")
 
-                    ' Same absolute path as above. With several agents, col5 and col6 end up
-                    ' holding the last agent's tax number and branch.
+                    ' Only the agents under the current DocumentControl are used. With several
+                    ' agents, col5 and col6 end up holding the last agent's tax number and branch.
                     For Each itemagent In list_c
 
                         If Conn.SelectData("Select * from shipagent Where tax_id = '" & Replace(itemagent("TaxNumber").InnerText, "'", "''") & "'", "shipagent", SqlConn) > 0 Then
@@ -200,9 +200,9 @@ Partial Public Class frmImportData
                             drow(4) = itemagent("TaxNumber").InnerText
                             drow(5) = "000000"
                         End If
-                        Conn.CloseConnection(SqlConn)
 
                     Next
+                    Conn.CloseConnection(SqlConn)
                     drow(6) = ""
                     drow(7) = ncode
                     drow(8) = ""
@@ -215,11 +215,6 @@ Partial Public Class frmImportData
                 If list_d.Count > 0 Then
 
                     For Each itemd In list_d
-
-                        ' Counted before the duplicate check, so the container label counts
-                        ' GoodsShipment elements, including ones whose container was already
-                        ' listed.
-                        le_stdetail += 1
 
                         Count_detail = 0
                         ' Status sequence numbers restart per GoodsShipment: shipments with 3 and
@@ -239,6 +234,9 @@ Partial Public Class frmImportData
                         cmm = "col1 = '" & containerno & "'"
                         liscontainer = table_detail.Select(cmm)
                         If liscontainer.Length = 0 Then
+
+                            ' Counted only for containers not yet listed, matching the detail rows.
+                            le_stdetail += 1
 
                             drow_detail = table_detail.NewRow
 
