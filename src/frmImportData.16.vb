@@ -75,7 +75,7 @@ Partial Public Class frmImportData
                     Dim startat As Integer = 0
                     ' Single-line document: only the text before <DocumentControl> is treated as
                     ' the root tag and swapped for the bare tag.
-                    startat = InStr(Trim(linetext), "<DocumentControl>", CompareMethod.Text)
+                    startat = InStr(linetext, "<DocumentControl>", CompareMethod.Text)
                     If startat > 0 Then
                         Dim linestring As String = Mid(linetext, 1, startat - 1)
                         If InStr(linestring, "<CustomsVesselSchedule", CompareMethod.Text) > 0 Then
