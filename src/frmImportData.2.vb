@@ -10,8 +10,8 @@ Partial Public Class frmImportData
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' If the query throws, the column is still returned and added, but with no lookup rows,
-    ''' header, width or binding, since the With block is skipped. The connection is closed on both
+    ''' If the query throws, the error is shown and the column is still returned and added with its
+    ''' header, width and binding, but with no lookup rows. The connection is closed on both
     ''' paths.
     ''' </summary>
     Private Function Set_DataGridCombo(ByVal str_sql As String, ByVal table_name As String, ByVal display_name As String, ByVal value_name As String, ByVal grid_name As String, ByVal wid As Integer, ByVal htext As String) As DataGridViewComboBoxColumn
@@ -37,6 +37,10 @@ Partial Public Class frmImportData
 
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
+            dgcb.DataPropertyName = grid_name
+            dgcb.HeaderText = htext
+            dgcb.Width = wid
+            System.Windows.Forms.MessageBox.Show(ex.Message)
             Conn.CloseConnection(SqlConn)
         End Try
 
