@@ -253,7 +253,7 @@ Partial Public Class frmImportData
                         ' This blocks until the tool exits, so the .txt file is complete before
                         ' ImportCLIS reads it. The tool is expected to write its output beside the
                         ' spreadsheet, under the same name with a .txt extension.
-                        Call ShellandWait(modGParam.YMApplication, txPathSource.Text)
+                        Call ShellandWait(modGParam.YMApplication, """" & txPathSource.Text & """")
                     End If
                 End If
                 ' Replace ".XLSX" before ".XLS". In the other order "LIST.XLSX" would become
