@@ -248,7 +248,7 @@ Partial Public Class frmImportData
                     r_detail(8) = Trim(Mid(line, 75, 6))  'สูง
                 End If
                 r_detail(9) = gen.FormatNumber((Trim(Mid(line, 81, 8)) & "." & Trim(Mid(line, 89, 3))), "1")   'ค่าน้ำหนัก
-                r_detail(10) = Trim(Mid(line, 92, 8))  'ชนิดสินค้า
+                r_detail(10) = Trim(Mid(line, 92, 3))  'ชนิดสินค้า
                 r_detail(11) = Trim(Mid(line, 95, 2))  'ชนิดน้ำหนัก
                 r_detail(12) = Trim(Mid(line, 97, 1))  'ชนิดเช็ค(Check)
 
@@ -344,6 +344,7 @@ Partial Public Class frmImportData
         If System.IO.File.Exists(path) Then
             lFileNo = FreeFile()
             FileOpen(lFileNo, path, OpenMode.Input, OpenAccess.Read)
+            Try
             While Not EOF(lFileNo)
                 slinebuffer = LineInput(lFileNo)
                 ' A blank line ends the read, so any lines after it are not counted.
@@ -428,9 +429,11 @@ Partial Public Class frmImportData
                 r_detail(12) = "Y"
                 t_detail.Rows.Add(r_detail)
             End While
-            ' The file is closed only after the loop ends normally. An exception inside the loop
-            ' leaves the file number open.
+            Finally
+            ' The file is closed whether the loop ends normally or through an exception inside
+            ' the loop.
             FileClose(lFileNo)
+            End Try
         End If
         dghead.DataSource = t_head
         dghead.Columns(3).ReadOnly = False
