@@ -17,9 +17,9 @@ Partial Public Class frmImportData
     ''' </summary>
     Private Sub ImportMMAN_edi(ByVal path As String)
         ' Code page 874 (Windows Thai) is needed for Thai names and addresses to decode correctly.
-        ' LF is dropped and lines are split on CR at 53, so the file must use CR or CRLF line
-        ' breaks.
-        Dim sFileContent As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbLf, "")
+        ' CRLF and LF are turned into CR and lines are split on CR at 53, so CR, CRLF and LF
+        ' line breaks are all accepted.
+        Dim sFileContent As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
         Dim dra, dra1 As DataRow
         Dim from_h01, str_bl_h02, str_bl_h02_pre, qty_dop, user_id, tax_no, row0col43 As String
         Dim dt_detail, dt1, dt2 As DataTable
@@ -180,7 +180,7 @@ Partial Public Class frmImportData
             i_Row_Data += 1
             ' Parsing stops at the first blank line. A trailing line break leaves an empty last
             ' element, which ends the loop here. If a blank line appears earlier, the records
-            ' after it are skipped and the last bill never reaches 448.
+            ' after it are skipped.
             If Trim(sFileLine) = "" Then Exit For
             str_rec = Mid(sFileLine, 1, 3)
             ' The file must start with a HOU record; otherwise the grids are cleared and nothing
@@ -190,12 +190,11 @@ Partial Public Class frmImportData
                 emtryGrid()
                 Return
             End If
-            ' A bill's row is added only when its H10 text is directly followed by the next H01 or
-            ' H02, so H10 lines must close each bill. The final bill is added at 448 instead.
-            If str_rec_type_pre = "H10" And (str_rec = "H01" Or str_rec = "H02") Then dt_detail.Rows.Add(dra)
+            ' A bill's row is added when the next H02 starts, whatever records came between.
+            ' The final bill is added after the loop instead.
+            If str_rec = "H02" AndAlso dra IsNot Nothing Then dt_detail.Rows.Add(dra)
 
-            ' This is set for every record type. An H09 or HOU between an H10 and the next H02
-            ' therefore stops the earlier bill from being added at 193.
+            ' This is set for every record type.
             str_rec_type_pre = str_rec
             Select Case str_rec
 
@@ -489,11 +488,9 @@ Partial Public Class frmImportData
                     dt2.Rows.Add(dra1)
 
             End Select
-            ' i_Row_Data is 1-based and UBound is the line count minus one. This line therefore
-            ' fires on the last real line only when the file ends with a line break, which leaves
-            ' the empty final element. This is where the last bill is added.
-            If i_Row_Data = UBound(sFileLines) Then dt_detail.Rows.Add(dra)
         Next
+        ' The last bill has no following H02, so its row is added here once the loop ends.
+        If dra IsNot Nothing Then dt_detail.Rows.Add(dra)
 
         dghead.DataSource = dt1
         ' Columns exist only after binding, so these settings must follow the DataSource
