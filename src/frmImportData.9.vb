@@ -197,7 +197,6 @@ Partial Public Class frmImportData
                     drrow(0) = Trim(Mid(xval, 1, 17))
 
                     If Trim(Mid(xval, 18, 17)) = "" Then
-                        Conn.Update_Insert_Delete_Data("Insert Into shipagent(shipagent_code,tax_id,company_tax_id,shipagent_branch)values('" & Trim(Mid(xval, 18, 17)).Replace("'", "''") & "','" & Trim(Mid(xval, 18, 17)).Replace("'", "''") & "','" & Trim(Mid(xval, 18, 17)).Replace("'", "''") & "','" & "000000" & "')", modGParam.SqlConn)
                         drrow(1) = Trim(Mid(xval, 18, 17))
                     Else
                         modGParam.SqlConn = Conn.OpenConnection(modGParam.StrConn)
