@@ -267,7 +267,7 @@ Public Class frmImportTSHIP
                 ' the order of the inserts.
                 For i1 As Integer = 0 To lsTransit.Items.Count - 1
                     'tgds_imp_edi
-                    If lsTransit.Items.Item(i1).Checked = True Then
+                    If lsTransit.Items.Item(i1).Checked = True AndAlso Trim(sReferenceNo) <> "" Then
                         Dim SQLins As String = ""
                         Dim bl_noex As String = ""
                         Dim vesselnameim As String = ""
@@ -364,11 +364,11 @@ Public Class frmImportTSHIP
                             SQLins = "Insert INTO tgds_imp_edi(ReferenceNo, tship_dec_no, bl_no, mbl_no, ModeofTransport, VesselName, ArrivalDate"
                             SQLins = SQLins & ", ConsineeName, ConsineeCountry, GoodsDesc "
                             SQLins = SQLins & ", Package, PackageUnit, GrossWeight, GrossWeightUnit, NetWeight, NetWeightUnit, Quantity, QuantityUnit, POL, ShedNo, OriginCountry, ConsigmentCountry, LastEntry,bl_no_ex,Seq)values"
-                            ' CDate parses with the current culture. ToString with a custom format
-                            ' also uses that culture's calendar and time separator, so the written
-                            ' literal follows the culture. A null ArrivalDate reads as "" and
+                            ' CDate parses with the current culture. The literal is written with
+                            ' the invariant culture, so its calendar and time separator do not
+                            ' follow the user's culture. A null ArrivalDate reads as "" and
                             ' CDate then throws.
-                            SQLins = SQLins & "('" & SqlText(sReferenceNo) & "','" & SqlText(tship_dec_no) & "','" & SqlText(bl_no) & "','" & SqlText(mbl_noim) & "','" & SqlText(mode_transim) & "','" & SqlText(vesselname) & "','" & CDate(arrDate).ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                            SQLins = SQLins & "('" & SqlText(sReferenceNo) & "','" & SqlText(tship_dec_no) & "','" & SqlText(bl_no) & "','" & SqlText(mbl_noim) & "','" & SqlText(mode_transim) & "','" & SqlText(vesselname) & "','" & CDate(arrDate).ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture) & "'"
                             SQLins = SQLins & ",'" & SqlText(consigneename_im) & "','" & SqlText(consigneectry_im) & "','" & SqlText(goodsdesc_im) & "'"
                             SQLins = SQLins & "," & SqlNumber(package) & ",'" & SqlText(packageu) & "'," & SqlNumber(grossw) & ",'" & SqlText(grosswu) & "'," & SqlNumber(netw) & ",'" & SqlText(netwu) & "'," & SqlNumber(quantity) & ",'" & SqlText(quantityu) & "','" & SqlText(pol) & "','" & SqlText(shedno) & "','" & SqlText(Originctry_im) & "','" & SqlText(dest_ctry) & "','N','" & SqlText(bl_noim) & "'," & SqlNumber(SeqNos) & ")"
                             bStatus = Conn.Update_Insert_Delete_Data(SQLins, SqlConn)
@@ -417,7 +417,7 @@ Public Class frmImportTSHIP
                                 SQLins = "Insert INTO tgds_exp_edi(ReferenceNo, tship_dec_no, bl_no, mbl_no, ModeofTransport, VesselName, Voyage, DepartureDate"
                                 SQLins = SQLins & " , ShipperName, ShipperCountry, GoodsDesc"
                                 SQLins = SQLins & ", Package, PackageUnit, GrossWeight,GrossWeightUnit , NetWeight, NetWeightUnit, Quantity, QuantityUnit, ShedNo, PurchaseCountry, DestinationCountry, LastEntry, bl_no_im,Seq)values"
-                                SQLins = SQLins & "('" & SqlText(sReferenceNo) & "','" & SqlText(tship_dec_no) & "','" & SqlText(bl_noim) & "','" & SqlText(mbl_noim) & "','" & SqlText(mode_transim) & "','" & SqlText(vesselname) & "','" & SqlText(voyage) & "','" & CDate(arrDate).ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                                SQLins = SQLins & "('" & SqlText(sReferenceNo) & "','" & SqlText(tship_dec_no) & "','" & SqlText(bl_noim) & "','" & SqlText(mbl_noim) & "','" & SqlText(mode_transim) & "','" & SqlText(vesselname) & "','" & SqlText(voyage) & "','" & CDate(arrDate).ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture) & "'"
                                 SQLins = SQLins & ",'" & SqlText(consigneename_im) & "','" & SqlText(consigneectry_im) & "','" & SqlText(goodsdesc_im) & "'"
                                 SQLins = SQLins & "," & SqlNumber(package) & ",'" & SqlText(packageu) & "'," & SqlNumber(grossw) & ",'" & SqlText(grosswu) & "'," & SqlNumber(netw) & ",'" & SqlText(netwu) & "'," & SqlNumber(quantity) & ",'" & SqlText(quantityu) & "','" & SqlText(shedno) & "','" & SqlText(Originctry_im) & "','" & SqlText(dest_ctry) & "','N','" & SqlText(bl_no) & "'," & SqlNumber(SeqNos) & ")"
                                 bStatus = Conn.Update_Insert_Delete_Data(SQLins, SqlConn)
@@ -497,6 +497,11 @@ Public Class frmImportTSHIP
                         bl_no = Trim(lsTransit.Items.Item(i1).SubItems(3).Text)
                         bl_noim = Trim(lsTransit.Items.Item(i1).SubItems(4).Text)
                         goodsdesc_im = Trim(lsTransit.Items.Item(i1).SubItems(9).Text)
+                        Dim blDone As Boolean = False
+                        For j As Integer = 0 To i1 - 1
+                            If lsTransit.Items.Item(j).Checked AndAlso Trim(lsTransit.Items.Item(j).SubItems(2).Text) = approval_code AndAlso Trim(lsTransit.Items.Item(j).SubItems(3).Text) = bl_no Then blDone = True
+                        Next
+                        If blDone Then Continue For
                         SqlConn = Conn.OpenConnection("")
                         Dim x As Integer = 0
                         Dim dt_im As New DataSet
@@ -568,7 +573,7 @@ Public Class frmImportTSHIP
                             SQLins = "Insert INTO tgds_imp_edi(ReferenceNo, tship_dec_no, bl_no, mbl_no, ModeofTransport, VesselName, ArrivalDate"
                             SQLins = SQLins & ", ConsineeName, ConsineeCountry, GoodsDesc "
                             SQLins = SQLins & ", Package, PackageUnit, GrossWeight, GrossWeightUnit, NetWeight, NetWeightUnit, Quantity, QuantityUnit, POL, ShedNo, OriginCountry, ConsigmentCountry, LastEntry,bl_no_ex,Seq)values"
-                            SQLins = SQLins & "('" & SqlText(sReferenceNo) & "','" & SqlText(tship_dec_no) & "','" & SqlText(bl_no) & "','" & SqlText(mbl_noim) & "','" & SqlText(mode_transim) & "','" & SqlText(vesselname) & "','" & CDate(arrDate).ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                            SQLins = SQLins & "('" & SqlText(sReferenceNo) & "','" & SqlText(tship_dec_no) & "','" & SqlText(bl_no) & "','" & SqlText(mbl_noim) & "','" & SqlText(mode_transim) & "','" & SqlText(vesselname) & "','" & CDate(arrDate).ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture) & "'"
                             SQLins = SQLins & ",'" & SqlText(consigneename_im) & "','" & SqlText(consigneectry_im) & "','" & SqlText(goodsdesc_im) & "'"
                             SQLins = SQLins & "," & SqlNumber(package) & ",'" & SqlText(packageu) & "'," & SqlNumber(grossw) & ",'" & SqlText(grosswu) & "'," & SqlNumber(netw) & ",'" & SqlText(netwu) & "'," & SqlNumber(quantity) & ",'" & SqlText(quantityu) & "','" & SqlText(pol) & "','" & SqlText(shedno) & "','" & SqlText(Originctry_im) & "','" & SqlText(dest_ctry) & "','N','" & SqlText(bl_noim) & "'," & SqlNumber(SeqNos) & ")"
                             bStatus = Conn.Update_Insert_Delete_Data(SQLins, SqlConn)
@@ -612,7 +617,7 @@ Public Class frmImportTSHIP
                                 SQLins = "Insert INTO tgds_exp_edi(ReferenceNo, tship_dec_no, bl_no, mbl_no, ModeofTransport, VesselName, Voyage, DepartureDate"
                                 SQLins = SQLins & " , ShipperName, ShipperCountry, GoodsDesc"
                                 SQLins = SQLins & ", Package, PackageUnit, GrossWeight,GrossWeightUnit , NetWeight, NetWeightUnit, Quantity, QuantityUnit, ShedNo, PurchaseCountry, DestinationCountry, LastEntry, bl_no_im,Seq)values"
-                                SQLins = SQLins & "('" & SqlText(sReferenceNo) & "','" & SqlText(tship_dec_no) & "','" & SqlText(bl_noim) & "','" & SqlText(mbl_noim) & "','" & SqlText(mode_transim) & "','" & SqlText(vesselname) & "','" & SqlText(voyage) & "','" & CDate(arrDate).ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                                SQLins = SQLins & "('" & SqlText(sReferenceNo) & "','" & SqlText(tship_dec_no) & "','" & SqlText(bl_noim) & "','" & SqlText(mbl_noim) & "','" & SqlText(mode_transim) & "','" & SqlText(vesselname) & "','" & SqlText(voyage) & "','" & CDate(arrDate).ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture) & "'"
                                 SQLins = SQLins & ",'" & SqlText(consigneename_im) & "','" & SqlText(consigneectry_im) & "','" & SqlText(goodsdesc_im) & "'"
                                 SQLins = SQLins & "," & SqlNumber(package) & ",'" & SqlText(packageu) & "'," & SqlNumber(grossw) & ",'" & SqlText(grosswu) & "'," & SqlNumber(netw) & ",'" & SqlText(netwu) & "'," & SqlNumber(quantity) & ",'" & SqlText(quantityu) & "','" & SqlText(shedno) & "','" & SqlText(Originctry_im) & "','" & SqlText(dest_ctry) & "','N','" & SqlText(bl_no) & "'," & SqlNumber(SeqNos) & ")"
                                 bStatus = Conn.Update_Insert_Delete_Data(SQLins, SqlConn)
@@ -642,9 +647,9 @@ Public Class frmImportTSHIP
         Else
             If sqlstr = "" Then
                 ' Without a reference, the list is filtered by departure date over whole days,
-                ' from dtpArrival at midnight through dtpTo at 23:59:59. The ':' in these formats
-                ' is the culture's time separator.
-                sqlstr = sqlstr & " and (d.DepartureDate >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00") & "' and d.DepartureDate <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59") & "')"
+                ' from dtpArrival at midnight through dtpTo at 23:59:59. Both are written with the
+                ' invariant culture.
+                sqlstr = sqlstr & " and (d.DepartureDate >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", CultureInfo.InvariantCulture) & "' and d.DepartureDate <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", CultureInfo.InvariantCulture) & "')"
             End If
         End If
         ' sStr ends in a WHERE clause, so each condition added here starts with " and ".
