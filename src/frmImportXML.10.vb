@@ -158,7 +158,6 @@ Partial Class frmImportXML
 
 
                 If Trim(Mid(s, 18, 17)) = "" Then  '18 - 34
-                    Conn.Update_Insert_Delete_Data("Insert Into shipagent(shipagent_code,tax_id,company_tax_id,shipagent_branch)values('" & Trim(Mid(s, 18, 17)).Replace("'", "''") & "','" & Trim(Mid(s, 18, 17)).Replace("'", "''") & "','" & Trim(Mid(s, 18, 17)).Replace("'", "''") & "','" & "000000" & "')", SqlConn)
                     dr(1) = Trim(Mid(s, 18, 17))
 
                 Else
