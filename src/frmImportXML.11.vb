@@ -209,8 +209,6 @@ Partial Public Class frmImportXML
                     End If
                     Conn.CloseConnection(modGParam.SqlConn)
 
-                    modGParam.SqlConn = Conn.OpenConnection(modGParam.StrConn)
-
                     oRow(2) = ""
                     oRow(3) = temp
                     modGParam.SqlConn = Conn.OpenConnection(modGParam.StrConn)
