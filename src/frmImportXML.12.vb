@@ -39,6 +39,7 @@ Partial Public Class frmImportXML
             If e.ColumnIndex = 0 Then '1=1
                 Dim statr As String = ""
                 SqlConn = Conn.OpenConnection(StrConn)
+                Dim callsignConn = SqlConn
                 ' Single quotes are doubled so that a call sign containing an apostrophe stays
                 ' inside the SQL string literal.
                 ds = Conn.SelectDataset("Select * from callsign Where callsign = '" & Convert.ToString(dghead.Rows(0).Cells(0).Value).Replace("'", "''") & "'", "callsign", SqlConn)
@@ -73,7 +74,7 @@ Partial Public Class frmImportXML
                         End If
                     Next
                 End If
-                Conn.CloseConnection(SqlConn)
+                Conn.CloseConnection(callsignConn)
             ElseIf e.ColumnIndex = 2 Then
                 SqlConn = Conn.OpenConnection(StrConn)
                 Dim dsagent As New DataSet
