@@ -149,7 +149,7 @@ Partial Public Class frmImportXML
                     SqlConn = Conn.OpenConnection(StrConn)
                     ' This second pass fills the agent cells. If there are several ShipAgentInfo
                     ' nodes, the last one's tax number and branch stay in the row.
-                    nodeshipAgent = xmlFile.SelectNodes("/CustomsVesselSchedule/DocumentControl/ShipAgentInfo")
+                    nodeshipAgent = element.SelectNodes("ShipAgentInfo")
 
                     For Each elementshipAgent In nodeshipAgent
                         If Conn.SelectData("Select * from shipagent Where tax_id = '" + Replace(elementshipAgent.Item("TaxNumber").InnerText, "'", "''") + "'", "shipagent", SqlConn) > 0 Then
@@ -168,8 +168,8 @@ Partial Public Class frmImportXML
                             rowdetail(2) = elementshipAgent.Item("TaxNumber").InnerText
                             rowdetail(3) = "000000"
                         End If
-                        Conn.CloseConnection(SqlConn)
                     Next
+                    Conn.CloseConnection(SqlConn)
 
                     rowdetail(4) = element.Item("ModeOfTransport").InnerText
                     rowdetail(5) = element.Item("TypeOfTransport").InnerText
@@ -179,9 +179,9 @@ Partial Public Class frmImportXML
 
                     '' ===== ใส่ข้อมูล TonnageInfo ======
                     Dim nodeTonnageInfo As XmlNodeList
-                    ' The path is absolute, so every header row takes the tonnage of the last
-                    ' TonnageInfo in the file.
-                    nodeTonnageInfo = xmlFile.SelectNodes("/CustomsVesselSchedule/DocumentControl/TonnageInfo")
+                    ' The path is relative to element, so each header row takes the tonnage of
+                    ' its own DocumentControl.
+                    nodeTonnageInfo = element.SelectNodes("TonnageInfo")
 
                     For Each elementTonnageInfo In nodeTonnageInfo
                         rowdetail(9) = gen.FormatNumber(elementTonnageInfo.Item("DeadWeight").InnerText, "3")
@@ -211,10 +211,10 @@ Partial Public Class frmImportXML
 
                         '' ===== ใส่ข้อมูล ExpectedArrivalDepartureInfo ======
                         Dim nodeExpectedArrival As XmlNodeList
-                        ' The path covers every GoodsShipment, so each voyage row gets the date
-                        ' and time of the last ExpectedArrivalDepartureInfo in the file, joined by
+                        ' The path is relative to this GoodsShipment, so each voyage row gets the
+                        ' date and time of its own ExpectedArrivalDepartureInfo, joined by
                         ' one space. BerthInfo and TotalGrossWeightInfo below behave the same way.
-                        nodeExpectedArrival = xmlFile.SelectNodes("/CustomsVesselSchedule/GoodsShipment/ExpectedArrivalDepartureInfo")
+                        nodeExpectedArrival = ElementGoodsShipment.SelectNodes("ExpectedArrivalDepartureInfo")
 
                         For Each elementExpectedArrival In nodeExpectedArrival
                             rowdetailDC(2) = elementExpectedArrival.Item("Date").InnerText + " " + elementExpectedArrival.Item("Time").InnerText
@@ -222,7 +222,7 @@ Partial Public Class frmImportXML
 
                         '' ===== ใส่ข้อมูล BerthInfo ======
                         Dim nodeBerthInfo As XmlNodeList
-                        nodeBerthInfo = xmlFile.SelectNodes("/CustomsVesselSchedule/GoodsShipment/BerthInfo")
+                        nodeBerthInfo = ElementGoodsShipment.SelectNodes("BerthInfo")
 
                         For Each elementBerthInfo In nodeBerthInfo
                             rowdetailDC(3) = elementBerthInfo.Item("Number").InnerText
@@ -249,7 +249,7 @@ Partial Public Class frmImportXML
                         End If
                         '' ===== ใส่ข้อมูล TotalGrossWeightInfo ======
                         Dim nodeTotalGrossWeightInfo As XmlNodeList
-                        nodeTotalGrossWeightInfo = xmlFile.SelectNodes("/CustomsVesselSchedule/GoodsShipment/TotalGrossWeightInfo")
+                        nodeTotalGrossWeightInfo = ElementGoodsShipment.SelectNodes("TotalGrossWeightInfo")
 
                         For Each elementTotalGrossWeightInfo In nodeTotalGrossWeightInfo
                             rowdetailDC(9) = gen.FormatNumber(elementTotalGrossWeightInfo.Item("Weight").InnerText, "1")
