@@ -122,7 +122,8 @@ Partial Public Class frmImportXML
                     row(2) = node("ReceivedControlNumber").InnerText()
                     row(3) = ""
                     SqlConn = Conn.OpenConnection(StrConn)
-                    ShipAgentnodelist = doc.SelectNodes("/CustomsShipAgentOperator/DocumentControl/CompanyInfo") '--access on root of xml file
+                    Try
+                    ShipAgentnodelist = node.SelectNodes("CompanyInfo") '--access under this DocumentControl
                     ' With several CompanyInfo nodes, the last one's values are kept in columns 4
                     ' and 5.
                     For Each shipnode In ShipAgentnodelist
@@ -142,7 +143,7 @@ Partial Public Class frmImportXML
                         End If
                         Conn.CloseConnection(SqlConn)
                     Next
-                    ShipAgentnodelist = doc.SelectNodes("/CustomsShipAgentOperator/DocumentControl/ShipAgentInfo") '--access on root of xml file
+                    ShipAgentnodelist = node.SelectNodes("ShipAgentInfo") '--access under this DocumentControl
                     For Each shipnode In ShipAgentnodelist
                         If Conn.SelectData("Select * from shipagent Where tax_id = '" & Replace(shipnode("TaxNumber").InnerText, "'", "''") & "'", "shipagent", SqlConn) > 0 Then
                             row(6) = shipnode("TaxNumber").InnerText
@@ -159,6 +160,9 @@ Partial Public Class frmImportXML
                         End If
                         Conn.CloseConnection(SqlConn)
                     Next
+                    Finally
+                        Conn.CloseConnection(SqlConn)
+                    End Try
                     ' The berth date gets a midnight time part appended.
                     row(8) = node("BerthDate").InnerText & " 00:00:00"
                     row(9) = node("DischargeLoadPort").InnerText
@@ -179,18 +183,18 @@ Partial Public Class frmImportXML
                         SqlConn = Conn.OpenConnection(StrConn)
                         Dim ShipAgentnodelist As XmlNodeList = containnode.SelectNodes(".//ContainerOperatorsInfo")
                         For Each shipnode In ShipAgentnodelist
-                            ' The lookup trims the tax number, but the insert and the grid cell
-                            ' use the untrimmed text.
+                            ' The lookup, the insert and the grid cell all use the trimmed tax
+                            ' number.
                             If Conn.SelectData("Select * from shipagent Where tax_id = '" & Replace(Trim(shipnode("TaxNumber").InnerText), "'", "''") & "'", "shipagent", SqlConn) > 0 Then
-                                row(0) = shipnode("TaxNumber").InnerText
+                                row(0) = Trim(shipnode("TaxNumber").InnerText)
                                 If shipnode("Branch") Is Nothing Then
                                     row(1) = "000000"
                                 Else
                                     row(1) = shipnode("Branch").InnerText
                                 End If
                             Else
-                                Conn.Update_Insert_Delete_Data("Insert Into shipagent(shipagent_code,tax_id,company_tax_id,shipagent_branch)values('" & Replace(shipnode("TaxNumber").InnerText, "'", "''") & "','" & Replace(shipnode("TaxNumber").InnerText, "'", "''") & "','" & Replace(shipnode("TaxNumber").InnerText, "'", "''") & "','000000')", SqlConn)
-                                row(0) = shipnode("TaxNumber").InnerText
+                                Conn.Update_Insert_Delete_Data("Insert Into shipagent(shipagent_code,tax_id,company_tax_id,shipagent_branch)values('" & Replace(Trim(shipnode("TaxNumber").InnerText), "'", "''") & "','" & Replace(Trim(shipnode("TaxNumber").InnerText), "'", "''") & "','" & Replace(Trim(shipnode("TaxNumber").InnerText), "'", "''") & "','000000')", SqlConn)
+                                row(0) = Trim(shipnode("TaxNumber").InnerText)
                                 row(1) = "000000"
                             End If
                             Conn.CloseConnection(SqlConn)
