@@ -160,9 +160,9 @@ Partial Public Class frmImportXML
 
                     SqlConn = Conn.OpenConnection(StrConn)
 
-                    ShipAgentList = newdoc.SelectNodes("/CustomsContainerList/DocumentControl/ShipAgentInfo")
+                    ShipAgentList = root.SelectNodes("ShipAgentInfo")
                     ' With several ShipAgentInfo elements, columns 4 and 5 are overwritten each
-                    ' time, so the last agent in the document wins.
+                    ' time, so the last agent in this DocumentControl wins.
                     For Each ShipAgentRoot In ShipAgentList
                         If Conn.SelectData("Select * from shipagent Where tax_id = '" & Replace(ShipAgentRoot.Item("TaxNumber").InnerText, "'", "''") & "'", "shipagent", SqlConn) > 0 Then
                             NewRowH.Item(4) = ShipAgentRoot.Item("TaxNumber").InnerText
@@ -179,8 +179,9 @@ Partial Public Class frmImportXML
                             NewRowH.Item(5) = "000000"
                         End If
 
-                        Conn.CloseConnection(SqlConn)
                     Next
+
+                    Conn.CloseConnection(SqlConn)
 
                     NewRowH.Item(6) = ""
                     NewRowH.Item(7) = UserID
@@ -266,11 +267,11 @@ Partial Public Class frmImportXML
                                 NewRow.Item(18) = ""
                             End If
 
-                            ' Each over-dimension value is kept only when greater than 0. CInt
-                            ' throws on non-numeric text and rounds decimals, so "0.4" counts as 0
-                            ' and is blanked.
+                            ' Each over-dimension value is kept only when greater than 0. Empty or
+                            ' non-numeric text is blanked, and CInt rounds decimals, so "0.4" counts
+                            ' as 0 and is blanked.
                             If Not ContainerInfo.Item("Overheight") Is Nothing Then
-                                If CInt(ContainerInfo.Item("Overheight").InnerText) > 0 Then
+                                If IsNumeric(ContainerInfo.Item("Overheight").InnerText) AndAlso CInt(ContainerInfo.Item("Overheight").InnerText) > 0 Then
                                     NewRow.Item(19) = Trim(ContainerInfo.Item("Overheight").InnerText)
                                     ' Type is filled only while still blank. An explicit Type is
                                     ' never replaced, and the first positive value in the order
@@ -289,7 +290,7 @@ Partial Public Class frmImportXML
                             ' Element names are matched exactly as spelled here, "OverlenghtFore"
                             ' and "OverlenghtAfter".
                             If Not ContainerInfo.Item("OverlenghtFore") Is Nothing Then
-                                If CInt(ContainerInfo.Item("OverlenghtFore").InnerText) > 0 Then
+                                If IsNumeric(ContainerInfo.Item("OverlenghtFore").InnerText) AndAlso CInt(ContainerInfo.Item("OverlenghtFore").InnerText) > 0 Then
                                     NewRow.Item(20) = Trim(ContainerInfo.Item("OverlenghtFore").InnerText)
                                     If Trim(NewRow.Item(16)) = "" Then
                                         NewRow.Item(16) = "OL"
@@ -302,7 +303,7 @@ Partial Public Class frmImportXML
                             End If
 
                             If Not ContainerInfo.Item("OverlenghtAfter") Is Nothing Then
-                                If CInt(ContainerInfo.Item("OverlenghtAfter").InnerText) > 0 Then
+                                If IsNumeric(ContainerInfo.Item("OverlenghtAfter").InnerText) AndAlso CInt(ContainerInfo.Item("OverlenghtAfter").InnerText) > 0 Then
                                     NewRow.Item(21) = Trim(ContainerInfo.Item("OverlenghtAfter").InnerText)
                                     If Trim(NewRow.Item(16)) = "" Then
                                         NewRow.Item(16) = "OL"
@@ -315,7 +316,7 @@ Partial Public Class frmImportXML
                             End If
 
                             If Not ContainerInfo.Item("OverwidthRight") Is Nothing Then
-                                If CInt(ContainerInfo.Item("OverwidthRight").InnerText) > 0 Then
+                                If IsNumeric(ContainerInfo.Item("OverwidthRight").InnerText) AndAlso CInt(ContainerInfo.Item("OverwidthRight").InnerText) > 0 Then
                                     NewRow.Item(22) = Trim(ContainerInfo.Item("OverwidthRight").InnerText)
                                     If Trim(NewRow.Item(16)) = "" Then
                                         NewRow.Item(16) = "OW"
@@ -328,7 +329,7 @@ Partial Public Class frmImportXML
                             End If
 
                             If Not ContainerInfo.Item("OverwidthLeft") Is Nothing Then
-                                If CInt(ContainerInfo.Item("OverwidthLeft").InnerText) > 0 Then
+                                If IsNumeric(ContainerInfo.Item("OverwidthLeft").InnerText) AndAlso CInt(ContainerInfo.Item("OverwidthLeft").InnerText) > 0 Then
                                     NewRow.Item(23) = Trim(ContainerInfo.Item("OverwidthLeft").InnerText)
                                     If Trim(NewRow.Item(16)) = "" Then
                                         NewRow.Item(16) = "OW"
