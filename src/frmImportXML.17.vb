@@ -36,9 +36,9 @@ Partial Public Class frmImportXML
             FileOpen(intFile, strfile, OpenMode.Input, OpenAccess.Read)
             Do While Not EOF(intFile)
                 strLine = LineInput(intFile)
-                ' The UTF-8 declaration and blank lines are not counted, so intLines holds only
-                ' content lines.
-                If strLine = "<?xml version=""1.0"" encoding=""UTF-8""?>" Or Trim(strLine) = "" Then
+                ' A line holding only the XML declaration (after any byte order mark), and blank lines,
+                ' are not counted, so intLines holds only content lines.
+                If (InStr(strLine, "<?xml") > 0 And Trim(strLine).EndsWith("?>")) Or Trim(strLine) = "" Then
                 Else
                     intLines = intLines + 1
                 End If
@@ -47,6 +47,7 @@ Partial Public Class frmImportXML
         End If
 
         strTempFile = strPath & "\Test.xml"
+        If File.Exists(strTempFile) Then Kill(strTempFile)
 
         ' More than one content line means the root tag has its own line; otherwise the whole
         ' document is on one line.
@@ -77,7 +78,7 @@ Partial Public Class frmImportXML
                 Do While Not EOF(intFile)
                     strLine = LineInput(intFile)
                     intPos = 0
-                    intPos = InStr(Trim(strLine), "<DocumentControl>", CompareMethod.Text)
+                    intPos = InStr(strLine, "<DocumentControl>", CompareMethod.Text)
                     If intPos > 0 Then
                         ' Everything before <DocumentControl>, including a declaration on that
                         ' line, becomes the bare root tag.
@@ -98,8 +99,10 @@ Partial Public Class frmImportXML
         End If
 
         ' The original goes first because Rename fails when the target exists.
-        Kill(strfile)
-        Rename(strTempFile, strfile)
+        If File.Exists(strTempFile) Then
+            Kill(strfile)
+            Rename(strTempFile, strfile)
+        End If
     End Sub
 
     ''' <summary>
