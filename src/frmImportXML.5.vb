@@ -248,7 +248,7 @@ Partial Public Class frmImportXML
                     drow(8) = Microsoft.VisualBasic.Trim(Mid(l, 75, 6))
                 End If
                 drow(9) = gen.FormatNumber(Microsoft.VisualBasic.Trim(Mid(l, 81, 8)) & "." & Microsoft.VisualBasic.Trim(Mid(l, 89, 3)), "1")
-                drow(10) = Microsoft.VisualBasic.Trim(Mid(l, 92, 8))
+                drow(10) = Microsoft.VisualBasic.Trim(Mid(l, 92, 3))
                 drow(11) = Microsoft.VisualBasic.Trim(Mid(l, 95, 2))
                 drow(12) = Microsoft.VisualBasic.Trim(Mid(l, 97, 1))
                 verDT1.Rows.Add(drow)
@@ -336,6 +336,7 @@ Partial Public Class frmImportXML
         If System.IO.File.Exists(path) = True Then
             fnum = FreeFile()
             FileOpen(fnum, path, OpenMode.Input, OpenAccess.Read)
+            Try
             Do While Not EOF(fnum)
                 strTmp = LineInput(fnum)
                 ' Reading stops at the first blank line, so later lines are not counted as ports.
@@ -423,7 +424,10 @@ Partial Public Class frmImportXML
                 verDT1.Rows.Add(drowdet)
             Loop
 
-            FileClose(fnum)
+            Finally
+                FileClose(fnum)
+                Conn.CloseConnection(SqlConn)
+            End Try
         End If
 
         dghead.DataSource = verDT
