@@ -125,6 +125,7 @@ Partial Public Class frmImportXML
                         MsgBox("Ship Agent Code : " & Trim(Mid(line, 67, 13)) & " Not Found In Master Shipt Agent, Please Input Data")
                         ' A missing agent on a detail line abandons the whole import, so the grids
                         ' keep whatever they showed before and the count label is not updated.
+                        Conn.CloseConnection(SqlConn)
                         Exit Sub
                     Else
                         dr(0) = dt.Rows(0).Item("tax_id").ToString
