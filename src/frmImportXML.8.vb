@@ -349,7 +349,7 @@ Partial Public Class frmImportXML
                 dr(39) = Trim(Mid(line, 2533, 17).Replace("N/A", ""))
                 dr(40) = Trim(Mid(line, 2550, 6).Replace("N/A", ""))
                 dr(72) = Trim(Mid(line, 2556, 512).Replace("N/A", ""))
-                dr(41) = Trim(Mid(line, 3068, 35).Replace("N/A", ""))
+                dr(41) = Trim(Mid(line, 3068, 70).Replace("N/A", ""))
                 dr(42) = Trim(Mid(line, 3138, 35).Replace("N/A", ""))
                 dr(43) = Trim(Mid(line, 3173, 35).Replace("N/A", ""))
                 dr(44) = Trim(Mid(line, 3208, 35).Replace("N/A", ""))
@@ -454,7 +454,7 @@ Partial Public Class frmImportXML
                 dr = dts.NewRow
                 dr(0) = Trim(Mid(line, 14, 35))
                 CallSign = Trim(Mid(line, 14, 35))
-                If Mid(line, 2316, 11) = "" Then
+                If Trim(Mid(line, 2316, 11)) = "" Then
                     dr(1) = ""
                     dr(2) = ""
                 Else
@@ -469,7 +469,7 @@ Partial Public Class frmImportXML
                     dr(4) = Mid(line, 2352, 3)
                 End If
                 dr(5) = Mid(line, 2330, 8)
-                dr(6) = Trim(Mid(line, 532, 3))
+                dr(6) = Trim(Mid(line, 2338, 3))
                 dr(7) = Trim(Mid(line, 49, 5))
                 dr(8) = Trim(Mid(line, 54, 5))
                 dr(9) = Trim(Mid(line, 59, 5))
