@@ -84,11 +84,14 @@ Partial Public Class frmImportXML
         ' The first profile row with flag '1' supplies the user id. If no row matches, Rows(0)
         ' throws and the import stops before any line is read.
         modGParam.SqlConn = Conn.OpenConnection(modGParam.StrConn)
-        ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", modGParam.SqlConn)
-        dt = ds.Tables("profile")
-        user_id = dt.Rows(0).Item("xml_user_id").ToString()
-        company_tax = dt.Rows(0).Item("company_tax_no").ToString
-        Conn.CloseConnection(modGParam.SqlConn)
+        Try
+            ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", modGParam.SqlConn)
+            dt = ds.Tables("profile")
+            user_id = dt.Rows(0).Item("xml_user_id").ToString()
+            company_tax = dt.Rows(0).Item("company_tax_no").ToString
+        Finally
+            Conn.CloseConnection(modGParam.SqlConn)
+        End Try
 
         ' Columns are named only by position. The code below and the grid settings at the end
         ' index them by number, so column order must not change.
@@ -510,13 +513,12 @@ Partial Public Class frmImportXML
                     old_form = old_bl_no
                     dtSMMAN.Rows.Add(dr1)
             End Select
-            ' Because countbl is 1-based and UBound is 0-based, this matches the line just before
-            ' the final split element. When the file ends with CR, that is the last record, so the
-            ' pending row is committed here.
-            If countbl = UBound(sa) Then
-                dtDMMAN.Rows.Add(dr)
-            End If
         Next
+        ' Once every line has been read, the pending row is committed here unless it was already
+        ' added to the table.
+        If dr IsNot Nothing AndAlso dr.RowState = DataRowState.Detached Then
+            dtDMMAN.Rows.Add(dr)
+        End If
         Me.dghead.DataSource = dtHMMAN
         ' Header columns 0, 2 and 8 are made editable for review before submission.
         Me.dghead.Columns(0).ReadOnly = False
