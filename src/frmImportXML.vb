@@ -360,6 +360,7 @@ Partial Public Class frmImportXML
             ' On failure the connection is still closed and the column is still returned, without
             ' a data source.
             Conn.CloseConnection(modGParam.SqlConn)
+            System.Windows.Forms.MessageBox.Show(ex.Message, htext, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
         Return StrCb
     End Function
