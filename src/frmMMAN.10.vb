@@ -211,7 +211,7 @@ Partial Public Class frmMMAN
             ' search text. When nothing matches, the result is Nothing and .Index throws, which is
             ' caught below.
             Dim EachIndex As Integer = lsMMAN.FindItemWithText(txBlSearch.Text, True, startindex).Index
-            If EachIndex > 0 Then
+            If EachIndex >= 0 Then
                 If Trim(txBLNo.Text) <> "" Then
                     Dim Lvindex2 As Integer = lsMMAN.FindItemWithText(Trim(txBLNo.Text)).Index
                     ' The row of the bill now on screen is deselected before the match is
@@ -233,7 +233,7 @@ Partial Public Class frmMMAN
                     ' row.
                     lsMMAN.Items(startindex - 1).Selected = False
                     Dim EachIndex As Integer = lsMMAN.FindItemWithText(txBlSearch.Text, True, 0).Index
-                    If EachIndex > 0 Then
+                    If EachIndex >= 0 Then
                         If Trim(txBLNo.Text) <> "" Then
                             Dim Lvindex2 As Integer = lsMMAN.FindItemWithText(Trim(txBLNo.Text)).Index
                             lsMMAN.Items(Lvindex2).Selected = False
@@ -256,7 +256,7 @@ Partial Public Class frmMMAN
             ' Not finding the bill throws on .Index, and the empty Catch swallows it, so the
             ' selection stays as it was.
             Dim EachIndex As Integer = lsMMAN.FindItemWithText(bl).Index
-            If EachIndex > 0 Then
+            If EachIndex >= 0 Then
                 If Trim(bl) <> "" Then
                     Dim Lvindex2 As Integer = lsMMAN.FindItemWithText(Trim(bl)).Index
                     lsMMAN.Items(Lvindex2).Selected = False
@@ -285,6 +285,7 @@ Partial Public Class frmMMAN
             ' One connection serves the bill, container and freight queries and is closed only
             ' after the freight rows are read.
             SqlConn = Conn.OpenConnection("")
+            Try
             ' SqlText doubles every single quote so the value stays inside its quoted literal, for
             ' example O'Neil is sent as O''Neil. Every value built into SQL on this screen goes
             ' through it.
@@ -459,7 +460,9 @@ Partial Public Class frmMMAN
                 txFSeq.Text = dr.Item("seq_no").ToString
             Next
 
-            Conn.CloseConnection(SqlConn)
+            Finally
+                Conn.CloseConnection(SqlConn)
+            End Try
             ' Freight can be edited only after a bill has been loaded.
             btFreight.Enabled = True
 
@@ -515,6 +518,7 @@ Partial Public Class frmMMAN
             Kill(in_path)
             MsgBox("Export XML File To : " & pathXML & " Already")
         Catch s As Exception
+            MsgBox(s.Message)
 
         End Try
 
