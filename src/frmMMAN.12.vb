@@ -76,9 +76,8 @@ Partial Public Class frmMMAN
         sFindSpecialChars = ""
         serror = ""
 
-        ' Any exception in here lands in the empty Catch, for example an empty lookup read at
-        ' Rows(0) or a Mid with a negative length. No message is shown, and the file keeps
-        ' whatever lines were already written.
+        ' Any exception in here lands in the Catch, for example an empty lookup read at
+        ' Rows(0). The error is shown, and the partial file is removed.
         Try
             ' Read Config EDI
             SqlConn = Conn.OpenConnection("")
@@ -116,7 +115,7 @@ Partial Public Class frmMMAN
             dt = ds.Tables("ship")
             Call Conn.CloseConnection(SqlConn)
             ' Rows(0) needs a shipagent row for the tax ID in txShipId; with none, the Catch ends
-            ' the export silently. Only the first 13 characters of the code are used.
+            ' the export with an error message. Only the first 13 characters of the code are used.
             st_custom_code = gen.FullSpace(Mid(dt.Rows(0).Item("shipagent_code").ToString, 1, 13), 13) ' Not Mandatory Item
 
             SqlConn = Conn.OpenConnection(StrConn)
@@ -129,9 +128,8 @@ Partial Public Class frmMMAN
             st_trip_no = gen.FullSpace(Mid(txVoy.Text, 1, 10), 10) ' Mandatory Item
             st_callsign = gen.FullSpace(Mid(txCallsign.Text, 1, 7), 7) ' Mandatory Item
             st_blaank = gen.FullSpace("", 4) 'Blank
-            ' The year follows the calendar of the current culture. Under a Thai Buddhist calendar
-            ' culture it comes out 543 years ahead of the Gregorian year.
-            st_date = gen.FullSpace(dtpArrival.Value.ToString("yyyyMMdd"), 8) 'Mandatory Item
+            ' The year is always written in the Gregorian calendar, whatever the current culture.
+            st_date = gen.FullSpace(dtpArrival.Value.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture), 8) 'Mandatory Item
             st_proceesing_ind = gen.FullSpace(txProcess.Text, 2) ' Mandatory Item
             ' Header layout is "HOU" plus widths 13, 10, 13, 7, 4, 8 and 2, 60 characters in all.
             ' The customs code comes before the voyage and the agent code after it.
@@ -346,7 +344,7 @@ Partial Public Class frmMMAN
                                     s_thc_charge = Mid(gen.FullSpaceFront(sThc(0), 14), 5, 10)
                                     s_thc_thousand = gen.FullZero(sThc(1), 2)
                                 Else
-                                    s_thc_charge = Mid(gen.FullSpace(sThc(0), 14), 5, 10)
+                                    s_thc_charge = Mid(gen.FullSpaceFront(sThc(0), 14), 5, 10)
                                     s_thc_thousand = "00"
                                 End If
 
@@ -448,6 +446,10 @@ Partial Public Class frmMMAN
                             End If
                         End If
 
+                        If scust_country = "" Then
+                            scust_country = gen.FullSpace("", 2)
+                        End If
+
                         ' The check runs on the full description text, which is the text written
                         ' into H04.
                         sFindSpecialChars = FindSpecialChars(sCust_cust_address_All)
@@ -460,9 +462,8 @@ Partial Public Class frmMMAN
                             ' Keeps the text only up to its trimmed length minus 2, which drops
                             ' the trailing padding and the last two characters. For a 12-character
                             ' shipper text, the first 10 are written. A trimmed length of 0 or 1
-                            ' gives Mid a negative length, which throws, and the empty Catch then
-                            ' ends the export without a message.
-                            sDet = "H04" & scust_country & Mid(sCust_cust_address_All, 1, Len(Trim(sCust_cust_address_All)) - 2)
+                            ' writes no text after the country.
+                            sDet = "H04" & scust_country & Mid(sCust_cust_address_All, 1, Math.Max(Len(Trim(sCust_cust_address_All)) - 2, 0))
                         Else
                             MsgBox("Find Special Charecter in BL : " & Trim(sMan) & " ,Field : " & serror & " ,Special Character is : ( " & sFindSpecialChars & " )")
                             System.IO.File.Delete(sPath)
@@ -527,7 +528,7 @@ Partial Public Class frmMMAN
                         End If
 
                         If Trim(sFindSpecialChars) = "" Then
-                            sDet = "H05" & scnee_country & Mid(scnee_cnee_address, 1, Len(Trim(scnee_cnee_address)) - 2)
+                            sDet = "H05" & scnee_country & Mid(scnee_cnee_address, 1, Math.Max(Len(Trim(scnee_cnee_address)) - 2, 0))
                         Else
                             MsgBox("Find Special Charecter in BL : " & Trim(sMan) & " ,Field : " & serror & " ,Special Character is : ( " & sFindSpecialChars & " )")
                             System.IO.File.Delete(sPath)
@@ -774,12 +775,16 @@ Partial Public Class frmMMAN
                 End If
             Next
 
-            If Not sXML Then
+            If Trim(sFindSpecialChars) = "" Then
                 MsgBox("Export File Complete : " & iCount.ToString & " B/L(s)")
                 MsgBox("Export File To : " & sPath & " Already")
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message)
+            If sPath <> "" AndAlso System.IO.File.Exists(sPath) Then
+                System.IO.File.Delete(sPath)
+            End If
 
         End Try
     End Sub
