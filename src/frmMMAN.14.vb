@@ -51,7 +51,7 @@ Partial Public Class frmMMAN
             dt = ds.Tables("ship")
             Conn.CloseConnection(SqlConn)
             ' Rows(0) assumes at least one shipagent row for this tax id. If there is none, it
-            ' throws, and the outer Catch ends the export silently.
+            ' throws, and the outer Catch ends the export with a message.
             sCarrier = gen.FullSpace(Mid(dt.Rows(0).Item("shipagent_code").ToString, 1, 13), 13)
 
             SqlConn = Conn.OpenConnection(StrConn)
@@ -263,7 +263,7 @@ Partial Public Class frmMMAN
                                     sThc9 = Mid(gen.FullSpaceFront(ArryThc(0), 14), 5, 10)
                                     sThc10 = gen.FullZero(ArryThc(1), 2)
                                 Else
-                                    sThc9 = Mid(gen.FullSpace(ArryThc(0), 14), 5, 10)
+                                    sThc9 = Mid(gen.FullSpaceFront(ArryThc(0), 14), 5, 10)
                                     sThc10 = "00"
                                 End If
 
@@ -377,9 +377,8 @@ Partial Public Class frmMMAN
                         If Trim(SpecialChar) = "" Then
                             ' The length passed to Mid is the trimmed length minus 2, so the last
                             ' two characters of the trimmed description are dropped. A trimmed
-                            ' description of 0 or 1 characters gives a negative length, Mid
-                            ' throws, and the empty Catch ends the export with no message.
-                            sDetail = "H04" & sShipperCountry & gen.FullSpace(Mid(sShipperDesc, 1, Len(Trim(sShipperDesc)) - 2), 175)
+                            ' description of 0 or 1 characters gives an empty, padded field.
+                            sDetail = "H04" & sShipperCountry & gen.FullSpace(Mid(sShipperDesc, 1, Math.Max(Len(Trim(sShipperDesc)) - 2, 0)), 175)
                         Else
                             ' The file is deleted before the loops exit, so a rejected field
                             ' leaves no partial file behind.
@@ -443,7 +442,7 @@ Partial Public Class frmMMAN
                             Field = "Consignee"
                         End If
                         If Trim(SpecialChar) = "" Then
-                            sDetail = "H05" & sConsigneeCountry & gen.FullSpace(Mid(sConsigneeDesc, 1, Len(Trim(sConsigneeDesc)) - 2), 175)
+                            sDetail = "H05" & sConsigneeCountry & gen.FullSpace(Mid(sConsigneeDesc, 1, Math.Max(Len(Trim(sConsigneeDesc)) - 2, 0)), 175)
                         Else
                             MsgBox("Find Special Charecter in BL : " & Trim(sBL127) & " ,Field : " & Field & " ,Special Character is : ( " & SpecialChar & " )")
                             IO.File.Delete(sFileName)
@@ -503,10 +502,10 @@ Partial Public Class frmMMAN
                             Field = "Notify Party"
                         End If
                         If Trim(SpecialChar) = "" Then
-                            ' This uses the untrimmed length, not the trimmed one as for H04 and
-                            ' H05. The cut is measured from the padded width rather than from the
-                            ' end of the text.
-                            sDetail = "H06" & sNotifyCountry & gen.FullSpace(Mid(sNotifyDesc, 1, Len(sNotifyDesc) - 2), 175)
+                            ' This uses the trimmed length, as for H04 and H05. The cut is
+                            ' measured from the end of the text rather than from the padded
+                            ' width.
+                            sDetail = "H06" & sNotifyCountry & gen.FullSpace(Mid(sNotifyDesc, 1, Math.Max(Len(Trim(sNotifyDesc)) - 2, 0)), 175)
                         Else
                             MsgBox("Find Special Charecter in BL : " & Trim(sBL127) & " ,Field : " & Field & " ,Special Character is : ( " & SpecialChar & " )")
                             IO.File.Delete(sFileName)
@@ -680,7 +679,7 @@ Partial Public Class frmMMAN
                 ' export, not just the current item.
                 If Trim(SpecialChar) <> "" Then
                     sXML = False
-                    Exit For
+                    Exit Sub
                 End If
             Next
 
@@ -691,6 +690,7 @@ Partial Public Class frmMMAN
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 End Class
