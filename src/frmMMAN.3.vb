@@ -155,7 +155,7 @@ Partial Public Class frmMMAN
     ''' <summary>
     ''' Fills the header fields for one reference. If several hman_edi rows share it, each pass
     ''' overwrites the fields, so the last row wins. If none match, the form keeps its previous
-    ''' values. Any error is caught below and loading simply stops.
+    ''' values. Any error is caught below, shown to the user, and loading stops.
     ''' </summary>
     Private Sub SetDataToUI(ByVal refNo As String)
         Dim strSQL, sSQL As String
@@ -254,6 +254,7 @@ Partial Public Class frmMMAN
 
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
