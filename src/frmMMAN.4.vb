@@ -184,6 +184,7 @@ Partial Public Class frmMMAN
             ' Any failure leaves the list as far as it was filled, and the locking and detail
             ' clearing are skipped.
             Call Conn.CloseConnection(SqlConn)
+            MessageBox.Show(ex.Message, "Warning!!")
         End Try
     End Sub
 
@@ -233,14 +234,17 @@ Partial Public Class frmMMAN
         ' suit str_sql.
         Dim sql As String = str_sql & strWhere
         SqlConn = Conn.OpenConnection("")
-        sSQLrec = Conn.SelectDataset(sql, table_name, SqlConn)
-        dt = sSQLrec.Tables(table_name)
-        ' No row gives "", and only the Show column of the first row is used.
-        If dt.Rows.Count > 0 Then
-            show = dt.Rows(0)("Show").ToString
-        Else
-        End If
-        Call Conn.CloseConnection(SqlConn)
+        Try
+            sSQLrec = Conn.SelectDataset(sql, table_name, SqlConn)
+            dt = sSQLrec.Tables(table_name)
+            ' No row gives "", and only the Show column of the first row is used.
+            If dt.Rows.Count > 0 Then
+                show = dt.Rows(0)("Show").ToString
+            Else
+            End If
+        Finally
+            Call Conn.CloseConnection(SqlConn)
+        End Try
         Return show
     End Function
     Private Function Set_Dropdown(ByVal str_sql As String, ByVal table_name As String, ByVal cb_name As ComboBox, ByVal display_name As String, ByVal value_name As String)
@@ -257,6 +261,7 @@ Partial Public Class frmMMAN
             Call Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Call Conn.CloseConnection(SqlConn)
+            MessageBox.Show(ex.Message, "Warning!!")
         End Try
     End Function
     Private Function Set_Dropdown2(ByVal str_sql As String, ByVal table_name As String, ByVal cb_name As ComboBox, ByVal display_name As String)
@@ -276,6 +281,7 @@ Partial Public Class frmMMAN
             Call Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Call Conn.CloseConnection(SqlConn)
+            MessageBox.Show(ex.Message, "Warning!!")
         End Try
     End Function
     Private Function Set_Dropdown3(ByVal str_sql As String, ByVal table_name As String, ByVal cb_name As ComboBox, ByVal display_name As String, ByVal txt_name As TextBox, ByVal value_name As String)
