@@ -22,10 +22,10 @@ Partial Public Class frmMMAN
             sql = " Select CARGOTYPE_DESC as Show,CARGOTYPE_CODE  from cargo_type "
             Dim ss As String = ""
             ' The code is read from SelectedValue before Set_Dropdown rebinds the list, and the
-            ' description found (ss) is used afterwards to restore the selection. This relies on
-            ' SelectedValue being set whenever Text is non-empty. Single quotes are doubled for
+            ' description found (ss) is used afterwards to restore the selection. A missing
+            ' SelectedValue is looked up as an empty code. Single quotes are doubled for
             ' the SQL literal: O'B becomes O''B.
-            ss = SetCursorDDL(sql, "cargotype", " Where CARGOTYPE_CODE = '" & Replace(cbCargoType.SelectedValue.ToString, "'", "''") & "'")
+            ss = SetCursorDDL(sql, "cargotype", " Where CARGOTYPE_CODE = '" & Replace(Convert.ToString(cbCargoType.SelectedValue), "'", "''") & "'")
             Set_Dropdown(sql, "cargo_type", cbCargoType, "Show", "CARGOTYPE_CODE")
             ' A result of 0 or -1 leaves the selection as Set_Dropdown left it, so an entry at
             ' index 0 is never restored here.
@@ -73,7 +73,7 @@ Partial Public Class frmMMAN
         Else
             sql = " Select CARGOTYPE_DESC as Show,CARGOTYPE_CODE  from cargo_type "
             Dim ss As String = ""
-            ss = SetCursorDDL(sql, "cargotype", " Where CARGOTYPE_CODE = '" & Replace(cbSCargoType.SelectedValue.ToString, "'", "''") & "'")
+            ss = SetCursorDDL(sql, "cargotype", " Where CARGOTYPE_CODE = '" & Replace(Convert.ToString(cbSCargoType.SelectedValue), "'", "''") & "'")
             Set_Dropdown(sql, "cargo_type", cbSCargoType, "Show", "CARGOTYPE_CODE")
             Dim idx As Integer = cbSCargoType.FindStringExact(ss, If(cbSCargoType.Items.Count > 2, 1, -1))
             If idx > 0 Then
@@ -112,7 +112,7 @@ Partial Public Class frmMMAN
             sql = " Select lodgement_code+' | '+lodgement_name  as Show,lodgement_code  from port_lodgement "
             '-------------------------------------------------------
             Dim ss As String = ""
-            ss = SetCursorDDL(sql, "shed", " Where lodgement_code = '" & Replace(cbShed.SelectedValue.ToString, "'", "''") & "'")
+            ss = SetCursorDDL(sql, "shed", " Where lodgement_code = '" & Replace(Convert.ToString(cbShed.SelectedValue), "'", "''") & "'")
             Set_Dropdown(sql, "port_lodgement", cbShed, "Show", "lodgement_code")
             Dim idx2 As Integer = cbShed.FindStringExact(ss, If(cbShed.Items.Count > 2, 1, -1))
             If idx2 > 0 Then
@@ -226,7 +226,7 @@ Partial Public Class frmMMAN
         Else
             sql = " Select CARGOMOVE_DESC as Show,CARGOMOVE_CODE  from cargo_movement "
             Dim ss As String = ""
-            ss = SetCursorDDL(sql, "cargomovement", " Where CARGOMOVE_CODE = '" & Replace(cbMovement.SelectedValue.ToString, "'", "''") & "'")
+            ss = SetCursorDDL(sql, "cargomovement", " Where CARGOMOVE_CODE = '" & Replace(Convert.ToString(cbMovement.SelectedValue), "'", "''") & "'")
             Set_Dropdown(sql, "cargo_movement", cbMovement, "Show", "CARGOMOVE_CODE")
             Dim idx As Integer = cbMovement.FindStringExact(ss, If(cbMovement.Items.Count > 2, 1, -1))
             If idx > 0 Then
