@@ -59,11 +59,13 @@ Partial Public Class frmMMAN
 
 
                         Dim wUPsql As String = ""
+                        Conn.CloseConnection(SqlConn)
                         SqlConn = Conn.OpenConnection("")
                         ' The vessel_edi row is matched on voyage, callsign, processing indicator
                         ' and the arrival date. The date is formatted exactly as in the insert, so
                         ' a different format would match no row.
                         wUPsql = "Update vessel_edi Set hman_tran = 'Y' where voyage = '" & SqlStr(txVoy.Text) & "' and callsign = '" & SqlStr(txCallsign.Text) & "' and arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "' and processing_indicator = '" & SqlStr(txProcess.Text) & "'"
+                        Conn.CloseConnection(SqlConn)
                         SqlConn = Conn.OpenConnection("")
                         ' wisOK is overwritten with the vessel_edi result, so the success message
                         ' below depends on this update as well as the insert.
@@ -101,9 +103,9 @@ Partial Public Class frmMMAN
                 ' equal to the header's.
                 wUdblsql = "Update hman_bl_edi Set arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "'"
                 wUdblsql &= " Where reference_no = '" & SqlStr(txRefno.Text) & "'"
-                ' wisOK now holds only this BL update's outcome, and that alone decides the
+                ' wisOK now combines the header and BL update outcomes, and both decide the
                 ' message shown.
-                wisOK = Conn.Update_Insert_Delete_Data(wUdblsql, SqlConn)
+                wisOK = wisOK And Conn.Update_Insert_Delete_Data(wUdblsql, SqlConn)
 
                 If wisOK = True Then
                     MsgBox("Save Header Success")
@@ -116,7 +118,8 @@ Partial Public Class frmMMAN
             End If
 
         Catch ex As Exception
-            ' Errors reaching this outer handler close the connection without showing any message.
+            ' Errors reaching this outer handler close the connection and show the failure message.
+            MsgBox("Save Header Unsuccess")
             Conn.CloseConnection(SqlConn)
 
         End Try
@@ -248,10 +251,10 @@ Partial Public Class frmMMAN
                 MsgBox("กรุณาบันทึกค่า Container No. ก่อน Add Container List ")
                 txContainerNo.Select()
             Else
-                ' An empty txSDSeq means a new row, numbered one past the current row count. For
-                ' example, 3 rows give "4".
+                ' An empty txSDSeq means a new row, numbered one past the highest sequence in the
+                ' list. For example, a highest of 3 gives "4".
                 If txSDSeq.Text = "" Then
-                    txSDSeq.Text = CStr(lsSubDet.Items.Count + 1)
+                    txSDSeq.Text = CStr(NextSubSeq())
 
 
                     ' Column order is blank, seq, reference, BL, container, status, rack, cargo
@@ -259,7 +262,7 @@ Partial Public Class frmMMAN
                     ' indexes read in lsSubDet_Click.
                     AnyData = New String() {"", txSDSeq.Text, txRefno.Text, _
                                 txBLNo.Text, txContainerNo.Text, cbConStatus.Text, txRackInd.Text, _
-                                cbSCargoType.SelectedValue.ToString, cbSIMOClass.Text, _
+                                Convert.ToString(cbSCargoType.SelectedValue), cbSIMOClass.Text, _
                                 cbSUNNo.Text}
 
                     wItem = New ListViewItem(AnyData)
@@ -597,6 +600,15 @@ Partial Public Class frmMMAN
             txStatus_md.Text = ""
         End If
     End Sub
+
+    Private Function NextSubSeq() As Integer
+        Dim wMax As Integer = 0
+        Dim wSeq As Integer = 0
+        For Each wRow As ListViewItem In lsSubDet.Items
+            If Integer.TryParse(wRow.SubItems(1).Text, wSeq) AndAlso wSeq > wMax Then wMax = wSeq
+        Next
+        Return wMax + 1
+    End Function
 
     'Doubles single quotes so a value can be placed inside a SQL string literal
     Private Function SqlStr(ByVal value As String) As String
