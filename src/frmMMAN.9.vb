@@ -280,6 +280,7 @@ Partial Public Class frmMMAN
                                 For Each row As Object In dtCustomer.Rows
                                     If Trim(row("cust_country").ToString) = "" Then
                                         MsgBox("BL : " & stBLNo & " Shipper Country ไม่บันทึกค่า กรุณาแก้ไข")
+                                        Conn.CloseConnection(SqlConn)
                                         Kill(strValue)
                                         Exit Sub
                                     End If
@@ -391,6 +392,7 @@ Partial Public Class frmMMAN
                                 For Each row As Object In dtCustomer.Rows
                                     If Trim(row("cust_country").ToString) = "" Then
                                         MsgBox("BL : " & stBLNo & " Consignee Country ไม่บันทึกค่า กรุณาแก้ไข")
+                                        Conn.CloseConnection(SqlConn)
                                         Kill(strValue)
                                         Exit Sub
                                     End If
@@ -592,18 +594,21 @@ Partial Public Class frmMMAN
                                     ' run after it.
                                     If Trim(row("company_tax_no").ToString) = "" Then
                                         MsgBox("BL : " & stBLNo & " Transhipment Tax no ไม่บันทึกค่า กรุณาแก้ไข")
+                                        Conn.CloseConnection(SqlConn)
                                         Kill(strValue)
                                         Exit Sub
                                     End If
 
                                     If Trim(row("cust_country").ToString) = "" Then
                                         MsgBox("BL : " & stBLNo & " Transhipment Country ไม่บันทึกค่า กรุณาแก้ไข")
+                                        Conn.CloseConnection(SqlConn)
                                         Kill(strValue)
                                         Exit Sub
                                     End If
 
                                     If Trim(row("post_code").ToString) = "" Then
                                         MsgBox("BL : " & stBLNo & " Transhipment Postcode ไม่บันทึกค่า กรุณาแก้ไข")
+                                        Conn.CloseConnection(SqlConn)
                                         Kill(strValue)
                                         Exit Sub
                                     End If
@@ -649,18 +654,21 @@ Partial Public Class frmMMAN
                                 For Each row As Object In dtCustomer.Rows
                                     If Trim(row("company_tax_no").ToString) = "" Then
                                         MsgBox("BL : " & stBLNo & " Transhipment Tax no ไม่บันทึกค่า กรุณาแก้ไข")
+                                        Conn.CloseConnection(SqlConn)
                                         Kill(strValue)
                                         Exit Sub
                                     End If
 
                                     If Trim(row("cust_country").ToString) = "" Then
                                         MsgBox("BL : " & stBLNo & " Transhipment Country ไม่บันทึกค่า กรุณาแก้ไข")
+                                        Conn.CloseConnection(SqlConn)
                                         Kill(strValue)
                                         Exit Sub
                                     End If
 
                                     If Trim(row("post_code").ToString) = "" Then
                                         MsgBox("BL : " & stBLNo & " Transhipment Postcode ไม่บันทึกค่า กรุณาแก้ไข")
+                                        Conn.CloseConnection(SqlConn)
                                         Kill(strValue)
                                         Exit Sub
                                     End If
@@ -858,7 +866,7 @@ Partial Public Class frmMMAN
                                     thc_charge = gen.FullSpaceFront(asThc(0), 14)
                                     thc_dec = gen.FullZero(asThc(1), 2)
                                 Else
-                                    thc_charge = gen.FullSpace(asThc(0), 14)
+                                    thc_charge = gen.FullSpaceFront(asThc(0), 14)
                                     thc_dec = "00"
                                 End If
 
@@ -905,12 +913,12 @@ Partial Public Class frmMMAN
                         sFile = "Y"
                     End If
                     '-------------------- Check required BL values ----------------
-                    If stPOL = "" Then
+                    If Trim(stPOL) = "" Then
                         MsgBox("BL No. : " & stBLNo & " กรุณาใส่ค่า POL ก่อน Export Data ")
                         Kill(strValue)
                         Exit Sub
                     End If
-                    If stPOD = "" Then
+                    If Trim(stPOD) = "" Then
                         MsgBox("BL No. : " & stBLNo & " กรุณาใส่ค่า POD ก่อน Export Data ")
                         Kill(strValue)
                         Exit Sub
