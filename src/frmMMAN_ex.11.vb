@@ -56,8 +56,8 @@ Partial Public Class frmMMAN_ex
             '=== Get Ship Operator ===
             SqlConn = Conn.OpenConnection(StrConn)
             ' The tax id is trimmed and its quotes are doubled because it is placed inside the SQL
-            ' text. When no shipagent row matches, Rows(0) throws. The empty Catch then stops the
-            ' export silently, after HMAN.txt has already been deleted.
+            ' text. When no shipagent row matches, Rows(0) throws. The Catch then stops the
+            ' export with an error message, after HMAN.txt has already been deleted.
             ds = Conn.SelectDataset("Select * from shipagent Where tax_id = '" & Replace(Trim(txShipId.Text), "'", "''") & "'", "ship", SqlConn)
             dt = ds.Tables("ship")
             Conn.CloseConnection(SqlConn)
@@ -372,11 +372,10 @@ Partial Public Class frmMMAN_ex
 
                         End If
 
-                        ' Keeps the trimmed shipper description minus its last two characters. An
-                        ' empty shipper_all_desc gives a length of -2, which Mid rejects with an
-                        ' exception. The empty Catch then ends the export with no message and
-                        ' leaves the file partly written.
-                        HData = "H04" & shipper_country & Mid(strSort, 1, Len(Trim(strSort)) - 2)
+                        ' Keeps the trimmed shipper description minus its last two characters,
+                        ' where the party picker puts the country. An empty or one-character
+                        ' shipper_all_desc gives an empty text.
+                        HData = "H04" & shipper_country & Mid(strSort, 1, Math.Max(Len(Trim(strSort)) - 2, 0))
 
                         If File.Exists(mFile) = True Then
                             Wlog.AppendLog(mFile, HData)
@@ -433,9 +432,8 @@ Partial Public Class frmMMAN_ex
 
                         End If
 
-                        ' Same rule as H04: an empty consignee_all_desc gives Mid a length of -2
-                        ' and ends the export through the empty Catch.
-                        HData = "H05" & consignee_country & Mid([cstr], 1, Len(Trim([cstr])) - 2)
+                        ' Same rule as H04 for consignee_all_desc.
+                        HData = "H05" & consignee_country & Mid([cstr], 1, Math.Max(Len(Trim([cstr])) - 2, 0))
 
                         If File.Exists(mFile) = True Then
                             Wlog.AppendLog(mFile, HData)
@@ -489,8 +487,8 @@ Partial Public Class frmMMAN_ex
                         End If
 
                         ' Unlike H04 and H05, this takes the untrimmed length of notii, so its
-                        ' trailing padding stays in the record. The empty-input case from H04
-                        ' cannot happen here unless notii is shorter than 2 characters.
+                        ' trailing padding stays in the record. notii is always 175 characters
+                        ' wide, so the length is never below 2.
                         HData = "H06" & Notification_country & Mid(notii, 1, Len(notii) - 2)
 
                         If File.Exists(mFile) = True Then
@@ -667,7 +665,7 @@ Partial Public Class frmMMAN_ex
             End If
 
         Catch ex As Exception
-
+            MsgBox("Export File Error : " & ex.Message)
         End Try
 
     End Sub
