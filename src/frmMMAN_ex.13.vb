@@ -292,7 +292,7 @@ Partial Public Class frmMMAN_ex
                                     sTHC = Mid(gen.FullSpaceFront(arrWght(0), 14), 5, 10)
                                     sThcDec = gen.FullZero(arrWght(1), 2)
                                 Else
-                                    sTHC = Mid(gen.FullSpace(arrWght(0), 14), 5, 10)
+                                    sTHC = Mid(gen.FullSpaceFront(arrWght(0), 14), 5, 10)
                                     sThcDec = "00"
                                 End If
 
@@ -396,7 +396,7 @@ Partial Public Class frmMMAN_ex
                                 sShipperAddr = gen.FullSpace("", 70) & gen.FullSpace("", 35) & gen.FullSpace("", 35) & gen.FullSpace("", 35)
                             End If
                         End If
-                        sFieldData = "H04" & sShipCountry & gen.FullSpace(Mid(sShipAllDesc, 1, Len(Trim(sShipAllDesc)) - 2), 175)
+                        sFieldData = "H04" & sShipCountry & gen.FullSpace(Mid(sShipAllDesc, 1, Math.Max(Len(Trim(sShipAllDesc)) - 2, 0)), 175)
                         If System.IO.File.Exists(strFile) = True Then
                             Wlog.AppendLog(strFile, sFieldData)
                         Else
@@ -450,7 +450,7 @@ Partial Public Class frmMMAN_ex
                                 sCneeAddr = gen.FullSpace("", 70) & gen.FullSpace("", 35) & gen.FullSpace("", 35) & gen.FullSpace("", 35)
                             End If
                         End If
-                        sFieldData = "H05" & scneeCountry & gen.FullSpace(Mid(sConsAllDesc, 1, Len(Trim(sConsAllDesc)) - 2), 175)
+                        sFieldData = "H05" & scneeCountry & gen.FullSpace(Mid(sConsAllDesc, 1, Math.Max(Len(Trim(sConsAllDesc)) - 2, 0)), 175)
 
                         If System.IO.File.Exists(strFile) = True Then
                             Wlog.AppendLog(strFile, sFieldData)
@@ -469,7 +469,7 @@ Partial Public Class frmMMAN_ex
                         If (snotifyCountry = "") Then
                             If Not snotifyCode = "" Then
                                 SqlConn = Conn.OpenConnection("")
-                                strSQL2 = "Select * From customer Where cust_code = '" & sshipperCode & "'"
+                                strSQL2 = "Select * From customer Where cust_code = '" & snotifyCode & "'"
                                 ds2 = Conn.SelectDataset(strSQL2, "noti", SqlConn)
                                 tbl2 = ds2.Tables("noti")
                                 For Each ar In tbl2.Rows
@@ -487,7 +487,7 @@ Partial Public Class frmMMAN_ex
                         Else
                             If Not snotifyCode = "" Then
                                 SqlConn = Conn.OpenConnection("")
-                                strSQL2 = "Select * From customer Where cust_code = '" & sshipperCode & "'"
+                                strSQL2 = "Select * From customer Where cust_code = '" & snotifyCode & "'"
                                 ds2 = Conn.SelectDataset(strSQL2, "shipper", SqlConn)
                                 tbl2 = ds2.Tables("shipper")
                                 For Each ar In tbl2.Rows
@@ -666,7 +666,8 @@ Partial Public Class frmMMAN_ex
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
+            If System.IO.File.Exists(strFile) Then Kill(strFile)
         End Try
     End Sub
 
