@@ -213,6 +213,7 @@ Partial Public Class frmMMAN_ex
                 Dim strSqlx As String
                 strSqlx = " Select * from shipagent where tax_id = '" & Replace(dr("company_tax_no").ToString, "'", "''") & "'"
 
+                Conn.CloseConnection(SqlConn)
                 SqlConn = Conn.OpenConnection("")
 
                 dsx = Conn.SelectDataset(strSqlx, "shipagent", SqlConn)
@@ -222,6 +223,7 @@ Partial Public Class frmMMAN_ex
                 ' when no agent has that tax number.
                 If dtx.Rows.Count = 0 Then
                     strSqlx = " Select * from shipagent where shipagent_code = '" & Replace(dr("shipagent_code").ToString, "'", "''") & "'"
+                    Conn.CloseConnection(SqlConn)
                     SqlConn = Conn.OpenConnection("")
                     dsx = Conn.SelectDataset(strSqlx, "shipagent", SqlConn)
                     dtx = dsx.Tables("shipagent")
