@@ -195,6 +195,7 @@ Partial Public Class frmMMAN_ex
 
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MessageBox.Show(ex.Message, "Warning!!")
 
         End Try
     End Sub
