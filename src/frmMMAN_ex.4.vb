@@ -42,7 +42,7 @@ Partial Public Class frmMMAN_ex
             ' The display text of the current code is looked up before Set_Dropdown reloads the
             ' list, then reselected by exact text. The search starts after index 1, and only an
             ' index above 0 is applied, so a match on the first item is never reselected.
-            sCur_value = SetCursorDDL(strsql, "cargotype", " Where CARGOTYPE_CODE = '" & Replace(cbCargoType.SelectedValue.ToString, "'", "''") & "'")
+            sCur_value = SetCursorDDL(strsql, "cargotype", " Where CARGOTYPE_CODE = '" & Replace(Convert.ToString(cbCargoType.SelectedValue), "'", "''") & "'")
             Call Set_Dropdown(strsql, "cargo_type", cbCargoType, "Show", "CARGOTYPE_CODE")
             retindex = cbCargoType.FindStringExact(sCur_value, If(cbCargoType.Items.Count > 2, 1, -1))
             If retindex > 0 Then
@@ -57,7 +57,7 @@ Partial Public Class frmMMAN_ex
 
     Private Sub cbCargoType_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbCargoType.LostFocus
         If cbCargoType.Text <> "" Then
-            If IsDBNull(cbCargoType.SelectedValue) Or cbCargoType.SelectedValue.ToString = Nothing Then
+            If IsDBNull(cbCargoType.SelectedValue) OrElse cbCargoType.SelectedValue Is Nothing OrElse cbCargoType.SelectedValue.ToString = Nothing Then
             Else
                 ' Only cargo type code "2" enables the IMO class and UN number boxes. Any other
                 ' code disables both and clears their selection. Empty text or a DBNull selected
@@ -104,7 +104,7 @@ Partial Public Class frmMMAN_ex
 
     Private Sub cbSCargoType_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbSCargoType.LostFocus
         If cbSCargoType.Text <> "" Then
-            If IsDBNull(cbSCargoType.SelectedValue) Or cbSCargoType.SelectedValue.ToString = Nothing Then
+            If IsDBNull(cbSCargoType.SelectedValue) OrElse cbSCargoType.SelectedValue Is Nothing OrElse cbSCargoType.SelectedValue.ToString = Nothing Then
             Else
                 ' Only cargo type code "2" enables the second IMO class and UN number boxes. Any
                 ' other code disables and clears them.
