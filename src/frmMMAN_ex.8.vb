@@ -227,6 +227,7 @@ Partial Public Class frmMMAN_ex
                                 For Each myr2 In dtCode.Rows
                                     If Trim(myr2("cust_country").ToString) = "" Then
                                         MsgBox("BL : " + sBLNo + " Shipper Country ไม่บันทึกค่า กรุณาแก้ไข")
+                                        Conn.CloseConnection(SqlConn)
                                         Kill(sXmlFile)
                                         Exit Sub
                                     End If
@@ -352,6 +353,7 @@ Partial Public Class frmMMAN_ex
                                 For Each myr2 In dtCode.Rows
                                     If Trim(myr2("cust_country").ToString) = "" Then
                                         MsgBox("BL : " + sBLNo + " Consignee Country ไม่บันทึกค่า กรุณาแก้ไข")
+                                        Conn.CloseConnection(SqlConn)
                                         Kill(sXmlFile)
                                         Exit Sub
                                     End If
@@ -571,16 +573,19 @@ Partial Public Class frmMMAN_ex
                                 For Each myr2 In dtCode.Rows
                                     If Trim(myr2("company_tax_no").ToString) = "" Then
                                         MsgBox("BL : " + sBLNo + " Transhipment Tax no ไม่บันทึกค่า กรุณาแก้ไข")
+                                        Conn.CloseConnection(SqlConn)
                                         Kill(sXmlFile)
                                         Exit Sub
                                     End If
                                     If Trim(myr2("cust_country").ToString) = "" Then
                                         MsgBox("BL : " + sBLNo + " Transhipment Country ไม่บันทึกค่า กรุณาแก้ไข")
+                                        Conn.CloseConnection(SqlConn)
                                         Kill(sXmlFile)
                                         Exit Sub
                                     End If
                                     If Trim(myr2("post_code").ToString) = "" Then
                                         MsgBox("BL : " + sBLNo + " Transhipment Postcode ไม่บันทึกค่า กรุณาแก้ไข")
+                                        Conn.CloseConnection(SqlConn)
                                         Kill(sXmlFile)
                                         Exit Sub
                                     End If
@@ -630,16 +635,19 @@ Partial Public Class frmMMAN_ex
                                 For Each myr2 In dtCode.Rows
                                     If Trim(myr2("company_tax_no").ToString) = "" Then
                                         MsgBox("BL : " + sBLNo + " Transhipment Tax no ไม่บันทึกค่า กรุณาแก้ไข")
+                                        Conn.CloseConnection(SqlConn)
                                         Kill(sXmlFile)
                                         Exit Sub
                                     End If
                                     If Trim(myr2("cust_country").ToString) = "" Then
                                         MsgBox("BL : " + sBLNo + " Transhipment Country ไม่บันทึกค่า กรุณาแก้ไข")
+                                        Conn.CloseConnection(SqlConn)
                                         Kill(sXmlFile)
                                         Exit Sub
                                     End If
                                     If Trim(myr2("post_code").ToString) = "" Then
                                         MsgBox("BL : " + sBLNo + " Transhipment Postcode ไม่บันทึกค่า กรุณาแก้ไข")
+                                        Conn.CloseConnection(SqlConn)
                                         Kill(sXmlFile)
                                         Exit Sub
                                     End If
