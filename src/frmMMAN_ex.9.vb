@@ -210,7 +210,7 @@ Partial Public Class frmMMAN_ex
             ' .Index throws and control drops into the Catch below, which restarts the search from
             ' the top.
             i = lsMMAN.FindItemWithText(Me.txBlSearch.Text, True, old_i).Index
-            If i > 0 Then
+            If i >= 0 Then
                 If Trim(txBLNo.Text) <> "" Then
                     s = lsMMAN.FindItemWithText(Trim(txBLNo.Text)).Index
                     lsMMAN.Items(s).Selected = False
@@ -231,7 +231,7 @@ Partial Public Class frmMMAN_ex
                     ' wrapped hit does not stay selected alongside it.
                     lsMMAN.Items(old_i - 1).Selected = False
                     i = lsMMAN.FindItemWithText(Me.txBlSearch.Text, True, 0).Index
-                    If i > 0 Then
+                    If i >= 0 Then
                         If Trim(txBLNo.Text) <> "" Then
                             t = lsMMAN.FindItemWithText(Trim(txBLNo.Text)).Index
                             lsMMAN.Items(t).Selected = False
@@ -257,7 +257,7 @@ Partial Public Class frmMMAN_ex
             ' If the BL is not in the list, .Index on Nothing throws and the empty Catch swallows
             ' it, leaving the selection and the detail fields unchanged.
             s = lsMMAN.FindItemWithText(bl).Index
-            If s > 0 Then
+            If s >= 0 Then
                 If Trim(bl) <> "" Then
                     t = lsMMAN.FindItemWithText(Trim(bl)).Index
                     lsMMAN.Items(t).Selected = False
@@ -281,6 +281,7 @@ Partial Public Class frmMMAN_ex
         ' nothing loads unless a row is selected.
         If lsMMAN.SelectedItems.Count > 0 Then
             SqlConn = Conn.OpenConnection("")
+            Try
             ' Apostrophes are doubled here and in every query below so that values stay inside
             ' their quoted SQL literals.
             SQL = "Select * from hman_bl_edi where reference_no = '" & Replace(txRefno.Text, "'", "''") & "' and bl_no = '" & Replace(vBL, "'", "''") & "'"
@@ -502,7 +503,9 @@ Partial Public Class frmMMAN_ex
                 txFSeq.Text = dr("seq_no").ToString
 
             Next
-            Conn.CloseConnection(SqlConn)
+            Finally
+                Conn.CloseConnection(SqlConn)
+            End Try
             ' Freight editing is enabled only after a BL has been loaded through this path.
             btFreight.Enabled = True
         End If
@@ -548,10 +551,11 @@ Partial Public Class frmMMAN_ex
                     Dim xml As New eman.XML_Converter
                     Call xml.GenFlateToXML("MMAN", modGParam.in_path, out_path, edi_code, edi_desc, edi_doc_path, Mess, "", "")
                     ' The flat file is deleted only after conversion succeeds. If GenFlateToXML
-                    ' throws, the file is kept and no message is shown.
+                    ' throws, the file is kept and the error message is shown.
                     Kill(modGParam.in_path)
                     MsgBox("Export XML File To : " & out_path & " Already")
                 Catch ex As Exception
+                    MsgBox(ex.Message)
                 End Try
                 sXML = False
             End If
