@@ -73,6 +73,7 @@ Partial Public Class frmSHBE
                 Dim dtS As New DataTable
 
                 sSQLR = " Select * from profile "
+                Conn.CloseConnection(SqlConn)
                 SqlConn = Conn.OpenConnection("")
                 ds = Conn.SelectDataset(sSQLR, "profile", SqlConn)
                 dt = ds.Tables("profile")
@@ -113,7 +114,9 @@ Partial Public Class frmSHBE
                 dsS = Conn.SelectDataset(sSQLS, "tax_id", SqlConn)
                 dtS = dsS.Tables("tax_id")
                 For Each dr1 As Object In dtS.Rows
-                    txShipName.Text = dr1("shipagent_branch").ToString
+                    ' The branch stored on the header wins; the agent's own branch fills it only
+                    ' when the header has none.
+                    If dr("shipagent_branch").ToString = "" Then txShipBranch.Text = dr1("shipagent_branch").ToString
                     txShipName.Text = dr1("shipagent_name").ToString
                     If txShipBranch.Text = "" Then txShipBranch.Text = "000000"
                 Next
