@@ -90,6 +90,7 @@ Partial Public Class frmSHBE
                     ' Once txRefNo is filled, the next save takes the Else branch and adds lines
                     ' to this same reference.
                     txRefNo.Text = sRefno
+                    Conn.CloseConnection(SqlConn)
                     gen.Updaterefno("RMMAN")
                     SqlConn = Conn.OpenConnection("")
                     sSql = "Insert INTO rmman_edi_det(reference_no,seq_no,doctype,action,operator_tax_no,operator_branch,NOHBL "
@@ -216,6 +217,7 @@ Partial Public Class frmSHBE
                                 ElseIf Trim(cbDoctype.Text) = "MMAN" Then
                                     sValue = txBLNo.Text
                                 End If
+                                Conn.CloseConnection(SqlConn)
                                 iDseqs = gen.getSeqNoSDetail("rmman_rea_det", txRefNo.Text, "Item_no", txDseq.Text) + 1
                                 SqlConn = Conn.OpenConnection("")
                                 sSql = "Insert INTO rmman_rea_det(reference_no,Item_no,seq_no,keyDdata,doctype,reatype,reacode,last_entry) "
@@ -275,6 +277,8 @@ Partial Public Class frmSHBE
 
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MsgBox(ex.ToString())
+            Exit Sub
         End Try
 
         Dim sValueH As String = ""
