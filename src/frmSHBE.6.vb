@@ -62,14 +62,15 @@ Partial Public Class frmSHBE
             listviewY = CType(y, ListViewItem)
 
             Dim xValue As Decimal = Decimal.Zero
+            Dim yValue As Decimal = Decimal.Zero
 
             ' Any exception here leaves compareResult at 0, so that pair counts as equal and the
             ' sort goes on.
             Try
-                ' Only x's text decides the numeric path. Numbers then sort by value, so 9 comes
+                ' Both texts must parse to take the numeric path. Numbers then sort by value, so 9 comes
                 ' before 10, where a text compare would put 10 first.
-                If Decimal.TryParse(listviewX.SubItems(ColumnToSort).Text, xValue) Then
-                    compareResult = Decimal.Compare(CDec(listviewX.SubItems(ColumnToSort).Text), CDec(listviewY.SubItems(ColumnToSort).Text))
+                If Decimal.TryParse(listviewX.SubItems(ColumnToSort).Text, xValue) AndAlso Decimal.TryParse(listviewY.SubItems(ColumnToSort).Text, yValue) Then
+                    compareResult = Decimal.Compare(xValue, yValue)
                 Else
                     ' Perform the default comparison, which is a String compare
                     compareResult = ObjectCompare.Compare(listviewX.SubItems(ColumnToSort).Text, listviewY.SubItems(ColumnToSort).Text)
@@ -125,7 +126,7 @@ Partial Public Class frmSHBE
             MsgBox("กรุณาเลือก Detail ในการ Export ข้อมูลด้วย")
             Exit Sub
         End If
-        ' sXML stays True through btExport_Click and the steps after it. The empty Catch lets it
+        ' sXML stays True through btExport_Click and the steps after it. The Catch lets it
         ' return to False even when the export fails.
         sXML = True
         Call btExport_Click(sender, e)
@@ -142,23 +143,25 @@ Partial Public Class frmSHBE
         Try
 
             SqlConn = Conn.OpenConnection("")
-            Dim sql As String
-            sql = "select * from Profile "
+            Try
+                Dim sql As String
+                sql = "select * from Profile "
 
-            DS = Conn.SelectDataset(sql, "Profile", SqlConn)
-            DT = DS.Tables("Profile")
-            ' Each Profile row overwrites both paths, so with several rows the last one wins.
-            For Each Dr As DataRow In DT.Rows
-                in_path = Dr("rmman_xml_file").ToString
+                DS = Conn.SelectDataset(sql, "Profile", SqlConn)
+                DT = DS.Tables("Profile")
+                ' Each Profile row overwrites both paths, so with several rows the last one wins.
+                For Each Dr As DataRow In DT.Rows
+                    in_path = Dr("rmman_xml_file").ToString
 
-                If Not Dr("pathXMLFile").ToString = "" Then 'Export XML to dir default
-                    sXMLOutputPath = Dr("pathXMLFile").ToString
-                Else 'customize dir
-                    sXMLOutputPath = sPathXML
-                End If
-            Next
-
-            Conn.CloseConnection(SqlConn)
+                    If Not Dr("pathXMLFile").ToString = "" Then 'Export XML to dir default
+                        sXMLOutputPath = Dr("pathXMLFile").ToString
+                    Else 'customize dir
+                        sXMLOutputPath = sPathXML
+                    End If
+                Next
+            Finally
+                Conn.CloseConnection(SqlConn)
+            End Try
 
             Dim NewConv As New XML_Converter
             Call NewConv.GenFlateToXML("RMMAN", in_path, sXMLOutputPath, sRefNo, sDesc, sNex, sFrDate, "", "")
@@ -169,7 +172,7 @@ Partial Public Class frmSHBE
 
             MsgBox("Export XML File To : " & sXMLOutputPath & " " & "Already")
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
         sXML = False
     End Sub
