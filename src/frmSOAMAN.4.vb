@@ -38,7 +38,7 @@ Partial Public Class frmSOAMAN
             TSQL = " Select G_UNITC+' | '+G_UNITN as Show,G_UNITC  from RFPKG "
 
             ' -- เรียกใช้ method
-            Set_Dropdown(TSQL, "unit", cbPUnit, "Show", "unit_code")
+            Set_Dropdown(TSQL, "unit", cbPUnit, "Show", "G_UNITC")
         Else
             ' -- กำหนดข้อความ sql
             TSQL = " Select G_UNITC+' | '+G_UNITN as Show,G_UNITC  from RFPKG "
