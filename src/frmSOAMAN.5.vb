@@ -3,7 +3,10 @@ Imports eman
 Partial Public Class frmSOAMAN
     Inherits System.Windows.Forms.Form
 
+    Private exportOk As Boolean
+
     Private Sub btExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btExport.Click
+        exportOk = False
         If lsSAOMAN.CheckedItems.Count <= 0 Then
             MsgBox("กรุณาเลือก Detail ในการ Export ข้อมูลด้วย")
         Else
@@ -215,6 +218,7 @@ Partial Public Class frmSOAMAN
                     MsgBox("Export File Complete : " & cnt.ToString & " Container Operator(s)")
                     MsgBox("Export File To : " & fpath & " Already")
                 End If
+                exportOk = True
 
             Catch ex As Exception
                 MsgBox(ex.ToString)
@@ -403,6 +407,10 @@ Partial Public Class frmSOAMAN
             ' The flat file is written to the profile's mman_xml_file path, which the loop below
             ' reads back as in_path.
             Call btExport_Click(sender, e)
+            If Not exportOk Then
+                sXML = False
+                Exit Sub
+            End If
 
             Dim dset_XML As New DataSet
             Dim dtable_XML As New DataTable
@@ -443,12 +451,12 @@ Partial Public Class frmSOAMAN
                 XML_conv.GenFlateToXML("SAOPER", in_path, pathXML, BuType, RefNo, doc_no, path, "", "")
 
                 ' The flat file is removed only after the conversion returns. If the conversion
-                ' throws, the file stays and the exception is discarded without a message.
+                ' throws, the file stays and the exception message is shown.
                 Kill(in_path)
                 MsgBox("Export XML File To : " & pathXML & " Already")
 
             Catch ex As Exception
-
+                MsgBox(ex.ToString)
             End Try
             ' This is reached whether or not the conversion failed, so later direct exports show
             ' their messages again.
