@@ -93,9 +93,9 @@ Partial Public Class frmSOAMAN
                 sReserve2 = gen.FullSpace("", 2)
                 sReserve3 = gen.FullSpace("", 4)
                 dtAr = dtpArrival.Value
-                ' The custom format uses the current culture's calendar, so the year digits depend
-                ' on the machine's regional settings.
-                sDate = dtAr.ToString("yyyyMMdd")
+                ' The invariant culture uses the Gregorian calendar, so the year digits do not
+                ' depend on the machine's regional settings.
+                sDate = dtAr.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture)
                 sModeAttach = gen.FullSpace(Trim("23"), 2) '' 23= attach edi file
 
                 ' Field order and widths form the record layout; reordering or resizing any part
@@ -245,7 +245,7 @@ Partial Public Class frmSOAMAN
                 sReserve2 = gen.FullSpace("", 2)
                 sReserve3 = gen.FullSpace("", 4)
                 dtAr = dtpArrival.Value
-                sDate = dtAr.ToString("yyyyMMdd")
+                sDate = dtAr.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture)
                 sModeAttach = gen.FullSpace(Trim("23"), 2) '' 23= attach edi file
 
                 sHead = "MAS" & sCarrierCode & sVoy & sCallSign & sPOD & sReserve & sReserve2 & sReserve3 & sDate & sModeAttach
@@ -366,6 +366,8 @@ Partial Public Class frmSOAMAN
                 'clear record space
                 DeleteSpaceRecord()
 
+            Else
+                Conn.CloseConnection(SqlConn)
             End If
         Catch ex As Exception
             ' Removes whatever part of the copy was already inserted under sRefNo, in both tables,
