@@ -52,8 +52,8 @@ Partial Public Class frmSOAMAN
                 old_shipBranch = dr.Item("shipagent_branch").ToString()
                 old_ComBranch = dr.Item("company_branch").ToString()
                 ' The stored date is turned into text and then converted back to a Date using the
-                ' current culture, so old_berth always has a value to compare with the picker.
-                old_berth = dr.Item("arrival_date").ToString()
+                ' current culture. A NULL date leaves old_berth at its default value.
+                If Not IsDBNull(dr.Item("arrival_date")) Then old_berth = dr.Item("arrival_date").ToString()
                 old_pod = dr.Item("port_of_discharge").ToString()
             Next
 
@@ -166,7 +166,7 @@ Partial Public Class frmSOAMAN
                         "received_ctrn_no = '" & SqlStr(txRCVNo.Text) & "'," & _
                         "company_tax_no = '" & SqlStr(txComTaxNo.Text) & "'," & _
                         "company_branch = '" & SqlStr(txComBranch.Text) & "'," & _
-                        "arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "'," & _
+                        "arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'," & _
                         "shipagent_tax_id = '" & SqlStr(txShipId.Text) & "'" & _
                           ",shipagent_branch = '" & SqlStr(txShipBranch.Text) & "'" & _
                           ",edi_user_id = '" & SqlStr(txUserId.Text) & "'" & _
@@ -246,7 +246,7 @@ Partial Public Class frmSOAMAN
         If txShipId.Text <> "" Then
             ' In VB, a String equals Nothing when it is empty. This branch is therefore skipped
             ' both when no value is bound and when the bound value is blank.
-            If IsDBNull(txShipId.SelectedValue) Or txShipId.SelectedValue.ToString = Nothing Then
+            If txShipId.SelectedValue Is Nothing OrElse IsDBNull(txShipId.SelectedValue) OrElse txShipId.SelectedValue.ToString = Nothing Then
             Else
                 sq = " Select tax_id from shipagent where tax_id = '" & SqlStr(txShipId.SelectedValue.ToString) & "'"
                 Set_Dropdown2(sq, "shipagent", txShipId, "tax_id")
@@ -346,7 +346,7 @@ Partial Public Class frmSOAMAN
     Private Sub txComTaxNo_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txComTaxNo.LostFocus
         Dim sq As String = ""
         If txComTaxNo.Text <> "" Then
-            If IsDBNull(txComTaxNo.SelectedValue) Or txComTaxNo.SelectedValue.ToString = Nothing Then
+            If txComTaxNo.SelectedValue Is Nothing OrElse IsDBNull(txComTaxNo.SelectedValue) OrElse txComTaxNo.SelectedValue.ToString = Nothing Then
             Else
                 sq = " Select tax_id from shipagent where tax_id = '" & SqlStr(txComTaxNo.SelectedValue.ToString) & "'"
                 Set_Dropdown2(sq, "shipagent", txComTaxNo, "tax_id")
