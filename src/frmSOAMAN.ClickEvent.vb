@@ -109,6 +109,7 @@ Partial Public Class frmSOAMAN
                         gen.Updaterefno("SAOPER")
                         Dim sUStr As String
                         sUStr = ""
+                        Conn.CloseConnection(SqlConn)
                         SqlConn = Conn.OpenConnection("")
                         ' The vessel row is matched on the same voyage, callsign, arrival date,
                         ' processing indicator and port of discharge as the header. These keys
@@ -118,6 +119,9 @@ Partial Public Class frmSOAMAN
                         ' not the header insert.
                         rs = Conn.Update_Insert_Delete_Data(sUStr, SqlConn)
                         Conn.CloseConnection(SqlConn)
+                    Else
+                        Conn.CloseConnection(SqlConn)
+                        Exit Try
                     End If
 
                     SqlConn = Conn.OpenConnection("")
