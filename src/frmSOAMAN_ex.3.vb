@@ -40,8 +40,8 @@ Partial Public Class frmSOAMAN_ex
             lsSAOMAN.Items.Clear()
             stopcer = False
 
-            ' Variables are declared outside the loop, so ship_name keeps the previous row's value
-            ' when no shipagent row is found for this one.
+            ' Variables are declared outside the loop; ship_name is cleared for each row, so it is
+            ' left empty when no shipagent row is found for this one.
             For Each dr In dt.Rows
                 seq_no = dr("seq_no").ToString
                 ship_tax = dr("container_opt_tax_id").ToString
@@ -71,6 +71,7 @@ Partial Public Class frmSOAMAN_ex
                     dtShip = dsShip.Tables("shipagent")
                 End If
                 ' If several shipagent rows match, the last one's name is used.
+                ship_name = ""
                 For Each objshipagent In dtShip.Rows
                     ship_name = objshipagent("shipagent_name").ToString
                 Next
@@ -202,6 +203,9 @@ Partial Public Class frmSOAMAN_ex
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            txRCVNo.ReadOnly = True
+            btRCV.Enabled = False
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
