@@ -35,7 +35,7 @@ Partial Public Class frmSOAMAN_ex
         Dim sql As String = ""
         If cbPUnit.Text = "" Then
             sql = " Select G_UNITC+' | '+G_UNITN as Show,G_UNITC  from RFPKG "
-            Set_Dropdown(sql, "unit", cbPUnit, "Show", "unit_code")
+            Set_Dropdown(sql, "unit", cbPUnit, "Show", "G_UNITC")
         Else
             sql = " Select G_UNITC+' | '+G_UNITN as Show,G_UNITC  from RFPKG "
             Dim cursor As String = ""
