@@ -109,6 +109,7 @@ Partial Public Class frmSOAMAN_ex
                         txRefNo.Text = new_ref_no
                         gen.Updaterefno("SAOPER")
                         SO_cmd = ""
+                        Conn.CloseConnection(SqlConn)
                         SqlConn = Conn.OpenConnection("")
                         ' Marks the vessel record as manifested. It matches on the same voyage,
                         ' callsign, arrival time, process indicator and discharge port that were
@@ -116,6 +117,10 @@ Partial Public Class frmSOAMAN_ex
                         SO_cmd = "Update vessel_edi Set mman_tran = 'Y' where voyage = '" & SqlText(txVoy.Text) & "' and callsign = '" & SqlText(txCallsign.Text) & "' and arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "' and processing_indicator = '" & SqlText(flag_status) & "' and port_of_discharge = '" & SqlText(txPOD.Text) & "'"
                         executed = Conn.Update_Insert_Delete_Data(SO_cmd, SqlConn)
                         Conn.CloseConnection(SqlConn)
+                    Else
+                        Conn.CloseConnection(SqlConn)
+                        MsgBox("Update Unsuccess")
+                        Exit Sub
                     End If
                     SqlConn = Conn.OpenConnection("")
                     Dim cntr_insert As String = ""
@@ -322,6 +327,7 @@ Partial Public Class frmSOAMAN_ex
                     If chkseq > 0 Then
                         MsgBox("Container Operator Tax ID ซ้ำ กรุณาป้อนใหม่")
                         cbOperator.Select()
+                        Conn.CloseConnection(SqlConn)
                         Exit Sub
                     End If
                     cntr_update = "Insert INTO mman_bl_edi(seq_no,reference_no,voyage,callsign,arrival_date,priority_no, "
@@ -334,7 +340,7 @@ Partial Public Class frmSOAMAN_ex
                     ' The line is found by the old operator tax ID, so the operator itself can be
                     ' replaced. Arrival date is copied down so the line agrees with the header
                     ' just updated.
-                    cntr_update = "Update mman_bl_edi Set container_opt_tax_id = '" & SqlText(cbOperator.Text) & "'"
+                    cntr_update = "Update mman_bl_edi Set container_opt_tax_id = '" & SqlText(cbOperator.Text) & "',container_opt_branch = '" & SqlText(opr_branch_up) & "'"
                     cntr_update = cntr_update + ",gwt = " + gwt_up + ",wt_unit = '" + SqlText(wt_unit_up) + "',total_pkg = " + total_pkg_up + ",pkg_unit = '" + SqlText(pkg_unit_up) + "',no_hbl = " + no_hbl_up + ",no_container = " + no_cntr_up + ",arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "'"
                     cntr_update = cntr_update + " Where reference_no = '" + SqlText(new_ref_no) + "' and container_opt_tax_id = '" + SqlText(old_opr_name_up) + "'"
                 End If
