@@ -463,6 +463,7 @@ Partial Public Class frmSOAMAN_ex
             MsgBox("Export XML File To : " & OutPath & " Already")
 
         Catch ex As Exception
+            MsgBox(ex.ToString)
         End Try
         ' This reset sits outside the Try, so later direct exports show their completion messages
         ' again even if conversion throws.
