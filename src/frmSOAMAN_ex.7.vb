@@ -358,6 +358,9 @@ Partial Public Class frmSOAMAN_ex
                 SetDataToUI(TekRefNo)
                 Set_DataGrid(TekRefNo)
                 Conn.CloseConnection(SqlConn)
+            Else
+                Conn.CloseConnection(SqlConn)
+                MsgBox("Copy Reference : " & txRefNo.Text & " Failed ")
             End If
         Catch ex As Exception
             ' Any exception removes every header and detail row under the new reference, undoing a
