@@ -78,11 +78,16 @@ Partial Public Class frmSOAMAN_ex
             yvalue = 0.0
             'sort data type number.
             Try
-                ' Only x decides whether the column is numeric. If x parses but y does not, the
-                ' conversion of y throws, the empty Catch swallows it, and compareResult stays 0,
-                ' so the pair counts as equal.
-                If Decimal.TryParse(listviewX.SubItems(ColumnToSort).Text, xvalue) Then
-                    compareResult = Decimal.Compare(CType(listviewX.SubItems(ColumnToSort).Text, Decimal), CType(listviewY.SubItems(ColumnToSort).Text, Decimal))
+                ' Two numbers are compared numerically. A number always sorts before text, and two
+                ' texts are compared as strings.
+                Dim xIsNum As Boolean = Decimal.TryParse(listviewX.SubItems(ColumnToSort).Text, xvalue)
+                Dim yIsNum As Boolean = Decimal.TryParse(listviewY.SubItems(ColumnToSort).Text, yvalue)
+                If xIsNum AndAlso yIsNum Then
+                    compareResult = Decimal.Compare(xvalue, yvalue)
+                ElseIf xIsNum Then
+                    compareResult = -1
+                ElseIf yIsNum Then
+                    compareResult = 1
                 Else
                     'sort data type String. 
                     compareResult = ObjectCompare.Compare(listviewX.SubItems(ColumnToSort).Text, listviewY.SubItems(ColumnToSort).Text)
@@ -159,9 +164,8 @@ Partial Public Class frmSOAMAN_ex
                 old_chatno = dr("company_tax_no").ToString
                 old_ship = dr("shipagent_branch").ToString
                 old_chatbr = dr("company_branch").ToString
-                ' A null arrival_date becomes an empty string here, and CDate then throws. Control
-                ' jumps to the Catch, so nothing is logged or updated for that record.
-                old_arr = CDate(dr("arrival_date").ToString)
+                ' A null arrival_date leaves old_arr at the default Date.
+                If Not IsDBNull(dr("arrival_date")) Then old_arr = CDate(dr("arrival_date").ToString)
                 old_pod = dr("port_of_discharge").ToString
             Next
             Dim sSql As String = ""
@@ -337,7 +341,7 @@ Partial Public Class frmSOAMAN_ex
         Else
             ' The shipagent table is queried only when the combo box holds a selected value. Typed
             ' text alone does not trigger it.
-            If IsDBNull(txShipId.SelectedValue) = True Or txShipId.SelectedValue.ToString = vbNullString = True Then
+            If txShipId.SelectedValue Is Nothing OrElse IsDBNull(txShipId.SelectedValue) = True OrElse txShipId.SelectedValue.ToString = vbNullString = True Then
             Else
                 strSqld = " Select tax_id from shipagent where tax_id = '" & SqlText(txShipId.SelectedValue.ToString) & "'"
                 Set_Dropdown2(strSqld, "shipagent", txShipId, "tax_id")
@@ -438,7 +442,7 @@ Partial Public Class frmSOAMAN_ex
         If txComTaxNo.Text = "" Then
             txComName.Text = ""
         Else
-            If IsDBNull(txComTaxNo.SelectedValue) = True Or txComTaxNo.SelectedValue.ToString = vbNullString = True Then
+            If txComTaxNo.SelectedValue Is Nothing OrElse IsDBNull(txComTaxNo.SelectedValue) = True OrElse txComTaxNo.SelectedValue.ToString = vbNullString = True Then
             Else
                 strSqld = " Select tax_id from shipagent where tax_id = '" & SqlText(txComTaxNo.SelectedValue.ToString) & "'"
                 Set_Dropdown2(strSqld, "shipagent", txComTaxNo, "tax_id")
