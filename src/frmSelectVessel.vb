@@ -103,6 +103,7 @@ Public Class frmSelectVessel
         ' fetch and the Tables lookup must use the same key.
         Sh_Taxid = sStr & sWhere
         modGParam.SqlConn = Conn.OpenConnection("")
+        Try
         ' The connection stays open because the per-row shipagent lookups below reuse
         ' modGParam.SqlConn.
         sSQLrec = Conn.SelectDataset(Sh_Taxid, sCaseSelect, modGParam.SqlConn)
@@ -151,6 +152,9 @@ Public Class frmSelectVessel
             wItem = New ListViewItem(AnyData)
             Me.lsVessel.Items.Add(wItem)
         Next
+        Finally
+            Conn.CloseConnection(modGParam.SqlConn)
+        End Try
 
     End Sub
 
@@ -158,6 +162,7 @@ Public Class frmSelectVessel
         cbCallsign.SelectedValue = ""
         cbProcess.SelectedValue = ""
         txVoy.Text = ""
+        txVessel.Text = ""
         dtpArrival.Value = Today
         dtpTo.Value = Today
     End Sub
