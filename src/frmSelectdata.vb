@@ -386,6 +386,7 @@ Public Class frmSelectdata
         sSQL = sStr & sQuery & sOrderSQL
 
         SqlConn = Conn.OpenConnection("")
+        Try
         ' The result table is named after the case code, and the next line reads it back by that
         ' name.
         sSQLrec = Conn.SelectDataset(sSQL, sCaseSelect, SqlConn)
@@ -421,6 +422,7 @@ Public Class frmSelectdata
                 End If
                 sRecStat = Conn.SelectDataset(sQ, "Stat", SqlConn)
                 dtStat = sRecStat.Tables("Stat")
+                strRe = ""
                 ' When a reference has several distinct statuses, the last row read is the one
                 ' shown.
                 For Each drS As DataRow In dtStat.Rows
@@ -464,11 +466,12 @@ Public Class frmSelectdata
                 sRefno = dr("reference_no").ToString
                 sVoy = dr("voyage").ToString
                 sCallsign = dr("callsign").ToString
-                ' If the stored date cannot be converted, the error is ignored and sArDate is not
-                ' updated for this row.
+                ' If the stored date cannot be converted, the error is ignored and the date is
+                ' shown blank for this row.
                 Try
                     sArDate = CDate(dr("arrival_date").ToString).ToString("dd/MM/yyyy HH:mm:ss")
                 Catch ex As Exception
+                    sArDate = ""
                 End Try
 
                 sProindi = dr("processing_indicator").ToString
@@ -499,6 +502,9 @@ Public Class frmSelectdata
                 lsSelect.Items.Add(wItem)
             Next
         End If
+        Finally
+            Conn.CloseConnection(SqlConn)
+        End Try
 
     End Sub
 End Class
