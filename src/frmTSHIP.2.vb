@@ -121,7 +121,7 @@ Partial Public Class frmTSHIP
             Next
 
             SqlConn = Conn.OpenConnection("")
-            Dim SqlStr_D As String = "Select * From tship_bl_edi where reference_no = '" & Replace(refNo, "'", "''") & "'"
+            Dim SqlStr_D As String = "Select * From tship_bl_edi where ReferenceNo = '" & Replace(refNo, "'", "''") & "'"
             sSQLrec = Conn.SelectDataset(SqlStr_D, "tship_bl_edi", SqlConn)
             dt = sSQLrec.Tables("tship_bl_edi")
 
@@ -131,6 +131,7 @@ Partial Public Class frmTSHIP
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MessageBox.Show(ex.Message, "Warning!!")
         End Try
 
     End Sub
@@ -148,13 +149,13 @@ Partial Public Class frmTSHIP
             Dim status As String = ""
             Dim SQLCommand As String
             ' Only active lines are loaded. The CAST sorts ItemNo numerically, so "10" follows
-            ' "9". A non-numeric ItemNo makes the query fail before the list is cleared, so the
-            ' previous lines stay shown.
+            ' "9". A non-numeric ItemNo makes the query fail, and the Catch below then clears the
+            ' list and the detail editor.
             SQLCommand = "Select * From tship_bl_edi where ReferenceNo = '" & Replace(refNo, "'", "''") & "' and active_status = '1' order by CAST(ItemNo AS int)"
 
             sSQLrec = Conn.SelectDataset(SQLCommand, "tship_bl_edi", SqlConn)
             dt = sSQLrec.Tables("tship_bl_edi")
-            ' Cleared only after the query succeeds.
+            ' Cleared here after the query succeeds. The Catch clears it on failure.
             lsDetail.Items.Clear()
             Dim tb As Boolean = False
             Dim l_item As Integer = 0
@@ -216,6 +217,9 @@ Partial Public Class frmTSHIP
             emptyDetail()
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            lsDetail.Items.Clear()
+            emptyDetail()
+            MessageBox.Show(ex.Message, "Warning!!")
         End Try
     End Sub
 
