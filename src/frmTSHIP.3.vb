@@ -78,7 +78,7 @@ Partial Public Class frmTSHIP
     Private Sub cbBrokerTaxno_LostFocus(sender As Object, e As System.EventArgs) Handles cbBrokerTaxno.LostFocus
         Dim qr As String = ""
         If cbBrokerTaxno.Text <> "" Then
-            If IsDBNull(cbBrokerTaxno.SelectedValue) = True Or cbBrokerTaxno.SelectedValue.ToString = Nothing Then
+            If cbBrokerTaxno.SelectedValue Is Nothing OrElse IsDBNull(cbBrokerTaxno.SelectedValue) = True OrElse cbBrokerTaxno.SelectedValue.ToString = Nothing Then
             Else
                 qr = " Select company_tax_no from customer where company_tax_no = '" & Replace(cbBrokerTaxno.SelectedValue.ToString, "'", "''") & "'"
                 Call Set_Dropdown2(qr, "customer", cbBrokerTaxno, "company_tax_no")
@@ -156,7 +156,7 @@ Partial Public Class frmTSHIP
     Private Sub txAccount_LostFocus(sender As Object, e As System.EventArgs) Handles txAccount.LostFocus
         Dim qr As String = ""
         If txAccount.Text <> "" Then
-            If IsDBNull(txAccount.SelectedValue) = True Or txAccount.SelectedValue.ToString = Nothing Then
+            If txAccount.SelectedValue Is Nothing OrElse IsDBNull(txAccount.SelectedValue) = True OrElse txAccount.SelectedValue.ToString = Nothing Then
             Else
                 qr = " Select BankAccountNumber from tblBank where BankAccountNumber = '" & Replace(txAccount.SelectedValue.ToString, "'", "''") & "'"
                 Call Set_Dropdown2(qr, "tblBank", txAccount, "BankAccountNumber")
@@ -281,6 +281,7 @@ Partial Public Class frmTSHIP
                 ' Top 1 ordered by StartDate DESC takes the rate with the latest start date for
                 ' this currency. With no row, the rate and base boxes are not set by this loop.
                 qr = " Select Top 1 * from tblExchangeRateIM Where CurrencyCountryCode = '" & Replace(dr("InvoiceCurrencyCode").ToString, "'", "''") & "' order by StartDate DESC"
+                Conn.CloseConnection(SqlConn)
                 SqlConn = Conn.OpenConnection("")
                 dsx2 = Conn.SelectDataset(qr, "Type", SqlConn)
                 dtx2 = dsx2.Tables("Type")
@@ -310,6 +311,7 @@ Partial Public Class frmTSHIP
                 cntSD = Conn.SelectData("select * from tship_permit_edi Where ReferenceNo = '" & Replace(txRefno.Text, "'", "''") & "' and ItemNo = '" & Replace(txItem.Text, "'", "''") & "'", "cntSD", SqlConn)
                 txSD_cnt.Text = cntSD.ToString
             Next
+            Conn.CloseConnection(SqlConn)
 
         End If
     End Sub
@@ -322,6 +324,7 @@ Partial Public Class frmTSHIP
         Dim sSqlDEL As String
         Dim sSqlDEL1 As String
         Dim sSqlDEL2 As String
+        Dim sSqlDEL3 As String
         If lsDetail.SelectedItems.Count <= 0 Then
             MsgBox("กรุณาเลือก BL Record ก่อนทำการ Delete")
             Exit Sub
@@ -342,14 +345,18 @@ Partial Public Class frmTSHIP
                     sSqlDEL2 = "Delete From tship_exp_edi where ReferenceNo = '" & Replace(txRefno.Text, "'", "''") & "' and ItemNo = '" & Replace(txItem.Text, "'", "''") & "'"
 
                     Conn.Update_Insert_Delete_Data(sSqlDEL2, SqlConn)
+                    sSqlDEL3 = "Delete From tship_permit_edi where ReferenceNo = '" & Replace(txRefno.Text, "'", "''") & "' and ItemNo = '" & Replace(txItem.Text, "'", "''") & "'"
 
-                    ' All three deletes have run by this point; an exception in any of them skips
+                    Conn.Update_Insert_Delete_Data(sSqlDEL3, SqlConn)
+
+                    ' All deletes have run by this point; an exception in any of them skips
                     ' the renumbering and goes to the Catch.
                     MsgBox("Delete Success")
                     Call emptyDetail()
                     ' Renumbering runs after the deletes so the removed item's number is free
                     ' before later items shift down; UpdateSeqNo reads txRefno, so the reference
                     ' must still be set here.
+                    Conn.CloseConnection(SqlConn)
                     Call UpdateSeqNo()
 
                     Set_DataGrid(txRefno.Text)
@@ -382,8 +389,8 @@ Partial Public Class frmTSHIP
         Dim sSqlUPD As String = ""
         For Each dr In dt.Rows
             cntRow = cntRow + 1
-            ' The WHERE uses the old ItemNo held in the loaded DataTable, so the bl, imp and exp
-            ' rows of one item all move to the same new number.
+            ' The WHERE uses the old ItemNo held in the loaded DataTable, so the bl, imp, exp and
+            ' permit rows of one item all move to the same new number.
             sSqlUPD = "Update tship_bl_edi Set ItemNo = '" & cntRow.ToString & "' Where ReferenceNo = '" & Replace(txRefno.Text, "'", "''") & "' and ItemNo = '" & Replace(dr("ItemNo").ToString, "'", "''") & "'"
             Conn.Update_Insert_Delete_Data(sSqlUPD, SqlConn)
             ' Child tables are renumbered in step with tship_bl_edi so their rows keep pointing at
@@ -391,6 +398,8 @@ Partial Public Class frmTSHIP
             sSqlUPD = "Update tship_imp_edi Set ItemNo = '" & cntRow.ToString & "' Where ReferenceNo = '" & Replace(txRefno.Text, "'", "''") & "' and ItemNo = '" & Replace(dr("ItemNo").ToString, "'", "''") & "'"
             Conn.Update_Insert_Delete_Data(sSqlUPD, SqlConn)
             sSqlUPD = "Update tship_exp_edi Set ItemNo = '" & cntRow.ToString & "' Where ReferenceNo = '" & Replace(txRefno.Text, "'", "''") & "' and ItemNo = '" & Replace(dr("ItemNo").ToString, "'", "''") & "'"
+            Conn.Update_Insert_Delete_Data(sSqlUPD, SqlConn)
+            sSqlUPD = "Update tship_permit_edi Set ItemNo = '" & cntRow.ToString & "' Where ReferenceNo = '" & Replace(txRefno.Text, "'", "''") & "' and ItemNo = '" & Replace(dr("ItemNo").ToString, "'", "''") & "'"
             Conn.Update_Insert_Delete_Data(sSqlUPD, SqlConn)
         Next
 
