@@ -164,6 +164,7 @@ Partial Public Class frmTSHIP
                     AppCountry = dr1("ApplicantCountry").ToString
                 Next
             End If
+            Conn.CloseConnection(SqlConn)
 
 
             ' An empty reference number means the header has not been saved yet, so a new one is
@@ -210,7 +211,11 @@ Partial Public Class frmTSHIP
 
                 Val_status = Conn.Update_Insert_Delete_Data(sSQLins, SqlConn)
 
-                MsgBox("Update Header Completed")
+                If Val_status = True Then
+                    MsgBox("Update Header Completed")
+                Else
+                    MsgBox("Save Header Failed")
+                End If
 
             End If
             Conn.CloseConnection(SqlConn)
@@ -283,6 +288,7 @@ Partial Public Class frmTSHIP
                 ' Takes the rate with the most recent StartDate for this currency. With no rate
                 ' row, the rate and base fields are not set by this loop.
                 Dim ssql_inv As String = " Select Top 1 * from tblExchangeRateIM Where CurrencyCountryCode = '" & SqlEscape(dr.Item("InvoiceCurrencyCode").ToString) & "' order by StartDate DESC"
+                Conn.CloseConnection(SqlConn)
                 SqlConn = Conn.OpenConnection("")
                 ds = Conn.SelectDataset(ssql_inv, "Type", SqlConn)
                 dt = ds.Tables("Type")
@@ -309,6 +315,7 @@ Partial Public Class frmTSHIP
                 txSD_cnt.Text = cntSD.ToString
 
             Next
+            Conn.CloseConnection(SqlConn)
         End If
 
     End Sub
