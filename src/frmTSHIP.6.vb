@@ -272,7 +272,7 @@ Partial Public Class frmTSHIP
 
                             ' On a missing permit value, the file is deleted before leaving so no
                             ' incomplete declaration remains.
-                            If sPermitNo = "" Then
+                            If Trim(sPermitNo) = "" Then
                                 MsgBox("กรุณาใส่ค่า Permit No. ก่อน Export")
                                 Kill(FileXML)
                                 Exit Sub
@@ -282,7 +282,7 @@ Partial Public Class frmTSHIP
                                 Kill(FileXML)
                                 Exit Sub
                             End If
-                            If sPermitIssueAuth = "" Then
+                            If Trim(sPermitIssueAuth) = "" Then
                                 MsgBox("Permit No. : " & sPermitNo & " ไม่มี Issue Authority ")
                                 Kill(FileXML)
                                 Exit Sub
