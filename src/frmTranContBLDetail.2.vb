@@ -486,7 +486,7 @@ Partial Public Class frmTranContBLDetail
         Me.cbNUnit_im.FormattingEnabled = True
         Me.cbNUnit_im.Items.AddRange(New Object() {"KGM", "TNE", "GRM", "CTM"})
         Me.cbNUnit_im.Location = New System.Drawing.Point(359, 296)
-        Me.cbNUnit_im.MaxLength = 2
+        Me.cbNUnit_im.MaxLength = 3
         Me.cbNUnit_im.Name = "cbNUnit_im"
         Me.cbNUnit_im.Size = New System.Drawing.Size(54, 21)
         Me.cbNUnit_im.TabIndex = 28
@@ -517,7 +517,7 @@ Partial Public Class frmTranContBLDetail
         Me.cbGUnit_im.FormattingEnabled = True
         Me.cbGUnit_im.Items.AddRange(New Object() {"KGM", "TNE", "GRM", "CTM"})
         Me.cbGUnit_im.Location = New System.Drawing.Point(359, 273)
-        Me.cbGUnit_im.MaxLength = 2
+        Me.cbGUnit_im.MaxLength = 3
         Me.cbGUnit_im.Name = "cbGUnit_im"
         Me.cbGUnit_im.Size = New System.Drawing.Size(54, 21)
         Me.cbGUnit_im.TabIndex = 24
@@ -976,7 +976,7 @@ Partial Public Class frmTranContBLDetail
         Me.cbNUnit_ex.FormattingEnabled = True
         Me.cbNUnit_ex.Items.AddRange(New Object() {"KGM", "TNE", "GRM", "CTM"})
         Me.cbNUnit_ex.Location = New System.Drawing.Point(364, 254)
-        Me.cbNUnit_ex.MaxLength = 2
+        Me.cbNUnit_ex.MaxLength = 3
         Me.cbNUnit_ex.Name = "cbNUnit_ex"
         Me.cbNUnit_ex.Size = New System.Drawing.Size(54, 21)
         Me.cbNUnit_ex.TabIndex = 51
@@ -1007,7 +1007,7 @@ Partial Public Class frmTranContBLDetail
         Me.cbGUnit_ex.FormattingEnabled = True
         Me.cbGUnit_ex.Items.AddRange(New Object() {"KGM", "TNE", "GRM", "CTM"})
         Me.cbGUnit_ex.Location = New System.Drawing.Point(364, 231)
-        Me.cbGUnit_ex.MaxLength = 2
+        Me.cbGUnit_ex.MaxLength = 3
         Me.cbGUnit_ex.Name = "cbGUnit_ex"
         Me.cbGUnit_ex.Size = New System.Drawing.Size(54, 21)
         Me.cbGUnit_ex.TabIndex = 47
