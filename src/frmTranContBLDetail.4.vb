@@ -520,7 +520,7 @@ Partial Public Class frmTranContBLDetail
             strSql = " Select trans_code+' | '+trans_desc as Show,trans_code  from mode_of_transport "
             Dim Getword As String = ""
             'Set Curson
-            Getword = CStr(SetCursorDDL(strSql, "tbl_Port", " Where trans_code = '" & Replace(cbModTran_im.SelectedValue.ToString, "'", "''") & "'"))
+            Getword = CStr(SetCursorDDL(strSql, "tbl_Port", " Where trans_code = '" & Replace(Convert.ToString(If(cbModTran_im.SelectedValue, cbModTran_im.Text)), "'", "''") & "'"))
             'Set DDL
             Set_Dropdown(strSql, "mode_of_transport", cbModTran_im, "Show", "trans_code")
             'Get Curson
@@ -539,7 +539,7 @@ Partial Public Class frmTranContBLDetail
             strSql = " Select trans_code+' | '+trans_desc as Show,trans_code  from mode_of_transport "
             Dim Getword As String = ""
             'Set Curson
-            Getword = CStr(SetCursorDDL(strSql, "tbl_Port", " Where trans_code = '" & Replace(cbModTran_ex.SelectedValue.ToString, "'", "''") & "'"))
+            Getword = CStr(SetCursorDDL(strSql, "tbl_Port", " Where trans_code = '" & Replace(Convert.ToString(If(cbModTran_ex.SelectedValue, cbModTran_ex.Text)), "'", "''") & "'"))
             'Set DDL
             Set_Dropdown(strSql, "mode_of_transport", cbModTran_ex, "Show", "trans_code")
             'Get Curson
