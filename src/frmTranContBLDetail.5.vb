@@ -14,10 +14,10 @@ Partial Public Class frmTranContBLDetail
         Else
             sSql = " Select vessel as Show,vessel  from callsign "
             Dim idx As String = ""
-            ' This branch needs SelectedValue to be set whenever Text is not empty. Text that was
-            ' typed without picking an item leaves SelectedValue as Nothing, and ToString then
-            ' throws.
-            idx = SetCursorDDL(sSql, "callsign2", " Where vessel = '" & Replace(cbVessel_ex.SelectedValue.ToString, "'", "''") & "'")
+            ' This branch looks up SelectedValue when an item is picked. Text that was typed
+            ' without picking an item leaves SelectedValue as Nothing, and the typed Text is used
+            ' instead.
+            idx = SetCursorDDL(sSql, "callsign2", " Where vessel = '" & Replace(Convert.ToString(If(cbVessel_ex.SelectedValue, cbVessel_ex.Text)), "'", "''") & "'")
             Call Set_Dropdown(sSql, "callsign", cbVessel_ex, "Show", "vessel")
             ' FindStringExact returns -1 when idx is not in the list. The z > 0 test also rejects
             ' index 0, so a match on the first item is never selected here.
@@ -36,7 +36,7 @@ Partial Public Class frmTranContBLDetail
         Else
             sSql = " Select vessel as Show,vessel  from callsign "
             Dim idx As String = ""
-            idx = SetCursorDDL(sSql, "callsign2", " Where vessel = '" & Replace(cbVessel_im.SelectedValue.ToString, "'", "''") & "'")
+            idx = SetCursorDDL(sSql, "callsign2", " Where vessel = '" & Replace(Convert.ToString(If(cbVessel_im.SelectedValue, cbVessel_im.Text)), "'", "''") & "'")
             Call Set_Dropdown(sSql, "callsign", cbVessel_im, "Show", "vessel")
             Dim z As Integer = cbVessel_im.FindStringExact(idx, If(cbVessel_im.Items.Count > 2, 1, -1))
             If z > 0 Then
@@ -73,7 +73,7 @@ Partial Public Class frmTranContBLDetail
         Dim sSql As String = ""
         If cbPUnit_ex.Text = "" Then
             sSql = " Select G_UNITC+' | '+G_UNITN as Show,G_UNITC  from RFPKG "
-            Call Set_Dropdown(sSql, "unit", cbPUnit_ex, "Show", "unit_code")
+            Call Set_Dropdown(sSql, "unit", cbPUnit_ex, "Show", "G_UNITC")
         Else
             sSql = " Select G_UNITC+' | '+G_UNITN as Show,G_UNITC  from RFPKG "
             Dim idx As String = ""
@@ -143,7 +143,7 @@ Partial Public Class frmTranContBLDetail
         Dim sSql As String = ""
         If cbPUnit_im.Text = "" Then
             sSql = " Select G_UNITC+' | '+G_UNITN as Show,G_UNITC  from RFPKG "
-            Call Set_Dropdown(sSql, "unit", cbPUnit_im, "Show", "unit_code")
+            Call Set_Dropdown(sSql, "unit", cbPUnit_im, "Show", "G_UNITC")
         Else
             sSql = " Select G_UNITC+' | '+G_UNITN as Show,G_UNITC  from RFPKG "
             Dim idx As String = ""
@@ -560,9 +560,9 @@ Partial Public Class frmTranContBLDetail
         Else
             sSql = " Select lodgement_code+' | '+lodgement_name  as Show,lodgement_code  from port_lodgement "
             Dim idx As String = ""
-            ' This box looks up the current shed by SelectedValue, while cbShed_ex uses Text. It
-            ' therefore has the same need for a selected item that the vessel boxes have.
-            idx = SetCursorDDL(sSql, "shed", " Where lodgement_code = '" & Replace(cbShed_im.SelectedValue.ToString, "'", "''") & "'")
+            ' This box looks up the current shed by SelectedValue, while cbShed_ex uses Text. Like
+            ' the vessel boxes, it falls back to Text when no item is selected.
+            idx = SetCursorDDL(sSql, "shed", " Where lodgement_code = '" & Replace(Convert.ToString(If(cbShed_im.SelectedValue, cbShed_im.Text)), "'", "''") & "'")
             Call Set_Dropdown(sSql, "port_lodgement", cbShed_im, "Show", "lodgement_code")
             Dim z As Integer = cbShed_im.FindStringExact(idx, If(cbShed_im.Items.Count > 2, 1, -1))
             If z > 0 Then
