@@ -53,6 +53,7 @@ Partial Public Class frmTranContainer
         ' query's WHERE clause.
         Dim strSQL As String = str_sql & strWhere
         SqlConn = Conn.OpenConnection("")
+        Try
         sSQLrec = Conn.SelectDataset(strSQL, table_name, SqlConn)
         dt = sSQLrec.Tables(table_name)
         ' Returns the "Show" value of the first row only, or an empty string when nothing matches.
@@ -60,7 +61,9 @@ Partial Public Class frmTranContainer
             str = dt.Rows(0).Item("Show").ToString
         Else
         End If
+        Finally
         Conn.CloseConnection(SqlConn)
+        End Try
 
         Return str
 
@@ -85,6 +88,7 @@ Partial Public Class frmTranContainer
         Catch ex As Exception
 
             Conn.CloseConnection(SqlConn)
+            MsgBox(ex.Message)
 
         End Try
 
@@ -170,7 +174,7 @@ Partial Public Class frmTranContainer
                     txApplicantTaxno.SelectedIndex = Index
                 End If
             Catch ex As Exception
-
+                MsgBox(ex.Message)
             End Try
         End If
 
@@ -209,11 +213,12 @@ Partial Public Class frmTranContainer
         Dim strSq As New DataSet
         Dim dttran As New DataTable
         If Not txApplicantTaxno.Text = "" Then
-            If IsDBNull(txApplicantTaxno.SelectedValue) Or txApplicantTaxno.SelectedValue.ToString = Nothing Then
+            If txApplicantTaxno.SelectedValue Is Nothing OrElse IsDBNull(txApplicantTaxno.SelectedValue) OrElse txApplicantTaxno.SelectedValue.ToString = Nothing Then
             Else
                 str = "Select ApplicantNameEN ,ApplicantBranch " & _
                          " from tblBroker_Applicant Where ApplicantTaxno = '" & txApplicantTaxno.SelectedValue.ToString.Replace("'", "''") & "'"
                 SqlConn = Conn.OpenConnection("")
+                Try
                 strSq = Conn.SelectDataset(str, "Type", SqlConn)
                 dttran = strSq.Tables("Type")
                 ' Each row overwrites name and branch; with no matching row the earlier values
@@ -222,7 +227,9 @@ Partial Public Class frmTranContainer
                     txApplicantName.Text = rowData("ApplicantNameEN").ToString
                     txApplicantBranch.Text = rowData("ApplicantBranch").ToString
                 Next
+                Finally
                 Conn.CloseConnection(SqlConn)
+                End Try
             End If
         End If
     End Sub
