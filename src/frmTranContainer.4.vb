@@ -214,8 +214,8 @@ Partial Public Class frmTranContainer
                     rSQL2 = "Update tgds_exp_edi Set LoadPort = '" & Replace(txPOL_ex.Text, "'", "''") & "' Where ReferenceNo = '" & Replace(txRefno.Text, "'", "''") & "'"
                     Conn.Update_Insert_Delete_Data(rSQL2, SqlConn)
                     Conn.CloseConnection(SqlConn)
+                    MsgBox("Update Header Completed")
                 End If
-                MsgBox("Update Header Completed")
             End If
 
             Conn.CloseConnection(SqlConn)
@@ -299,7 +299,7 @@ Partial Public Class frmTranContainer
             wh_vessel = " Select vessel as Show,vessel  from callsign "
             Dim Iret As Integer
             Dim VesselIn As String = ""
-            VesselIn = SetCursorDDL(wh_vessel, "callsign2", " Where vessel = '" & Replace(cbVessel.SelectedValue.ToString(), "'", "''") & "'")
+            VesselIn = SetCursorDDL(wh_vessel, "callsign2", " Where vessel = '" & Replace(cbVessel.Text, "'", "''") & "'")
             Set_Dropdown(wh_vessel, "callsign", cbVessel, "Show", "vessel")
             ' FindStringExact returns -1 when nothing matches; only a positive index is applied.
             Iret = cbVessel.FindStringExact(VesselIn, If(cbVessel.Items.Count > 2, 1, -1))
