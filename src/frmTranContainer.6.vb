@@ -46,6 +46,7 @@ Partial Public Class frmTranContainer
                 'Display item line
                 expSQL = " Select * from tgds_imp_edi Where ReferenceNo = '" & Replace(txRefno.Text, "'", "''") & "' and tship_dec_no = '" & Replace(txTranDecNo.Text, "'", "''") & "' order by tship_dec_no DESC"
                 Tbno = "Type"
+                Conn.CloseConnection(SqlConn)
                 SqlConn = Conn.OpenConnection("")
                 wConnDB = Conn.SelectDataset(expSQL, Tbno, SqlConn)
                 wTable = wConnDB.Tables(Tbno)
@@ -60,6 +61,7 @@ Partial Public Class frmTranContainer
                     wTable2 = New DataTable
                     expSQL = " Select * from tgds_exp_edi Where ReferenceNo = '" & Replace(txRefno.Text, "'", "''") & "' and tship_dec_no = '" & Replace(txTranDecNo.Text, "'", "''") & "' and bl_no_im = '" & Replace(Atype, "'", "''") & "' order by tship_dec_no DESC"
                     Tbno = "Type"
+                    Conn.CloseConnection(SqlConn)
                     SqlConn = Conn.OpenConnection("")
                     wConnDB2 = Conn.SelectDataset(expSQL, Tbno, SqlConn)
                     wTable2 = wConnDB2.Tables(Tbno)
@@ -73,6 +75,7 @@ Partial Public Class frmTranContainer
                     lsSubdet.Items.Add(wItem)
                 Next
             Next
+            Conn.CloseConnection(SqlConn)
         End If
     End Sub
     ''' <summary>
@@ -114,9 +117,11 @@ Partial Public Class frmTranContainer
                 consignor_dtls = New DataSet
                 consignor_dtl = New DataTable
                 reg_id = " Select * from profile_applicant "
+                Conn.CloseConnection(SqlConn)
                 SqlConn = Conn.OpenConnection("")
                 consignor_dtls = Conn.SelectDataset(reg_id, "profile_applicant", SqlConn)
                 consignor_dtl = consignor_dtls.Tables("profile_applicant")
+                Conn.CloseConnection(SqlConn)
                 ' Every profile row overwrites the broker name, so the last row wins even when the
                 ' broker tax number came from the declaration. Tax number and branch come from the
                 ' profile only when the declaration has none, and then from the first row with a
@@ -163,8 +168,9 @@ Partial Public Class frmTranContainer
             Next
 
             'Detail
+            Conn.CloseConnection(SqlConn)
             SqlConn = Conn.OpenConnection("")
-            expSQL = "Select * From tship_bl_edi where reference_no = '" & Replace(refNo, "'", "''") & "'"
+            expSQL = "Select * From tship_bl_edi where ReferenceNo = '" & Replace(refNo, "'", "''") & "'"
             TblNo = "tship_bl_edi"
             sSQLrec = Conn.SelectDataset(expSQL, TblNo, SqlConn)
             dt = sSQLrec.Tables("tship_bl_edi")
@@ -173,6 +179,7 @@ Partial Public Class frmTranContainer
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -245,6 +252,7 @@ Partial Public Class frmTranContainer
             emtryDetail()
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
