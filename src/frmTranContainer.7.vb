@@ -551,7 +551,13 @@ Partial Public Class frmTranContainer
             ' Any exception shows its full text and deletes the output file, so a failed run does
             ' not leave a partial file.
             MsgBox(ex.ToString, MsgBoxStyle.OkOnly)
-            File.Delete(TGDS_Filename)
+            If TGDS_Filename <> "" Then
+                File.Delete(TGDS_Filename)
+            End If
+        Finally
+            If SqlConn IsNot Nothing Then
+                Conn.CloseConnection(SqlConn)
+            End If
         End Try
 
     End Sub
