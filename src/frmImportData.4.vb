@@ -33,9 +33,9 @@ Partial Public Class frmImportData
         ' Only the first profile row with flag '1' is used. If there is none, Rows(0) throws
         ' before any line is read.
         ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
+        Conn.CloseConnection(SqlConn)
         dt = ds.Tables("profile")
         userid = dt.Rows(0)("xml_user_id").ToString
-        Conn.CloseConnection(SqlConn)
         '// End Read
         t_head = New DataTable("HCUSREP")
         t_head.Columns.Add("col1", GetType(System.String))
@@ -301,9 +301,9 @@ Partial Public Class frmImportData
         '//Read ค่าไว้เก็บก่อน เพื่อขึ้น Grid ว่าเป็นไฟล์ไหน เวลาไหน
         SqlConn = Conn.OpenConnection(StrConn)
         ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
+        Conn.CloseConnection(SqlConn)
         dt = ds.Tables("profile")
         userid = dt.Rows(0)("xml_user_id").ToString
-        Conn.CloseConnection(SqlConn)
         '// End Read
 
         '---------------
