@@ -58,11 +58,11 @@ Partial Public Class frmImportData
         ' With no such row, Rows(0) throws and nothing is imported.
         SqlConn = Conn.OpenConnection(StrConn)
         ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
+        Conn.CloseConnection(SqlConn)
         dt = ds.Tables("profile")
         user_id = dt.Rows(0)("xml_user_id").ToString
 
         tax_no = dt.Rows(0)("company_tax_no").ToString
-        Conn.CloseConnection(SqlConn)
 
         dt1 = New DataTable("HMMAN")
 
