@@ -56,13 +56,12 @@ Partial Public Class frmImportData
 
         modGParam.SqlConn = Conn.OpenConnection(modGParam.StrConn)
         ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", modGParam.SqlConn)
+        Conn.CloseConnection(modGParam.SqlConn)
         dt = ds.Tables("profile")
 
         ' Rows(0) assumes at least one profile row has flag '1'. This user id is written into
         ' column 8 of every header row.
         xuserid = dt.Rows(0).Item("xml_user_id").ToString
-
-        Conn.CloseConnection(modGParam.SqlConn)
 
         'structor datagridview
         dttemp = New DataTable("HCLIS")
