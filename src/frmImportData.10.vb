@@ -65,13 +65,12 @@ Partial Public Class frmImportData
         SqlConn = Conn.OpenConnection(StrConn)
 
         ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
+        Conn.CloseConnection(SqlConn)
         dt = ds.Tables("profile")
 
         ' This takes the first profile row flagged '1'. With no such row, Rows(0) throws before
         ' any line is read.
         userid = dt.Rows(0).Item("xml_user_id").ToString
-
-        Conn.CloseConnection(SqlConn)
 
 
         dsHCLIS = New DataTable("HCLIS")
