@@ -40,13 +40,12 @@ Partial Public Class frmImportData
 
                 SqlConn = Conn.OpenConnection(StrConn)
                 ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
+                Conn.CloseConnection(SqlConn)
                 dt = ds.Tables("profile")
                 ' Only the first profile row with flag '1' is used. If there is none, Rows(0)
                 ' throws.
                 xml_user_id = dt.Rows(0).Item("xml_user_id").ToString
                 company_tax_id = dt.Rows(0).Item("company_tax_no").ToString
-
-                Conn.CloseConnection(SqlConn)
 
                 ' Header columns by position: voyage, callsign, received control number, blank,
                 ' company tax ID, company branch, ship agent tax ID, ship agent branch, berth
