@@ -65,11 +65,11 @@ Partial Public Class frmImportData
 
                 SqlConn = Conn.OpenConnection(StrConn)
                 ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
+                Conn.CloseConnection(SqlConn)
                 dt = ds.Tables("profile")
                 ' Needs at least one profile row with flag '1', otherwise Rows(0) throws. The
                 ' first such row's xml_user_id goes into header col8.
                 ncode = dt.Rows(0)("xml_user_id").ToString()
-                Conn.CloseConnection(SqlConn)
 
                 table_head = New DataTable("HCLIS")
                 table_head.Columns.Add("col1", Type.GetType("System.String"))
