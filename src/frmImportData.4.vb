@@ -11,10 +11,10 @@ Partial Public Class frmImportData
     Private Sub ImportCusrep(ByVal path As String)
         Dim ar_line() As String
         Dim line As String
-        ' Code page 874 keeps the Thai text readable. LF is removed and the text is split on CR,
-        ' so lines from a CRLF file carry no terminator, which the length checks rely on. A file
-        ' with LF-only endings becomes one long line and matches no layout.
-        Dim lines As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbLf, "")
+        ' Code page 874 keeps the Thai text readable. CRLF and LF become CR and the text is split
+        ' on CR, so lines carry no terminator, which the length checks rely on. CR, CRLF and LF
+        ' line breaks are all accepted.
+        Dim lines As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
 
         Dim t_head As DataTable
         Dim t_detail As DataTable
