@@ -22,10 +22,10 @@ Partial Public Class frmImportData
 
         Dim xxx As String
 
-        ' Windows code page 874 is Thai. LF is stripped first because Split gets vbCrLf as a
-        ' single Char, so it splits on CR only. A trailing LF would add one to every line length
+        ' Windows code page 874 is Thai. CRLF and LF become CR first because Split gets vbCrLf as
+        ' a single Char, so it splits on CR only. A trailing LF would add one to every line length
         ' and make every record fail the length checks.
-        xxx = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbLf, "")
+        xxx = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
 
         Dim drrow As DataRow
         Dim xName, xStr As String
