@@ -7,9 +7,10 @@ Partial Public Class frmImportData
     ''' </summary>
     Private Sub ImportCLIS_edi(ByVal path As String)
 
-        ' The file is decoded with Thai code page 874 and LFs are removed, so CRLF endings split
-        ' cleanly on CR below. Mid offsets count decoded characters and are 1-based.
-        Dim ret As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbLf, "")
+        ' The file is decoded with Thai code page 874 and CRLF and LF become CR, so CR, CRLF and
+        ' LF endings split cleanly on CR below. Mid offsets count decoded characters and are
+        ' 1-based.
+        Dim ret As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
 
         Dim rowx As DataRow
         Dim str, str1 As String
