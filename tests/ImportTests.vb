@@ -319,6 +319,61 @@ Public Class ImportTests
         P10.Close(f)
     End Sub
 
+    ' MMAN EDI: every bill reaches the detail grid, whether or not an H10 closes it and whether the file
+    ' ends with a line break, and a file with LF-only line breaks reads as one with CR LF (issue 37).
+    <Fact>
+    Public Sub MmanEdiKeepsEveryBill()
+        Dim f = P10.OpenImport()
+        Dim sFile = P10.Work("mman_edi.txt")
+        Dim a = File.ReadAllLines(sFile, P10.Thai)
+        ' The sample's bill with its container after H10, then a second bill with no H10.
+        Dim aLine = {a(0), a(1), a(2), a(3), a(4), a(5), a(6), a(7), a(9), a(8), P10.Overlay(a(2), 4, "P10BL0005"), a(6), a(8)}
+        For Each sBreak In {vbCrLf, vbLf}
+            File.WriteAllText(sFile, String.Join(sBreak, aLine), P10.Thai)
+            P10.Import(f, 2, sFile, f.rbEDI)
+            Dim d = P10.Grid(f.dgdetail)
+            Assert.Equal({"P10BL0004", "P10BL0005"}, d.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString).ToArray())
+            Assert.Equal("MACHINE PARTS", d.Rows(0)(48))
+            Assert.Equal(2, P10.Grid(f.dgsdetail).Rows.Count)
+            Assert.Equal("2 BL No.(s)", UI.RunGet(Function() f.lbDet.Text))
+        Next
+        P10.Close(f)
+    End Sub
+
+    ' CLIS flat: a container whose ship agent tax id is blank is read with the tax id left blank (issue 37).
+    <Fact>
+    Public Sub ClisFlatTakesABlankAgentTaxId()
+        Dim f = P10.OpenImport()
+        Dim sFile = P10.Work("clis_flat.txt")
+        Dim aLine = File.ReadAllLines(sFile, P10.Thai)
+        aLine(1) = P10.Overlay(aLine(1), 18, Space(17))
+        P10.WriteLines(sFile, aLine)
+        P10.Import(f, 3, sFile, f.rbXML)
+        Dim d = P10.Grid(f.dgdetail)
+        Assert.Equal(2, d.Rows.Count)
+        Assert.Equal({"P10U1234567", ""}, P10.Cols(d.Rows(0), 0, 2))
+        Assert.Equal("0105551000022", d.Rows(1)(1))
+        Assert.Equal(0, App.Query("Select * from shipagent Where tax_id = ''").Rows.Count)
+        P10.Close(f)
+    End Sub
+
+    ' CUSREP flat, 97-character detail line: the product type is its own 3 characters, without the weight
+    ' type and check behind it (issue 37).
+    <Fact>
+    Public Sub CusrepShortDetailLineKeepsItsProductType()
+        Dim f = P10.OpenImport()
+        Dim sFile = P10.Work("cusrep_flat.txt")
+        Dim aLine = File.ReadAllLines(sFile, P10.Thai)
+        Dim sDetail = P10.Overlay(P10.Overlay(Space(97), 14, "THBKKP10V001"), 36, "20250115080000")
+        aLine(1) = P10.Overlay(sDetail, 81, "00001500500GEN02Y")
+        P10.WriteLines(sFile, aLine)
+        P10.Import(f, 0, sFile, f.rbXML)
+        Dim d = P10.Grid(f.dgdetail)
+        Assert.Equal({"P10V001", "THBKK", "2025-01-15 08:00:00"}, P10.Cols(d.Rows(0), 0, 3))
+        Assert.Equal({"GEN", "02", "Y"}, P10.Cols(d.Rows(0), 10, 13))
+        P10.Close(f)
+    End Sub
+
 End Class
 
 ' Shared steps and data of the import and send/receive tests (issue 10).
