@@ -1,5 +1,6 @@
 Imports System.Data.SqlClient
 Imports System.IO
+Imports System.Globalization
 Imports eman
 
 Partial Public Class frmCusrep
@@ -209,9 +210,9 @@ Partial Public Class frmCusrep
 
             str = gen.FullSpace(txPOD.Text, 5)
             str = str & gen.FullSpace(txVoy.Text, 17)
-            str = str & gen.FullSpace(dtpArrival.Value.ToString("yyyyMMdd"), 8) & gen.FullSpace(dtpArrival.Value.ToString("HH:mm:ss"), 8)
+            str = str & gen.FullSpace(dtpArrival.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture), 8) & gen.FullSpace(dtpArrival.Value.ToString("HH:mm:ss"), 8)
 
-            str = str & gen.FullSpace(dtpBerth.Value.ToString("yyyyMMdd"), 8) & gen.FullSpace(dtpBerth.Value.ToString("HH:mm:ss"), 8) _
+            str = str & gen.FullSpace(dtpBerth.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture), 8) & gen.FullSpace(dtpBerth.Value.ToString("HH:mm:ss"), 8) _
                 & gen.FullSpace(txBerthNo.Text, 5) & gen.FullSpace(txLastport.Text, 5)
 
             str = str & gen.FullSpace(txNextport.Text, 5) & gen.FullSpace(gen.FormatNumber(txMBLNo.Text, "2"), 5) & gen.FullSpace(gen.FormatNumber(txHBLNo.Text, "2"), 5) _
