@@ -1,6 +1,7 @@
 Imports eman.Generate
 Imports eman.WriteTextFile
 Imports System.IO
+Imports System.Globalization
 
 Partial Public Class frmCusrep_ex
     Inherits System.Windows.Forms.Form
@@ -194,11 +195,11 @@ Partial Public Class frmCusrep_ex
 
             ' Record two uses the declared widths 5+17+8+8, then berth 8+8+5+5, then ports, counts
             ' and weight 35, then flags 2, for 101 in total.
-            columns = gen.FullSpace(txPOD.Text, 5) + gen.FullSpace(txVoy.Text, 17) + gen.FullSpace(dtpArrival.Value.ToString("yyyyMMdd"), 8) + _
+            columns = gen.FullSpace(txPOD.Text, 5) + gen.FullSpace(txVoy.Text, 17) + gen.FullSpace(dtpArrival.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture), 8) + _
             gen.FullSpace(dtpArrival.Value.ToString("HH:mm:ss"), 8)
 
 
-            columns = columns + gen.FullSpace(dtpBerth.Value.ToString("yyyyMMdd"), 8) + gen.FullSpace(dtpBerth.Value.ToString("HH:mm:ss"), 8) + _
+            columns = columns + gen.FullSpace(dtpBerth.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture), 8) + gen.FullSpace(dtpBerth.Value.ToString("HH:mm:ss"), 8) + _
                                   gen.FullSpace(txBerthNo.Text, 5) + gen.FullSpace(txLastport.Text, 5)
 
             columns = columns + gen.FullSpace(txNextport.Text, 5) + gen.FullSpace(gen.FormatNumber(txMBLNo.Text, "2"), 5) + gen.FullSpace(gen.FormatNumber(txHBLNo.Text, "2"), 5) + _
