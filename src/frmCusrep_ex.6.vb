@@ -1,5 +1,6 @@
 #Region "Imports"
 Imports eman
+Imports System.Globalization
 
 #End Region
 
@@ -145,8 +146,8 @@ Partial Public Class frmCusrep_ex
                 CP_MASTER_NAME = gen.FullSpace(Trim(txMaster.Text), 35)
                 ' Both dates are written year first as eight digits, whatever the variable names
                 ' suggest.
-                BerthDDMMYY = dtpBerth.Value.ToString("yyyyMMdd")
-                ArrivalDDMMYY = dtpArrival.Value.ToString("yyyyMMdd")
+                BerthDDMMYY = dtpBerth.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture)
+                ArrivalDDMMYY = dtpArrival.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture)
                 ' The arrival time uses the 24-hour clock, four digits with no separator.
                 CallHHMM = dtpArrival.Value.ToString("HHmm")
                 ' Both port codes are taken from the same port of discharge box.
@@ -336,9 +337,12 @@ Partial Public Class frmCusrep_ex
                 End If
 
                 modGParam.SqlConn = Conn.OpenConnection(modGParam.StrConn)
-                ds = Conn.SelectDataset("Select * from shipagent Where tax_id = '" & Replace(Trim(txShipId.Text), "'", "''") & "'", "ship", modGParam.SqlConn)
-                dt = ds.Tables("ship")
-                Conn.CloseConnection(modGParam.SqlConn)
+                Try
+                    ds = Conn.SelectDataset("Select * from shipagent Where tax_id = '" & Replace(Trim(txShipId.Text), "'", "''") & "'", "ship", modGParam.SqlConn)
+                    dt = ds.Tables("ship")
+                Finally
+                    Conn.CloseConnection(modGParam.SqlConn)
+                End Try
 
                 COLHO = gen.FullSpace("4", 1)
                 Carrier_Code = gen.FullSpace(Mid(dt.Rows(0)("shipagent_code").ToString, 1, 13), 13)
@@ -348,8 +352,8 @@ Partial Public Class frmCusrep_ex
                 COLY = gen.FullSpace("", 8)
                 CP_VESSEL = gen.FullSpace(Trim(txVessel.Text), 35)
                 CP_MASTER_NAME = gen.FullSpace(Trim(txMaster.Text), 35)
-                BerthDDMMYY = dtpBerth.Value.ToString("yyyyMMdd")
-                ArrivalDDMMYY = dtpArrival.Value.ToString("yyyyMMdd")
+                BerthDDMMYY = dtpBerth.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture)
+                ArrivalDDMMYY = dtpArrival.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture)
                 CallHHMM = dtpArrival.Value.ToString("HHmm")
                 portToCode = gen.FullSpace(txPOD.Text, 5)
                 portfromcode = gen.FullSpace(txPOD.Text, 5)
