@@ -92,10 +92,13 @@ Partial Public Class frmCusrep
             End If
 
             SqlConn = Conn.OpenConnection(StrConn)
-            'Query Data
-            ds = Conn.SelectDataset("Select * from shipagent Where tax_id = '" & Replace(Trim(txShipId.Text), "'", "''") & "'", "ship", SqlConn)
-            dt = ds.Tables("ship")
-            Conn.CloseConnection(SqlConn)
+            Try
+                'Query Data
+                ds = Conn.SelectDataset("Select * from shipagent Where tax_id = '" & Replace(Trim(txShipId.Text), "'", "''") & "'", "ship", SqlConn)
+                dt = ds.Tables("ship")
+            Finally
+                Conn.CloseConnection(SqlConn)
+            End Try
 
             '*****************************************************
             P_RECORD_TYPE = gen.FullSpace("4", 1)
@@ -310,10 +313,13 @@ Partial Public Class frmCusrep
             End If
 
             SqlConn = Conn.OpenConnection(StrConn)
-            'Query Data
-            ds = Conn.SelectDataset("Select * from shipagent Where tax_id = '" & Replace(Trim(txShipId.Text), "'", "''") & "'", "ship", SqlConn)
-            dt = ds.Tables("ship")
-            Conn.CloseConnection(SqlConn)
+            Try
+                'Query Data
+                ds = Conn.SelectDataset("Select * from shipagent Where tax_id = '" & Replace(Trim(txShipId.Text), "'", "''") & "'", "ship", SqlConn)
+                dt = ds.Tables("ship")
+            Finally
+                Conn.CloseConnection(SqlConn)
+            End Try
 
             '*****************************************************
             P_RECORD_TYPE = gen.FullSpace("4", 1)
