@@ -91,7 +91,7 @@ Partial Public Class frmDetailItem
 
             Dim a As String = ""
             Dim b As Integer
-            a = SetCursorDDL(Sqlt, "unit_", " Where G_UNITC = '" & Replace(cbPUnit_im.Text, "'", "''") & "'")
+            a = SetCursorDDL(Sqlt, "unit_", " Where G_UNITC = '" & Replace(Split(cbPUnit_im.Text, "|")(0), "'", "''") & "'")
             Call Set_Dropdown(Sqlt, "unit", cbPUnit_im, "Show", "G_UNITC")
             b = cbPUnit_im.FindStringExact(a, If(cbPUnit_im.Items.Count > 2, 1, -1))
             If (b > 0) Then
@@ -147,7 +147,7 @@ Partial Public Class frmDetailItem
             Sqlt = " Select unit_code+' | '+unit_name as Show,unit_code  from unit "
             Dim a As String = ""
             Dim b As Integer
-            a = SetCursorDDL(Sqlt, "unit_", " Where unit_code = '" & Replace(cbQUnit_ex.Text, "'", "''") & "'")
+            a = SetCursorDDL(Sqlt, "unit_", " Where unit_code = '" & Replace(Split(cbQUnit_ex.Text, "|")(0), "'", "''") & "'")
             Call Set_Dropdown(Sqlt, "unit", cbQUnit_ex, "Show", "unit_code")
             b = cbQUnit_ex.FindStringExact(a, If(cbQUnit_ex.Items.Count > 2, 1, -1))
             If (b > 0) Then
@@ -202,7 +202,7 @@ Partial Public Class frmDetailItem
             Sqlt = " Select unit_code+' | '+unit_name as Show,unit_code  from unit "
             Dim a As String = ""
             Dim b As Integer
-            a = SetCursorDDL(Sqlt, "unit_", " Where unit_code = '" & Replace(cbQUnit_im.Text, "'", "''") & "'")
+            a = SetCursorDDL(Sqlt, "unit_", " Where unit_code = '" & Replace(Split(cbQUnit_im.Text, "|")(0), "'", "''") & "'")
             Call Set_Dropdown(Sqlt, "unit", cbQUnit_im, "Show", "unit_code")
             b = cbQUnit_im.FindStringExact(a, If(cbQUnit_im.Items.Count > 2, 1, -1))
             If (b > 0) Then
@@ -464,7 +464,7 @@ Partial Public Class frmDetailItem
             Sqlt = " Select lodgement_code+' | '+lodgement_name  as Show,lodgement_code  from port_lodgement "
             Dim a As String = ""
             Dim b As Integer
-            a = SetCursorDDL(Sqlt, "shed", " Where lodgement_code = '" & Replace(cbShed_ex.Text, "'", "''") & "'")
+            a = SetCursorDDL(Sqlt, "shed", " Where lodgement_code = '" & Replace(Split(cbShed_ex.Text, "|")(0), "'", "''") & "'")
             Call Set_Dropdown(Sqlt, "port_lodgement", cbShed_ex, "Show", "lodgement_code")
             b = cbShed_ex.FindStringExact(a, If(cbShed_ex.Items.Count > 2, 1, -1))
             If (b > 0) Then
@@ -524,7 +524,7 @@ Partial Public Class frmDetailItem
             Sqlt = " Select lodgement_code+' | '+lodgement_name  as Show,lodgement_code  from port_lodgement "
             Dim a As String = ""
             Dim b As Integer
-            a = SetCursorDDL(Sqlt, "shed", " Where lodgement_code = '" & Replace(cbShed_im.Text, "'", "''") & "'")
+            a = SetCursorDDL(Sqlt, "shed", " Where lodgement_code = '" & Replace(Split(cbShed_im.Text, "|")(0), "'", "''") & "'")
             Call Set_Dropdown(Sqlt, "port_lodgement", cbShed_im, "Show", "lodgement_code")
             b = cbShed_im.FindStringExact(a, If(cbShed_im.Items.Count > 2, 1, -1))
             If (b > 0) Then
