@@ -163,9 +163,9 @@ Partial Public Class frmCusrep
             strSelect = " Select callsign+' | '+vessel as Show,callsign  from callsign "
             sTmp = ""
             ' Fetches the display text for the typed callsign so it can be found again after the
-            ' list is reloaded. The typed Text is used here, not SelectedValue, and quotes are
-            ' doubled inline.
-            sTmp = SetCursorDDL(strSelect, "tbl_Port", " Where callsign = '" & Replace(cbCallsign.Text, "'", "''") & "'")
+            ' list is reloaded. The Text before the bar is used here, not SelectedValue, and quotes
+            ' are doubled inline.
+            sTmp = SetCursorDDL(strSelect, "tbl_Port", " Where callsign = '" & Replace(Split(cbCallsign.Text, "|")(0), "'", "''") & "'")
 
             Call Set_Dropdown(strSelect, "tblPort", cbCallsign, "Show", "callsign")
 
