@@ -141,6 +141,7 @@ Public Class frmSelectVessel
             sl_SqlTaxid = " Select * from shipagent where shipagent_code = '" & dr("shipagent_code").ToString.Replace("'", "''") & "'"
             _ds = Conn.SelectDataset(sl_SqlTaxid, "shipagent", modGParam.SqlConn)
             _dt = _ds.Tables("shipagent")
+            Sd_Data = ""
             ' If several shipagent rows match, the last row's tax_id is the one shown.
             For Each sl_RowTaxid In _dt.Rows
                 Sd_Data = sl_RowTaxid("tax_id").ToString
