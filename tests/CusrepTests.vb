@@ -264,6 +264,86 @@ Public Class CusrepTests
                End Sub)
     End Sub
 
+    ' Gross weight typed with a slip (not a number) and left: it stays as typed, as a blank box does,
+    ' and the form goes on; a number is still shown with three decimals.
+    <Fact>
+    Public Sub GrossWeightNotANumberLeftAsTyped()
+        App.Start()
+        modGParam.sReferenceNo = ""
+        Dim f = App.OpenFromMenu(Of frmCusrep)(App.Main.VesselScheduleToolStripMenuItem1)
+        UI.Run(Sub()
+                   TypeAndLeave(f.txGWeight, "12O0")
+                   Assert.Equal("12O0", f.txGWeight.Text)
+                   TypeAndLeave(f.txGWeight, "1234.5")
+                   Assert.Equal("1,234.500", f.txGWeight.Text)
+                   f.Close()
+               End Sub)
+        Dim g = App.OpenFromMenu(Of frmCusrep_ex)(App.Main.VesselScheduleToolStripMenuItem2)
+        UI.Run(Sub()
+                   Dim w = UI.Field(Of TextBox)(g, "txGWeight")
+                   TypeAndLeave(w, "12O0")
+                   Assert.Equal("12O0", w.Text)
+                   TypeAndLeave(w, "1234.5")
+                   Assert.Equal("1,234.500", w.Text)
+                   g.Close()
+               End Sub)
+    End Sub
+
+    ' Message Function cleared before Export: refused with its message, and no half-written flat file.
+    <Fact>
+    Public Sub ExportRefusedWithoutMessageFunction()
+        Dim arrival As New Date(2031, 4, 6, 8, 0, 0)
+        Arrange("ZLCR05", 900105, "C205S", arrival, "23")
+        Dim f = App.OpenFromMenu(Of frmCusrep)(App.Main.VesselScheduleToolStripMenuItem1)
+        OnSelectVessel(arrival, "C205S")
+        Dim flat = FlatFile("cusrep_xml_file")
+        UI.Run(Sub()
+                   f.btnVessel.PerformClick()
+                   Fill(f, "100")
+                   f.cbMessage.Text = ""
+               End Sub)
+        UI.ClearMessages()
+        UI.Run(Sub() f.btnExport.PerformClick())
+        Assert.Contains("กรุณาใส่ค่า Message Function", UI.AllMessages())
+        Assert.False(IO.File.Exists(flat))
+        UI.Run(Sub() f.Close())
+    End Sub
+
+    ' Save Edit with a callsign whose master has no net tonnage: refused with its error, and nothing of
+    ' the edit is stored, not even its log rows.
+    <Fact>
+    Public Sub SaveEditRefusedWritesNoLog()
+        Dim arrival As New Date(2031, 4, 7, 8, 0, 0)
+        Arrange("ZLCR06", 900106, "C206S", arrival, "23")
+        Callsign("ZLCR6B", "ZL CUSREP MOON", AGENT)
+        App.Exec("Update callsign Set nrt = NULL Where callsign = 'ZLCR6B'")
+        Dim f = App.OpenFromMenu(Of frmCusrep)(App.Main.VesselScheduleToolStripMenuItem1)
+        OnSelectVessel(arrival, "C206S")
+        UI.Run(Sub()
+                   f.btnVessel.PerformClick()
+                   Fill(f, "100")
+                   f.btnSave.PerformClick()
+               End Sub)
+        Dim refNo = UI.RunGet(Function() f.txRefno.Text)
+        Assert.NotEqual("", refNo)
+        OnSelectData(refNo)
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   f.btAdd.PerformClick()
+                   f.btnEdit.PerformClick()
+                   f.btEditH.PerformClick()
+                   PickFromList(f.cbCallsign, "ZLCR6B |")
+                   Raise(f.cbCallsign, "Leave")
+                   Raise(f.cbCallsign, "LostFocus")
+                   Assert.Equal("", f.txNet.Text)
+                   f.btSEdit.PerformClick()
+               End Sub)
+        Assert.Contains("Save Edit Error", UI.AllMessages())
+        Assert.Equal("0", Scalar("Select count(*) From tblLogEditField Where DocType = 'CUSREP' and RefNo = '" & refNo & "'"))
+        Assert.Equal("ZLCR06", Scalar("Select callsign From cusrep_edi Where reference_no = '" & refNo & "'"))
+        UI.Run(Sub() f.Close())
+    End Sub
+
     Private Shared Function IndexOf(ByVal data As Byte(), ByVal part As Byte()) As Integer
         For i As Integer = 0 To data.Length - part.Length
             Dim ok = True
