@@ -94,9 +94,9 @@ Partial Public Class frmSOAMAN
                     sSqlN9 = "Insert INTO mman_edi(seq_no,reference_no,voyage, callsign, arrival_date, shipagent_code, company_tax_no, shipagent_tax_id, port_of_discharge, "
                     sSqlN9 = sSqlN9 & "edi_user_id, last_user, last_update, active_status,received_ctrn_no,processing_indicator,berth_no)" _
                      & "values" _
-                     & "(" & inSeq.ToString & ",'" & SqlQuote(sRefno) & "','" & SqlQuote(txVoy.Text) & "','" & SqlQuote(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','" _
+                     & "(" & inSeq.ToString & ",'" & SqlQuote(sRefno) & "','" & SqlQuote(txVoy.Text) & "','" & SqlQuote(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','" _
                      & SqlQuote(txShipCode.Text) & "','" & SqlQuote(txComTaxNo.Text) & "','" & SqlQuote(txShipId.Text) & "','" & SqlQuote(txPOD.Text) & "','" _
-                     & SqlQuote(txUserId.Text) & "','" & SqlQuote(Trim(sLoginUser)) & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "','Y','" & SqlQuote(txRCVNo.Text) & "','" & SqlQuote(txProcess.Text) & "','" & SqlQuote(txBerthNo.Text) & "')"
+                     & SqlQuote(txUserId.Text) & "','" & SqlQuote(Trim(sLoginUser)) & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','Y','" & SqlQuote(txRCVNo.Text) & "','" & SqlQuote(txProcess.Text) & "','" & SqlQuote(txBerthNo.Text) & "')"
 
 
                     rs = Conn.Update_Insert_Delete_Data(sSqlN9, SqlConn)
@@ -114,7 +114,7 @@ Partial Public Class frmSOAMAN
                         ' The vessel row is matched on the same voyage, callsign, arrival date,
                         ' processing indicator and port of discharge as the header. These keys
                         ' must stay in step with the header insert above.
-                        sUStr = "Update vessel_edi Set mman_tran = 'Y' where voyage = '" & SqlQuote(txVoy.Text) & "' and callsign = '" & SqlQuote(txCallsign.Text) & "' and arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "' and processing_indicator = '" & SqlQuote(txProcess.Text) & "' and port_of_discharge = '" & SqlQuote(txPOD.Text) & "'"
+                        sUStr = "Update vessel_edi Set mman_tran = 'Y' where voyage = '" & SqlQuote(txVoy.Text) & "' and callsign = '" & SqlQuote(txCallsign.Text) & "' and arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "' and processing_indicator = '" & SqlQuote(txProcess.Text) & "' and port_of_discharge = '" & SqlQuote(txPOD.Text) & "'"
                         ' This overwrites rs, so the later success message reflects this update,
                         ' not the header insert.
                         rs = Conn.Update_Insert_Delete_Data(sUStr, SqlConn)
@@ -217,7 +217,7 @@ Partial Public Class frmSOAMAN
                                 & "gwt,wt_unit ,total_pkg , pkg_unit, no_hbl, no_container,agent_code, container_opt_tax_id, container_opt_branch," _
                                 & " last_user, last_update, label_status, last_entry, active_status, label_status_bkk, label_status_lcb, label_status_md, label_status_b2b)" _
                                 & "values" _
-                                & "(" & Count.ToString & ",'" & SqlQuote(sRefno) & "','" & SqlQuote(txVoy.Text) & "','" & SqlQuote(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "'," & Count.ToString & "," _
+                                & "(" & Count.ToString & ",'" & SqlQuote(sRefno) & "','" & SqlQuote(txVoy.Text) & "','" & SqlQuote(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'," & Count.ToString & "," _
                                 & Gross & ",'" & SqlQuote(Wt_Unit) & "'," & Tot_Pkg & ",'" & SqlQuote(Pkg_Unit) & "'," & No_Hbl & "," & No_Container & ",'" _
                                 & SqlQuote(idNo) & "','" & SqlQuote(Op_Tax_id) & "','" & SqlQuote(Op_Branch) & "','" & SqlQuote(sLoginUser) & "'," _
                                 & "getdate(),'N','" & Last_entry & "','Y','N','N','N','N')"
@@ -242,7 +242,7 @@ Partial Public Class frmSOAMAN
                 Dim sSql_e As String
                 ' Only the received number and arrival date of the header change. The vessel
                 ' record is not marked again on this path.
-                sSql_e = "Update mman_edi Set received_ctrn_no = '" & SqlQuote(txRCVNo.Text) & "' ,arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                sSql_e = "Update mman_edi Set received_ctrn_no = '" & SqlQuote(txRCVNo.Text) & "' ,arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
                 sSql_e = sSql_e & " Where reference_no = '" & SqlQuote(sRefno) & "'"
                 rs = Conn.Update_Insert_Delete_Data(sSql_e, SqlConn)
 
@@ -365,7 +365,7 @@ Partial Public Class frmSOAMAN
                                 & "gwt,wt_unit ,total_pkg , pkg_unit, no_hbl, no_container,agent_code, container_opt_tax_id, container_opt_branch," _
                                 & " last_user, last_update, label_status, last_entry, active_status, label_status_bkk, label_status_lcb, label_status_md, label_status_b2b)" _
                                 & "values" _
-                                & "(" & inSeq.ToString & ",'" & SqlQuote(sRefno) & "','" & SqlQuote(txVoy.Text) & "','" & SqlQuote(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "'," & inSeq.ToString & "," _
+                                & "(" & inSeq.ToString & ",'" & SqlQuote(sRefno) & "','" & SqlQuote(txVoy.Text) & "','" & SqlQuote(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'," & inSeq.ToString & "," _
                                 & Gross & ",'" & SqlQuote(Wt_Unit) & "'," & Tot_Pkg & ",'" & SqlQuote(Pkg_Unit) & "'," & No_Hbl & "," & No_Container & ",'" _
                                 & SqlQuote(idNo) & "','" & SqlQuote(Op_Tax_id) & "','" & SqlQuote(Op_Branch) & "','" & SqlQuote(sLoginUser) & "'," _
                                 & "getdate(),'N','" & Last_entry & "','Y','N','N','N','N')"
@@ -373,9 +373,9 @@ Partial Public Class frmSOAMAN
 
                 Else
                     ' The row is found by the old tax ID so the operator itself can be changed.
-                    ' Only the listed columns change; the branch and agent code keep their stored
-                    ' values. The duplicate check above runs only when adding a line.
-                    sUpdSql = "Update mman_bl_edi Set container_opt_tax_id = '" & SqlQuote(Op_Tax_id) & "',gwt = " & Gross & ",wt_unit = '" & SqlQuote(Wt_Unit) & "',total_pkg = " & Tot_Pkg & ",pkg_unit = '" & SqlQuote(Pkg_Unit) & "',no_hbl = " & No_Hbl & ",no_container = " & No_Container & ",arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                    ' Only the listed columns change; the agent code keeps its stored value. The
+                    ' duplicate check above runs only when adding a line.
+                    sUpdSql = "Update mman_bl_edi Set container_opt_tax_id = '" & SqlQuote(Op_Tax_id) & "',container_opt_branch = '" & SqlQuote(Op_Branch) & "',gwt = " & Gross & ",wt_unit = '" & SqlQuote(Wt_Unit) & "',total_pkg = " & Tot_Pkg & ",pkg_unit = '" & SqlQuote(Pkg_Unit) & "',no_hbl = " & No_Hbl & ",no_container = " & No_Container & ",arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
                     sUpdSql = sUpdSql & " Where reference_no = '" & SqlQuote(sRefno) & "' and container_opt_tax_id = '" & SqlQuote(Op_Tax_idOld) & "'"
 
                 End If
