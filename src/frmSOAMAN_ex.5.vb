@@ -99,9 +99,9 @@ Partial Public Class frmSOAMAN_ex
                     End If
                     SO_cmd = "Insert INTO mman_edi(seq_no,reference_no,voyage, callsign, arrival_date, shipagent_code, company_tax_no, shipagent_tax_id, port_of_discharge, "
                     SO_cmd = SO_cmd + "edi_user_id, last_user, last_update, active_status,received_ctrn_no,processing_indicator,berth_no)values"
-                    SO_cmd = SO_cmd + "(" + copy_seq_no.ToString + ",'" + new_ref_no + "','" & SqlText(txVoy.Text) & "','" & SqlText(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','"
+                    SO_cmd = SO_cmd + "(" + copy_seq_no.ToString + ",'" + new_ref_no + "','" & SqlText(txVoy.Text) & "','" & SqlText(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
                     SO_cmd = SO_cmd + SqlText(txShipCode.Text) + "','" & SqlText(txComTaxNo.Text) & "','" & SqlText(txShipId.Text) & "','" & SqlText(txPOD.Text) & "','"
-                    SO_cmd = SO_cmd + SqlText(txUserId.Text) + "','" & SqlText(Trim(sLoginUser)) & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "','Y','" & SqlText(txRCVNo.Text) & "','" & SqlText(flag_status) & "','" & SqlText(txBerthNo.Text) & "')"
+                    SO_cmd = SO_cmd + SqlText(txUserId.Text) + "','" & SqlText(Trim(sLoginUser)) & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','Y','" & SqlText(txRCVNo.Text) & "','" & SqlText(flag_status) & "','" & SqlText(txBerthNo.Text) & "')"
                     executed = Conn.Update_Insert_Delete_Data(SO_cmd, SqlConn)
                     ' The reference counter is advanced and the number shown only after the header
                     ' insert succeeds.
@@ -114,7 +114,7 @@ Partial Public Class frmSOAMAN_ex
                         ' Marks the vessel record as manifested. It matches on the same voyage,
                         ' callsign, arrival time, process indicator and discharge port that were
                         ' written to the header, so any change to one of these breaks the match.
-                        SO_cmd = "Update vessel_edi Set mman_tran = 'Y' where voyage = '" & SqlText(txVoy.Text) & "' and callsign = '" & SqlText(txCallsign.Text) & "' and arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "' and processing_indicator = '" & SqlText(flag_status) & "' and port_of_discharge = '" & SqlText(txPOD.Text) & "'"
+                        SO_cmd = "Update vessel_edi Set mman_tran = 'Y' where voyage = '" & SqlText(txVoy.Text) & "' and callsign = '" & SqlText(txCallsign.Text) & "' and arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "' and processing_indicator = '" & SqlText(flag_status) & "' and port_of_discharge = '" & SqlText(txPOD.Text) & "'"
                         executed = Conn.Update_Insert_Delete_Data(SO_cmd, SqlConn)
                         Conn.CloseConnection(SqlConn)
                     Else
@@ -206,7 +206,7 @@ Partial Public Class frmSOAMAN_ex
                     cntr_insert = "Insert INTO mman_bl_edi(seq_no,reference_no,voyage,callsign,arrival_date,priority_no, "
                     cntr_insert = cntr_insert + "gwt,wt_unit ,total_pkg , pkg_unit, no_hbl, no_container,agent_code, container_opt_tax_id, container_opt_branch,"
                     cntr_insert = cntr_insert + " last_user, last_update, label_status, last_entry, active_status, label_status_bkk, label_status_lcb, label_status_md, label_status_b2b)values"
-                    cntr_insert = cntr_insert + "(" + new_seq_no.ToString + ",'" + new_ref_no + "','" & SqlText(txVoy.Text) & "','" & SqlText(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "'," + new_seq_no.ToString + ","
+                    cntr_insert = cntr_insert + "(" + new_seq_no.ToString + ",'" + new_ref_no + "','" & SqlText(txVoy.Text) & "','" & SqlText(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'," + new_seq_no.ToString + ","
                     cntr_insert = cntr_insert + gwt_up + ",'" + SqlText(wt_unit_up) + "'," + total_pkg_up + ",'" + SqlText(pkg_unit_up) + "'," + no_hbl_up + "," + no_cntr_up + ",'"
                     ' A new line starts with label_status N in every channel (last_entry, bkk,
                     ' lcb, md, b2b) and is active. The status boxes play no part in the insert.
@@ -225,7 +225,7 @@ Partial Public Class frmSOAMAN_ex
                 Dim Cntr_mst_update As String = ""
                 ' Only the received control number and arrival date change on an existing header.
                 ' Voyage, callsign and the other keys keep their stored values.
-                Cntr_mst_update = "Update mman_edi Set received_ctrn_no = '" & SqlText(txRCVNo.Text) & "' ,arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                Cntr_mst_update = "Update mman_edi Set received_ctrn_no = '" & SqlText(txRCVNo.Text) & "' ,arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
                 Cntr_mst_update = Cntr_mst_update + " Where reference_no = '" + SqlText(new_ref_no) + "'"
                 executed = Conn.Update_Insert_Delete_Data(Cntr_mst_update, SqlConn)
 
@@ -333,7 +333,7 @@ Partial Public Class frmSOAMAN_ex
                     cntr_update = "Insert INTO mman_bl_edi(seq_no,reference_no,voyage,callsign,arrival_date,priority_no, "
                     cntr_update = cntr_update + "gwt,wt_unit ,total_pkg , pkg_unit, no_hbl, no_container,agent_code, container_opt_tax_id, container_opt_branch,"
                     cntr_update = cntr_update + " last_user, last_update, label_status, last_entry, active_status, label_status_bkk, label_status_lcb, label_status_md, label_status_b2b)values"
-                    cntr_update = cntr_update + "(" + new_seq_CUP.ToString + ",'" + SqlText(new_ref_no) + "','" & SqlText(txVoy.Text) & "','" & SqlText(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "'," + new_seq_CUP.ToString + ","
+                    cntr_update = cntr_update + "(" + new_seq_CUP.ToString + ",'" + SqlText(new_ref_no) + "','" & SqlText(txVoy.Text) & "','" & SqlText(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'," + new_seq_CUP.ToString + ","
                     cntr_update = cntr_update + gwt_up + ",'" + SqlText(wt_unit_up) + "'," + total_pkg_up + ",'" + SqlText(pkg_unit_up) + "'," + no_hbl_up + "," + no_cntr_up + ",'"
                     cntr_update = cntr_update + SqlText(agent_up) + "','" & SqlText(cbOperator.Text) & "','" & SqlText(opr_branch_up) & "','" & SqlText(sLoginUser) & "',getdate(),'N','" & status_N9 & "','Y','N','N','N','N')"
                 Else
@@ -341,7 +341,7 @@ Partial Public Class frmSOAMAN_ex
                     ' replaced. Arrival date is copied down so the line agrees with the header
                     ' just updated.
                     cntr_update = "Update mman_bl_edi Set container_opt_tax_id = '" & SqlText(cbOperator.Text) & "',container_opt_branch = '" & SqlText(opr_branch_up) & "'"
-                    cntr_update = cntr_update + ",gwt = " + gwt_up + ",wt_unit = '" + SqlText(wt_unit_up) + "',total_pkg = " + total_pkg_up + ",pkg_unit = '" + SqlText(pkg_unit_up) + "',no_hbl = " + no_hbl_up + ",no_container = " + no_cntr_up + ",arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                    cntr_update = cntr_update + ",gwt = " + gwt_up + ",wt_unit = '" + SqlText(wt_unit_up) + "',total_pkg = " + total_pkg_up + ",pkg_unit = '" + SqlText(pkg_unit_up) + "',no_hbl = " + no_hbl_up + ",no_container = " + no_cntr_up + ",arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
                     cntr_update = cntr_update + " Where reference_no = '" + SqlText(new_ref_no) + "' and container_opt_tax_id = '" + SqlText(old_opr_name_up) + "'"
                 End If
                 executed = Conn.Update_Insert_Delete_Data(cntr_update, SqlConn)
