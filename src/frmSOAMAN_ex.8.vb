@@ -266,7 +266,7 @@ Partial Public Class frmSOAMAN_ex
             Dim sSql1 As String = "Update mman_edi Set received_ctrn_no = '" & SqlText(txRCVNo.Text) _
                     & "',company_tax_no = '" & SqlText(txComTaxNo.Text) _
                     & "',company_branch = '" & SqlText(txComBranch.Text) _
-                  & "',arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") _
+                  & "',arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) _
                     & "',shipagent_tax_id = '" & SqlText(txShipId.Text) & "'"
             sSql1 += ",shipagent_branch = '" & SqlText(txShipBranch.Text) _
                     & "',edi_user_id = '" & SqlText(txUserId.Text) _
@@ -363,7 +363,7 @@ Partial Public Class frmSOAMAN_ex
             Exit Sub
         End If
 
-        If IsDBNull(txShipId.SelectedValue) = True Or txShipId.SelectedValue.ToString = vbNullString = True Then Exit Sub
+        If txShipId.SelectedValue Is Nothing OrElse IsDBNull(txShipId.SelectedValue) = True OrElse txShipId.SelectedValue.ToString = vbNullString = True Then Exit Sub
 
 
         strSqld = " Select shipagent_code,shipagent_name ,shipagent_branch  from shipagent Where tax_id = '" & SqlText(txShipId.SelectedValue.ToString) & "'"
@@ -464,7 +464,7 @@ Partial Public Class frmSOAMAN_ex
             Exit Sub
         End If
 
-        If IsDBNull(txComTaxNo.SelectedValue) = True Or txComTaxNo.SelectedValue.ToString = vbNullString = True Then Exit Sub
+        If txComTaxNo.SelectedValue Is Nothing OrElse IsDBNull(txComTaxNo.SelectedValue) = True OrElse txComTaxNo.SelectedValue.ToString = vbNullString = True Then Exit Sub
 
 
         strSqld = " Select shipagent_code,shipagent_name ,shipagent_branch  from shipagent Where tax_id = '" & SqlText(txComTaxNo.SelectedValue.ToString) & "'"
