@@ -268,7 +268,7 @@ Partial Public Class frmSOAMAN
         Dim dsx As New DataSet
         Dim dtx As New DataTable
         If txShipId.Text <> "" Then
-            If IsDBNull(txShipId.SelectedValue) Or txShipId.SelectedValue.ToString = Nothing Then
+            If txShipId.SelectedValue Is Nothing OrElse IsDBNull(txShipId.SelectedValue) OrElse txShipId.SelectedValue.ToString = Nothing Then
 
             Else
                 sql = " Select shipagent_code,shipagent_name ,shipagent_branch  from shipagent Where tax_id = '" & SqlStr(txShipId.SelectedValue.ToString) & "'"
@@ -361,7 +361,7 @@ Partial Public Class frmSOAMAN
         Dim dsx As New DataSet
         Dim dtx As New DataTable
         If txComTaxNo.Text <> "" Then
-            If IsDBNull(txComTaxNo.SelectedValue) Or txComTaxNo.SelectedValue.ToString = Nothing Then
+            If txComTaxNo.SelectedValue Is Nothing OrElse IsDBNull(txComTaxNo.SelectedValue) OrElse txComTaxNo.SelectedValue.ToString = Nothing Then
 
             Else
                 sql = " Select shipagent_code,shipagent_name ,shipagent_branch  from shipagent Where tax_id = '" & SqlStr(txComTaxNo.SelectedValue.ToString) & "'"
@@ -484,13 +484,13 @@ Partial Public Class frmSOAMAN
         End Sub
 
         ' This method is inherited from the IComparer interface.   
-        ' It compares the two objects passed, numerically when the
-        ' first value is a number and otherwise case insensitively.  
+        ' It compares the two objects passed, numerically when both
+        ' values are numbers and otherwise case insensitively.  
         Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements System.Collections.IComparer.Compare
             Dim compareResult As Integer
             Dim itemX As System.Windows.Forms.ListViewItem
             Dim itemY As System.Windows.Forms.ListViewItem
-            Dim dItemX As Decimal
+            Dim dItemX, dItemY As Decimal
             dItemX = 0
 
             ' Cast the objects to be compared to ListViewItem objects  
@@ -498,11 +498,16 @@ Partial Public Class frmSOAMAN
             itemY = CType(y, System.Windows.Forms.ListViewItem)
 
             Try
-                ' Only X is tested for being a number. If X parses but Y does not, CDec throws,
-                ' compareResult stays 0 and the two items count as equal. Numeric comparison puts
-                ' "9" before "10", where a text comparison would put "10" first.
-                If Decimal.TryParse(itemX.SubItems(ColumnToSort).Text, dItemX) Then
-                    compareResult = Decimal.Compare(CDec(itemX.SubItems(ColumnToSort).Text), CDec(itemY.SubItems(ColumnToSort).Text))
+                ' Two numbers are compared numerically, so "9" comes before "10". A number always
+                ' sorts before text, and two texts are compared as strings.
+                Dim xIsNum As Boolean = Decimal.TryParse(itemX.SubItems(ColumnToSort).Text, dItemX)
+                Dim yIsNum As Boolean = Decimal.TryParse(itemY.SubItems(ColumnToSort).Text, dItemY)
+                If xIsNum AndAlso yIsNum Then
+                    compareResult = Decimal.Compare(dItemX, dItemY)
+                ElseIf xIsNum Then
+                    compareResult = -1
+                ElseIf yIsNum Then
+                    compareResult = 1
                 Else
                     compareResult = ObjectCompare.Compare(itemX.SubItems(ColumnToSort).Text, itemY.SubItems(ColumnToSort).Text)
                 End If
