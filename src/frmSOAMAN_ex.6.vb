@@ -9,7 +9,10 @@ Partial Public Class frmSOAMAN_ex
 
     ' Define a new instance of the ListViewColumnSorter class.
 
+    Private exportOk As Boolean
+
     Private Sub btExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btExport.Click
+        exportOk = False
         If lsSAOMAN.CheckedItems.Count <= 0 Then
             MsgBox("กรุณาเลือก Detail ในการ Export ข้อมูลด้วย")
             Exit Sub
@@ -70,7 +73,7 @@ Partial Public Class frmSOAMAN_ex
 
             strContent_h = strContent_h & gen.FullSpace(txShipId.Text, 17) & gen.FullZero(txShipBranch.Text, 6)
             strContent_h = strContent_h & gen.FullSpace(txCallsign.Text, 35) & gen.FullSpace(txVoy.Text, 17)
-            strContent_h = strContent_h & gen.FullSpace(dtpArrival.Value.ToString("yyyyMMdd"), 8) & gen.FullSpace(txPOD.Text, 5)
+            strContent_h = strContent_h & gen.FullSpace(dtpArrival.Value.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture), 8) & gen.FullSpace(txPOD.Text, 5)
             strContent_h = strContent_h & gen.FullSpace(txUserId.Text, 35)
 
             If File.Exists(sinputfile) Then
@@ -227,6 +230,7 @@ Partial Public Class frmSOAMAN_ex
                 MsgBox("Export File To : " & sinputfile & " Already")
 
             End If
+            exportOk = True
 
         Catch ex As Exception
             MsgBox(ex.ToString)
@@ -425,9 +429,13 @@ Partial Public Class frmSOAMAN_ex
         End If
 
         ' btExport_Click writes the flat file that the converter reads. It also deletes that file
-        ' on a validation failure, and in that case the conversion below has no input.
+        ' on a validation failure, and in that case no conversion is run.
         sXML = True
         btExport_Click(sender, e)
+        If Not exportOk Then
+            sXML = False
+            Exit Sub
+        End If
         Dim ds As New DataSet
         Dim dt As New DataTable
         Dim strSql As String
