@@ -59,7 +59,7 @@ Partial Public Class frmSOAMAN
                 ' Branch numbers are zero-filled and the other fields are space-filled.
                 SOA_header = gen.FullSpace(txRefNo.Text, 13) + gen.FullSpace(txRCVNo.Text, 17) + gen.FullSpace(txComTaxNo.Text, 17) + gen.FullZero(txComBranch.Text, 6)
                 SOA_header = SOA_header + gen.FullSpace(txShipId.Text, 17) + gen.FullZero(txShipBranch.Text, 6) + gen.FullSpace(txCallsign.Text, 35) + gen.FullSpace(txVoy.Text, 17)
-                SOA_header = SOA_header + gen.FullSpace(dtpArrival.Value.ToString("yyyyMMdd"), 8) + gen.FullSpace(txPOD.Text, 5) + gen.FullSpace(txUserId.Text, 35)
+                SOA_header = SOA_header + gen.FullSpace(dtpArrival.Value.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture), 8) + gen.FullSpace(txPOD.Text, 5) + gen.FullSpace(txUserId.Text, 35)
 
                 ' The header is always the first line written. Detail rows are appended after it
                 ' in list order.
