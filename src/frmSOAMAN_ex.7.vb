@@ -96,7 +96,7 @@ Partial Public Class frmSOAMAN_ex
                 datetime = (gen.FullSpace("", 4))
 
                 'มี Header จะทำเป็น Detail หลาย Line
-                ArrivalDate = dtpArrival.Value.ToString("yyyyMMdd")
+                ArrivalDate = dtpArrival.Value.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture)
                 ' The same "22" goes into every header, whatever the arrival time picked.
                 ArrivalDisTime = (gen.FullSpace(Trim("22"), 2))
 
@@ -248,7 +248,7 @@ Partial Public Class frmSOAMAN_ex
                 datetime = (gen.FullSpace("", 4))
 
                 'มี Header จะทำเป็น Detail หลาย Line
-                ArrivalDate = dtpArrival.Value.ToString("yyyyMMdd")
+                ArrivalDate = dtpArrival.Value.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture)
 
                 ArrivalDisTime = (gen.FullSpace(Trim("22"), 2))
 
