@@ -265,4 +265,72 @@ Public Class SaoperTests
         Assert.Contains("Receive Control No. ไม่บันทึกค่า", UI.AllMessages())
         Assert.False(IO.File.Exists(flat))
     End Sub
+    ' Each form: a line whose operator is replaced takes the new operator's branch; a record whose
+    ' arrival date is empty is still saved by Save Edit; a reference whose lines were all deleted
+    ' is still copied.
+    <Fact>
+    Public Sub OperatorReplacedEditedWithNoArrivalDateAndCopiedWithoutLines()
+        Dim arrival As New Date(2031, 5, 9, 10, 0, 0)
+        For Each imp In {True, False}
+            Dim cs = If(imp, "ZLSA04", "ZLSA05")
+            Dim voy = If(imp, "S304N", "S305S")
+            Arrange(cs, If(imp, 900204, 900205), voy, arrival, If(imp, "23", "22"), "ZLRCV0000004")
+            Dim f As Form = If(imp, CType(App.OpenFromMenu(Of frmSOAMAN)(App.Main.ShipAgentOperatorToolStripMenuItem), Form),
+                               App.OpenFromMenu(Of frmSOAMAN_ex)(App.Main.ShipAgentOperatorToolStripMenuItem1))
+            Dim c = Function(name As String) UI.Field(Of Control)(f, name)
+            OnSelectVessel(arrival, voy)
+            UI.ClearMessages()
+            UI.Run(Sub()
+                       CType(c("btVessel"), Button).PerformClick()
+                       FillLine(f, "ZL CONTAINER OPERATOR", "10")
+                       CType(c("btSave"), Button).PerformClick()
+                   End Sub)
+            Assert.Contains("Update Success", UI.AllMessages())
+            Dim refNo = UI.RunGet(Function() c("txRefNo").Text)
+            Dim lineOf = "From mman_bl_edi Where reference_no = '" & refNo & "'"
+            Assert.Equal("000004", Scalar("Select container_opt_branch " & lineOf))
+
+            ' The line picked from the list, its operator replaced by the agent (branch 000003).
+            UI.ClearMessages()
+            UI.Run(Sub()
+                       Dim lv = CType(c("lsSAOMAN"), ListView)
+                       SelectRow(lv, 4, OPER_TAX)
+                       Raise(lv, "Click")
+                       c("cbOperator").Text = ""
+                       PickFromList(CType(c("cbOperator"), ComboBox), "ZL SAOPER AGENT")
+                       Raise(c("cbOperator"), "LostFocus")
+                       CType(c("btSave"), Button).PerformClick()
+                   End Sub)
+            Assert.Contains("Update Success", UI.AllMessages())
+            Assert.Equal(AGENT_TAX & "|000003", Scalar("Select container_opt_tax_id + '|' + container_opt_branch " & lineOf))
+
+            ' Edit H / Save Edit on the record after its arrival date was emptied.
+            OnSelectData(refNo)
+            UI.Run(Sub() CType(c("btEdit"), Button).PerformClick())
+            App.Exec("Update mman_edi Set arrival_date = NULL Where reference_no = '" & refNo & "'")
+            UI.ClearMessages()
+            UI.Run(Sub()
+                       CType(c("btEditH"), Button).PerformClick()
+                       c("txRCVNo").Text = "ZLRCV0000005"
+                       CType(c("btSEdit"), Button).PerformClick()
+                   End Sub)
+            Assert.Contains("Save Edit Success", UI.AllMessages())
+            Assert.Equal("ZLRCV0000005", Scalar("Select received_ctrn_no From mman_edi Where reference_no = '" & refNo & "'"))
+
+            ' Its only line deleted, the reference is copied as it stands.
+            UI.ClearMessages()
+            UI.Run(Sub()
+                       SelectRow(CType(c("lsSAOMAN"), ListView), 4, AGENT_TAX)
+                       CType(c("btDel"), Button).PerformClick()
+                   End Sub)
+            Assert.Equal("0", Scalar("Select count(*) " & lineOf))
+            UI.ClearMessages()
+            UI.Run(Sub() CType(c("btCopyRef"), Button).PerformClick())
+            Assert.Contains("Completed", UI.AllMessages())
+            Dim copyRef = Scalar("Select max(reference_no) From mman_edi Where callsign = '" & cs & "'")
+            Assert.NotEqual(refNo, copyRef)
+            Assert.Equal(copyRef, UI.RunGet(Function() c("txRefNo").Text))
+            UI.Run(Sub() f.Close())
+        Next
+    End Sub
 End Class
