@@ -461,7 +461,7 @@ Partial Public Class frmImportXML
                     dr(1) = gen.FormatNumber(Mid(line, 2316, 8) & "." & Mid(line, 2324, 3), "1")
                     dr(2) = Trim(Mid(line, 2327, 3))
                 End If
-                If Mid(line, 2341, 11) = "" Then
+                If Trim(Mid(line, 2341, 11)) = "" Then
                     dr(3) = ""
                     dr(4) = ""
                 Else
@@ -521,7 +521,7 @@ Partial Public Class frmImportXML
                 dr(51) = ""
                 dr(52) = ""
                 dr(53) = ""
-                If Mid(line, 3381, 16) = "" Then
+                If Trim(Mid(line, 3381, 16)) = "" Then
                     dr(54) = ""
                     dr(55) = ""
                 Else
@@ -530,42 +530,42 @@ Partial Public Class frmImportXML
                     dr(54) = gen.FormatNumber(Mid(line, 3381, 14) & "." & Mid(line, 3395, 2), "1")
                     dr(55) = Trim(Mid(line, 3397, 3))
                 End If
-                If Mid(line, 3400, 16) = "" Then
+                If Trim(Mid(line, 3400, 16)) = "" Then
                     dr(56) = ""
                     dr(57) = ""
                 Else
                     dr(56) = gen.FormatNumber(Mid(line, 3400, 14) & "." & Mid(line, 3414, 2), "1")
                     dr(57) = Trim(Mid(line, 3416, 3))
                 End If
-                If Mid(line, 3419, 16) = "" Then
+                If Trim(Mid(line, 3419, 16)) = "" Then
                     dr(58) = ""
                     dr(59) = ""
                 Else
                     dr(58) = gen.FormatNumber(Mid(line, 3419, 14) & "." & Mid(line, 3433, 2), "1")
                     dr(59) = Trim(Mid(line, 3435, 3))
                 End If
-                If Mid(line, 3438, 16) = "" Then
+                If Trim(Mid(line, 3438, 16)) = "" Then
                     dr(60) = ""
                     dr(61) = ""
                 Else
                     dr(60) = gen.FormatNumber(Mid(line, 3438, 14) & "." & Mid(line, 3452, 2), "1")
                     dr(61) = Trim(Mid(line, 3454, 3))
                 End If
-                If Mid(line, 3457, 16) = "" Then
+                If Trim(Mid(line, 3457, 16)) = "" Then
                     dr(62) = ""
                     dr(63) = ""
                 Else
                     dr(62) = gen.FormatNumber(Mid(line, 3457, 14) & "." & Mid(line, 3471, 2), "1")
                     dr(63) = Trim(Mid(line, 3473, 3))
                 End If
-                If Mid(line, 3476, 16) = "" Then
+                If Trim(Mid(line, 3476, 16)) = "" Then
                     dr(64) = ""
                     dr(65) = ""
                 Else
                     dr(64) = gen.FormatNumber(Mid(line, 3476, 14) & "." & Mid(line, 3490, 2), "1")
                     dr(65) = Trim(Mid(line, 3492, 3))
                 End If
-                If Mid(line, 3495, 16) = "" Then
+                If Trim(Mid(line, 3495, 16)) = "" Then
                     dr(66) = ""
                     dr(67) = ""
                 Else
