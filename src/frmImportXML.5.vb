@@ -32,13 +32,15 @@ Partial Public Class frmImportXML
         Dim usr As String = ""
 
         SqlConn = Conn.OpenConnection(StrConn)
-        ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
-        dt = ds.Tables("profile")
-        ' This throws if no profile row has flag '1'. Every header row records this user id in its
-        ' last column.
-        usr = dt.Rows(0)("xml_user_id").ToString
-
-        Conn.CloseConnection(SqlConn)
+        Try
+            ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
+            dt = ds.Tables("profile")
+            ' This throws if no profile row has flag '1'. Every header row records this user id in its
+            ' last column.
+            usr = dt.Rows(0)("xml_user_id").ToString
+        Finally
+            Conn.CloseConnection(SqlConn)
+        End Try
 
         Dim verDT As New DataTable("HCUSREP")
         Dim verDT1 As New DataTable("DCUSREP")
@@ -292,11 +294,13 @@ Partial Public Class frmImportXML
         Dim usr As String = ""
 
         SqlConn = Conn.OpenConnection(StrConn)
-        ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
-        dt = ds.Tables("profile")
-        usr = dt.Rows(0)("xml_user_id").ToString
-
-        Conn.CloseConnection(SqlConn)
+        Try
+            ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
+            dt = ds.Tables("profile")
+            usr = dt.Rows(0)("xml_user_id").ToString
+        Finally
+            Conn.CloseConnection(SqlConn)
+        End Try
 
         Dim verDT As New DataTable("HCUSREP")
         Dim verDT1 As New DataTable("DCUSREP")
