@@ -28,12 +28,15 @@ Partial Public Class frmImportXML
         unused_text = ""
 
         SqlConn = Conn.OpenConnection(StrConn)
-        ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
-        dt = ds.Tables("profile")
-        ' This needs at least one profile row with flag '1'; Rows(0) fails on an empty result.
-        agent_user_id = dt.Rows(0).Item("xml_user_id").ToString
-        tax_id = dt.Rows(0).Item("company_tax_no").ToString
-        Conn.CloseConnection(SqlConn)
+        Try
+            ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
+            dt = ds.Tables("profile")
+            ' This needs at least one profile row with flag '1'; Rows(0) fails on an empty result.
+            agent_user_id = dt.Rows(0).Item("xml_user_id").ToString
+            tax_id = dt.Rows(0).Item("company_tax_no").ToString
+        Finally
+            Conn.CloseConnection(SqlConn)
+        End Try
 
         dt_det = New DataTable("HCUSREP")
         dt_det.Columns.Add("col1", GetType(String))
