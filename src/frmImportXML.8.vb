@@ -29,12 +29,15 @@ Partial Public Class frmImportXML
         Dim txtline() As String = txt.Split(vbCrLf)
         YY = "" : MM = "" : DD = "" : BSN = "" : CallSign = "" : XmlUserID = "" : OldBLNo = ""
         SqlConn = Conn.OpenConnection(StrConn)
-        ' The user ID stamped into every header row comes from the first profile row with flag
-        ' '1'. Rows(0) throws if there is no such row, and that happens before anything is parsed.
-        ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
-        dt = ds.Tables("profile")
-        XmlUserID = dt.Rows(0).Item("xml_user_id").ToString
-        Conn.CloseConnection(SqlConn)
+        Try
+            ' The user ID stamped into every header row comes from the first profile row with flag
+            ' '1'. Rows(0) throws if there is no such row, and that happens before anything is parsed.
+            ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
+            dt = ds.Tables("profile")
+            XmlUserID = dt.Rows(0).Item("xml_user_id").ToString
+        Finally
+            Conn.CloseConnection(SqlConn)
+        End Try
         ' The header table has 13 string columns. They are filled by position (dr(0) to dr(12)),
         ' so adding or reordering columns shifts every assignment below.
         dtt = New DataTable("HMMAN")
