@@ -32,12 +32,15 @@ Partial Class frmImportXML
         d_type = ""
         user_login = ""
         SqlConn = Conn.OpenConnection(StrConn)
-        ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
-        dt = ds.Tables("profile")
-        ' At least one profile row with flag '1' must exist, or this throws. Only the first such
-        ' row is used.
-        user_login = dt.Rows(0)("xml_user_id").ToString()
-        Conn.CloseConnection(SqlConn)
+        Try
+            ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
+            dt = ds.Tables("profile")
+            ' At least one profile row with flag '1' must exist, or this throws. Only the first such
+            ' row is used.
+            user_login = dt.Rows(0)("xml_user_id").ToString()
+        Finally
+            Conn.CloseConnection(SqlConn)
+        End Try
 
 
         dtHead = New DataTable("HCLIS")
