@@ -101,14 +101,15 @@ Partial Public Class frmImportXML
         USERCode = ""
 
         modGParam.SqlConn = Conn.OpenConnection(modGParam.StrConn)
-
-        ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", modGParam.SqlConn)
-        dt = ds.Tables("profile")
-        ' Uses xml_user_id from the first profile row flagged '1'. With no such row, Rows(0)
-        ' throws before any line is read.
-        USERCode = dt.Rows(0).Item("xml_user_id").ToString
-
-        Conn.CloseConnection(modGParam.SqlConn)
+        Try
+            ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", modGParam.SqlConn)
+            dt = ds.Tables("profile")
+            ' Uses xml_user_id from the first profile row flagged '1'. With no such row, Rows(0)
+            ' throws before any line is read.
+            USERCode = dt.Rows(0).Item("xml_user_id").ToString
+        Finally
+            Conn.CloseConnection(modGParam.SqlConn)
+        End Try
 
         ' Grid columns follow these positions. Adding or reordering a column shifts every oRow
         ' index below.
