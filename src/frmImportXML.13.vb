@@ -63,12 +63,15 @@ Partial Public Class frmImportXML
                 Dim xUserid As String = ""
 
                 SqlConn = Conn.OpenConnection(StrConn)
-                ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
-                dt = ds.Tables("profile")
-                ' Every header row carries xml_user_id from the first flagged profile row. With no
-                ' flagged profile, Rows(0) throws.
-                xUserid = dt.Rows(0).Item("xml_user_id").ToString
-                Conn.CloseConnection(SqlConn)
+                Try
+                    ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
+                    dt = ds.Tables("profile")
+                    ' Every header row carries xml_user_id from the first flagged profile row. With no
+                    ' flagged profile, Rows(0) throws.
+                    xUserid = dt.Rows(0).Item("xml_user_id").ToString
+                Finally
+                    Conn.CloseConnection(SqlConn)
+                End Try
 
                 ' There are 14 columns, one per rowdetail index 0 to 13, filled in the loop below.
                 Dim Detail = New DataTable("HCUSREP")
