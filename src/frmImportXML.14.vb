@@ -35,13 +35,16 @@ Partial Public Class frmImportXML
                 Dim xmlid As String = ""
                 Dim companytaxid As String = ""
                 SqlConn = Conn.OpenConnection(StrConn)
-                ' Only the first profile row with flag '1' is read. Its xml_user_id is written to
-                ' the last header column.
-                ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
-                dt = ds.Tables("profile")
-                xmlid = dt.Rows(0)("xml_user_id").ToString
-                companytaxid = dt.Rows(0)("company_tax_no").ToString
-                Conn.CloseConnection(SqlConn)
+                Try
+                    ' Only the first profile row with flag '1' is read. Its xml_user_id is written to
+                    ' the last header column.
+                    ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
+                    dt = ds.Tables("profile")
+                    xmlid = dt.Rows(0)("xml_user_id").ToString
+                    companytaxid = dt.Rows(0)("company_tax_no").ToString
+                Finally
+                    Conn.CloseConnection(SqlConn)
+                End Try
 
                 ' Header columns are filled by position: 0 voyage, 1 callsign, 2 control number, 3
                 ' blank, 4/5 company tax and branch, 6/7 agent tax and branch, 8 berth date, 9
