@@ -40,12 +40,15 @@ Partial Public Class frmImportXML
                 Dim UserID As String = ""
 
                 SqlConn = Conn.OpenConnection(StrConn)
-                ' Needs at least one profile row with flag '1'. The xml_user_id of the first such
-                ' row fills column 7 of every header row. With no such row, Rows(0) throws.
-                ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
-                dt = ds.Tables("profile")
-                UserID = dt.Rows(0).Item("xml_user_id").ToString()
-                Conn.CloseConnection(SqlConn)
+                Try
+                    ' Needs at least one profile row with flag '1'. The xml_user_id of the first such
+                    ' row fills column 7 of every header row. With no such row, Rows(0) throws.
+                    ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
+                    dt = ds.Tables("profile")
+                    UserID = dt.Rows(0).Item("xml_user_id").ToString()
+                Finally
+                    Conn.CloseConnection(SqlConn)
+                End Try
 
                 ' Header columns are positional: 0 voyage, 1 callsign, 2 received control number,
                 ' 4 agent tax number, 5 agent branch, 7 user id. Columns 3, 6, 8 and 9 start
