@@ -272,6 +272,68 @@ Public Class ChangeManifestTests
         P8C.Close(f)
     End Sub
 
+    ' Import XML Res of a CLIS container line with no operator tax ID keeps the line with a blank operator (the
+    ' header's operator fills it in the grid) and adds no ship agent.
+    <Fact>
+    Public Sub ImportResponseKeepsAContainerWithoutOperator()
+        Dim f = P8C.Open()
+        Dim sFile = Path.Combine(P8C.NewDir(), "p8c_clis.txt")
+        File.WriteAllText(sFile, "P8CFLAT000002" & "P8CRCN0000007".PadRight(17) & "23" & "0105558000011".PadRight(17) & "000000" & "ZLP8C".PadRight(35) & "P8CV007".PadRight(17) & Space(35) & vbCrLf _
+                          & "P8CU3000009".PadRight(17) & Space(23) & "SGSINTHBKKSGSINTHBKK2801" & Space(69) & "22G1F " & Space(5) & "S" & Space(98) _
+                          & "0000012000500000KGM" & Space(512) & "Y" & vbCrLf, P8C.Thai)
+        Dim nAgent = App.Query("Select * from shipagent").Rows.Count
+        UI.Run(Sub() P8C.PickDoctype(f, "CLIS"))
+        Dim r = P8C.ImportInDialog(f, f.btImResData, sFile, False)
+        Assert.Equal({"CLIS", "1"}, {r.sDoctype, r.nDetail.ToString})
+        Assert.Equal({"P8CU3000009", "", "12,000.500"}, P8C.Cols(r.tDetail.Rows(0), "col1", "col2", "col29"))
+        Assert.Equal(nAgent, App.Query("Select * from shipagent").Rows.Count)
+        P8C.Close(f)
+    End Sub
+
+    ' Import XML Res of an MMAN bill in the 3514-character layout whose amounts are blank: they stay blank, and
+    ' the unit is the one after the quantity.
+    <Fact>
+    Public Sub ImportResponseReadsABillWithBlankAmounts()
+        Dim f = P8C.Open()
+        Dim sFile = Path.Combine(P8C.NewDir(), "p8c_mman.txt")
+        File.WriteAllText(sFile, "P8CFLAT000003" & "P8CRCN0000008".PadRight(17) & "0105558000011".PadRight(17) & "000000" & "0105558000022".PadRight(17) & "000000" _
+                          & "ZLP8C".PadRight(35) & "P8CV008".PadRight(17) & "20250213" & Space(35) & vbCrLf _
+                          & "P8CFLAT000003" & "P8CBL0009".PadRight(35) & "SGSINTHBKKTHBKK2801" & Space(2248) & Space(14) & "00000010PK " & Space(14) _
+                          & Space(1159) & "N" & vbCrLf, P8C.Thai)
+        UI.Run(Sub() P8C.PickDoctype(f, "MMAN"))
+        Dim r = P8C.ImportInDialog(f, f.btImResData, sFile, False)
+        Assert.Equal({"MMAN", "1"}, {r.sDoctype, r.nDetail.ToString})
+        Assert.Equal({"P8CBL0009", "", "", "", "", "00000010", "PK", "", ""}, P8C.Cols(r.tDetail.Rows(0), "col1", "col2", "col3", "col4", "col5", "col6", "col7", "col55", "col56"))
+        P8C.Close(f)
+    End Sub
+
+    ' Import XML Data of a CLIS container whose over-height element is empty: the value is left blank.
+    <Fact>
+    Public Sub ImportXmlDataLeavesAnEmptyOverDimensionBlank()
+        Dim f = P8C.Open()
+        P8C.SelectDocument(f, "CLIS", "P8CCL00000001")
+        Dim sFile = P8C.Work("p8c_clis.xml")
+        File.WriteAllText(sFile, File.ReadAllText(sFile).Replace("<Status>F</Status>", "<Status>F</Status><Overheight></Overheight>"))
+        Dim r = P8C.ImportInDialog(f, f.btImXMLData, sFile, False)
+        Assert.Equal("1", r.nDetail.ToString)
+        Assert.Equal({"P8CU3000002", "", ""}, P8C.Cols(r.tDetail.Rows(0), "col1", "col17", "col20"))
+        P8C.Close(f)
+    End Sub
+
+    ' Import XML Data of a document written on one line after its declaration line (with a byte order mark).
+    <Fact>
+    Public Sub ImportXmlDataReadsADocumentOnOneLine()
+        Dim f = P8C.Open()
+        Dim sRef = P8C.SelectDocument(f, "SAOPER", "P8CSA00000001")
+        Dim sFile = P8C.Work("p8c_saoper.xml")
+        Dim aLine = File.ReadAllLines(sFile)
+        File.WriteAllText(sFile, aLine(0) & vbCrLf & String.Join("", aLine.Skip(1).Select(Function(s) Trim(s))) & vbCrLf, Text.Encoding.UTF8)
+        Dim r = P8C.ImportInDialog(f, f.btImXMLData, sFile, True)
+        Assert.Equal({"SAOPER", "2", sRef}, {r.sDoctype, r.nDetail.ToString, r.sSaved})
+        Assert.Equal(2, App.Query("Select * from rmman_edi_det Where reference_no = '" & sRef & "'").Rows.Count)
+        P8C.Close(f)
+    End Sub
+
     ' What Change Manifest refuses: Select Document with no type, an import before the header is saved, the
     ' exports with no reference or no checked line; frmImportXML refuses a file that is not XML or of another
     ' layout, and its Save with nothing imported stores nothing.
@@ -406,6 +468,7 @@ Friend Module P8C
     Public Class ImportResult
         Public sDoctype As String = "", sSaved As String = "", sLastEntry As String = ""
         Public nDetail As Integer = -1, nSub As Integer = -1
+        Public tDetail As DataTable
     End Class
 
     ' Opens frmImportXML with the button, gives the file, Import, optionally Save, and Close; returns what the
@@ -419,6 +482,7 @@ Friend Module P8C
                                                              x.txPathSource.Text = sFile
                                                              x.btImport.PerformClick()
                                                              Dim t = TryCast(x.dgdetail.DataSource, DataTable)
+                                                             r.tDetail = t
                                                              If t IsNot Nothing Then
                                                                  r.nDetail = t.Rows.Count
                                                                  If t.Columns.Count > 8 AndAlso t.Rows.Count > 0 Then r.sLastEntry = t.Rows(0)(8).ToString
