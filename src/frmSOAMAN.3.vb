@@ -61,6 +61,7 @@ Partial Public Class frmSOAMAN
                     dtGetName = dsGetName.Tables("shipagent")
                 End If
                 ' If several ship agents match, the last row's name is used.
+                opt_name = ""
                 For Each dr1 In dtGetName.Rows
                     opt_name = dr1("shipagent_name").ToString()
                 Next
@@ -183,6 +184,9 @@ Partial Public Class frmSOAMAN
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            txRCVNo.ReadOnly = True
+            btRCV.Enabled = False
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 #End Region
@@ -427,7 +431,7 @@ Partial Public Class frmSOAMAN
 
     Private Sub cbOperator_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbOperator.LostFocus
         If cbOperator.Text <> "" Then
-            If IsDBNull(cbOperator.SelectedValue) Or cbOperator.SelectedValue.ToString = Nothing Then
+            If cbOperator.SelectedValue Is Nothing OrElse IsDBNull(cbOperator.SelectedValue) OrElse cbOperator.SelectedValue.ToString = Nothing Then
             Else
                 Dim str_Sql As String = ""
                 str_Sql = " Select tax_id from shipagent where tax_id = '" & Replace(cbOperator.SelectedValue.ToString, "'", "''") & "'"
@@ -448,7 +452,7 @@ Partial Public Class frmSOAMAN
         If cbOperator.Text = "" Then
         Else
             ' A blank selected value is ignored and the detail fields keep their earlier values.
-            If IsDBNull(cbOperator.SelectedValue) Or cbOperator.SelectedValue.ToString = Nothing Then
+            If cbOperator.SelectedValue Is Nothing OrElse IsDBNull(cbOperator.SelectedValue) OrElse cbOperator.SelectedValue.ToString = Nothing Then
 
 
             Else
