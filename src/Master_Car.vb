@@ -16,7 +16,8 @@ Public Class Master_Car
 
     ''' <summary>
     ''' Builds a combo column that shows "show" and stores value_name in the grid field. If the
-    ''' lookup query fails, the column is still returned, just without a data source.
+    ''' lookup query fails, the error is shown and the column is still returned with its header,
+    ''' width and binding, just without a data source.
     ''' </summary>
     Private Function Set_DataGridCombo(ByVal str_sql As String, ByVal table_name As String, ByVal display_name As String, ByVal value_name As String, ByVal grid_name As String, ByVal wid As Integer, ByVal htext As String) As DataGridViewComboBoxColumn
 
@@ -39,7 +40,10 @@ Public Class Master_Car
 
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
-
+            Com.DataPropertyName = grid_name
+            Com.HeaderText = htext
+            Com.Width = wid
+            MessageBox.Show(ex.Message, "Warning!!")
             Conn.CloseConnection(SqlConn)
         End Try
 
