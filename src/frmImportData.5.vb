@@ -14,9 +14,9 @@ Partial Public Class frmImportData
         ' Code page 874 is the Thai code page the manifest files use, so Len counts decoded
         ' characters when matching layout widths.
         Dim sTmp As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874))
-        ' Dropping LF and splitting on CR gives one entry per CRLF or CR line. A file with only LF
-        ' endings stays one long line and matches no layout.
-        sTmp = sTmp.Replace(Chr(10), "")
+        ' CRLF and LF become CR and the text is split on CR, so CR, CRLF and LF line breaks each
+        ' give one entry per line.
+        sTmp = sTmp.Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
         Dim ss() As String = sTmp.Split(Chr(13))
         Dim day As String = ""
         Dim month As String = ""
