@@ -9,9 +9,9 @@ Partial Public Class frmImportData
     Private Sub ImportSAOPER_edi(ByVal path As String)
         ' Read with code page 874 rather than the default encoding.
         Dim ff As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874))
-        ' Bare LFs are dropped and the text is split on CR, so CRLF and CR-only files give one
-        ' record per line. A file that uses only LF becomes a single record.
-        Dim str() As String = ff.Replace(Chr(10), "").Split(CType(Chr(13), Char))
+        ' CRLF and LF become CR and the text is split on CR, so CR, CRLF and LF files all give
+        ' one record per line.
+        Dim str() As String = ff.Replace(vbCrLf, vbCr).Replace(vbLf, vbCr).Split(CType(Chr(13), Char))
         Dim dr_head As DataRow, dr_detail As DataRow, aerline As New DataTable("HCUSREP"), detail As New DataTable("DCUSREP")
         Dim callSign As String = "", bound As String = "", mawb As String = "", acType As String = "", hawb As String = "", tax As String = "", Branch As String = "", ship As String = ""
         Dim total As Integer = 0
