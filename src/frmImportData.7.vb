@@ -29,9 +29,9 @@ Partial Public Class frmImportData
     Private Sub ImportMMAN(ByVal path As String)
         ' Code page 874 (Windows Thai) is needed for the Thai text fields, and reading with
         ' another encoding can change character counts and so the lengths used to classify lines.
-        ' LF is removed before the split so that no entry keeps a line-feed, which would add one
-        ' to every length and match no record type.
-        Dim fileString As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbLf, "")
+        ' CRLF and LF become CR before the split so that no entry keeps a line-feed, which would
+        ' add one to every length and match no record type, and LF-only files split too.
+        Dim fileString As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
 
         Dim myrow As DataRow
         Dim lineString() As String = fileString.Split(vbNewLine)
