@@ -30,10 +30,10 @@ Partial Public Class frmImportData
         SqlConn = Conn.OpenConnection(StrConn)
         ' Needs at least one profile row with flag '1', or Rows(0) throws before any line is read.
         ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
+        Conn.CloseConnection(SqlConn)
         dt = ds.Tables("profile")
         uname = dt.Rows(0)("xml_user_id").ToString
         taxid = dt.Rows(0)("company_tax_no").ToString
-        Conn.CloseConnection(SqlConn)
 
         ' Column order is fixed. The ReadOnly indexes set after the loop rely on it.
         Dim dtshippingH As New DataTable("HSAOPER")
