@@ -18,11 +18,11 @@ Partial Public Class frmImportData
         'Open Database
         SqlConn = Conn.OpenConnection(StrConn)
         ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
+        Conn.CloseConnection(SqlConn)
         dt = ds.Tables("profile")
         ' Expects at least one profile row with flag '1'; with none, Rows(0) throws.
         Dim userImport As String = dt.Rows(0)("xml_user_id").ToString
         Dim taxId As String = dt.Rows(0)("company_tax_no").ToString
-        Conn.CloseConnection(SqlConn)
 
         aerline.Columns.Add("col1", GetType(String))
         aerline.Columns.Add("col2", GetType(String))
