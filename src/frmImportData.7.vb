@@ -78,9 +78,9 @@ Partial Public Class frmImportData
         ' of every header row. With no such row, Rows(0) throws before any line is read.
         SqlConn = Conn.OpenConnection(StrConn)
         ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
+        Conn.CloseConnection(SqlConn)
         dt = ds.Tables("profile")
         cliid = dt.Rows(0).Item("xml_user_id").ToString()
-        Conn.CloseConnection(SqlConn)
 
         ' Columns are addressed by index only, so their number and order must match the
         ' assignments below. That means 13 for headers, 73 for bills (highest index 72) and 9 for
