@@ -66,10 +66,10 @@ Partial Public Class frmImportData
                 Dim Bname As String = ""
                 SqlConn = Conn.OpenConnection(StrConn)
                 ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
+                Conn.CloseConnection(SqlConn)
                 dt = ds.Tables("profile")
                 ' Rows(0) throws when no profile row has flag '1'.
                 pId = dt.Rows(0).Item("xml_user_id").ToString
-                Conn.CloseConnection(SqlConn)
 
                 Dim dtX As DataTable = New DataTable("HCUSREP")
                 dtX.Columns.Add("col1", GetType(String))
