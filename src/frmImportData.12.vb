@@ -135,7 +135,7 @@ Partial Public Class frmImportData
 
                     rowxml2.Item(1) = nodeL.Item("ProcessingIndicator").InnerText
                     SqlConn = Conn.OpenConnection(StrConn)
-                    nHead = xml.SelectNodes("/CustomsVesselSchedule/DocumentControl/ShipAgentInfo")
+                    nHead = nodeL.SelectNodes("ShipAgentInfo")
                     For Each inH In nHead
                         ' With more than one ShipAgentInfo, the last one sets columns 2 and 3.
                         If Conn.SelectData("Select * from shipagent Where tax_id = '" + Replace(inH.Item("TaxNumber").InnerText, "'", "''") + "'", "shipagent", SqlConn) > 0 Then
@@ -161,7 +161,7 @@ Partial Public Class frmImportData
                     rowxml2.Item(7) = nodeL.Item("MasterName").InnerText
                     rowxml2.Item(8) = nodeL.Item("Nationality").InnerText
                     ' With several TonnageInfo nodes, the last one wins.
-                    nHead = xml.SelectNodes("/CustomsVesselSchedule/DocumentControl/TonnageInfo")
+                    nHead = nodeL.SelectNodes("TonnageInfo")
                     For Each inH In nHead
                         rowxml2.Item(9) = gen.FormatNumber(inH.Item("DeadWeight").InnerText, "3")
                         rowxml2.Item(10) = gen.FormatNumber(inH.Item("Net").InnerText, "1")
