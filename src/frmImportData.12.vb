@@ -152,8 +152,8 @@ Partial Public Class frmImportData
                             rowxml2.Item(2) = inH.Item("TaxNumber").InnerText
                             rowxml2.Item(3) = "000000"
                         End If
-                        Conn.CloseConnection(SqlConn)
                     Next
+                    Conn.CloseConnection(SqlConn)
 
                     rowxml2.Item(4) = nodeL.Item("ModeOfTransport").InnerText
                     rowxml2.Item(5) = nodeL.Item("TypeOfTransport").InnerText
