@@ -114,7 +114,7 @@ Partial Public Class frmTshipXML
                 Do Until EOF(i)
                     strLine = LineInput(i)
                     Dim n3 As Integer = 0
-                    n3 = InStr(Trim(strLine), "<DocumentControl>", CompareMethod.Text)
+                    n3 = InStr(strLine, "<DocumentControl>", CompareMethod.Text)
                     If n3 > 0 Then
                         Dim s3 As String
                         s3 = Mid(strLine, 1, n3 - 1)
