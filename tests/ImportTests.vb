@@ -340,6 +340,28 @@ Public Class ImportTests
         P10.Close(f)
     End Sub
 
+    ' SAOPER flat and EDI and MMAN flat: a file with LF-only line breaks fills the grids as the same file
+    ' with CR LF does (issue 37).
+    <Fact>
+    Public Sub LfOnlyFilesReadAsCrLf()
+        Dim f = P10.OpenImport()
+        For Each t In {Tuple.Create(1, "saoper_flat.txt", f.rbXML), Tuple.Create(1, "saoper_edi.txt", f.rbEDI), Tuple.Create(2, "mman_flat.txt", f.rbXML)}
+            ' MMAN fills the container grid too.
+            Dim aGrid = If(t.Item1 = 2, {f.dghead, f.dgdetail, f.dgsdetail}, {f.dghead, f.dgdetail})
+            Dim sFile = P10.Work(t.Item2)
+            P10.Import(f, t.Item1, sFile, t.Item3)
+            Dim aWant = aGrid.Select(Function(g) P10.Grid(g)).ToArray()
+            File.WriteAllText(sFile, File.ReadAllText(sFile, P10.Thai).Replace(vbCrLf, vbLf), P10.Thai)
+            P10.Import(f, t.Item1, sFile, t.Item3)
+            For i = 0 To aGrid.Length - 1
+                Assert.True(aWant(i).Rows.Count > 0, t.Item2)
+                Assert.Equal(aWant(i).Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)).ToArray(),
+                             P10.Grid(aGrid(i)).Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)).ToArray())
+            Next
+        Next
+        P10.Close(f)
+    End Sub
+
     ' CLIS flat: a container whose ship agent tax id is blank is read with the tax id left blank (issue 37).
     <Fact>
     Public Sub ClisFlatTakesABlankAgentTaxId()
