@@ -449,8 +449,10 @@ Public Class frmCancel
             If IO.File.Exists(XmlPath) Then
                 Kill(XmlPath)
             End If
-        Catch
+        Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MsgBox(ex.ToString)
+            Exit Sub
         End Try
 
 
@@ -824,6 +826,9 @@ Public Class frmCancel
 
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            emptyData()
+            lsCancel.Items.Clear()
+            MsgBox(ex.ToString)
         End Try
     End Sub
 
