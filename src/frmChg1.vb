@@ -185,11 +185,11 @@ Public Class frmChg1
 
         If cbCallsign.Text <> "" Then
             If sCallsign = "" Then
-                sCallsign = sCallsign & " and baplie_bl_edi.second_vessel_callsign = '" & Replace(cbCallsign.SelectedValue.ToString(), "'", "''") & "'"
+                sCallsign = sCallsign & " and baplie_bl_edi.second_vessel_callsign = '" & Replace(Convert.ToString(cbCallsign.SelectedValue), "'", "''") & "'"
             Else
                 ' The filter uses SelectedValue, the bare callsign, and not the displayed
                 ' "callsign | vessel" text.
-                sCallsign = sCallsign & " and baplie_bl_edi.second_vessel_callsign = '" & Replace(cbCallsign.SelectedValue.ToString(), "'", "''") & "'"
+                sCallsign = sCallsign & " and baplie_bl_edi.second_vessel_callsign = '" & Replace(Convert.ToString(cbCallsign.SelectedValue), "'", "''") & "'"
 
             End If
         End If
