@@ -62,8 +62,8 @@ Public Class frmChgCLIS
 
     ''' <summary>
     ''' Imports the checked containers. If sReferenceNo is blank, it first creates an rmman_edi
-    ''' header from the manifest selected in lsSelect. Containers are then added to rmman_edi_det
-    ''' under sReferenceNo. Nothing happens when no container is checked.
+    ''' header from the manifest of the checked containers. Containers are then added to
+    ''' rmman_edi_det under sReferenceNo. Nothing happens when no container is checked.
     ''' </summary>
     Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim bComplete As Boolean
@@ -94,9 +94,9 @@ Public Class frmChgCLIS
                 Dim sha_tarikh As String = ""
                 Dim refer_referenceno As String = ""
 
-                ' SubItems(1) is the reference number column; column 0 holds the hidden seq_no. A
-                ' row must be selected in lsSelect here, or SelectedItems(0) throws.
-                sSQL = "Select * from baplie_edi Where reference_no = '" & SqlText(lsSelect.SelectedItems(0).SubItems(1).Text) & "'"
+                ' SubItems(1) of a checked container is the manifest it was listed from, which
+                ' stays set when List has cleared the selection in lsSelect.
+                sSQL = "Select * from baplie_edi Where reference_no = '" & SqlText(lsUpdate.CheckedItems(0).SubItems(1).Text) & "'"
                 SqlConn = Conn.OpenConnection("")
                 ds = Conn.SelectDataset(sSQL, "Cusrep", SqlConn)
                 dt = ds.Tables("Cusrep")
@@ -110,6 +110,7 @@ Public Class frmChgCLIS
                     Dim sSQLrec As String = ""
 
                     sSQLrec = " Select * from profile "
+                    Conn.CloseConnection(SqlConn)
                     SqlConn = Conn.OpenConnection("")
                     dsTax = Conn.SelectDataset(sSQLrec, "profile", SqlConn)
                     dtTax = dsTax.Tables("profile")
@@ -149,7 +150,7 @@ Public Class frmChgCLIS
                         shipagent_branch = "000000"
                     End If
 
-                    sSQLrec = " Select top 1 * from baplie_bl_edi Where reference_no = '" & SqlText(lsSelect.SelectedItems(0).SubItems(1).Text) & "'"
+                    sSQLrec = " Select top 1 * from baplie_bl_edi Where reference_no = '" & SqlText(lsUpdate.CheckedItems(0).SubItems(1).Text) & "'"
                     dsTax2 = Conn.SelectDataset(sSQLrec, "detail", SqlConn)
                     dtTax2 = dsTax2.Tables("detail")
                     For Each rowTax2 In dtTax2.Rows
@@ -170,6 +171,7 @@ Public Class frmChgCLIS
                 ' Updaterefno is called only when the header insert reports success.
                 sReference_no = gen.GenerateRefno("RMMAN", "")
 
+                Conn.CloseConnection(SqlConn)
                 SqlConn = Conn.OpenConnection("")
                 sSQL = ""
                 sSQL = "Insert INTO rmman_edi(reference_no, doctype, received_ctrn_no, company_tax_no, company_branch, shipagent_tax_no, shipagent_branch, callsign, vessel, voyage, arrival_date, "
@@ -249,11 +251,13 @@ Public Class frmChgCLIS
                             sConOperB = "000000"
                         End If
 
+                        Conn.CloseConnection(SqlConn)
                         SqlConn = Conn.OpenConnection("")
                         dr_det = "Insert INTO rmman_edi_det(reference_no,seq_no,doctype,operator_tax_no,operator_branch,container_no,last_entry,last_user,last_update,label_status)values"
                         dr_det = dr_det + "('" & SqlText(sReferenceNo) & "'," & iSeq.ToString & ",'" & sDoc & "','" & SqlText(sConOper) & "','" & SqlText(sConOperB) & "','" & SqlText(sConNo) & "','N','" & SqlText(sLoginUser) & "',getdate(),'N')"
                         bComplete = Conn.Update_Insert_Delete_Data(dr_det, SqlConn)
                     End If
+                    Conn.CloseConnection(SqlConn)
 
                 End If
             Next
@@ -396,6 +400,7 @@ Public Class frmChgCLIS
             lsSelect.Items.Add(wItem)
 
         Next
+        Conn.CloseConnection(SqlConn)
 
     End Sub
 
@@ -499,6 +504,7 @@ Public Class frmChgCLIS
         SqlConn = Conn.OpenConnection("")
         sSQLrec = Conn.SelectDataset(sSQL, "t", SqlConn)
         dt = sSQLrec.Tables("t")
+        Conn.CloseConnection(SqlConn)
 
         Dim con_no As String = ""
         Dim pol As String = ""
