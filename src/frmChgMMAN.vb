@@ -87,11 +87,11 @@ Public Class frmChgMMAN
                 xml_user_id = ""
                 pod_pol = ""
                 mod_of_transport = ""
-                ' This needs a row selected in lsSelect, since SelectedItems(0) throws when none
-                ' is. The chosen reference must also exist in hman_edi, or arr_date stays empty
-                ' for CDate in the insert.
+                ' The manifest is the one the ticked bills were listed from, which stays set when
+                ' List has cleared the selection in lsSelect. It must exist in hman_edi, or
+                ' arr_date stays empty for CDate in the insert.
                 sql = "Select * from hman_edi " & _
-                    "Where reference_no = '" & SqlText(lsSelect.SelectedItems(0).SubItems(1).Text) & "'"
+                    "Where reference_no = '" & SqlText(lsUpdate.CheckedItems(0).SubItems(1).Text) & "'"
                 SqlConn = Conn.OpenConnection("")
                 ds = Conn.SelectDataset(sql, "Cusrep", SqlConn)
                 dt = ds.Tables("Cusrep")
@@ -145,7 +145,7 @@ Public Class frmChgMMAN
                     ' Only the first bill row supplies the port. Indicator 22 takes its POL and 23
                     ' its port of discharge; any other code leaves pod_pol empty.
                     sql2 = " Select top 1 * from hman_bl_edi " & _
-                    "Where reference_no = '" & SqlText(lsSelect.SelectedItems(0).SubItems(1).Text) & "'"
+                    "Where reference_no = '" & SqlText(lsUpdate.CheckedItems(0).SubItems(1).Text) & "'"
                     ds2 = Conn.SelectDataset(sql2, "detail", SqlConn)
                     dt2 = ds2.Tables("detail")
                     For Each dr2 In dt2.Rows
@@ -281,12 +281,12 @@ Public Class frmChgMMAN
                     ' This filters on SelectedValue, the bare call sign, not the "callsign |
                     ' vessel" display text, so the combo must have been bound by its dropdown or
                     ' Leave handler.
-                    strCriteria = strCriteria + " and cusrep_edi.Callsign = '" & SqlText(cbCallsign.SelectedValue.ToString()) & "'"
+                    strCriteria = strCriteria + " and cusrep_edi.Callsign = '" & SqlText(Convert.ToString(cbCallsign.SelectedValue)) & "'"
                 Else
                     If strCriteria = "" Then
-                        strCriteria = strCriteria + " Where Callsign = '" & SqlText(cbCallsign.SelectedValue.ToString()) & "'"
+                        strCriteria = strCriteria + " Where Callsign = '" & SqlText(Convert.ToString(cbCallsign.SelectedValue)) & "'"
                     Else
-                        strCriteria = strCriteria + " and Callsign = '" & SqlText(cbCallsign.SelectedValue.ToString()) & "'"
+                        strCriteria = strCriteria + " and Callsign = '" & SqlText(Convert.ToString(cbCallsign.SelectedValue)) & "'"
                     End If
                 End If
 
