@@ -282,9 +282,9 @@ Public Class frmChgSAOPER
                 If sSearch = "" Then
                     ' Uses SelectedValue, the bare callsign, not the displayed "callsign | vessel"
                     ' text.
-                    sSearch = sSearch & " Where mman_edi.callsign = '" & SqlQuote(CStr(cbCallsign.SelectedValue.ToString)) & "'"
+                    sSearch = sSearch & " Where mman_edi.callsign = '" & SqlQuote(Convert.ToString(cbCallsign.SelectedValue)) & "'"
                 Else
-                    sSearch = sSearch & " and mman_edi.callsign = '" & SqlQuote(CStr(cbCallsign.SelectedValue.ToString)) & "'"
+                    sSearch = sSearch & " and mman_edi.callsign = '" & SqlQuote(Convert.ToString(cbCallsign.SelectedValue)) & "'"
                 End If
             End If
 
@@ -330,6 +330,7 @@ Public Class frmChgSAOPER
             Dim sql As String = " Select * from callsign where callsign = '" & SqlQuote(dr("callsign").ToString) & "'"
             cds = Conn.SelectDataset(sql, "Callsign", SqlConn)
             cdt = cds.Tables("Callsign")
+            sVessel = ""
             For Each r In cdt.Rows
                 sVessel = r("vessel").ToString
             Next
