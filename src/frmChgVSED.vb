@@ -231,9 +231,9 @@ Public Class frmChgVSED
                 If sql = "" Then
                     ' Filters on the combo's bound value, not its display text "callsign |
                     ' vessel".
-                    sql &= " and cusrep_det_edi.callsign = '" & SqlText(cbCallsign.SelectedValue.ToString) & "'"
+                    sql &= " and cusrep_det_edi.callsign = '" & SqlText(Convert.ToString(cbCallsign.SelectedValue)) & "'"
                 Else
-                    sql &= " and cusrep_det_edi.callsign = '" & SqlText(cbCallsign.SelectedValue.ToString) & "'"
+                    sql &= " and cusrep_det_edi.callsign = '" & SqlText(Convert.ToString(cbCallsign.SelectedValue)) & "'"
                 End If
             End If
             If Not txVoy.Text = "" Then
