@@ -111,6 +111,24 @@ Public Class CancelTests
         modGParam.sReferenceNo = ""
     End Sub
 
+    ' Search finds a line that only the first line of the list matches.
+    <Fact>
+    Public Sub SearchFindsTheFirstLine()
+        Arrange("ZLCNSA0000003", "ZLCN03", "ZLRCV0000403")
+        Dim f = Open()
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   SelectDocument(f, "SAOPER", "ZLCNSA0000003")
+                   Assert.Equal(OPER1, f.lsCancel.Items(0).SubItems(4).Text)
+                   f.txBlSearch.Text = OPER1
+                   f.btSearch.PerformClick()
+                   Assert.True(f.lsCancel.Items(0).Selected)
+                   Assert.False(f.lsCancel.Items(1).Selected)
+                   f.Close()
+               End Sub)
+        Assert.DoesNotContain("ไม่พบข้อมูลที่ค้นหา", UI.AllMessages())
+    End Sub
+
     <Fact>
     Public Sub SaveAndExportRules()
         Arrange("ZLCNSA0000002", "ZLCN02", "")
