@@ -47,6 +47,56 @@ Public Class ChangeManifestTests
         P8C.Close(f)
     End Sub
 
+    ' List again after a manifest was clicked and its operator ticked (the list's selection is gone, the
+    ' tick stays): the search lists the manifest again and Import makes the amendment from the ticked
+    ' operator's manifest.
+    <Fact>
+    Public Sub SaoperImportAfterListingAgain()
+        Dim f = P8C.Open()
+        Dim nListed As Integer = -1
+        UI.OnDialog("frmChgSAOPER", Sub(dlg) P8C.Posted(dlg, Sub()
+                                                                 Dim d = CType(dlg, frmChgSAOPER)
+                                                                 d.cbRefno.Text = "P8CSA00000001"
+                                                                 d.btList.PerformClick()
+                                                                 P8C.ClickRow(d.lsSelect, 0)
+                                                                 d.btSelect.PerformClick()
+                                                                 d.btList.PerformClick()
+                                                                 nListed = d.lsSelect.Items.Count
+                                                                 d.Button1.PerformClick()
+                                                             End Sub))
+        P8C.RunStep(Sub()
+                        P8C.PickDoctype(f, "SAOPER")
+                        f.btSelect.PerformClick()
+                    End Sub)
+        Assert.Equal(1, nListed)
+        Dim sRef = UI.RunGet(Function() f.txRefNo.Text)
+        Assert.NotEqual("", sRef)
+        Dim h = App.Query("Select * from rmman_edi Where reference_no = '" & sRef & "'")
+        Assert.Equal({"SAOPER", "P8CRCN0000001", "P8CSA00000001"}, P8C.Cols(h.Rows(0), "doctype", "received_ctrn_no", "refer_referenceno"))
+        Assert.Equal(1, App.Query("Select * from rmman_edi_det Where reference_no = '" & sRef & "'").Rows.Count)
+        P8C.Close(f)
+    End Sub
+
+    ' A call sign typed that is not in the callsign table: List lists nothing instead of failing.
+    <Fact>
+    Public Sub MmanListWithAnUnknownCallsign()
+        Dim f = P8C.Open()
+        Dim nListed As Integer = -1
+        UI.OnDialog("frmChgMMAN", Sub(dlg) P8C.Posted(dlg, Sub()
+                                                               Dim d = CType(dlg, frmChgMMAN)
+                                                               TypeAndLeave(d.cbCallsign, "P8CNONE")
+                                                               d.btList.PerformClick()
+                                                               nListed = d.lsSelect.Items.Count
+                                                               d.Button2.PerformClick()
+                                                           End Sub))
+        P8C.RunStep(Sub()
+                        P8C.PickDoctype(f, "MMAN")
+                        f.btSelect.PerformClick()
+                    End Sub)
+        Assert.Equal(0, nListed)
+        P8C.Close(f)
+    End Sub
+
     <Fact>
     Public Sub ClisDocumentGivesALinePerContainer()
         Dim f = P8C.Open()
