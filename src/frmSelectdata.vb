@@ -310,12 +310,12 @@ Public Class frmSelectdata
                 If Not cbCallsign.Text = "" Then
                     If sCaseSelect = "VSED" Then
                         ' Uses SelectedValue, the bound bare callsign, rather than the typed text.
-                        sQuery = sQuery & " and cusrep_edi.Callsign = '" & Replace(cbCallsign.SelectedValue.ToString, "'", "''") & "'"
+                        sQuery = sQuery & " and cusrep_edi.Callsign = '" & Replace(Convert.ToString(cbCallsign.SelectedValue), "'", "''") & "'"
                     Else
                         If sQuery = "" Then
-                            sQuery = sQuery & " Where Callsign = '" & Replace(cbCallsign.SelectedValue.ToString, "'", "''") & "'"
+                            sQuery = sQuery & " Where Callsign = '" & Replace(Convert.ToString(cbCallsign.SelectedValue), "'", "''") & "'"
                         Else
-                            sQuery = sQuery & " and Callsign = '" & Replace(cbCallsign.SelectedValue.ToString, "'", "''") & "'"
+                            sQuery = sQuery & " and Callsign = '" & Replace(Convert.ToString(cbCallsign.SelectedValue), "'", "''") & "'"
                         End If
                     End If
                 End If
