@@ -85,7 +85,7 @@ Public Class frmSelectVessel
 
         If cbCallsign.Text <> "" Then
             ' Filters on the bound callsign value, not the "callsign | vessel" display text.
-            sWhere = sWhere & " and vessel_edi.Callsign = '" & cbCallsign.SelectedValue.ToString.Replace("'", "''") & "'"
+            sWhere = sWhere & " and vessel_edi.Callsign = '" & Convert.ToString(cbCallsign.SelectedValue).Replace("'", "''") & "'"
         End If
         If txVoy.Text <> "" Then
             sWhere = sWhere & " and vessel_edi.voyage = '" & txVoy.Text.Replace("'", "''") & "'"
