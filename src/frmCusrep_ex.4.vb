@@ -128,7 +128,7 @@ Partial Public Class frmCusrep_ex
             sSelect = ""
             ' The display text for the current callsign is looked up before Set_Dropdown rebinds
             ' the list, since rebinding replaces the items the current entry came from.
-            sSelect = SetCursorDDL(sSQL, "tbl_Port", " Where callsign = '" & Replace(cbCallsign.Text, "'", "''") & "'")
+            sSelect = SetCursorDDL(sSQL, "tbl_Port", " Where callsign = '" & Replace(Split(cbCallsign.Text, "|")(0), "'", "''") & "'")
             Call Set_Dropdown(sSQL, "tblPort", cbCallsign, "Show", "callsign")
             ' The search starts after index 1, and only a match above index 0 is applied. On no
             ' match (-1) the reloaded list keeps its default selection.
@@ -150,7 +150,7 @@ Partial Public Class frmCusrep_ex
             sSQL = " Select processing_desc as Show,processing_indicator  from processing_indicator "
             sSelect = ""
             ' Unlike cbCallsign, this lookup is keyed by SelectedValue, not by the typed text.
-            sSelect = SetCursorDDL(sSQL, "tbl_Port", " Where processing_indicator = '" & Replace(cbProcess.SelectedValue.ToString, "'", "''") & "'")
+            sSelect = SetCursorDDL(sSQL, "tbl_Port", " Where processing_indicator = '" & Replace(Convert.ToString(cbProcess.SelectedValue), "'", "''") & "'")
             Call Set_Dropdown(sSQL, "tblprocessing_indicator", cbProcess, "Show", "processing_indicator")
             iResult = cbProcess.FindStringExact(sSelect, If(cbProcess.Items.Count > 2, 1, -1))
             If iResult > 0 Then
@@ -170,7 +170,7 @@ Partial Public Class frmCusrep_ex
             sSQL = " Select message_function+' | '+message_desc as Show,message_function  from message_function "
             sSelect = ""
             ' Keyed by SelectedValue, as in cbProcess.
-            sSelect = SetCursorDDL(sSQL, "tbl_Port", " Where message_function = '" & Replace(cbMessage.SelectedValue.ToString, "'", "''") & "'")
+            sSelect = SetCursorDDL(sSQL, "tbl_Port", " Where message_function = '" & Replace(Convert.ToString(cbMessage.SelectedValue), "'", "''") & "'")
             Call Set_Dropdown(sSQL, "message_function", cbMessage, "Show", "message_function")
             iResult = cbMessage.FindStringExact(sSelect, If(cbMessage.Items.Count > 2, 1, -1))
             If iResult > 0 Then
@@ -190,7 +190,7 @@ Partial Public Class frmCusrep_ex
             sSQL = " Select trans_code+' | '+trans_desc as Show,trans_code  from mode_of_transport "
             sSelect = ""
             ' Keyed by SelectedValue, as in cbProcess.
-            sSelect = SetCursorDDL(sSQL, "tbl_Port", " Where trans_code = '" & Replace(cbModTran.SelectedValue.ToString, "'", "''") & "'")
+            sSelect = SetCursorDDL(sSQL, "tbl_Port", " Where trans_code = '" & Replace(Convert.ToString(cbModTran.SelectedValue), "'", "''") & "'")
             Call Set_Dropdown(sSQL, "mode_of_transport", cbModTran, "Show", "trans_code")
             iResult = cbModTran.FindStringExact(sSelect, If(cbModTran.Items.Count > 2, 1, -1))
             If iResult > 0 Then
@@ -215,7 +215,7 @@ Partial Public Class frmCusrep_ex
             sSQL = " Select type_of_transport+' | '+type_desc as Show,type_of_transport  from type_of_transport "
             sSelect = ""
             ' Keyed by SelectedValue, as in cbProcess.
-            sSelect = SetCursorDDL(sSQL, "tbl_Port", " Where type_of_transport = '" & Replace(cbTypeTran.SelectedValue.ToString, "'", "''") & "'")
+            sSelect = SetCursorDDL(sSQL, "tbl_Port", " Where type_of_transport = '" & Replace(Convert.ToString(cbTypeTran.SelectedValue), "'", "''") & "'")
             Call Set_Dropdown(sSQL, "type_of_transport", cbTypeTran, "Show", "type_of_transport")
             iResult = cbTypeTran.FindStringExact(sSelect, If(cbTypeTran.Items.Count > 2, 1, -1))
             If iResult > 0 Then
@@ -270,9 +270,9 @@ Partial Public Class frmCusrep_ex
         Dim dt As New DataTable
         Dim dr As Object
         If cbTypeTran.Text <> "" Then
-            ' No lookup runs when the value is DBNull. Comparing a String to Nothing in VB is also
-            ' true for "", so an empty value is skipped too.
-            If IsDBNull(cbTypeTran.SelectedValue) = True Or cbTypeTran.SelectedValue.ToString = Nothing Then
+            ' No lookup runs when the value is DBNull or Nothing. Comparing a String to Nothing in
+            ' VB is also true for "", so an empty value is skipped too.
+            If IsDBNull(cbTypeTran.SelectedValue) = True OrElse cbTypeTran.SelectedValue Is Nothing OrElse cbTypeTran.SelectedValue.ToString = Nothing Then
             Else
                 sSQL = " Select type_desc from type_of_transport Where type_of_transport = '" & Replace(cbTypeTran.SelectedValue.ToString, "'", "''") & "'"
 
