@@ -74,6 +74,9 @@ Partial Public Class frmCusrep_ex
 
             sql = ""
             fn = ""
+            Dim sNrt As String = SqlNum(txNet.Text)
+            Dim sGrt As String = SqlNum(txGross.Text)
+            Dim sDwt As String = SqlNum(txDead.Text)
 
             ' An empty stored value skips the log, so a field that was blank before is never
             ' logged when first filled. The same rule applies to the next five fields.
@@ -202,11 +205,11 @@ Partial Public Class frmCusrep_ex
                 Conn.Update_Insert_Delete_Data(sql, SqlConn)
             End If
 
-            ' The log rows above are already inserted before this statement runs. If SqlNum throws
-            ' on an empty tonnage field, those rows stay and the header is not updated.
+            ' If any tonnage field is empty or non-numeric, SqlNum throws before the log rows and
+            ' the Catch shows the error, so nothing is written.
             sSQL = "Update cusrep_edi Set received_ctrn_no = '" & SqlStr(txRCVNO.Text) & "',shipagent_tax_id = '" & SqlStr(txShipId.Text) & "'"
             sSQL = sSQL & ",shipagent_branch = '" & SqlStr(txShipBranch.Text) & "',user_id = '" & SqlStr(txUserid.Text) & "',callsign = '" & SqlStr(cbCallsign.Text) & "',voyage = '" & SqlStr(txVoy.Text) & "',vessel = '" & SqlStr(txVessel.Text) & "'"
-            sSQL = sSQL & ",nationality = '" & SqlStr(txNational.Text) & "',nrt = " & SqlNum(txNet.Text) & ",grt = " & SqlNum(txGross.Text) & " ,dwt = " & SqlNum(txDead.Text)
+            sSQL = sSQL & ",nationality = '" & SqlStr(txNational.Text) & "',nrt = " & sNrt & ",grt = " & sGrt & " ,dwt = " & sDwt
             sSQL = sSQL & " Where reference_no = '" & SqlStr(txRefno.Text) & "'"
 
             chg = Conn.Update_Insert_Delete_Data(sSQL, SqlConn)
