@@ -56,7 +56,7 @@ Partial Public Class frmCusrep
                     .txVessel.Select()
                     GoTo exitsub
                 ElseIf .cbMessage.Text = "" Then
-                    If IsDBNull(.cbMessage.SelectedValue) Then
+                    If IsDBNull(.cbMessage.SelectedValue) OrElse .cbMessage.SelectedValue Is Nothing Then
                         MsgBox("กรุณาใส่ค่า Message Function ก่อนทำการบันทึก ")
                         .cbMessage.Select()
                         GoTo exitsub
