@@ -57,9 +57,9 @@ Partial Public Class frmCusrep_ex
             End If
             If cbMessage.Text = "" Then
                 ' Empty text alone doesn't block the save. The save is refused only when the
-                ' selected value is also DBNull, so a bound selection with no displayed text still
-                ' passes.
-                If IsDBNull(cbMessage.SelectedValue) Then
+                ' selected value is also DBNull or Nothing, so a bound selection with no displayed
+                ' text still passes.
+                If IsDBNull(cbMessage.SelectedValue) OrElse cbMessage.SelectedValue Is Nothing Then
                     MsgBox("กรุณาใส่ค่า Message Function ก่อนทำการบันทึก ")
                     cbMessage.Select()
                     Exit Sub
