@@ -309,6 +309,40 @@ Public Class CusrepTests
         UI.Run(Sub() f.Close())
     End Sub
 
+    ' Message Function cleared before Save, import and export: refused with its message, and no header
+    ' row is stored without its detail.
+    <Fact>
+    Public Sub SaveRefusedWithoutMessageFunction()
+        Dim arrival As New Date(2031, 4, 8, 8, 0, 0)
+        Arrange("ZLCR07", 900107, "C207S", arrival, "23")
+        Dim f = App.OpenFromMenu(Of frmCusrep)(App.Main.VesselScheduleToolStripMenuItem1)
+        OnSelectVessel(arrival, "C207S")
+        UI.Run(Sub()
+                   f.btnVessel.PerformClick()
+                   Fill(f, "100")
+                   f.cbMessage.Text = ""
+               End Sub)
+        UI.ClearMessages()
+        UI.Run(Sub() f.btnSave.PerformClick())
+        Assert.Contains("กรุณาใส่ค่า Message Function", UI.AllMessages())
+        Assert.Equal("0", Scalar("Select count(*) From cusrep_edi Where callsign = 'ZLCR07'"))
+        UI.Run(Sub() f.Close())
+
+        Arrange("ZLCR08", 900108, "C208N", arrival, "22")
+        Dim g = App.OpenFromMenu(Of frmCusrep_ex)(App.Main.VesselScheduleToolStripMenuItem2)
+        OnSelectVessel(arrival, "C208N")
+        UI.Run(Sub()
+                   g.btnVessel.PerformClick()
+                   Fill(g, "100")
+                   g.cbMessage.Text = ""
+               End Sub)
+        UI.ClearMessages()
+        UI.Run(Sub() g.btnSave.PerformClick())
+        Assert.Contains("กรุณาใส่ค่า Message Function", UI.AllMessages())
+        Assert.Equal("0", Scalar("Select count(*) From cusrep_edi Where callsign = 'ZLCR08'"))
+        UI.Run(Sub() g.Close())
+    End Sub
+
     ' Save Edit with a callsign whose master has no net tonnage: refused with its error, and nothing of
     ' the edit is stored, not even its log rows.
     <Fact>
