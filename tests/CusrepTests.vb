@@ -343,8 +343,8 @@ Public Class CusrepTests
         UI.Run(Sub() g.Close())
     End Sub
 
-    ' Save Edit with a callsign whose master has no net tonnage: refused with its error, and nothing of
-    ' the edit is stored, not even its log rows.
+    ' Save Edit with a callsign whose master has no net tonnage, import and export: refused with its
+    ' error, and nothing of the edit is stored, not even its log rows.
     <Fact>
     Public Sub SaveEditRefusedWritesNoLog()
         Dim arrival As New Date(2031, 4, 7, 8, 0, 0)
@@ -376,6 +376,34 @@ Public Class CusrepTests
         Assert.Equal("0", Scalar("Select count(*) From tblLogEditField Where DocType = 'CUSREP' and RefNo = '" & refNo & "'"))
         Assert.Equal("ZLCR06", Scalar("Select callsign From cusrep_edi Where reference_no = '" & refNo & "'"))
         UI.Run(Sub() f.Close())
+
+        ' The same on the export schedule.
+        Arrange("ZLCR6E", 900109, "C206N", arrival, "22")
+        Dim g = App.OpenFromMenu(Of frmCusrep_ex)(App.Main.VesselScheduleToolStripMenuItem2)
+        OnSelectVessel(arrival, "C206N")
+        UI.Run(Sub()
+                   g.btnVessel.PerformClick()
+                   Fill(g, "100")
+                   g.btnSave.PerformClick()
+               End Sub)
+        Dim refEx = UI.RunGet(Function() g.txRefno.Text)
+        Assert.NotEqual("", refEx)
+        OnSelectData(refEx)
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   g.btAdd.PerformClick()
+                   g.btnEdit.PerformClick()
+                   g.btEditH.PerformClick()
+                   PickFromList(g.cbCallsign, "ZLCR6B |")
+                   Raise(g.cbCallsign, "Leave")
+                   Raise(g.cbCallsign, "LostFocus")
+                   Assert.Equal("", g.txNet.Text)
+                   g.btSEdit.PerformClick()
+               End Sub)
+        Assert.Contains("Save Edit Error", UI.AllMessages())
+        Assert.Equal("0", Scalar("Select count(*) From tblLogEditField Where DocType = 'CUSREP' and RefNo = '" & refEx & "'"))
+        Assert.Equal("ZLCR6E", Scalar("Select callsign From cusrep_edi Where reference_no = '" & refEx & "'"))
+        UI.Run(Sub() g.Close())
     End Sub
 
     Private Shared Function IndexOf(ByVal data As Byte(), ByVal part As Byte()) As Integer
