@@ -475,7 +475,7 @@ Partial Public Class frmDetailItem
             Dim strCode2 As String = ""
             ' The lookup runs before the rebinding so the current code can be turned into its
             ' "code | desc" text and selected again in the fresh list.
-            strCode2 = SetCursorDDL(sSQL2, "tbl_Port", " Where trans_code = '" & Replace(cbModTran_im.Text, "'", "''") & "'")
+            strCode2 = SetCursorDDL(sSQL2, "tbl_Port", " Where trans_code = '" & Replace(Split(cbModTran_im.Text, "|")(0), "'", "''") & "'")
 
             Call Set_Dropdown(sSQL2, "mode_of_transport", cbModTran_im, "Show", "trans_code")
 
@@ -498,7 +498,7 @@ Partial Public Class frmDetailItem
             sSQL2 = " Select trans_code+' | '+trans_desc as Show,trans_code  from mode_of_transport "
 
             Dim strCode2 As String = ""
-            strCode2 = SetCursorDDL(sSQL2, "tbl_Port", " Where trans_code = '" & Replace(cbModTran_ex.Text, "'", "''") & "'")
+            strCode2 = SetCursorDDL(sSQL2, "tbl_Port", " Where trans_code = '" & Replace(Split(cbModTran_ex.Text, "|")(0), "'", "''") & "'")
 
             Call Set_Dropdown(sSQL2, "mode_of_transport", cbModTran_ex, "Show", "trans_code")
 
