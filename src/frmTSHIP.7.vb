@@ -129,7 +129,10 @@ Partial Public Class frmTSHIP
     Private Sub txDeposit_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txDeposit.Leave
         ' The custom format drops leading zeros. For example, 1234.5 becomes 1,234.50 and 0
         ' becomes .00.
-        txDeposit.Text = CDec(txDeposit.Text).ToString("##,###.00")
+        Try
+            txDeposit.Text = CDec(txDeposit.Text).ToString("##,###.00")
+        Catch ex As InvalidCastException
+        End Try
 
     End Sub
 
@@ -196,6 +199,8 @@ Partial Public Class frmTSHIP
                             Conn.CloseConnection(SqlConn)
 
                         Catch ex As Exception
+                            txRate_Inv.Text = ""
+                            txbase_Inv.Text = ""
 
                             Conn.CloseConnection(SqlConn)
 
@@ -260,6 +265,8 @@ Partial Public Class frmTSHIP
                         Conn.CloseConnection(SqlConn)
 
                     Catch ex As Exception
+                        txRate_Inv.Text = ""
+                        txbase_Inv.Text = ""
 
                         Conn.CloseConnection(SqlConn)
 
@@ -436,6 +443,7 @@ Partial Public Class frmTSHIP
                 End If
 
             Next
+            Conn.CloseConnection(SqlConn)
             Try
                 SqlConn = Conn.OpenConnection("")
 
@@ -461,13 +469,14 @@ Partial Public Class frmTSHIP
             Gen_XmlFileList(refno, "TSHIP", in_path, path4)
 
             ' The source text file is deleted whether or not Gen_XmlFileList returned True.
-            ' Exceptions are swallowed, so nothing reports a failed conversion.
+            ' The False return is not checked, so nothing reports a failed conversion.
             Kill(in_path)
 
             MsgBox("Export XML File To : " & path4 & " Already")
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
-        ' sXML is reset on every path, including after a swallowed exception.
+        ' sXML is reset on every path, including after an exception.
         sXML = False
     End Sub
 
@@ -555,6 +564,7 @@ Partial Public Class frmTSHIP
             isis.Close()
 
         Catch ex As Exception
+            isis.Close()
             Conn.CloseConnection(SqlConn)
             Return False
         End Try
