@@ -324,6 +324,8 @@ Partial Public Class frmTSHIP
                         Conn.CloseConnection(SqlConn)
 
                     Catch ex As Exception
+                        txRate_Inv.Text = ""
+                        txbase_Inv.Text = ""
 
                         Conn.CloseConnection(SqlConn)
 
@@ -381,6 +383,8 @@ Partial Public Class frmTSHIP
                         Conn.CloseConnection(SqlConn)
 
                     Catch ex As Exception
+                        txRate_Inv.Text = ""
+                        txbase_Inv.Text = ""
 
                         Conn.CloseConnection(SqlConn)
 
