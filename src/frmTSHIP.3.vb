@@ -12,7 +12,7 @@ Partial Public Class frmTSHIP
         If cbApplicantTaxno.Text <> "" Then
             ' In VB an empty string compares equal to Nothing, so a DBNull or empty selected value
             ' skips the lookup.
-            If IsDBNull(cbApplicantTaxno.SelectedValue) = True Or cbApplicantTaxno.SelectedValue.ToString = Nothing Then
+            If cbApplicantTaxno.SelectedValue Is Nothing OrElse IsDBNull(cbApplicantTaxno.SelectedValue) = True OrElse cbApplicantTaxno.SelectedValue.ToString = Nothing Then
             Else
                 ' Single quotes are doubled so the value stays inside the SQL string literal.
                 sSql = "Select ApplicantNameEN ,ApplicantBranch  from tblBroker_Applicant Where ApplicantTaxno = '" & Replace(cbApplicantTaxno.SelectedValue.ToString, "'", "''") & "'"
@@ -94,7 +94,7 @@ Partial Public Class frmTSHIP
         Dim dsx As New DataSet
         Dim dtx As New DataTable
         If cbBrokerTaxno.Text <> "" Then
-            If IsDBNull(cbBrokerTaxno.SelectedValue) = True Or cbBrokerTaxno.SelectedValue.ToString = Nothing Then
+            If cbBrokerTaxno.SelectedValue Is Nothing OrElse IsDBNull(cbBrokerTaxno.SelectedValue) = True OrElse cbBrokerTaxno.SelectedValue.ToString = Nothing Then
             Else
                 sSql = "Select cust_name ,company_branch  from customer Where company_tax_no = '" & Replace(cbBrokerTaxno.SelectedValue.ToString, "'", "''") & "'"
                 SqlConn = Conn.OpenConnection("")
@@ -174,7 +174,7 @@ Partial Public Class frmTSHIP
         Dim dsx As New DataSet
         Dim dtx As New DataTable
         If txAccount.Text <> "" Then
-            If IsDBNull(txAccount.SelectedValue) = True Or txAccount.SelectedValue.ToString = Nothing Then
+            If txAccount.SelectedValue Is Nothing OrElse IsDBNull(txAccount.SelectedValue) = True OrElse txAccount.SelectedValue.ToString = Nothing Then
             Else
                 ' BankName, BankCode and BankBranchCode must exist in tblBank; the loop reads them
                 ' by name.
@@ -404,8 +404,8 @@ Partial Public Class frmTSHIP
         Next
 
 
-        Call Set_DataGrid(txRefno.Text)
         Conn.CloseConnection(SqlConn)
+        Call Set_DataGrid(txRefno.Text)
     End Sub
 
 End Class
