@@ -245,6 +245,7 @@ Partial Public Class frmTranContainer
                 str = "Select ApplicantNameEN ,ApplicantBranch " & _
                          " from tblBroker_Applicant Where ApplicantTaxno = '" & txApplicantTaxno.SelectedValue.ToString.Replace("'", "''") & "'"
                 SqlConn = Conn.OpenConnection("")
+                Try
                 strSq = Conn.SelectDataset(str, "Type", SqlConn)
                 dttran = strSq.Tables("Type")
                 ' This repeats the SelectedValueChanged lookup, so name and branch are filled on
@@ -253,7 +254,9 @@ Partial Public Class frmTranContainer
                     txApplicantName.Text = rowData("ApplicantNameEN").ToString
                     txApplicantBranch.Text = rowData("ApplicantBranch").ToString
                 Next
+                Finally
                 Conn.CloseConnection(SqlConn)
+                End Try
             End If
         End If
     End Sub
