@@ -16,6 +16,7 @@ Partial Public Class frmTSHIP
             Dim SqlStr As String = "Select * From tship_edi where ReferenceNo = '" & Replace(refNo, "'", "''") & "'"
             sSQLrec = Conn.SelectDataset(SqlStr, "tship_edi", SqlConn)
             dt = sSQLrec.Tables("tship_edi")
+            Conn.CloseConnection(SqlConn)
             Dim Sql As String
 
             ' If several header rows share the reference, the last row's values remain. If no row
@@ -76,6 +77,7 @@ Partial Public Class frmTSHIP
                 SqlConn = Conn.OpenConnection("")
                 ds = Conn.SelectDataset(Sql, "profile_applicant", SqlConn)
                 dt = ds.Tables("profile_applicant")
+                Conn.CloseConnection(SqlConn)
 
                 ' The name is taken only when a broker tax number is present. With several profile
                 ' rows, the BrokerName of the last row is kept.
@@ -107,6 +109,7 @@ Partial Public Class frmTSHIP
                 SqlConn = Conn.OpenConnection("")
                 ds = Conn.SelectDataset(Sql, "tblBank", SqlConn)
                 dt = ds.Tables("tblBank")
+                Conn.CloseConnection(SqlConn)
 
                 For Each drx In dt.Rows
                     txBank.Text = drx("BankName").ToString
