@@ -105,7 +105,10 @@ Public Class TshipTests
         Assert.Equal("JOB-ZLT", UI.RunGet(Function() frm.txJobno.Text))
         Assert.Equal(1, App.Query("Select * from tship_permit_edi Where ReferenceNo = '" & copy & "' and ItemNo = '1' and PermitNo = 'PMT-COPY'").Rows.Count)
 
-        ' Deleting item 1 of the copy renumbers the second goods line to item 1.
+        App.Exec("INSERT INTO tship_permit_edi (ReferenceNo, ItemNo, PermitNo) VALUES ('" & copy & "', '2', 'PMT-SECOND')")
+
+        ' Deleting item 1 of the copy renumbers the second goods line to item 1, and its permit
+        ' with it; the deleted item's permit goes.
         UI.Run(Sub()
                    frm.lsDetail.Items(0).Selected = True
                    Tship.Raise(frm.lsDetail, "OnClick")
@@ -115,6 +118,8 @@ Public Class TshipTests
         Assert.Equal(1, left.Rows.Count)
         Assert.Equal("1", left.Rows(0)("ItemNo").ToString)
         Assert.Equal("SECOND GOODS", left.Rows(0)("GoodsDescEN").ToString)
+        Dim permits = App.Query("Select ItemNo, PermitNo from tship_permit_edi Where ReferenceNo = '" & copy & "'")
+        Assert.Equal("1 PMT-SECOND", String.Join(",", permits.Rows.Cast(Of DataRow).Select(Function(r) r("ItemNo").ToString & " " & r("PermitNo").ToString)))
         Assert.Equal(2, App.Query("Select * from tship_bl_edi Where ReferenceNo = '" & ref & "'").Rows.Count)
         UI.Run(Sub() frm.Close())
     End Sub
