@@ -201,6 +201,13 @@ Public Class TgdsTests
         Assert.Equal("กรุณาใส่ค่า Transit Dec No. ก่อน Save ", msgs(1))
         Assert.Equal("กรุณาใส่ค่า No. of BL ก่อน Save ", msgs(2))
         Assert.Equal(0, App.Query("Select * from tgds_bl_edi Where ReferenceNo = '" & ref & "'").Rows.Count)
+
+        ' A vessel typed rather than picked from the list is found when the list opens.
+        Assert.Equal("ZLT OUTBOUND", UI.RunGet(Function()
+                                                  frm.cbVessel.Text = "ZLT OUTBOUND"
+                                                  Tship.Raise(frm.cbVessel, "OnDropDown")
+                                                  Return frm.cbVessel.Text
+                                              End Function))
         UI.Run(Sub() frm.Close())
     End Sub
 
