@@ -71,6 +71,7 @@ Partial Public Class frmTranContainer
                     pathuot = sPathXML
                 End If
             Next
+            Conn.CloseConnection(SqlConn)
             Try
                 SqlConn = Conn.OpenConnection("")
                 sSQL = "select * from profile_applicant "
@@ -104,7 +105,7 @@ Partial Public Class frmTranContainer
             Kill(in_path)
             MsgBox("Export XML File To : " & pathuot & " Already")
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
         ' sXML is reset on every path through this handler, including after an exception.
         sXML = False
@@ -112,8 +113,7 @@ Partial Public Class frmTranContainer
     Private Function Gen_XmlFileList(ByVal sRefNo As String, ByVal sCase As String, ByVal pathsend As String, ByVal pathuot As String) As Boolean
 
         Dim sXMLmsgBody As New StringBuilder
-        ' The flat file is read with Windows code page 874, which is Thai. The StreamReader is
-        ' closed only after a successful save.
+        ' The flat file is read with Windows code page 874, which is Thai.
         Dim objreader As New IO.StreamReader(pathsend, System.Text.Encoding.GetEncoding(874))
         Dim str As String
         Dim msgXMLBody As String = ""
@@ -193,6 +193,7 @@ Partial Public Class frmTranContainer
             XmlDoc.Save(FileName)
             objreader.Close()
         Catch ex As Exception
+            objreader.Close()
             Conn.CloseConnection(SqlConn)
             Return False
         End Try
@@ -203,7 +204,7 @@ Partial Public Class frmTranContainer
         Dim sSQL As String = ""
         If txContSizeType.Text = "" Then
             sSQL = " Select CTRCDE + ' | '+ CTRDSC as Show,CTRCDE  from REFCTC "
-            Set_Dropdown(sSQL, "customer", txContSizeType, "Show", "CarType")
+            Set_Dropdown(sSQL, "customer", txContSizeType, "Show", "CTRCDE")
         Else
             sSQL = " Select CTRCDE + ' | '+ CTRDSC as Show,CTRCDE  from REFCTC "
             Dim sFindShow As String = ""
