@@ -17,10 +17,9 @@ Partial Public Class frmImportXML
     ''' gives a header row, 101 or 97 gives a detail row. Mid positions are 1-based.
     ''' </summary>
     Private Sub ImportCusrep(ByVal path As String)
-        ' Windows code page 874 (Thai) is used to decode the file. Line feeds are removed and the
-        ' text is split on carriage returns, so lines ending in a bare line feed merge into one
-        ' long line and fail the length checks below.
-        dim ctx as String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbLf, "")
+        ' Windows code page 874 (Thai) is used to decode the file. CRLF and LF become CR and the
+        ' text is split on carriage returns, so CR, CRLF and LF line breaks all give one line each.
+        dim ctx as String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
         dim lines() as String = ctx.Split(vbCr)
         Dim drow As DataRow
         Dim Bond As String = ""
