@@ -15,10 +15,10 @@ Partial Public Class frmImportXML
     ''' are not rolled back if a later line fails the layout check.
     ''' </summary>
     Private Sub ImportSAOPER(ByVal path As String)
-        ' Line feeds are dropped and the text is split on carriage returns, so CRLF and CR files
-        ' both give one record per element. Lengths are counted in characters after decoding with
-        ' code page 874, not in bytes.
-        Dim FileReader As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbLf, "")
+        ' CRLF and LF become CR and the text is split on carriage returns, so CR, CRLF and LF
+        ' files all give one record per element. Lengths are counted in characters after decoding
+        ' with code page 874, not in bytes.
+        Dim FileReader As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
         Dim rowX As DataRow
         Dim companyTaxNo, brach As String
         Dim Imdgx As DataGridViewCell
