@@ -38,10 +38,10 @@ Partial Public Class frmImportXML
         ' At least one profile row with flag '1' must exist, or Rows(0) throws. Only the first
         ' such row supplies the user id and company tax id.
         ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
+        Conn.CloseConnection(SqlConn)
         dt = ds.Tables("profile")
         username = dt.Rows(0)("xml_user_id").ToString
         companyTaxNo = dt.Rows(0)("company_tax_no").ToString
-        Conn.CloseConnection(SqlConn)
 
         HSAOPER = New DataTable("HSAOPER")
         HSAOPER.Columns.Add("col1", GetType(String))
