@@ -47,9 +47,9 @@ Partial Public Class frmImportXML
                 ' The user id comes from the first profile row with flag '1'. At least one such
                 ' row must exist, or Rows(0) throws before any grid is built.
                 ds = Conn.SelectDataset("Select * from profile Where flag = '1'", "profile", SqlConn)
+                Conn.CloseConnection(SqlConn)
                 dt = ds.Tables("profile")
                 User_id = dt.Rows(0).Item("xml_user_id").ToString
-                Conn.CloseConnection(SqlConn)
 
                 Dim dt_Head As DataTable
                 Dim dt_Detail As DataTable
