@@ -6,14 +6,14 @@ Partial Public Class frmImportXML
     Private Sub ImportSAOPER_edi(ByVal path As String)
 
         ' Code page 874 is the Thai Windows encoding, needed for the Thai text in the file.
-        Dim str As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbLf, "")
+        Dim str As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
         Dim dr As DataRow
         Dim shipagent_code, ref_imex, ref_export, agent_user_id, user_id, tax_id As String
         Dim cella As DataGridViewCell
         Dim rowa As DataGridViewRow
 
         Dim dt_det As DataTable
-        ' Line feeds are stripped when reading, so splitting on the carriage return alone gives
+        ' CRLF and LF become CR when reading, so splitting on the carriage return alone gives
         ' one record per entry.
         Dim lines As String() = str.Split(vbCrLf)
         Dim doc_no As String
