@@ -10,9 +10,9 @@ Partial Public Class frmImportXML
     ''' </summary>
     Private Sub ImportMMAN(ByVal path As String)
         ' Code page 874 is the Thai Windows encoding, so Thai text in the file is decoded
-        ' correctly. LF is removed first so that each CRLF ends up as a single CR for the split
-        ' below.
-        Dim txt As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbLf, "")
+        ' correctly. CRLF and LF become CR first so that each line break ends up as a single CR
+        ' for the split below.
+        Dim txt As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
         Dim dr As DataRow
         Dim CallSign, arrCallSign, OldBLNo, NewBLNo As String
         Dim BLCount, Count As Integer
@@ -24,8 +24,9 @@ Partial Public Class frmImportXML
         Dim dts As DataTable
         Dim dt_container As DataTable
         Dim XmlUserID As String
-        ' With LF already removed, the lines are split on the carriage return. The text after the
-        ' last CR becomes an empty final element, which the blank-line check stops on.
+        ' With CRLF and LF already turned into CR, the lines are split on the carriage return. The
+        ' text after the last CR becomes an empty final element, which the blank-line check stops
+        ' on.
         Dim txtline() As String = txt.Split(vbCrLf)
         YY = "" : MM = "" : DD = "" : BSN = "" : CallSign = "" : XmlUserID = "" : OldBLNo = ""
         SqlConn = Conn.OpenConnection(StrConn)
