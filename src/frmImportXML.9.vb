@@ -10,7 +10,7 @@ Partial Public Class frmImportXML
     Private Sub ImportMMAN_edi(ByVal path As String)
         Dim dr, dr1 As DataRow
         Dim str As String
-        Dim file_name As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbLf, "")
+        Dim file_name As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
         Dim id_type As String
         Dim hou_num As String
         Dim str_voy As String
