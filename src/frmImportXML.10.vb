@@ -7,9 +7,9 @@ Partial Class frmImportXML
     ''' is decided only by exact line length: 142 is a header, 274 a seal, 775 a container.
     ''' </summary>
     Private Sub ImportCLIS(ByVal path As String)
-        ' Code page 874 is Thai Windows. Line feeds are stripped so the split on CR leaves no
+        ' Code page 874 is Thai Windows. CRLF and LF become CR so the split on CR leaves no
         ' stray LF; one extra character would change a line's length and reject it.
-        Dim sData As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbLf, "")
+        Dim sData As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
 
         Dim dr As DataRow
         Dim str() As String = sData.Split(vbCrLf)
