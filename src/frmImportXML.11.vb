@@ -86,9 +86,9 @@ Partial Public Class frmImportXML
         Dim USERCode As String
         Dim RUNNO As String
 
-        ' Code page 874 is Thai. Dropping LF before splitting on CR gives one entry per record for
-        ' both CRLF and CR-only line endings.
-        fullText = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbLf, "")
+        ' Code page 874 is Thai. Turning CRLF and LF into CR before splitting on CR gives one
+        ' entry per record for CRLF, CR-only and LF-only line endings.
+        fullText = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
 
         blocks = fullText.Split(New Char() {CChar(vbCr)})
 
