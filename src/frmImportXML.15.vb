@@ -184,10 +184,10 @@ Partial Public Class frmImportXML
                 Dim Count_Row_CTNR As Integer
                 Count_Row_CTNR = 0
 
-                ' One header row is added per DocumentControl element. The agent paths below are
-                ' absolute from the document root, so every pass sees the ShipAgentInfo and
-                ' ContainerOperatorInfo of all DocumentControl elements, and the last one seen
-                ' sets columns 4 to 7.
+                ' One header row is added per DocumentControl element. The first pass below
+                ' registers the agents of all DocumentControl elements; the second reads only
+                ' those of the current one, so each row gets its own agent and operator in
+                ' columns 4 to 7.
                 For Each xmlnode_Control As XmlNode In xmlNodes
 
 
@@ -258,7 +258,7 @@ Partial Public Class frmImportXML
                     '//Tax Number 
                     '/CustomsMasterSeaCargoManifest/DocumentControl/ShipAgentInfo
 
-                    xmlNodes_Ship = xmlDoc.SelectNodes("/CustomsMasterSeaCargoManifest/DocumentControl/ShipAgentInfo")
+                    xmlNodes_Ship = xmlnode_Control.SelectNodes("ShipAgentInfo")
 
                     ' Second pass over ship agents. The first pass has already tried to insert
                     ' every missing tax number, so this mainly fills the row. The Else keeps the
@@ -276,7 +276,7 @@ Partial Public Class frmImportXML
                             End If
 
                             ' Column 11 carries the ship agent tax number. It stays "" when the
-                            ' file has no ShipAgentInfo.
+                            ' DocumentControl has no ShipAgentInfo.
                             sub_branch_Master = xmlnode_ship_Info.Item("TaxNumber").InnerText
 
                         Else
@@ -291,7 +291,7 @@ Partial Public Class frmImportXML
                     Next
 
                     '//Tax Number
-                    xmlNodes_CYORO = xmlDoc.SelectNodes("/CustomsMasterSeaCargoManifest/DocumentControl/ContainerOperatorInfo")
+                    xmlNodes_CYORO = xmlnode_Control.SelectNodes("ContainerOperatorInfo")
                     For Each xmlnode_ContainerOpRO As Object In xmlNodes_CYORO
                         If Conn.SelectData("Select * from shipagent Where tax_id = '" + xmlnode_ContainerOpRO.Item("TaxNumber").InnerText.Replace("'", "''") + "'", "shipagent", SqlConn) > 0 Then
                             rowHead.Item(6) = xmlnode_ContainerOpRO.Item("TaxNumber").InnerText
