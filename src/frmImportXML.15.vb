@@ -287,7 +287,6 @@ Partial Public Class frmImportXML
                             sub_branch_Master = xmlnode_ship_Info.Item("TaxNumber").InnerText
                         End If
 
-                        Conn.CloseConnection(SqlConn)
                     Next
 
                     '//Tax Number
@@ -308,8 +307,8 @@ Partial Public Class frmImportXML
                             rowHead.Item(7) = "000000"
                         End If
 
-                        Conn.CloseConnection(SqlConn)
                     Next
+                    Conn.CloseConnection(SqlConn)
 
 
                     ' The berth date text gets a midnight time part appended, so the column holds
