@@ -93,10 +93,9 @@ Partial Public Class frmTshipXML
                 For Each node In nodelist
                     VoyKey = node.Item("ReferenceNumber").InnerText
                     Dim nodelist_shipagent As Xml.XmlNodeList
-                    ' This absolute path searches the whole document, not the current
-                    ' DocumentControl node. When there are several ShipAgentInfo elements, the
-                    ' last TaxNumber is kept.
-                    nodelist_shipagent = doc.SelectNodes("/CustomsMasterSeaCargoManifest/DocumentControl/ShipAgentInfo")
+                    ' Only the ShipAgentInfo of the current DocumentControl node is read. When it
+                    ' has several, the last TaxNumber is kept.
+                    nodelist_shipagent = node.SelectNodes("ShipAgentInfo")
 
                     For Each nd_shipagent In nodelist_shipagent
                         shiporg = nd_shipagent.Item("TaxNumber").InnerText
