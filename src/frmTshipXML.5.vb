@@ -79,9 +79,9 @@ Partial Public Class frmTshipXML
                     rank = xmlsuppdel("ReferenceNumber").InnerText
 
                     modGParam.SqlConn = Conn.OpenConnection(modGParam.StrConn)
-                    ' This query starts at the document root, not at xmlsuppdel. Every row
-                    ' therefore gets the TaxNumber of the last FreightForwarderInfo in the file.
-                    queryCustomer = doc.SelectNodes("/CustomsCarManifest/DocumentControl/FreightForwarderInfo")
+                    ' This query starts at xmlsuppdel, so each row gets the TaxNumber of its own
+                    ' FreightForwarderInfo.
+                    queryCustomer = xmlsuppdel.SelectNodes("FreightForwarderInfo")
                     For Each supdel As Object In queryCustomer
                         customerselect = supdel.Item("TaxNumber").InnerText
                     Next
@@ -94,7 +94,7 @@ Partial Public Class frmTshipXML
 
                     ' The transport mode is fixed; nothing in the file sets it.
                     chardecharge = "BY TRUCK"
-                    querypurpose = doc.SelectNodes("/CustomsCarManifest/DocumentControl/DateInfo")
+                    querypurpose = xmlsuppdel.SelectNodes("DateInfo")
                     For Each supdel As Object In querypurpose
                         If Not supdel.Item("Arrival").InnerText Is Nothing Then
                             ' Arrival is taken as a bare date, and midnight is appended to form a
