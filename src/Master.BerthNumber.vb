@@ -121,10 +121,9 @@ Public Class Master_BerthNumber
             col5.DataType = System.Type.GetType("System.String")
             dt.Columns.Add(col5)
 
-            ' Code page 874 is Thai. LF is stripped and the text is split on CR, so CRLF and
-            ' CR-only files both work, but an LF-only file becomes a single line that is then
-            ' skipped as the header.
-            myData = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbLf, "")
+            ' Code page 874 is Thai. CRLF and LF become CR and the text is split on CR, so CRLF,
+            ' CR-only and LF-only files all work.
+            myData = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
             linesArr = myData.Split(vbCr)
 
             index = 0
