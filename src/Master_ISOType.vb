@@ -118,9 +118,9 @@ Public Class Master_ISOType
             dcFName.DataType = System.Type.GetType("System.String")
             Me.dt.Columns.Add(dcFName)
 
-            ' Code page 874 is the Windows Thai encoding. Line feeds are stripped so that
+            ' Code page 874 is the Windows Thai encoding. CRLF and LF become CR so that
             ' splitting on the carriage return alone yields one entry per line.
-            Dim xctext As String = My.Computer.FileSystem.ReadAllText(sFilename, System.Text.Encoding.GetEncoding(874)).Replace(vbLf, "")
+            Dim xctext As String = My.Computer.FileSystem.ReadAllText(sFilename, System.Text.Encoding.GetEncoding(874)).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
 
             ' Only the first character of vbCrLf (the carriage return) is used as the separator
             ' here.
