@@ -453,7 +453,7 @@ Partial Public Class frmImportData
                 myrow(39) = Trim(Mid(str1, 2533, 17).Replace("N/A", ""))   'i-notTax
                 myrow(40) = Trim(Mid(str1, 2550, 6).Replace("N/A", ""))   'i-notBranch
                 myrow(72) = Trim(Mid(str1, 2556, 512).Replace("N/A", ""))   'i-notText
-                myrow(41) = Trim(Mid(str1, 3068, 35).Replace("N/A", "")) 'i-cnsneeadd1
+                myrow(41) = Trim(Mid(str1, 3068, 70).Replace("N/A", "")) 'i-cnsneeadd1
                 myrow(42) = Trim(Mid(str1, 3138, 35).Replace("N/A", "")) 'i-cnsneeadd2
                 myrow(43) = Trim(Mid(str1, 3173, 35).Replace("N/A", "")) 'i-cnsneeadd3
                 myrow(44) = Trim(Mid(str1, 3208, 35).Replace("N/A", "")) 'i-cnsneeadd4
