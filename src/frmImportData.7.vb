@@ -585,14 +585,14 @@ Partial Public Class frmImportData
                 ContString = Trim(Mid(str1, 14, 35))
 
 
-                If Mid(str1, 2316, 11) = "" Then
+                If Trim(Mid(str1, 2316, 11)) = "" Then
                     myrow(1) = ""
                     myrow(2) = ""
                 Else
                     myrow(1) = FormatNumber(Mid(str1, 2316, 8) & "." & Mid(str1, 2324, 3), "1")
                     myrow(2) = Trim(Mid(str1, 2327, 3))
                 End If
-                If Mid(str1, 2341, 11) = "" Then
+                If Trim(Mid(str1, 2341, 11)) = "" Then
                     myrow(3) = "" 'gwvalue
                     myrow(4) = "" 'gwTab
                 Else
@@ -663,49 +663,49 @@ Partial Public Class frmImportData
                 myrow(51) = "" 'rateType
                 myrow(52) = "" 'currencyCode
                 myrow(53) = "" 'US+Sercharge
-                If Mid(str1, 3381, 16) = "" Then  ' charge 1
+                If Trim(Mid(str1, 3381, 16)) = "" Then  ' charge 1
                     myrow(54) = ""
                     myrow(55) = ""
                 Else
                     myrow(54) = FormatNumber(Mid(str1, 3381, 14) & "." & Mid(str1, 3395, 2), "1") 'chargeAmount
                     myrow(55) = Trim(Mid(str1, 3397, 3))  'chargeRTCode
                 End If
-                If Mid(str1, 3400, 16) = "" Then  ' charge 2
+                If Trim(Mid(str1, 3400, 16)) = "" Then  ' charge 2
                     myrow(56) = ""
                     myrow(57) = ""
                 Else
                     myrow(56) = FormatNumber(Mid(str1, 3400, 14) & "." & Mid(str1, 3414, 2), "1") 'chargeAmount
                     myrow(57) = Trim(Mid(str1, 3416, 3))  'chargeRTCode
                 End If
-                If Mid(str1, 3419, 16) = "" Then  ' charge 3
+                If Trim(Mid(str1, 3419, 16)) = "" Then  ' charge 3
                     myrow(58) = ""
                     myrow(59) = ""
                 Else
                     myrow(58) = FormatNumber(Mid(str1, 3419, 14) & "." & Mid(str1, 3433, 2), "1") 'chargeAmount
                     myrow(59) = Trim(Mid(str1, 3435, 3))  'chargeRTCode
                 End If
-                If Mid(str1, 3438, 16) = "" Then  ' charge 4
+                If Trim(Mid(str1, 3438, 16)) = "" Then  ' charge 4
                     myrow(60) = ""
                     myrow(61) = ""
                 Else
                     myrow(60) = FormatNumber(Mid(str1, 3438, 14) & "." & Mid(str1, 3452, 2), "1") 'chargeAmount
                     myrow(61) = Trim(Mid(str1, 3454, 3))  'chargeRTCode
                 End If
-                If Mid(str1, 3457, 16) = "" Then  ' charge 5
+                If Trim(Mid(str1, 3457, 16)) = "" Then  ' charge 5
                     myrow(62) = ""
                     myrow(63) = ""
                 Else
                     myrow(62) = FormatNumber(Mid(str1, 3457, 14) & "." & Mid(str1, 3471, 2), "1") 'chargeAmount
                     myrow(63) = Trim(Mid(str1, 3473, 3))  'chargeRTCode
                 End If
-                If Mid(str1, 3476, 16) = "" Then  ' charge 6
+                If Trim(Mid(str1, 3476, 16)) = "" Then  ' charge 6
                     myrow(64) = ""
                     myrow(65) = ""
                 Else
                     myrow(64) = FormatNumber(Mid(str1, 3476, 14) & "." & Mid(str1, 3490, 2), "1") 'chargeAmount
                     myrow(65) = Trim(Mid(str1, 3492, 3))  'chargeRTCode
                 End If
-                If Mid(str1, 3495, 16) = "" Then  ' charge 7
+                If Trim(Mid(str1, 3495, 16)) = "" Then  ' charge 7
                     myrow(66) = ""
                     myrow(67) = ""
                 Else
