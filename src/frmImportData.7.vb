@@ -602,7 +602,7 @@ Partial Public Class frmImportData
                 ' Unlike the 4460 layout, this value is taken raw, without number formatting or
                 ' trimming.
                 myrow(5) = Mid(str1, 2330, 8) 'lastpackage
-                myrow(6) = Trim(Mid(str1, 532, 3)) 'pkgtype
+                myrow(6) = Trim(Mid(str1, 2338, 3)) 'pkgtype
 
                 myrow(7) = Trim(Mid(str1, 49, 5))     'pkgslot
                 myrow(8) = Trim(Mid(str1, 54, 5))  'pkgUnit
