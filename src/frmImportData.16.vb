@@ -19,10 +19,10 @@ Partial Public Class frmImportData
             FileOpen(filebk, strfile, OpenMode.Input, OpenAccess.Read)
             Do While Not EOF(filebk)
                 Dim linetext As String = LineInput(filebk)
-                ' Only lines that are neither blank nor this exact XML declaration are counted. A
-                ' declaration line plus one line holding the whole document gives blankline = 1,
-                ' which selects the single-line branch below.
-                If linetext = "<?xml version=""1.0"" encoding=""UTF-8""?>" Or Trim(linetext) = "" Then
+                ' Only lines that are neither blank nor an XML declaration alone (after any byte
+                ' order mark) are counted. A declaration line plus one line holding the whole
+                ' document gives blankline = 1, which selects the single-line branch below.
+                If (InStr(linetext, "<?xml") > 0 And Trim(linetext).EndsWith("?>")) Or Trim(linetext) = "" Then
                 Else
                     blankline = blankline + 1
                 End If
