@@ -30,8 +30,9 @@ Partial Public Class frmImportData
             FileClose(filebk)
         End If
         ' Every output line is written to Test.xml in the file's folder. WriteLog is used only
-        ' while that file does not exist yet, so it must not exist before the call.
+        ' while that file does not exist yet, so one left from an earlier run is deleted first.
         Dim tempfilename As String = filenamenew & "\Test.xml"
+        If File.Exists(tempfilename) = True Then Kill(tempfilename)
         If blankline > 1 Then
             If File.Exists(strfile) = True Then
                 Dim filebk As Short = FreeFile()
