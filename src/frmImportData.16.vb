@@ -106,8 +106,10 @@ Partial Public Class frmImportData
             End If
         End If
         ' The original is deleted first because Rename fails if the target name already exists.
-        Kill(strfile)
-        Rename(tempfilename, strfile)
+        If File.Exists(tempfilename) = True Then
+            Kill(strfile)
+            Rename(tempfilename, strfile)
+        End If
     End Sub
     ''' <summary>
     ''' Returns how many grid rows hold blno in column index 7, or 0 if none do.
