@@ -59,9 +59,10 @@ Partial Public Class frmTshipXML
             FileOpen(i, strfile, OpenMode.Input, OpenAccess.Read)
             Do Until EOF(i)
                 strLine = LineInput(i)
-                ' The UTF-8 declaration and blank lines are not counted, so n is the number of
-                ' content lines. An n of 1 means the whole document sits on one line.
-                If strLine = "<?xml version=""1.0"" encoding=""UTF-8""?>" Or Trim(strLine) = "" Then
+                ' A line holding only the XML declaration (after any byte order mark), and blank
+                ' lines, are not counted, so n is the number of content lines. An n of 1 means
+                ' the whole document sits on one line.
+                If (InStr(strLine, "<?xml") > 0 And Trim(strLine).EndsWith("?>")) Or Trim(strLine) = "" Then
                 Else
                     n = n + 1
                 End If
