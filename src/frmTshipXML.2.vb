@@ -70,6 +70,7 @@ Partial Public Class frmTshipXML
             FileClose(i)
         End If
         txtNew = fname1 + "\Test.xml"
+        If File.Exists(txtNew) Then Kill(txtNew)
         ' In the multi-line layout each root start tag is expected on its own line, so the whole
         ' matching line is swapped for the plain tag.
         If n > 1 Then
