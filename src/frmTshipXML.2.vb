@@ -148,8 +148,10 @@ Partial Public Class frmTshipXML
 
         ' The original is deleted only after every line has been written, and Test.xml then takes
         ' its name.
-        Kill(strfile)
-        Rename(txtNew, strfile)
+        If File.Exists(txtNew) Then
+            Kill(strfile)
+            Rename(txtNew, strfile)
+        End If
     End Sub
 
     Private Sub frmChg1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
