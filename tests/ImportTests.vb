@@ -396,6 +396,41 @@ Public Class ImportTests
         P10.Close(f)
     End Sub
 
+    ' MMAN flat, a bill in the 3514-character layout whose amounts are blank: they stay blank, and the unit is
+    ' the one after the quantity (issue 37).
+    <Fact>
+    Public Sub MmanFlatReadsABillWithBlankAmounts()
+        Dim f = P10.OpenImport()
+        Dim sFile = P10.Work("mman_flat.txt")
+        Dim aLine = File.ReadAllLines(sFile, P10.Thai)
+        P10.WriteLines(sFile, {aLine(0), P10.Overlay(P10.Overlay(Space(3514), 14, "P10BL0009"), 2330, "00000010PK")})
+        P10.Import(f, 2, sFile, f.rbXML)
+        Dim d = P10.Grid(f.dgdetail)
+        Assert.Equal({"P10BL0009", "", "", "", "", "00000010", "PK"}, P10.Cols(d.Rows(0), 0, 7))
+        Assert.Equal({"", ""}, P10.Cols(d.Rows(0), 54, 56))
+        P10.Close(f)
+    End Sub
+
+    ' XML layout of a document written on one line after its declaration line (with a byte order mark): the
+    ' grids are filled as from the same document on many lines (issue 37).
+    <Fact>
+    Public Sub XmlDocumentOnOneLineFillsTheGrids()
+        Dim f = P10.OpenImport()
+        P10.Import(f, 1, P10.Work("saoper.xml"), f.rbXMLFile)
+        Dim aWant = {P10.Grid(f.dghead), P10.Grid(f.dgdetail)}
+        Dim sFile = P10.Work("saoper.xml")
+        Dim aLine = File.ReadAllLines(sFile)
+        File.WriteAllText(sFile, aLine(0) & vbCrLf & String.Join("", aLine.Skip(1).Select(Function(s) Trim(s))) & vbCrLf, Text.Encoding.UTF8)
+        P10.Import(f, 1, sFile, f.rbXMLFile)
+        Dim aGot = {P10.Grid(f.dghead), P10.Grid(f.dgdetail)}
+        For i = 0 To 1
+            Assert.True(aWant(i).Rows.Count > 0)
+            Assert.Equal(aWant(i).Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)).ToArray(),
+                         aGot(i).Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)).ToArray())
+        Next
+        P10.Close(f)
+    End Sub
+
 End Class
 
 ' Shared steps and data of the import and send/receive tests (issue 10).
