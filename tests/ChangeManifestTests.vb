@@ -322,6 +322,20 @@ Public Class ChangeManifestTests
         P8C.Close(f)
     End Sub
 
+    ' Import XML Res of a file with LF-only line breaks reads its lines as with CR LF (issue 37).
+    <Fact>
+    Public Sub ImportResponseReadsLfOnlyLineBreaks()
+        Dim f = P8C.Open()
+        Dim sFile = Path.Combine(P8C.NewDir(), "p8c_saoper.txt")
+        File.WriteAllText(sFile, "P8CFLAT000001" & "P8CRCN0000006".PadRight(17) & "0105558000011".PadRight(17) & "000000" & "0105558000011".PadRight(17) & "000000" _
+                          & "ZLP8C".PadRight(35) & "P8CV006".PadRight(17) & "20250212" & "THBKK" & "P8CUSER".PadRight(35) & vbLf _
+                          & "0105558000033".PadRight(17) & "000001" & "00007" & "000002" & "00000800" & "000" & "KGM" & "00000010" & "PK" & "Y" & vbLf, P8C.Thai)
+        UI.Run(Sub() P8C.PickDoctype(f, "SAOPER"))
+        Dim r = P8C.ImportInDialog(f, f.btImResData, sFile, False)
+        Assert.Equal({"SAOPER", "1", "Y"}, {r.sDoctype, r.nDetail.ToString, r.sLastEntry})
+        P8C.Close(f)
+    End Sub
+
     ' Import XML Res of a CLIS container line with no operator tax ID keeps the line with a blank operator (the
     ' header's operator fills it in the grid) and adds no ship agent.
     <Fact>
