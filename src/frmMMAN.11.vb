@@ -23,7 +23,7 @@ Partial Public Class frmMMAN
         Dim itemlist, sql, temp As String
         itemlist = ""
         sql = ""
-        If lsMMAN.SelectedItems.Count > 0 Then
+        If e.IsSelected Then
 
             SqlConn = Conn.OpenConnection("")
             itemlist = lsMMAN.Items(e.ItemIndex).SubItems(1).Text
@@ -177,10 +177,10 @@ Partial Public Class frmMMAN
                 Me.txUCR.Text = dr("UCR").ToString
                 ' The status boxes take their values from subitems 8 to 11 of the selected list
                 ' row, not from the database row.
-                Me.txStatus.Text = lsMMAN.SelectedItems(0).SubItems(8).Text
-                Me.txStatus_bkk.Text = lsMMAN.SelectedItems(0).SubItems(9).Text
-                Me.txStatus_lcb.Text = lsMMAN.SelectedItems(0).SubItems(10).Text
-                Me.txStatus_md.Text = lsMMAN.SelectedItems(0).SubItems(11).Text
+                Me.txStatus.Text = e.Item.SubItems(8).Text
+                Me.txStatus_bkk.Text = e.Item.SubItems(9).Text
+                Me.txStatus_lcb.Text = e.Item.SubItems(10).Text
+                Me.txStatus_md.Text = e.Item.SubItems(11).Text
 
                 temp = ""
                 temp = " Select CARGOTYPE_CODE,CARGOTYPE_DESC from cargo_type "
@@ -288,12 +288,12 @@ Partial Public Class frmMMAN
         Dim sText As String
         If cbShpCn.Text = "" Then
             sqlTemp = " Select country_code as Show,country_code from country"
-            Set_Dropdown(strsql, "tblCountry", cbShpCn, "Show", "CountryCode")
+            Set_Dropdown(sqlTemp, "tblCountry", cbShpCn, "Show", "country_code")
         Else
             sqlTemp = " Select country_code as Show,country_code from country"
             sText = ""
             sText = SetCursorDDL(sqlTemp, "tbl_Country", " Where country_code = '" & cbShpCn.Text.Replace("'", "''") & "'")
-            Set_Dropdown(strsql, "tblCountry", cbShpCn, "Show", "CountryCode")
+            Set_Dropdown(sqlTemp, "tblCountry", cbShpCn, "Show", "country_code")
             iFindText = cbShpCn.FindStringExact(sText, If(cbShpCn.Items.Count > 2, 1, -1))
             If iFindText > 0 Then
                 cbShpCn.SelectedIndex = iFindText
@@ -311,12 +311,12 @@ Partial Public Class frmMMAN
         Dim sText As String
         If cbCneeCn.Text = "" Then
             sqlTemp = " Select country_code as Show,country_code from country"
-            Set_Dropdown(strsql, "tblCountry", cbCneeCn, "Show", "CountryCode")
+            Set_Dropdown(sqlTemp, "tblCountry", cbCneeCn, "Show", "country_code")
         Else
             sqlTemp = " Select country_code as Show,country_code from country"
             sText = ""
             sText = SetCursorDDL(sqlTemp, "tbl_Country", " Where country_code = '" & cbCneeCn.Text.Replace("'", "''") & "'")
-            Set_Dropdown(strsql, "tblCountry", cbCneeCn, "Show", "CountryCode")
+            Set_Dropdown(sqlTemp, "tblCountry", cbCneeCn, "Show", "country_code")
             iFindText = cbCneeCn.FindStringExact(sText, If(cbCneeCn.Items.Count > 2, 1, -1))
             If iFindText > 0 Then
                 cbCneeCn.SelectedIndex = iFindText
@@ -334,12 +334,12 @@ Partial Public Class frmMMAN
         Dim sText As String
         If cbNotiCn.Text = "" Then
             sqlTemp = " Select country_code as Show,country_code from country"
-            Set_Dropdown(strsql, "tblCountry", cbNotiCn, "Show", "CountryCode")
+            Set_Dropdown(sqlTemp, "tblCountry", cbNotiCn, "Show", "country_code")
         Else
             sqlTemp = " Select country_code as Show,country_code from country"
             sText = ""
             sText = SetCursorDDL(sqlTemp, "tbl_Country", " Where country_code = '" & cbNotiCn.Text.Replace("'", "''") & "'")
-            Set_Dropdown(strsql, "tblCountry", cbNotiCn, "Show", "CountryCode")
+            Set_Dropdown(sqlTemp, "tblCountry", cbNotiCn, "Show", "country_code")
             iFindText = cbNotiCn.FindStringExact(sText, If(cbNotiCn.Items.Count > 2, 1, -1))
             If iFindText > 0 Then
                 cbNotiCn.SelectedIndex = iFindText
@@ -357,12 +357,12 @@ Partial Public Class frmMMAN
         Dim sText As String
         If cbAppCn.Text = "" Then
             sqlTemp = " Select country_code as Show,country_code from country"
-            Set_Dropdown(strsql, "tblCountry", cbAppCn, "Show", "CountryCode")
+            Set_Dropdown(sqlTemp, "tblCountry", cbAppCn, "Show", "country_code")
         Else
             sqlTemp = " Select country_code as Show,country_code from country"
             sText = ""
             sText = SetCursorDDL(sqlTemp, "tbl_Country", " Where country_code = '" & cbAppCn.Text.Replace("'", "''") & "'")
-            Set_Dropdown(strsql, "tblCountry", cbAppCn, "Show", "CountryCode")
+            Set_Dropdown(sqlTemp, "tblCountry", cbAppCn, "Show", "country_code")
             iFindText = cbAppCn.FindStringExact(sText, If(cbAppCn.Items.Count > 2, 1, -1))
             If iFindText > 0 Then
                 cbAppCn.SelectedIndex = iFindText
