@@ -277,7 +277,7 @@ Partial Public Class frmMMAN
                     lsSubDet.Items(CInt(indexUpdate)).SubItems(4).Text = txContainerNo.Text
                     lsSubDet.Items(CInt(indexUpdate)).SubItems(5).Text = cbConStatus.Text
                     lsSubDet.Items(CInt(indexUpdate)).SubItems(6).Text = txRackInd.Text
-                    lsSubDet.Items(CInt(indexUpdate)).SubItems(7).Text = cbSCargoType.SelectedValue.ToString()
+                    lsSubDet.Items(CInt(indexUpdate)).SubItems(7).Text = Convert.ToString(cbSCargoType.SelectedValue)
 
 
                     lsSubDet.Items(CInt(indexUpdate)).SubItems(8).Text = cbSIMOClass.Text
