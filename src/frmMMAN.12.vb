@@ -521,6 +521,10 @@ Partial Public Class frmMMAN
                             End If
                         End If
 
+                        If scnee_country = "" Then
+                            scnee_country = gen.FullSpace("", 2)
+                        End If
+
                         sFindSpecialChars = FindSpecialChars(scnee_cnee_address)
                         If Trim(sFindSpecialChars) = "" Then
                         Else
@@ -585,6 +589,10 @@ Partial Public Class frmMMAN
                             End If
                         End If
 
+                        If snoti_country = "" Then
+                            snoti_country = gen.FullSpace("", 2)
+                        End If
+
                         sFindSpecialChars = FindSpecialChars(snoti_noti_address)
                         If Trim(sFindSpecialChars) = "" Then
                         Else
@@ -592,10 +600,7 @@ Partial Public Class frmMMAN
                         End If
 
                         If Trim(sFindSpecialChars) = "" Then
-                            ' Here the length is taken from the untrimmed text, unlike the shipper
-                            ' and consignee records. So the padding is kept and only the last two
-                            ' characters of the padded value are dropped.
-                            sDet = "H06" & snoti_country & Mid(snoti_noti_address, 1, Len(snoti_noti_address) - 2)
+                            sDet = "H06" & snoti_country & Mid(snoti_noti_address, 1, Math.Max(Len(Trim(snoti_noti_address)) - 2, 0))
                         Else
                             MsgBox("Find Special Charecter in BL : " & Trim(sMan) & " ,Field : " & serror & " ,Special Character is : ( " & sFindSpecialChars & " )")
                             System.IO.File.Delete(sPath)
