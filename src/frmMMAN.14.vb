@@ -63,7 +63,7 @@ Partial Public Class frmMMAN
             sVVD = gen.FullSpace(Mid(txVoy.Text, 1, 10), 10)
             sBlank = gen.FullSpace(Mid(txCallsign.Text, 1, 7), 7)
             sKeyDest = gen.FullSpace("", 4)
-            sArrivalDate = gen.FullSpace(dtpArrival.Value.ToString("yyyyMMdd"), 8)
+            sArrivalDate = gen.FullSpace(dtpArrival.Value.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture), 8)
             sProcessInd = gen.FullSpace(txProcess.Text, 2)
             ' Widths as passed: 3 + 13 + 10 + 13 + 7 + 4 + 8 + 2, which makes 60 characters for
             ' the HOU record.
@@ -367,6 +367,10 @@ Partial Public Class frmMMAN
                             End If
                         End If
 
+                        If sShipperCountry = "" Then
+                            sShipperCountry = gen.FullSpace("", 2)
+                        End If
+
                         ' Field is set only when a character is found. The empty Then branch
                         ' leaves it unchanged otherwise.
                         SpecialChar = FindSpecialChars(sShipperDesc)
@@ -436,6 +440,10 @@ Partial Public Class frmMMAN
                             End If
                         End If
 
+                        If sConsigneeCountry = "" Then
+                            sConsigneeCountry = gen.FullSpace("", 2)
+                        End If
+
                         SpecialChar = FindSpecialChars(sConsigneeDesc)
                         If Trim(SpecialChar) = "" Then
                         Else
@@ -494,6 +502,10 @@ Partial Public Class frmMMAN
                             Else
                                 sNotifyAddress2 = gen.FullSpace("", 70) & gen.FullSpace("", 35) & gen.FullSpace("", 35) & gen.FullSpace("", 35)
                             End If
+                        End If
+
+                        If sNotifyCountry = "" Then
+                            sNotifyCountry = gen.FullSpace("", 2)
                         End If
 
                         SpecialChar = FindSpecialChars(sNotifyDesc)
