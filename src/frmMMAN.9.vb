@@ -70,7 +70,7 @@ Partial Public Class frmMMAN
                      gen.FullSpace(txVoy.Text, 17)
 
             strLine = strLine & _
-                      gen.FullSpace(dtpArrival.Value.ToString("yyyyMMdd"), 8) & _
+                      gen.FullSpace(dtpArrival.Value.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture), 8) & _
                       gen.FullSpace(txUserId.Text, 35)
 
             ' The file was just deleted, so the header is the line that creates it. Every later
