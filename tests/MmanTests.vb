@@ -525,6 +525,82 @@ Public Class MmanTests
         UI.Run(Sub() f.Close())
     End Sub
 
+    ' A B/L's country lists list the countries; Search finds a B/L in the first row; a container added
+    ' without a cargo type is listed and can be edited, and after a row is deleted the next one is
+    ' numbered past the highest (issue 37).
+    <Fact>
+    Public Sub ImportMmanCountryListsSearchFirstBLAndContainerRows()
+        Dim arrival As New Date(2031, 6, 5, 6, 0, 0)
+        Arrange("ZLMM35", 900235, "M235S", arrival, "23")
+        App.Exec("Delete From country Where country_code = 'ZN'")
+        App.Exec("Insert Into country (country_code, country_name) Values ('ZN', 'ZL MMAN LAND')")
+        Dim f = App.OpenFromMenu(Of frmMMAN)(App.Main.MasterSeaCargoToolStripMenuItem)
+        SaveHeader(f, arrival, "M235S")
+        EnterBL(f, "ZMBL23501", "ZLMU2350101")
+        EnterBL(f, "ZMBL23502", "ZLMU2350201")
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   ClickRow(Lv(f, "lsMMAN"), 1, "ZMBL23502")
+                   For Each c In {"cbShpCn", "cbCneeCn", "cbNotiCn", "cbAppCn"}
+                       PickValue(Cbo(f, c), "ZN")
+                   Next
+                   Ctl(f, "txBlSearch").Text = "ZMBL23501"
+                   Click(f, "btSearch")
+                   Assert.Equal("ZMBL23501", Ctl(f, "txBLNo").Text)
+
+                   Dim list = Lv(f, "lsSubDet")
+                   Ctl(f, "txContainerNo").Text = "ZLMU2350102"
+                   Ctl(f, "cbConStatus").Text = "FCL"
+                   Ctl(f, "txRackInd").Text = "N"
+                   Click(f, "btnAddSub")
+                   Assert.Equal({"2", "ZLMU2350102", ""}, {list.Items(1).SubItems(1).Text, list.Items(1).SubItems(4).Text, list.Items(1).SubItems(7).Text})
+                   list.Items(1).Selected = True
+                   Raise(list, "Click")
+                   Ctl(f, "txRackInd").Text = "Y"
+                   Click(f, "btnAddSub")
+                   Assert.Equal("Y", list.Items(1).SubItems(6).Text)
+                   list.Items(1).Selected = False
+                   list.Items(0).Selected = True
+                   Click(f, "btnDelSub")
+                   Ctl(f, "txContainerNo").Text = "ZLMU2350103"
+                   Ctl(f, "cbConStatus").Text = "FCL"
+                   Ctl(f, "txRackInd").Text = "N"
+                   Click(f, "btnAddSub")
+                   Assert.Equal({"2", "3"}, {list.Items(0).SubItems(1).Text, list.Items(1).SubItems(1).Text})
+                   f.Close()
+               End Sub)
+        Assert.Equal("", UI.AllMessages())
+    End Sub
+
+    ' Export EDI and Export PAT of a B/L whose shipper has no code, country or description: H04 keeps
+    ' its blank country and the export goes on; H06 leaves out the country at the end of the notify
+    ' party's text, as H04 and H05 do (issue 37).
+    <Fact>
+    Public Sub ImportMmanEdiAndPatOfBLWithBlankShipper()
+        Dim arrival As New Date(2031, 6, 6, 6, 0, 0)
+        Arrange("ZLMM36", 900236, "M236S", arrival, "23")
+        Dim f = App.OpenFromMenu(Of frmMMAN)(App.Main.MasterSeaCargoToolStripMenuItem)
+        Dim refNo = SaveHeader(f, arrival, "M236S")
+        EnterBL(f, "ZMBL23601", "ZLMU2360101")
+        App.Exec("Update hman_bl_edi Set shipping_code = '', shipper_country = '', shipper_detail = '', shipper_all_desc = '' Where reference_no = '" & refNo & "'")
+        Dim notify = Scalar("Select notify_all_desc From hman_bl_edi Where reference_no = '" & refNo & "'")
+        Assert.EndsWith(" TH", notify)
+        UI.Run(Sub() Tick(Lv(f, "lsMMAN"), 1, "ZMBL23601"))
+        For Each button In New String() {"btExpEDI", "btExpPAT"}
+            Dim edi = EdiFile("HMAN.txt")
+            If IO.File.Exists(edi) Then IO.File.Delete(edi)
+            UI.ClearMessages()
+            UI.Run(Sub() Click(f, button))
+            Assert.Contains("Export File Complete : 1 B/L(s)", UI.AllMessages())
+            Dim e = ReadFlat(edi)
+            Dim h04 = Array.Find(e, Function(l) l.StartsWith("H04"))
+            Assert.Equal(If(button = "btExpEDI", 5, 180), h04.Length)
+            Assert.Equal("H04", h04.TrimEnd())
+            Assert.Equal("H06TH" & notify.Substring(0, notify.Length - 3), Array.Find(e, Function(l) l.StartsWith("H06")).TrimEnd())
+        Next
+        UI.Run(Sub() f.Close())
+    End Sub
+
     <Fact>
     Public Sub ExportMmanSavedWithBLsChosenFromImportAndExported()
         ' An accepted import Master Sea Cargo to choose B/Ls from.
