@@ -36,7 +36,7 @@ Partial Public Class frmMMAN
             If cbMovement.Text = "" Then
                 sMovement = ""
             Else
-                If cbMovement.SelectedValue.ToString = "" Then
+                If Convert.ToString(cbMovement.SelectedValue) = "" Then
                     sMovement = ""
                 Else
                     sMovement = cbMovement.SelectedValue.ToString
@@ -45,7 +45,7 @@ Partial Public Class frmMMAN
             If cbCargoType.Text = "" Then
                 sCargoType = ""
             Else
-                If cbCargoType.SelectedValue.ToString = "" Then
+                If Convert.ToString(cbCargoType.SelectedValue) = "" Then
                     sCargoType = ""
                 Else
                     sCargoType = cbCargoType.SelectedValue.ToString
