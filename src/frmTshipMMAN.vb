@@ -758,9 +758,7 @@ Public Class frmTshipMMAN
         Else
             If cbCallsign.Text <> "" Then
                 ' SelectedValue is the bare callsign, while Text may hold "callsign | vessel".
-                ' Typed text that matches no bound item leaves SelectedValue Nothing, and ToString
-                ' then throws.
-                CmdStr = CmdStr & " and h.Callsign = '" & SqlText(cbCallsign.SelectedValue.ToString) & "'"
+                CmdStr = CmdStr & " and h.Callsign = '" & SqlText(Convert.ToString(cbCallsign.SelectedValue)) & "'"
             End If
 
             If txVoy.Text <> "" Then
