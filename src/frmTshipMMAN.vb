@@ -807,6 +807,7 @@ Public Class frmTshipMMAN
             sSql = Conn.SelectDataset(sqlStr, "Callsign", SqlConn)
             dSql = sSql.Tables("Callsign")
 
+            vessel_name = ""
             For Each dp In dSql.Rows
                 vessel_name = dp("vessel").ToString
             Next
