@@ -167,9 +167,9 @@ Public Class frmTshipMMAN
 
                 Dim tSeqNo As String = ""
 
-                ' Needs a row selected in lsSelect; with none, SelectedItems(0) throws.
-                ' SubItems(1) is the reference number because SubItems(0) holds the hidden seq_no.
-                cmdstr = "Select * from hman_edi Where reference_no = '" & SqlText(lsSelect.SelectedItems(0).SubItems(1).Text) & "'"
+                ' The manifest is the one the ticked bills were listed from: SubItems(2), their
+                ' hidden Refno column, stays set when List has cleared the selection in lsSelect.
+                cmdstr = "Select * from hman_edi Where reference_no = '" & SqlText(lsTranship.CheckedItems(0).SubItems(2).Text) & "'"
                 SqlConn = Conn.OpenConnection("")
                 ds = Conn.SelectDataset(cmdstr, "Cusrep", SqlConn)
                 dt = ds.Tables("Cusrep")
@@ -212,7 +212,7 @@ Public Class frmTshipMMAN
 
                     ''Applicant  from ship
 
-                    cmdstr = " Select top 1 * from hman_bl_edi Where reference_no = '" & SqlText(lsSelect.SelectedItems(0).SubItems(1).Text) & "' and cargo_movment in ('3')"
+                    cmdstr = " Select top 1 * from hman_bl_edi Where reference_no = '" & SqlText(lsTranship.CheckedItems(0).SubItems(2).Text) & "' and cargo_movment in ('3')"
                     ' The applicant lookup is nested inside this loop. A manifest with no
                     ' cargo_movment '3' bill therefore leaves pol, port of discharge, goods
                     ' description and every applicant field empty in the header.
@@ -509,7 +509,7 @@ Public Class frmTshipMMAN
                 Cus_Code = ""
                 sendert_id = ""
                 cmdstr = ""
-                Cusrep = "Select * from hman_edi Where reference_no = '" & SqlText(lsSelect.SelectedItems(0).SubItems(1).Text) & "'"
+                Cusrep = "Select * from hman_edi Where reference_no = '" & SqlText(lsTranship.CheckedItems(0).SubItems(2).Text) & "'"
                 SqlConn = Conn.OpenConnection("")
                 ds = Conn.SelectDataset(Cusrep, "Cusrep", SqlConn)
                 dt = ds.Tables("Cusrep")
@@ -545,7 +545,7 @@ Public Class frmTshipMMAN
 
                 ' bl_no first carries the goods description of the first cargo_movment '3' bill
                 ' for the new item. The bill loop below reuses it for BL numbers.
-                Dim rs As String = " Select top 1 * from hman_bl_edi Where reference_no = '" & SqlText(lsSelect.SelectedItems(0).SubItems(1).Text) & "' and cargo_movment in ('3')"
+                Dim rs As String = " Select top 1 * from hman_bl_edi Where reference_no = '" & SqlText(lsTranship.CheckedItems(0).SubItems(2).Text) & "' and cargo_movment in ('3')"
                 callsig = Conn.SelectDataset(rs, "detail1", SqlConn)
                 cTable = callsig.Tables("detail1")
                 For Each drow In cTable.Rows
@@ -838,7 +838,7 @@ Public Class frmTshipMMAN
             Next
             ' The order must match lsSelect's columns: hidden seq_no, reference number, voyage,
             ' vessel, hidden processing indicator, arrival date, hidden POD, ship agent. The
-            ' imports read the reference number from SubItems(1).
+            ' click on a row reads the reference number from SubItems(1).
             AnyData = New String() {seq_no, reference_no, voyage, vessel_name, processing_indicator, arrival_date, port_of_discharge, ship_agent_name}
             wItem = New ListViewItem(AnyData)
 
@@ -1090,7 +1090,7 @@ Public Class frmTshipMMAN
 
                 Dim tSeqNo As String = ""
 
-                cmdstr = "Select * from hman_edi Where reference_no = '" & SqlText(lsSelect.SelectedItems(0).SubItems(1).Text) & "'"
+                cmdstr = "Select * from hman_edi Where reference_no = '" & SqlText(lsTransit.CheckedItems(0).SubItems(2).Text) & "'"
                 SqlConn = Conn.OpenConnection("")
                 ds = Conn.SelectDataset(cmdstr, "Cusrep", SqlConn)
                 dt = ds.Tables("Cusrep")
@@ -1128,7 +1128,7 @@ Public Class frmTshipMMAN
 
                     ''Applicant  from ship
 
-                    cmdstr = " Select top 1 * from hman_bl_edi Where reference_no = '" & SqlText(lsSelect.SelectedItems(0).SubItems(1).Text) & "' and cargo_movment in ('3')"
+                    cmdstr = " Select top 1 * from hman_bl_edi Where reference_no = '" & SqlText(lsTransit.CheckedItems(0).SubItems(2).Text) & "' and cargo_movment in ('3')"
                     ' As in the transshipment import, this reads the first cargo_movment '3' bill.
                     ' A manifest with only transit bills therefore leaves pol, goods description
                     ' and all applicant fields empty.
@@ -1394,7 +1394,7 @@ Public Class frmTshipMMAN
                 Cus_Code = ""
                 sendert_id = ""
                 cmdstr = ""
-                Cusrep = "Select * from hman_edi Where reference_no = '" & SqlText(lsSelect.SelectedItems(0).SubItems(1).Text) & "'"
+                Cusrep = "Select * from hman_edi Where reference_no = '" & SqlText(lsTransit.CheckedItems(0).SubItems(2).Text) & "'"
                 SqlConn = Conn.OpenConnection("")
                 ds = Conn.SelectDataset(Cusrep, "Cusrep", SqlConn)
                 dt = ds.Tables("Cusrep")
@@ -1429,7 +1429,7 @@ Public Class frmTshipMMAN
 
                 ' bl_no carries the goods description for the new item, again from a cargo_movment
                 ' '3' bill. The loop below reuses it for BL numbers.
-                Dim rs As String = " Select top 1 * from hman_bl_edi Where reference_no = '" & SqlText(lsSelect.SelectedItems(0).SubItems(1).Text) & "' and cargo_movment in ('3')"
+                Dim rs As String = " Select top 1 * from hman_bl_edi Where reference_no = '" & SqlText(lsTransit.CheckedItems(0).SubItems(2).Text) & "' and cargo_movment in ('3')"
                 callsig = Conn.SelectDataset(rs, "detail1", SqlConn)
                 cTable = callsig.Tables("detail1")
                 For Each drow In cTable.Rows
