@@ -184,6 +184,7 @@ Public Class frmTshipMMAN
                     Dim brokerage As New DataSet
                     Dim bTable As New DataTable
                     cmdstr = " Select * from profile "
+                    Conn.CloseConnection(SqlConn)
                     SqlConn = Conn.OpenConnection("")
                     Profile = Conn.SelectDataset(cmdstr, "profile", SqlConn)
                     pTable = Profile.Tables("profile")
@@ -296,6 +297,7 @@ Public Class frmTshipMMAN
                 ' refno now takes the new declaration number. Inside the bill loop below it is
                 ' overwritten with each bill's manifest reference, so the inserts use sReferenceNo
                 ' instead.
+                Conn.CloseConnection(SqlConn)
                 refno = gen.GenerateRefnoApp("TSHIP", "")
                 'InsertRefno 
                 SqlConn = Conn.OpenConnection("")
@@ -312,6 +314,7 @@ Public Class frmTshipMMAN
                 ' True.
                 If myCall = True Then
                     sReferenceNo = refno
+                    Conn.CloseConnection(SqlConn)
                     gen.UpdaterefnoApp("TSHIP")
 
                     Dim cmdString As String = ""
@@ -459,6 +462,7 @@ Public Class frmTshipMMAN
                                 snd_country = Brow3("cust_country").ToString
                             Next
 
+                            Conn.CloseConnection(SqlConn)
                             SqlConn = Conn.OpenConnection("")
                             Dim mseq As String = ""
 
@@ -487,6 +491,7 @@ Public Class frmTshipMMAN
                             myCall = Conn.Update_Insert_Delete_Data(cmdBL, SqlConn)
 
                         Next
+                        Conn.CloseConnection(SqlConn)
                     End If
                 Next
                 Conn.CloseConnection(SqlConn)
@@ -709,6 +714,7 @@ Public Class frmTshipMMAN
                                 snd_country = Brow3("cust_country").ToString
                             Next
 
+                            Conn.CloseConnection(SqlConn)
                             SqlConn = Conn.OpenConnection("")
                             Dim mseq As String = ""
 
@@ -729,6 +735,7 @@ Public Class frmTshipMMAN
 
                             myCall = Conn.Update_Insert_Delete_Data(cmdBL, SqlConn)
                         Next
+                        Conn.CloseConnection(SqlConn)
                     End If
                 Next
 
@@ -845,6 +852,7 @@ Public Class frmTshipMMAN
             lsSelect.Items.Add(wItem)
 
         Next
+        Conn.CloseConnection(SqlConn)
 
     End Sub
 
@@ -949,6 +957,7 @@ Public Class frmTshipMMAN
         SqlConn = Conn.OpenConnection("")
         sSQLrec = Conn.SelectDataset(sModel, "t", SqlConn)
         dt = sSQLrec.Tables("t")
+        Conn.CloseConnection(SqlConn)
 
         lsTranship.Items.Clear()
         lsTransit.Items.Clear()
@@ -1103,6 +1112,7 @@ Public Class frmTshipMMAN
                     Dim brokerage As New DataSet
                     Dim bTable As New DataTable
                     cmdstr = " Select * from profile "
+                    Conn.CloseConnection(SqlConn)
                     SqlConn = Conn.OpenConnection("")
                     Profile = Conn.SelectDataset(cmdstr, "profile", SqlConn)
                     pTable = Profile.Tables("profile")
@@ -1204,6 +1214,7 @@ Public Class frmTshipMMAN
 
                 ' From here sReferenceNo, not refno, carries the declaration number into the bill
                 ' loop.
+                Conn.CloseConnection(SqlConn)
                 refno = gen.GenerateRefnoApp("TSHIP", "")
                 'InsertRefno 
                 SqlConn = Conn.OpenConnection("")
@@ -1218,6 +1229,7 @@ Public Class frmTshipMMAN
 
                 If myCall = True Then
                     sReferenceNo = refno
+                    Conn.CloseConnection(SqlConn)
                     gen.UpdaterefnoApp("TSHIP")
 
                     Dim cmdString As String = ""
@@ -1354,6 +1366,7 @@ Public Class frmTshipMMAN
                                 snd_country = Brow3("cust_country").ToString
                             Next
 
+                            Conn.CloseConnection(SqlConn)
                             SqlConn = Conn.OpenConnection("")
                             Dim mseq As String = ""
 
@@ -1375,6 +1388,7 @@ Public Class frmTshipMMAN
                             myCall = Conn.Update_Insert_Delete_Data(cmdBL, SqlConn)
 
                         Next
+                        Conn.CloseConnection(SqlConn)
                     End If
                 Next
                 Conn.CloseConnection(SqlConn)
@@ -1590,6 +1604,7 @@ Public Class frmTshipMMAN
                                 snd_country = Brow3("cust_country").ToString
                             Next
 
+                            Conn.CloseConnection(SqlConn)
                             SqlConn = Conn.OpenConnection("")
                             Dim mseq As String = ""
 
@@ -1608,6 +1623,7 @@ Public Class frmTshipMMAN
 
                             myCall = Conn.Update_Insert_Delete_Data(cmdBL, SqlConn)
                         Next
+                        Conn.CloseConnection(SqlConn)
                     End If
                 Next
 
