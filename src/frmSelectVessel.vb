@@ -97,7 +97,7 @@ Public Class frmSelectVessel
 
         ' The date range is always applied. From starts at 00:00:00 and To ends at 23:59:59, so
         ' the whole To day is included.
-        sWhere = sWhere & " and (vessel_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00") & "' and vessel_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59") & "')"
+        sWhere = sWhere & " and (vessel_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "' and vessel_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
 
         ' sStr and sCaseSelect are set in Load. sCaseSelect is also the DataSet table name, so the
         ' fetch and the Tables lookup must use the same key.
