@@ -131,7 +131,7 @@ Public Class Master_CurrencyCode
                 strCurrencyDesc = Trim(Mid(strLine, 4, 35))
                 ' LAST_UPDATED is a string column here, so the date is stored as text in
                 ' yyyy-MM-dd form.
-                strLastupdate = Today.ToString("yyyy-MM-dd")
+                strLastupdate = Today.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture)
 
 
                 dr("COUNTRY_CODE") = ""
