@@ -59,7 +59,7 @@ Partial Public Class frmCLIS_ex
 
                 srtagentCode = gen.FullSpace(Mid(dt.Rows(0).Item("shipagent_code").ToString, 1, 13), 13)
                 sttVoy = gen.FullSpace(Mid(txVoy.Text, 1, 10), 10)
-                sttDate = dtpArrival.Value.ToString("yyyyMMdd")
+                sttDate = dtpArrival.Value.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture)
                 sttCallsign = gen.FullSpace(Mid(txCallsign.Text, 1, 7), 7)
                 ' The RCN number and consignee code fields are written as five blanks each,
                 ' whatever the text boxes hold.
