@@ -108,7 +108,7 @@ Label6:
             Conn.Update_Insert_Delete_Data(sSQL_Edit, SqlConn)
 Label7:
             sSQL = "Update baplie_edi Set received_ctrn_no = '" & SqlText(txRCNNo.Text) & "'," & _
-                    "arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "'," & _
+                    "arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'," & _
                             "shipagent_tax_id = '" & SqlText(txShipagentId.Text) & "'"
 
             sSQL = sSQL & ",shipagent_branch = '" & SqlText(txShipBranch.Text) & "'," & _
