@@ -249,21 +249,21 @@ Partial Public Class SendReceive
                                 strSQL2 = "Update vessel_edi Set received_ctrn_no = '" & ReceivedControlNumber & "' where voyage = '" & strVoyage & "' and callsign = '" & strCallsign & "' "
                                 ' The arrival date is rewritten as "yyyy-MM-dd HH:mm:ss" so it
                                 ' compares as a literal against the stored value.
-                                strSQL2 = strSQL2 & "and arrival_date = '" & CDate(dr("arrival_date").ToString).ToString("yyyy-MM-dd HH:mm:ss") & "' and processing_indicator = '" & strIndicator & "' and port_of_discharge = '" & strDischarge & "'"
+                                strSQL2 = strSQL2 & "and arrival_date = '" & CDate(dr("arrival_date").ToString).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "' and processing_indicator = '" & strIndicator & "' and port_of_discharge = '" & strDischarge & "'"
                                 Conn.Update_Insert_Delete_Data(strSQL2, SqlConn)
 
                                 strSQL3 = "Update mman_edi Set received_ctrn_no = '" & ReceivedControlNumber & "' where voyage = '" & strVoyage & "' and callsign = '" & strCallsign & "' "
-                                strSQL3 = strSQL3 & "and arrival_date = '" & CDate(dr("arrival_date").ToString).ToString("yyyy-MM-dd HH:mm:ss") & "' and processing_indicator = '" & strIndicator & "' and port_of_discharge = '" & strDischarge & "'"
+                                strSQL3 = strSQL3 & "and arrival_date = '" & CDate(dr("arrival_date").ToString).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "' and processing_indicator = '" & strIndicator & "' and port_of_discharge = '" & strDischarge & "'"
                                 Conn.Update_Insert_Delete_Data(strSQL3, SqlConn)
 
                                 strSQL4 = "Update hman_edi Set received_ctrn_no = '" & ReceivedControlNumber & "' where voyage = '" & strVoyage & "' and callsign = '" & strCallsign & "' "
                                 ' hman_edi and baplie_edi are matched without port_of_discharge,
                                 ' so they are updated once for each port row with the same values.
-                                strSQL4 = strSQL4 & "and arrival_date = '" & CDate(dr("arrival_date").ToString).ToString("yyyy-MM-dd HH:mm:ss") & "' and processing_indicator = '" & strIndicator & "' "
+                                strSQL4 = strSQL4 & "and arrival_date = '" & CDate(dr("arrival_date").ToString).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "' and processing_indicator = '" & strIndicator & "' "
                                 Conn.Update_Insert_Delete_Data(strSQL4, SqlConn)
 
                                 strSQL5 = "Update baplie_edi Set received_ctrn_no = '" & ReceivedControlNumber & "' where voyage = '" & strVoyage & "' and callsign = '" & strCallsign & "' "
-                                strSQL5 = strSQL5 & "and processing_indicator = '" & strIndicator & "' and arrival_date = '" & CDate(dr("arrival_date").ToString).ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                                strSQL5 = strSQL5 & "and processing_indicator = '" & strIndicator & "' and arrival_date = '" & CDate(dr("arrival_date").ToString).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
                                 Conn.Update_Insert_Delete_Data(strSQL5, SqlConn)
                                 End If
                             Next
