@@ -140,7 +140,7 @@ Public Class frmPermitDetail
                 ' The time part of IssueDate is always stored as midnight. New rows start with
                 ' LastEntry 'N' and active_status '1'.
                 sSql = "Insert INTO tship_permit_edi(ReferenceNo,ItemNo,PermitNo,IssueDate,PermitIssueAuthority,LastEntry,last_user,last_update,active_status)values" & _
-                                           "('" & SqlText(txRefno.Text) & "','" & SqlText(txItem.Text) & "','" & SqlText(txPermit.Text) & "','" & dtpIssue.Value.ToString("yyyy-MM-dd 00:00:00") & "','" & _
+                                           "('" & SqlText(txRefno.Text) & "','" & SqlText(txItem.Text) & "','" & SqlText(txPermit.Text) & "','" & dtpIssue.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "','" & _
                                            SqlText(cbIssue.Text) & "','N','" & SqlText(sLoginUser) & "',getdate(),'1')"
                 val = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
                 If val = True Then
@@ -148,7 +148,7 @@ Public Class frmPermitDetail
                 End If
             Else
                 sSql = "Update tship_permit_edi Set PermitNo = '" & SqlText(txPermit.Text) & "'," & _
-                        "IssueDate = '" & dtpIssue.Value.ToString("yyyy-MM-dd 00:00:00") & "'," & _
+                        "IssueDate = '" & dtpIssue.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "'," & _
                         "PermitIssueAuthority = '" & SqlText(cbIssue.Text) & "'," & _
                         "last_user = '" & SqlText(sLoginUser) & "'," & _
                         "last_update = getdate()"
