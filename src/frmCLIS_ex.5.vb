@@ -113,7 +113,7 @@ Partial Public Class frmCLIS_ex
                 strRDet = strRDet & "(" & NSeq.ToString & "," & NSeq.ToString & ",'" & SqlStr(RefNo) & "','" & SqlStr(txVoy.Text) & "','"
                 ' Arrival date is written as text in yyyy-MM-dd HH:mm:ss. The header insert and
                 ' the vessel_edi update use the same format, and that update matches on this text.
-                strRDet = strRDet & SqlStr(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','1','"
+                strRDet = strRDet & SqlStr(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','1','"
                 strRDet = strRDet & SqlStr(txContainerNo.Text) & "','" & SqlStr(cbOperator.Text) & "','" & SqlStr(txOptBranch.Text) & "','" & SqlStr(txPOL.Text) & "','" & SqlStr(txOrigin.Text) & "','" & SqlStr(txPOD.Text) & "','" & SqlStr(txDel.Text) & "','"
                 strRDet = strRDet & SqlStr(cbShed.Text) & "','" & SqlStr(txTransit.Text) & "','" & SqlStr(txFinal.Text) & "','" & SqlStr(txStowage.Text) & "','" & SqlStr(tx2Vessel.Text) & "','" & SqlStr(tx2Voy.Text) & "','" & SqlStr(conTypeId) & "','" & SqlStr(conTemp) & "','"
                 strRDet = strRDet & SqlStr(conTypeTemp) & "','" & SqlStr(conLen) & "','" & SqlStr(conLn_Ht) & "','" & SqlStr(txTemperature.Text) & "','" & SqlStr(cbTemper.Text) & "','" & SqlStr(txOverHeight.Text) & "','" & SqlStr(txOverFore.Text) & "','" & SqlStr(txOverAfter.Text) & "','"
@@ -327,11 +327,11 @@ Partial Public Class frmCLIS_ex
 
                     strthead = "Insert INTO baplie_edi( seq_no, reference_no,received_ctrn_no, shipagent_code, voyage, arrival_date, callsign, processing_indicator,"
                     strthead = strthead & "shipagent_tax_id, shipagent_branch,  edi_user_id,   last_user,  last_update, active_status,berth_no)values"
-                    strthead = strthead & "(" & seq_no.ToString & ",'" & SqlStr(RefNo) & "','" & SqlStr(txRCNNo.Text) & "','" & SqlStr(txShipCode.Text) & "','" & SqlStr(txVoy.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','"
+                    strthead = strthead & "(" & seq_no.ToString & ",'" & SqlStr(RefNo) & "','" & SqlStr(txRCNNo.Text) & "','" & SqlStr(txShipCode.Text) & "','" & SqlStr(txVoy.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
                     strthead = strthead & SqlStr(txCallsign.Text) & "','" & SqlStr(strsql) & "','" & SqlStr(txShipagentId.Text) & "','"
                     ' last_update is taken from the client clock here. The detail rows use
                     ' getdate() from the server.
-                    strthead = strthead & SqlStr(txShipBranch.Text) & "','" & SqlStr(txUserId.Text) & "','" & SqlStr(Trim(sLoginUser)) & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "','Y','" & SqlStr(txBerthNo.Text) & "')"
+                    strthead = strthead & SqlStr(txShipBranch.Text) & "','" & SqlStr(txUserId.Text) & "','" & SqlStr(Trim(sLoginUser)) & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','Y','" & SqlStr(txBerthNo.Text) & "')"
 
                     SqlConn = Conn.OpenConnection("")
                     IsSaved = Conn.Update_Insert_Delete_Data(strthead, SqlConn)
@@ -349,7 +349,7 @@ Partial Public Class frmCLIS_ex
                         ' The vessel_edi row is flagged baplie_tran = 'Y' by voyage, callsign,
                         ' arrival date text and processing indicator. IsSaved then holds this
                         ' update's result, so the header message reports on the flag update.
-                        strvessel = "Update vessel_edi Set baplie_tran = 'Y' where voyage = '" & SqlStr(txVoy.Text) & "' and callsign = '" & SqlStr(txCallsign.Text) & "' and arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "' and processing_indicator = '" & SqlStr(strsql) & "'"
+                        strvessel = "Update vessel_edi Set baplie_tran = 'Y' where voyage = '" & SqlStr(txVoy.Text) & "' and callsign = '" & SqlStr(txCallsign.Text) & "' and arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "' and processing_indicator = '" & SqlStr(strsql) & "'"
                         IsSaved = Conn.Update_Insert_Delete_Data(strvessel, SqlConn)
                         Conn.CloseConnection(SqlConn)
                     End If
@@ -373,13 +373,13 @@ Partial Public Class frmCLIS_ex
 
                 ' An existing header only gets its control number and arrival date changed.
                 ' Voyage, callsign and the other header fields are not rewritten.
-                strthead2 = "Update baplie_edi Set received_ctrn_no = '" & SqlStr(txRCNNo.Text) & "',arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                strthead2 = "Update baplie_edi Set received_ctrn_no = '" & SqlStr(txRCNNo.Text) & "',arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
                 strthead2 = strthead2 & " Where reference_no = '" & SqlStr(RefNo) & "'"
                 IsSaved = Conn.Update_Insert_Delete_Data(strthead2, SqlConn)
 
                 ' The arrival date is copied to every detail row of the reference so they stay in
                 ' step with the header. The success message follows this second update only.
-                strthead2 = "Update baplie_bl_edi Set arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                strthead2 = "Update baplie_bl_edi Set arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
                 strthead2 = strthead2 & " Where reference_no = '" & SqlStr(RefNo) & "'"
                 IsSaved = Conn.Update_Insert_Delete_Data(strthead2, SqlConn)
 
