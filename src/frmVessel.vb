@@ -440,11 +440,11 @@ Public Class frmVessel
             ' A schedule counts as the same one when callsign, voyage, processing indicator and
             ' port match and arrival_date falls on the same calendar day; the time is ignored.
             ' Arrivals at 08:00 and 22:00 on one day are one schedule. The day parts go in as
-            ' plain numbers, so month "07" compares as 7. ToString here uses the current culture's
-            ' calendar, so these strings must come out in the calendar the database stores.
+            ' plain numbers, so month "07" compares as 7. The year is written with the invariant
+            ' culture, so it is the Gregorian year the database stores.
             str_sql = " Select * from vessel_edi where callsign = '" & SqlEsc(cmbCallsign.Text) & "' and voyage = '" & SqlEsc(txVoy.Text) & "'" & _
             " and processing_indicator = '" & SqlEsc(cmbProcess.SelectedValue.ToString) & "' and port_of_discharge = '" & SqlEsc(txPOD.Text) & "'" & _
-            " and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & _
+            " and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy", System.Globalization.CultureInfo.InvariantCulture) & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & _
             " and day(arrival_date) = " & dtpArrival.Value.ToString("dd") & " )"
 
             intCnt = Conn.SelectData(str_sql, "vessel_edi", SqlConn)
@@ -468,11 +468,11 @@ Public Class frmVessel
                 ' cmbProcess must have a selected item, not just typed text. Otherwise
                 ' SelectedValue is Nothing, ToString throws, and the Catch below shows the
                 ' exception.
-                strSql = strSql & "('" + SqlEsc(txVoy.Text) + "','" + SqlEsc(cmbCallsign.Text) + "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','" + SqlEsc(cmbProcess.SelectedValue.ToString) + "','"
+                strSql = strSql & "('" + SqlEsc(txVoy.Text) + "','" + SqlEsc(cmbCallsign.Text) + "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','" + SqlEsc(cmbProcess.SelectedValue.ToString) + "','"
                 ' ad_date receives the same arrival date and time as arrival_date.
-                strSql = strSql & SqlEsc(txShipCode.Text) + "','" + txVessel.Text.Replace("'", "''") + "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','"
+                strSql = strSql & SqlEsc(txShipCode.Text) + "','" + txVessel.Text.Replace("'", "''") + "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
                 ' user_id holds the XML user id from profile; last_user holds the logged-in user.
-                strSql = strSql & SqlEsc(txUserid.Text) + "','" + SqlEsc(Trim(sLoginUser)) + "','" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "',"
+                strSql = strSql & SqlEsc(txUserid.Text) + "','" + SqlEsc(Trim(sLoginUser)) + "','" & Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',"
                 strSql = strSql & seq_no.ToString & ",'"
                 strSql = strSql & SqlEsc(txPOD.Text) & "','" & SqlEsc(txTypeTransport.Text) & "','" & SqlEsc(txShipTaxno.Text) & "','" & SqlEsc(txBranch.Text) & "','" & SqlEsc(txBerthNo.Text) & "')"
 
@@ -485,7 +485,7 @@ Public Class frmVessel
                 If MessageBox.Show("Do you want to Replace or Update This data [Y - Replace/N - Update]", "Warning !!!", MessageBoxButtons.YesNo) = DialogResult.Yes Then
                     strSql = "Delete From vessel_edi where callsign = '" & SqlEsc(cmbCallsign.Text) & "' and voyage = '" & SqlEsc(txVoy.Text) & "'"
                     strSql = strSql & " and processing_indicator = '" & SqlEsc(cmbProcess.SelectedValue.ToString) & "' and port_of_discharge = '" & SqlEsc(txPOD.Text) & "'" & _
-                    " and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & _
+                    " and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy", System.Globalization.CultureInfo.InvariantCulture) & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & _
                     " and day(arrival_date) = " & dtpArrival.Value.ToString("dd") & " )"
                     ChkUpdate = Conn.Update_Insert_Delete_Data(strSql, SqlConn)
                     ' The replacement row is inserted only when the delete reports success.
@@ -506,9 +506,9 @@ Public Class frmVessel
                         strSql = "Insert INTO vessel_edi(voyage, callsign, arrival_date, processing_indicator, shipagent_code, vessel, ad_date, user_id, " + _
                                                 " last_user, last_update, seq_no, "
                         strSql = strSql & "port_of_discharge, type_of_transport, shipagent_tax_id,shipagent_branch,berth_no)values"
-                        strSql = strSql & "('" + SqlEsc(txVoy.Text) + "','" + SqlEsc(cmbCallsign.Text) + "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','" + SqlEsc(cmbProcess.SelectedValue.ToString) + "','"
-                        strSql = strSql & SqlEsc(txShipCode.Text) + "','" + txVessel.Text.Replace("'", "''") + "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','"
-                        strSql = strSql & SqlEsc(txUserid.Text) + "','" + SqlEsc(Trim(sLoginUser)) + "','" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "',"
+                        strSql = strSql & "('" + SqlEsc(txVoy.Text) + "','" + SqlEsc(cmbCallsign.Text) + "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','" + SqlEsc(cmbProcess.SelectedValue.ToString) + "','"
+                        strSql = strSql & SqlEsc(txShipCode.Text) + "','" + txVessel.Text.Replace("'", "''") + "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
+                        strSql = strSql & SqlEsc(txUserid.Text) + "','" + SqlEsc(Trim(sLoginUser)) + "','" & Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',"
                         strSql = strSql & seq_no.ToString & ",'"
                         strSql = strSql & SqlEsc(txPOD.Text) & "','" & SqlEsc(txTypeTransport.Text) & "','" & SqlEsc(txShipTaxno.Text) & "','" & SqlEsc(txBranch.Text) & "','" & SqlEsc(txBerthNo.Text) & "')"
 
@@ -516,16 +516,16 @@ Public Class frmVessel
                         txCall_old.Text = seq_no.ToString
                     End If
                 Else
-                    strSql = "Update vessel_edi set vessel = '" & txVessel.Text.Replace("'", "''") & "', ad_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "',user_id = '" & SqlEsc(txUserid.Text) & "'"
+                    strSql = "Update vessel_edi set vessel = '" & txVessel.Text.Replace("'", "''") & "', ad_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',user_id = '" & SqlEsc(txUserid.Text) & "'"
                     strSql = strSql & ",port_of_discharge = '" & SqlEsc(txPOD.Text) & "',type_of_transport = '" & SqlEsc(txTypeTransport.Text) & "',shipagent_tax_id = '" & SqlEsc(txShipTaxno.Text) & "'"
                     strSql = strSql & ",last_user = '" & SqlEsc(Trim(sLoginUser)) & "', voyage = '" & SqlEsc(txVoy.Text) & "'"
-                    strSql = strSql & ",last_update = '" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "',berth_no = '" & SqlEsc(txBerthNo.Text) & "' "
+                    strSql = strSql & ",last_update = '" & Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',berth_no = '" & SqlEsc(txBerthNo.Text) & "' "
                     ' This matches on callsign, port and arrival day only, not on voyage or
                     ' processing indicator. A changed voyage is therefore written onto every
                     ' processing indicator of that day. port_of_discharge is both set and matched,
                     ' so it cannot change through this path.
                     strSql = strSql & " where callsign = '" & SqlEsc(cmbCallsign.SelectedValue.ToString) & "' and port_of_discharge = '" & SqlEsc(txPOD.Text) & "'" & _
-                    " and (year(arrival_date) = " & dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & _
+                    " and (year(arrival_date) = " & dtpArrival.Value.ToString("yyyy", System.Globalization.CultureInfo.InvariantCulture) & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & _
                     " and day(arrival_date) = " & dtpArrival.Value.ToString("dd") & " )"
                     ChkUpdate = Conn.Update_Insert_Delete_Data(strSql, SqlConn)
                 End If
@@ -546,7 +546,7 @@ Public Class frmVessel
                     ' first matching row's flags are used.
                     strSql = " Select * from vessel_edi where callsign = '" & SqlEsc(cmbCallsign.Text) & "' and voyage = '" & SqlEsc(txVoy.Text) & "'" & _
                     " and processing_indicator = '" & SqlEsc(cmbProcess.SelectedValue.ToString) & "' and port_of_discharge = '" & SqlEsc(txPOD.Text) & "'" & _
-                    " and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & _
+                    " and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy", System.Globalization.CultureInfo.InvariantCulture) & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & _
                     " and day(arrival_date) = " & dtpArrival.Value.ToString("dd") & " )"
                     sSQLcus = Conn.SelectDataset(strSql, "vessel_edi1", SqlConn)
                     dtcus = sSQLcus.Tables("vessel_edi1")
@@ -561,7 +561,7 @@ Public Class frmVessel
 
                             strSql = " Select * from cusrep_edi where callsign = '" & SqlEsc(cmbCallsign.Text) & "'" & _
                             " and processing_indicator = '" & SqlEsc(cmbProcess.SelectedValue.ToString) & "'" & _
-                            " and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & _
+                            " and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy", System.Globalization.CultureInfo.InvariantCulture) & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & _
                              " and day(arrival_date) = " & dtpArrival.Value.ToString("dd") & " )"
 
                             sSQLcus = Conn.SelectDataset(strSql, "cusrep_edi", SqlConn)
@@ -580,12 +580,12 @@ Public Class frmVessel
                         If UCase(Trim(smman)) = "Y" Then
                             strSql = "Update mman_edi set voyage = '" & SqlEsc(txVoy.Text) & "',berth_no = '" & SqlEsc(txBerthNo.Text) & "'"
                             strSql = strSql & " where callsign = '" & SqlEsc(cmbCallsign.SelectedValue.ToString) & "' and port_of_discharge = '" & SqlEsc(txPOD.Text) & "'" & _
-                            "  and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & _
+                            "  and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy", System.Globalization.CultureInfo.InvariantCulture) & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & _
                              " and day(arrival_date) = " & dtpArrival.Value.ToString("dd") & " )"
                             ChkUpdate = Conn.Update_Insert_Delete_Data(strSql, SqlConn)
 
                             strSql = " Select * from mman_edi where callsign = '" & SqlEsc(cmbCallsign.SelectedValue.ToString) & "' and port_of_discharge = '" & SqlEsc(txPOD.Text) & "'" & _
-                            "  and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & _
+                            "  and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy", System.Globalization.CultureInfo.InvariantCulture) & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & _
                              " and day(arrival_date) = " & dtpArrival.Value.ToString("dd") & " )"
                             sSQLcus = Conn.SelectDataset(strSql, "saoper", SqlConn)
                             dtcus = sSQLcus.Tables("saoper")
@@ -606,11 +606,11 @@ Public Class frmVessel
                         ' both hman_bl_edi and hman_cont_det.
                         If UCase(Trim(shman)) = "Y" Then
                             strSql = "Update hman_edi set voyage = '" & SqlEsc(txVoy.Text) & "',berth_no = '" & SqlEsc(txBerthNo.Text) & "'"
-                            strSql = strSql & " where callsign = '" & SqlEsc(cmbCallsign.SelectedValue.ToString) & "' and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & _
+                            strSql = strSql & " where callsign = '" & SqlEsc(cmbCallsign.SelectedValue.ToString) & "' and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy", System.Globalization.CultureInfo.InvariantCulture) & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & _
                              " and day(arrival_date) = " & dtpArrival.Value.ToString("dd") & " )"
                             ChkUpdate = Conn.Update_Insert_Delete_Data(strSql, SqlConn)
                             strSql = " Select * from hman_edi where callsign = '" & SqlEsc(cmbCallsign.SelectedValue.ToString) & "' " & _
-                            " and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & _
+                            " and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy", System.Globalization.CultureInfo.InvariantCulture) & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & _
                              " and day(arrival_date) = " & dtpArrival.Value.ToString("dd") & " )"
                             sSQLcus = Conn.SelectDataset(strSql, "mman", SqlConn)
                             dtcus = sSQLcus.Tables("mman")
@@ -627,11 +627,11 @@ Public Class frmVessel
                         If UCase(Trim(sbaplie)) = "Y" Then
                             strSql = "Update baplie_edi set voyage = '" & SqlEsc(txVoy.Text) & "',berth_no = '" & SqlEsc(txBerthNo.Text) & "'"
                             strSql = strSql & " where callsign = '" & SqlEsc(cmbCallsign.SelectedValue.ToString) & "' " & _
-                            " and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & _
+                            " and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy", System.Globalization.CultureInfo.InvariantCulture) & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & _
                              " and day(arrival_date) = " & dtpArrival.Value.ToString("dd") & " )"
                             ChkUpdate = Conn.Update_Insert_Delete_Data(strSql, SqlConn)
                             strSql = " Select * from baplie_edi where callsign = '" & SqlEsc(cmbCallsign.SelectedValue.ToString) & "'" & _
-                            " and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & _
+                            " and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy", System.Globalization.CultureInfo.InvariantCulture) & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & _
                              " and day(arrival_date) = " & dtpArrival.Value.ToString("dd") & " )"
 
                             sSQLcus = Conn.SelectDataset(strSql, "clis", SqlConn)
