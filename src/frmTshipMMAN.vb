@@ -478,7 +478,7 @@ Public Class frmTshipMMAN
                             ' CDate parses the stored arrival date text with the current culture
                             ' and throws on an empty string, which is what is left when no
                             ' hman_edi row was found.
-                            cmdBL = cmdBL & "('" & SqlText(sReferenceNo) & "','1','" & SqlText(bl_no) & "','1','" & SqlText(myVessel) & "','" & SqlText(myPortOfDischarge) & "','" & CDate(myArrivalDate).ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                            cmdBL = cmdBL & "('" & SqlText(sReferenceNo) & "','1','" & SqlText(bl_no) & "','1','" & SqlText(myVessel) & "','" & SqlText(myPortOfDischarge) & "','" & CDate(myArrivalDate).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
                             cmdBL = cmdBL & ",'" & SqlText(consignee_code) & "','" & SqlText(consignee_name) & "','" & SqlText(consignee_addr2) & "','" & SqlText(district) & "','" & SqlText(subprovince) & "','" & SqlText(province) & "','" & SqlText(postcode) & "','','" & SqlText(country) & "'"
                             cmdBL = cmdBL & ",'" & SqlText(shipping_code) & "','" & SqlText(snd_name) & "','" & SqlText(snd_addr2) & "','" & SqlText(snd_district) & "','" & SqlText(snd_subprovince) & "','" & SqlText(snd_province) & "','" & SqlText(snd_postcode) & "','','" & SqlText(snd_country) & "'"
                             ' no_of_pkg, gwt and mseq go in without quotes, so they must be
@@ -728,7 +728,7 @@ Public Class frmTshipMMAN
                             ' This branch leaves OriginCountry and ConsigmentCountry out of the
                             ' insert.
                             cmdBL = cmdBL & ", ShippingMarks, Package, PackageUnit, GrossWeight, GrossWeightUnit, POL, ShedNo, LastEntry,bl_no_ex,Seq)values"
-                            cmdBL = cmdBL & "('" & SqlText(sReferenceNo) & "','" & ikNo.ToString & "','" & SqlText(bl_no) & "','1','" & SqlText(sendert_id) & "','" & SqlText(pod) & "','" & CDate(myDate).ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                            cmdBL = cmdBL & "('" & SqlText(sReferenceNo) & "','" & ikNo.ToString & "','" & SqlText(bl_no) & "','1','" & SqlText(sendert_id) & "','" & SqlText(pod) & "','" & CDate(myDate).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
                             cmdBL = cmdBL & ",'" & SqlText(consignee_code) & "','" & SqlText(consignee_name) & "','" & SqlText(consignee_addr2) & "','" & SqlText(district) & "','" & SqlText(subprovince) & "','" & SqlText(province) & "','" & SqlText(postcode) & "','','" & SqlText(country) & "'"
                             cmdBL = cmdBL & ",'" & SqlText(shipping_code) & "','" & SqlText(snd_name) & "','" & SqlText(snd_addr2) & "','" & SqlText(snd_district) & "','" & SqlText(snd_subprovince) & "','" & SqlText(snd_province) & "','" & SqlText(snd_postcode) & "','','" & SqlText(snd_country) & "'"
                             cmdBL = cmdBL & ",'" & SqlText(mark_no) & "'," & no_of_pkg & ",'" & SqlText(pkg_unit) & "'," & gwt & ",'" & SqlText(wt_unit) & "','" & SqlText(pol) & "','" & SqlText(shedno) & "','N','dummy'," & mseq & ")"
@@ -776,7 +776,7 @@ Public Class frmTshipMMAN
             ' The arrival date range applies only when neither callsign nor voyage is given. It
             ' covers from midnight of the first date to 23:59:59 of the second.
             If CmdStr = "" Then
-                CmdStr = CmdStr & " and (h.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00") & "' and h.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59") & "')"
+                CmdStr = CmdStr & " and (h.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "' and h.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
             End If
         End If
 
@@ -1378,7 +1378,7 @@ Public Class frmTshipMMAN
                             cmdBL = cmdBL & ", ConsigneeCode, ConsineeName, ConsineeAddress, ConsineeDistrict, ConsineeSubprovince, ConsineeProvince, ConsineePostcode, ConsineeTel, ConsineeCountry"
                             cmdBL = cmdBL & ", ShipperCode, ShipperName, ShipperAddress, ShipperDistrict, ShipperSubprovince, ShipperProvince, ShipperPostcode, ShipperTel, ShipperCountry"
                             cmdBL = cmdBL & ", ShippingMarks, Package, PackageUnit, GrossWeight, GrossWeightUnit, POL, ShedNo, OriginCountry, ConsigmentCountry, LastEntry,bl_no_ex,Seq)values"
-                            cmdBL = cmdBL & "('" & SqlText(sReferenceNo) & "','1','" & SqlText(bl_no) & "','1','" & SqlText(myVessel) & "','" & SqlText(myPortOfDischarge) & "','" & CDate(myArrivalDate).ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                            cmdBL = cmdBL & "('" & SqlText(sReferenceNo) & "','1','" & SqlText(bl_no) & "','1','" & SqlText(myVessel) & "','" & SqlText(myPortOfDischarge) & "','" & CDate(myArrivalDate).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
                             cmdBL = cmdBL & ",'" & SqlText(consignee_code) & "','" & SqlText(consignee_name) & "','" & SqlText(consignee_addr2) & "','" & SqlText(district) & "','" & SqlText(subprovince) & "','" & SqlText(province) & "','" & SqlText(postcode) & "','','" & SqlText(country) & "'"
                             cmdBL = cmdBL & ",'" & SqlText(shipping_code) & "','" & SqlText(snd_name) & "','" & SqlText(snd_addr2) & "','" & SqlText(snd_district) & "','" & SqlText(snd_subprovince) & "','" & SqlText(snd_province) & "','" & SqlText(snd_postcode) & "','','" & SqlText(snd_country) & "'"
                             ' The same unquoted numeric rule and the two-letter country taken from
@@ -1616,7 +1616,7 @@ Public Class frmTshipMMAN
                             cmdBL = cmdBL & ", ConsigneeCode, ConsineeName, ConsineeAddress, ConsineeDistrict, ConsineeSubprovince, ConsineeProvince, ConsineePostcode, ConsineeTel, ConsineeCountry"
                             cmdBL = cmdBL & ", ShipperCode, ShipperName, ShipperAddress, ShipperDistrict, ShipperSubprovince, ShipperProvince, ShipperPostcode, ShipperTel, ShipperCountry"
                             cmdBL = cmdBL & ", ShippingMarks, Package, PackageUnit, GrossWeight, GrossWeightUnit, POL, ShedNo, LastEntry,bl_no_ex,Seq)values"
-                            cmdBL = cmdBL & "('" & SqlText(sReferenceNo) & "','" & ikNo.ToString & "','" & SqlText(bl_no) & "','1','" & SqlText(sendert_id) & "','" & SqlText(pod) & "','" & CDate(myDate).ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                            cmdBL = cmdBL & "('" & SqlText(sReferenceNo) & "','" & ikNo.ToString & "','" & SqlText(bl_no) & "','1','" & SqlText(sendert_id) & "','" & SqlText(pod) & "','" & CDate(myDate).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
                             cmdBL = cmdBL & ",'" & SqlText(consignee_code) & "','" & SqlText(consignee_name) & "','" & SqlText(consignee_addr2) & "','" & SqlText(district) & "','" & SqlText(subprovince) & "','" & SqlText(province) & "','" & SqlText(postcode) & "','','" & SqlText(country) & "'"
                             cmdBL = cmdBL & ",'" & SqlText(shipping_code) & "','" & SqlText(snd_name) & "','" & SqlText(snd_addr2) & "','" & SqlText(snd_district) & "','" & SqlText(snd_subprovince) & "','" & SqlText(snd_province) & "','" & SqlText(snd_postcode) & "','','" & SqlText(snd_country) & "'"
                             cmdBL = cmdBL & ",'" & SqlText(mark_no) & "'," & no_of_pkg & ",'" & SqlText(pkg_unit) & "'," & gwt & ",'" & SqlText(wt_unit) & "','" & SqlText(pol) & "','" & SqlText(shedno) & "','N','dummy'," & mseq & ")"
