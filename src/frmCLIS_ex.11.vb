@@ -70,7 +70,7 @@ Partial Public Class frmCLIS_ex
             Voy = gen.FullSpace(Mid(txVoy.Text, 1, 10), 10)
             ' The arrival date is used twice in each record, as two consecutive 8-character
             ' fields.
-            DateArr = dtpArrival.Value.ToString("yyyyMMdd")
+            DateArr = dtpArrival.Value.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture)
 
             CallSign = gen.FullSpace(Mid(txCallsign.Text, 1, 7), 7)
             WH = gen.FullSpace("", 5)
