@@ -100,9 +100,9 @@ Partial Public Class mainscreen
                 If QueryStr = "" Then
                     ' .Date drops the picker's time. Each bound is then padded to 00:00:00 and
                     ' 23:59:59, so both end days are covered in full.
-                    QueryStr = " where arrival_date >= '" & txt_sdate_im.Value.Date.ToString("yyyy-MM-dd") & " 00:00:00' and arrival_date <= '" & txt_edate_im.Value.Date.ToString("yyyy-MM-dd") & " 23:59:59'"
+                    QueryStr = " where arrival_date >= '" & txt_sdate_im.Value.Date.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) & " 00:00:00' and arrival_date <= '" & txt_edate_im.Value.Date.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) & " 23:59:59'"
                 Else
-                    QueryStr = QueryStr & " and arrival_date >= '" & txt_sdate_im.Value.Date.ToString("yyyy-MM-dd") & " 00:00:00' and arrival_date <= '" & txt_edate_im.Value.Date.ToString("yyyy-MM-dd") & " 23:59:59'"
+                    QueryStr = QueryStr & " and arrival_date >= '" & txt_sdate_im.Value.Date.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) & " 00:00:00' and arrival_date <= '" & txt_edate_im.Value.Date.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) & " 23:59:59'"
                 End If
             End If
         Else
