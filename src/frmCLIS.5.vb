@@ -101,7 +101,7 @@ Partial Public Class frmCLIS
                                         & "gwt, wt_unit, freetext_remark, last_user, last_update, last_entry, label_status, active_status,container_length,container_height,container_weight,container_size, label_status_bkk, label_status_lcb, label_status_md,label_status_b2b,container_status_seq,cnee_name" _
                                         & ")values" _
                                         & "(" & vSeq.ToString & "," & vSeq.ToString & ",'" & vRefno & "','" & txVoy.Text & "','" & txCallsign.Text & "','" _
-                                        & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','1','" _
+                                        & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','1','" _
                                         & txContainerNo.Text & "','" & cbOperator.Text & "','" & txOptBranch.Text & "','" & txPOL.Text & "','" & txOrigin.Text & "','" & txPOD.Text & "','" & txDel.Text & "','" _
                                         & cbShed.Text & "','" & txTransit.Text & "','" & txFinal.Text & "','" & txStowage.Text & "','" & tx2Vessel.Text & "','" & tx2Voy.Text & "','" & vSize & "','" & vAction & "','" _
                                         & vCstatus & "','" & vCType & "','" & vLen & "','" & txTemperature.Text & "','" & cbTemper.Text & "','" & txOverHeight.Text & "','" & txOverFore.Text & "','" & txOverAfter.Text & "','" _
@@ -312,7 +312,7 @@ Partial Public Class frmCLIS
 
                     checkRef = "Insert INTO baplie_edi( seq_no, reference_no,received_ctrn_no, shipagent_code, voyage, arrival_date, callsign, processing_indicator," _
                                            & "shipagent_tax_id, shipagent_branch,  edi_user_id,   last_user,  last_update, active_status,berth_no)values" _
-                                           & "(" & vSeq.ToString & ",'" & vRefNo & "','" & txRCNNo.Text & "','" & txShipCode.Text & "','" & txVoy.Text & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','" & txCallsign.Text & "','" & txProcessing.Text & "','" & txShipagentId.Text & "','" & txShipBranch.Text & "','" & txUserId.Text & "','" & Trim(sLoginUser) & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "','Y','" & txBerthNo.Text & "')"
+                                           & "(" & vSeq.ToString & ",'" & vRefNo & "','" & txRCNNo.Text & "','" & txShipCode.Text & "','" & txVoy.Text & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','" & txCallsign.Text & "','" & txProcessing.Text & "','" & txShipagentId.Text & "','" & txShipBranch.Text & "','" & txUserId.Text & "','" & Trim(sLoginUser) & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','Y','" & txBerthNo.Text & "')"
 
                     SqlConn = Conn.OpenConnection("")
                     vInterim = Conn.Update_Insert_Delete_Data(checkRef, SqlConn)
@@ -325,7 +325,7 @@ Partial Public Class frmCLIS
                         vUptest = ""
 
                         SqlConn = Conn.OpenConnection("")
-                        vUptest = "Update vessel_edi Set baplie_tran = 'Y' where voyage = '" & txVoy.Text & "' and callsign = '" & txCallsign.Text & "' and arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "' and processing_indicator = '" & txProcessing.Text & "'"
+                        vUptest = "Update vessel_edi Set baplie_tran = 'Y' where voyage = '" & txVoy.Text & "' and callsign = '" & txCallsign.Text & "' and arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "' and processing_indicator = '" & txProcessing.Text & "'"
 
                         vInterim = Conn.Update_Insert_Delete_Data(vUptest, SqlConn)
 
@@ -352,10 +352,10 @@ Partial Public Class frmCLIS
                 vRefNo = txRefNo.Text
 
                 vQueryValue = "Update baplie_edi Set received_ctrn_no = '" & txRCNNo.Text _
-                                    & "',arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "' " _
+                                    & "',arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "' " _
                                         & " Where reference_no = '" & vRefNo & "'"
 
-                vQueryValue1 = "Update baplie_bl_edi Set arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "'" _
+                vQueryValue1 = "Update baplie_bl_edi Set arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'" _
                                     & " Where reference_no = '" & vRefNo & "'"
                 vInterim = Conn.Update_Insert_Delete_Data(vQueryValue, SqlConn)
                 vInterim = Conn.Update_Insert_Delete_Data(vQueryValue1, SqlConn)
