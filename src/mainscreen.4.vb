@@ -319,11 +319,11 @@ Partial Public Class mainscreen
                 MsgBox("กรุณา ป้อนข้อมูล End date")
             Else
                 If sWhere = "" Then
-                    sWhere = " where arrival_date >= '" & txt_sdate.Value.Date.ToString("yyyy-MM-dd") & " 00:00:00' and arrival_date <= '" & txt_edate.Value.Date.ToString("yyyy-MM-dd") & " 23:59:59'"
+                    sWhere = " where arrival_date >= '" & txt_sdate.Value.Date.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) & " 00:00:00' and arrival_date <= '" & txt_edate.Value.Date.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) & " 23:59:59'"
                 Else
                     ' Both ends are inclusive: the start day from 00:00:00 and the end day up to
                     ' 23:59:59. Picking the same day for both lists that single day.
-                    sWhere = sWhere & " and arrival_date >= '" & txt_sdate.Value.Date.ToString("yyyy-MM-dd") & " 00:00:00' and arrival_date <= '" & txt_edate.Value.Date.ToString("yyyy-MM-dd") & " 23:59:59'"
+                    sWhere = sWhere & " and arrival_date >= '" & txt_sdate.Value.Date.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) & " 00:00:00' and arrival_date <= '" & txt_edate.Value.Date.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) & " 23:59:59'"
                 End If
             End If
         Else
