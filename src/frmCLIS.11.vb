@@ -69,7 +69,7 @@ Partial Public Class frmCLIS
             sVoyage = gen.FullSpace(Mid(txVoy.Text, 1, 10), 10)
 
             ' The arrival date is 8 characters, and the record writes it twice in a row.
-            sAeta_date = dtpArrival.Value.ToString("yyyyMMdd")
+            sAeta_date = dtpArrival.Value.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture)
 
             sVSSCallSign = gen.FullSpace(Mid(txCallsign.Text, 1, 7), 7)
             sNationality = gen.FullSpace("", 5)
