@@ -335,15 +335,15 @@ Public Class frmSelectdata
                     ' The date range is always applied, because the pickers always hold a value.
                     ' It covers whole days: From at 00:00:00 through To at 23:59:59, both
                     ' inclusive. If From is after To, no row matches.
-                    sQuery = sQuery & " and (cusrep_det_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00") & "'" & _
-                                " and cusrep_det_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59") & "')"
+                    sQuery = sQuery & " and (cusrep_det_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "'" & _
+                                " and cusrep_det_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
                 Else
                     If sQuery = "" Then
-                        sQuery = " Where (arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00") & "'" & _
-                                " and arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59") & "')"
+                        sQuery = " Where (arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "'" & _
+                                " and arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
                     Else
-                        sQuery = sQuery & " and (arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00") & "'" & _
-                                " and arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59") & "')"
+                        sQuery = sQuery & " and (arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "'" & _
+                                " and arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
                     End If
                 End If
             End If
