@@ -243,9 +243,9 @@ Partial Public Class frmCLIS
                 Conn.Update_Insert_Delete_Data(sLogForm, SqlConn)
             End If
 
-            ' The custom pattern still follows the current culture's calendar, so under a
-            ' non-Gregorian culture the year digits differ from the Gregorian year.
-            sUpdate = "Update baplie_edi Set received_ctrn_no = '" & QuoteSql(txRCNNo.Text) & "',arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "',shipagent_tax_id = '" & QuoteSql(txShipagentId.Text) & "'"
+            ' The date is written with the invariant culture, so the year is Gregorian whatever
+            ' the current culture.
+            sUpdate = "Update baplie_edi Set received_ctrn_no = '" & QuoteSql(txRCNNo.Text) & "',arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',shipagent_tax_id = '" & QuoteSql(txShipagentId.Text) & "'"
             sUpdate = sUpdate & ",shipagent_branch = '" & QuoteSql(txShipBranch.Text) & "',edi_user_id = '" & QuoteSql(txUserId.Text) & "',callsign = '" & QuoteSql(txCallsign.Text) & "',voyage = '" & QuoteSql(txVoy.Text) & "'"
             sUpdate = sUpdate & " Where reference_no = '" & QuoteSql(txRefNo.Text) & "'"
             ' The outcome only chooses the message; the form state that follows is the same either
