@@ -71,7 +71,7 @@ Partial Public Class frmCLIS
             ' and nothing is exported.
             ship = gen.FullSpace(Mid(dt.Rows(0).Item("shipagent_code").ToString, 1, 13), 13)
             voy = gen.FullSpace(Mid(txVoy.Text, 1, 10), 10)
-            dltime = dtpArrival.Value.ToString("yyyyMMdd")
+            dltime = dtpArrival.Value.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture)
             callsign = gen.FullSpace(Mid(txCallsign.Text, 1, 7), 7)
             h_PayMode = gen.FullSpace("", 5)
             h_MS = gen.FullSpace("", 5)
