@@ -211,9 +211,9 @@ Public Class tracking
                     ' For CUSREP, arrival_date is filtered on c rather than b, matching the column
                     ' selected at 553. The range covers whole days, from 00:00:00 on the start
                     ' date to 23:59:59 on the end date.
-                    wCondtion &= " and c.arrival_date >= '" & Format(dtp_sDate.Value, "yyyy-MM-dd") & " 00:00:00' and c.arrival_date <= '" & Format(dtp_eDate.Value, "yyyy-MM-dd") & " 23:59:59'"
+                    wCondtion &= " and c.arrival_date >= '" & dtp_sDate.Value.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) & " 00:00:00' and c.arrival_date <= '" & dtp_eDate.Value.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) & " 23:59:59'"
                 Else
-                    wCondtion &= " and b.arrival_date >= '" & Format(dtp_sDate.Value, "yyyy-MM-dd") & " 00:00:00' and b.arrival_date <= '" & Format(dtp_eDate.Value, "yyyy-MM-dd") & " 23:59:59'"
+                    wCondtion &= " and b.arrival_date >= '" & dtp_sDate.Value.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) & " 00:00:00' and b.arrival_date <= '" & dtp_eDate.Value.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) & " 23:59:59'"
                 End If
             End If
         Else
