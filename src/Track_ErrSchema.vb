@@ -97,9 +97,9 @@ Public Class Track_ErrSchema
                     ' The start date counts from midnight and the end date through 23:59:59, so
                     ' both days are included. The text is read day first, as d/M/yyyy, which also
                     ' takes the dd/MM/yyyy the calendar writes.
-                    warr = " where errordate >= '" + Format(DateTime.ParseExact(txt_sdate.Text, "d/M/yyyy", Globalization.CultureInfo.CurrentCulture), "yyyy-MM-dd") + " 00:00:00' and errordate <= '" + Format(DateTime.ParseExact(txt_edate.Text, "d/M/yyyy", Globalization.CultureInfo.CurrentCulture), "yyyy-MM-dd") + " 23:59:59'"
+                    warr = " where errordate >= '" + DateTime.ParseExact(txt_sdate.Text, "d/M/yyyy", Globalization.CultureInfo.CurrentCulture).ToString("yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture) + " 00:00:00' and errordate <= '" + DateTime.ParseExact(txt_edate.Text, "d/M/yyyy", Globalization.CultureInfo.CurrentCulture).ToString("yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture) + " 23:59:59'"
                 Else
-                    warr += " and errordate >= '" + Format(CDate(txt_sdate.Text), "yyyy-MM-dd") + " 00:00:00' and errordate <= '" + Format(CDate(txt_edate.Text), "yyyy-MM-dd") + " 23:59:59'"
+                    warr += " and errordate >= '" + CDate(txt_sdate.Text).ToString("yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture) + " 00:00:00' and errordate <= '" + CDate(txt_edate.Text).ToString("yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture) + " 23:59:59'"
                 End If
             End If
         Else
