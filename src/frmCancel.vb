@@ -316,12 +316,12 @@ Public Class frmCancel
                     SQLStr += " shipagent_tax_id, shipagent_branch,"
                     SQLStr += "container_opt_tax_id,container_opt_branch,  mbl_no,container_no,  reference_m, user_id, transmitted_date, status_send,Berth_no)" & _
                         "values"
-                    SQLStr += "(1,'" & SqlText(txRefCancel) & "','" & SqlText(txCallsign.Text) & "','" & SqlText(txVoy.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','"
+                    SQLStr += "(1,'" & SqlText(txRefCancel) & "','" & SqlText(txCallsign.Text) & "','" & SqlText(txVoy.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
                     SQLStr += SqlText(cbDoctype.Text) & "','" & SqlText(txRCNNo.Text) & "','" & SqlText(txPOD.Text) & "','" & SqlText(txComTaxNo.Text) & "','" & SqlText(txComBranch.Text) & "','"
                     SQLStr += SqlText(txShipagentId.Text) & "','" & SqlText(txShipBranch.Text) & "','','','','','" & SqlText(txRefNoDoc.Text) & "','" & SqlText(txUserId.Text) & "','"
                     ' Every row starts with status_send 'N'; SetData shows N, S and E as "Cancel
                     ' No Accept" and A as "Cancel Accept".
-                    SQLStr += Now.ToString("yyyy-MM-dd HH:mm:ss") & "','N','" & SqlText(txBerthNo.Text) & "')"
+                    SQLStr += Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','N','" & SqlText(txBerthNo.Text) & "')"
 
                     Wstatus = Conn.Update_Insert_Delete_Data(SQLStr, SqlConn)
                 ElseIf cbDoctype.Text = "VSED" Then
@@ -330,10 +330,10 @@ Public Class frmCancel
                     SQLStr += " shipagent_tax_id, shipagent_branch,"
                     SQLStr += "container_opt_tax_id,container_opt_branch,  mbl_no,container_no,  reference_m, user_id, transmitted_date, status_send,Berth_no)" & _
                         "values"
-                    SQLStr += "(1,'" & SqlText(txRefCancel) & "','" & SqlText(txCallsign.Text) & "','" & SqlText(txVoy.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','"
+                    SQLStr += "(1,'" & SqlText(txRefCancel) & "','" & SqlText(txCallsign.Text) & "','" & SqlText(txVoy.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
                     SQLStr += SqlText(cbDoctype.Text) & "','" & SqlText(txRCNNo.Text) & "','" & SqlText(txPOD.Text) & "','" & SqlText(txComTaxNo.Text) & "','" & SqlText(txComBranch.Text) & "','"
                     SQLStr += SqlText(txShipagentId.Text) & "','" & SqlText(txShipBranch.Text) & "','','','','','" & SqlText(txRefNoDoc.Text) & "','" & SqlText(txUserId.Text) & "','"
-                    SQLStr += Now.ToString("yyyy-MM-dd HH:mm:ss") & "','N','" & SqlText(txBerthNo.Text) & "')"
+                    SQLStr += Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','N','" & SqlText(txBerthNo.Text) & "')"
 
                     Wstatus = Conn.Update_Insert_Delete_Data(SQLStr, SqlConn)
                 Else
@@ -365,10 +365,10 @@ Public Class frmCancel
                                 SQLStr += " shipagent_tax_id, shipagent_branch,"
                                 SQLStr += "container_opt_tax_id,container_opt_branch,  mbl_no,container_no,  reference_m, user_id, transmitted_date, status_send,Berth_no)" & _
                                     "values"
-                                SQLStr += "(" & cntTran.ToString & ",'" & SqlText(txRefCancel) & "','" & SqlText(txCallsign.Text) & "','" & SqlText(txVoy.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','"
+                                SQLStr += "(" & cntTran.ToString & ",'" & SqlText(txRefCancel) & "','" & SqlText(txCallsign.Text) & "','" & SqlText(txVoy.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
                                 SQLStr += SqlText(cbDoctype.Text) & "','" & SqlText(txRCNNo.Text) & "','" & SqlText(txPOD.Text) & "','" & SqlText(txComTaxNo.Text) & "','" & SqlText(txComBranch.Text) & "','"
                                 SQLStr += SqlText(txShipagentId.Text) & "','" & SqlText(txShipBranch.Text) & "','" & SqlText(ContOpt) & "','" & SqlText(ContBranch) & "','" & SqlText(ContNo) & "','" & SqlText(uPOD) & "','" & SqlText(txRefNoDoc.Text) & "','" & SqlText(txUserId.Text) & "','"
-                                SQLStr += Now.ToString("yyyy-MM-dd HH:mm:ss") & "','N','" & SqlText(txBerthNo.Text) & "')" '=== new ===
+                                SQLStr += Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','N','" & SqlText(txBerthNo.Text) & "')" '=== new ===
 
                                 Wstatus = Conn.Update_Insert_Delete_Data(SQLStr, SqlConn)
                                 If Wstatus = True Then
