@@ -266,13 +266,13 @@ Public Class frmCancelTranship
                 ' The container operator, master B/L and container fields do not apply to this
                 ' cancel and are stored as empty strings.
                 sError = sError & "container_opt_tax_id,container_opt_branch, " & " mbl_no,container_no,  reference_m, user_id, transmitted_date, status_send,Berth_no)values"
-                sError = sError & "(1,'" & SqlText(sRefNo) & "','" & SqlText(txCallsign.Text) & "','" & SqlText(txVoy.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','"
+                sError = sError & "(1,'" & SqlText(sRefNo) & "','" & SqlText(txCallsign.Text) & "','" & SqlText(txVoy.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
                 sError = sError & Cancel & "','" & SqlText(txRCNNo.Text) & "','" & SqlText(txPOD.Text) & "','" & SqlText(txComTaxNo.Text) & "','" & SqlText(txComBranch.Text) & "','"
 
                 sError = sError & SqlText(txShipagentId.Text) & "','" & SqlText(txShipBranch.Text) & "','','','','','" & SqlText(txRefNoDoc.Text) & "','" & SqlText(txUserId.Text) & "','"
                 ' status_send starts as 'N'. SetData shows 'N', 'S' and 'E' as "Cancel No Accept"
                 ' and 'A' as "Cancel Accept".
-                sError = sError + Now.ToString("yyyy-MM-dd HH:mm:ss") & "','N','')"
+                sError = sError + Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','N','')"
                 bStatus = Conn.Update_Insert_Delete_Data(sError, SqlConn)
                 If bStatus = True Then
                     txRefNo.Text = sRefNo
