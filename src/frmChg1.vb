@@ -202,15 +202,15 @@ Public Class frmChg1
         End If
 
         If sCaseSelect = "VSED" Then
-            sCallsign = sCallsign & " and (cusrep_det_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00") & "' and cusrep_det_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59") & "')"
+            sCallsign = sCallsign & " and (cusrep_det_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "' and cusrep_det_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
         Else
             If sCallsign = "" Then
                 ' The range runs from the first second of the From day to the last second of the
                 ' To day.
-                sCallsign = " and (baplie_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00") & "' and baplie_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59") & "')"
+                sCallsign = " and (baplie_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "' and baplie_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
 
             Else
-                sCallsign = sCallsign & " and (baplie_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00") & "' and baplie_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59") & "')"
+                sCallsign = sCallsign & " and (baplie_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "' and baplie_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
             End If
         End If
 
