@@ -218,14 +218,14 @@ Public Class frmChg2
         End If
         If sCaseSelect = "VSED" Then
             ' Both ends cover whole days: the start from 00:00:00 and the end to 23:59:59.
-            sWhere += " and (cusrep_det_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00") & "' and cusrep_det_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59") & "')"
+            sWhere += " and (cusrep_det_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "' and cusrep_det_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
 
         Else
             If sWhere = "" Then
-                sWhere = " Where (arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00") & "' and arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59") & "')"
+                sWhere = " Where (arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "' and arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
 
             Else
-                sWhere += " and (arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00") & "' and arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59") & "')"
+                sWhere += " and (arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "' and arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
 
             End If
         End If
