@@ -180,7 +180,7 @@ Public Class frmChgCLIS
                 ' The arrival date is written as yyyy-MM-dd HH:mm:ss, so it does not depend on the
                 ' dd/MM/yyyy format used on screen. If no baplie_edi row matched, arrival_date is
                 ' still empty and CDate throws.
-                sSQL = sSQL + SqlText(shipagent_tax_id) & "','" & SqlText(shipagent_branch) & "','" & SqlText(callsign) & "','" & SqlText(vessel) & "','" & SqlText(voyage) & "','" & CDate(arrival_date).ToString("yyyy-MM-dd HH:mm:ss") & "','"
+                sSQL = sSQL + SqlText(shipagent_tax_id) & "','" & SqlText(shipagent_branch) & "','" & SqlText(callsign) & "','" & SqlText(vessel) & "','" & SqlText(voyage) & "','" & CDate(arrival_date).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
                 sSQL = sSQL + SqlText(pod) & "','" & SqlText(processing_indicator) & "','" & sha_tarikh & "','" & SqlText(xml_user_id) & "','N','" & SqlText(sLoginUser) & "',getdate(),'" & SqlText(refer_referenceno) & "')"
                 bComplete = Conn.Update_Insert_Delete_Data(sSQL, SqlConn)
 
@@ -314,12 +314,12 @@ Public Class frmChgCLIS
             If sCaseSelect = "VSED" Then
                 ' The range is inclusive of whole days, from 00:00:00 on the From date to 23:59:59
                 ' on the To date. From and To on the same day select that whole day.
-                sQr = sQr + " and (cusrep_det_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00") & "' and cusrep_det_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59") & "')"
+                sQr = sQr + " and (cusrep_det_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "' and cusrep_det_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
             Else
                 If sQr = "" Then
-                    sQr = " and (baplie_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00") & "' and baplie_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59") & "')"
+                    sQr = " and (baplie_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "' and baplie_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
                 Else
-                    sQr = sQr + " and (baplie_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00") & "' and baplie_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59") & "')"
+                    sQr = sQr + " and (baplie_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "' and baplie_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
                 End If
             End If
         End If
