@@ -168,7 +168,7 @@ Public Class frmChgMMAN
                 "pod_pol, processing_indicator, mod_of_transport, xml_user_id, status, last_user, last_update, refer_referenceno)values"
                 ' The arrival date is parsed with CDate under the current culture, then written as
                 ' yyyy-MM-dd HH:mm:ss so the database reads it the same way on any machine.
-                sqlcmd = sqlcmd + "('" & SqlText(sRefNo) & "','" & sType & "','" & SqlText(sReceivedCtrnNo) & "','" & SqlText(agent_taxid) & "','" & SqlText(agent_branch) & "','" & SqlText(operator_taxid) & "','" & SqlText(operator_branch) & "','" & SqlText(callsign) & "','" & SqlText(vessel) & "','" & SqlText(voyage) & "','" & CDate(arr_date).ToString("yyyy-MM-dd HH:mm:ss") & "','" + SqlText(pod_pol) & "','" + SqlText(processing_indicator) + "','" & mod_of_transport & "','" & SqlText(xml_user_id) & "','N','" & SqlText(sLoginUser) & "',getdate(),'" + SqlText(sRefno_Edi) + "')"
+                sqlcmd = sqlcmd + "('" & SqlText(sRefNo) & "','" & sType & "','" & SqlText(sReceivedCtrnNo) & "','" & SqlText(agent_taxid) & "','" & SqlText(agent_branch) & "','" & SqlText(operator_taxid) & "','" & SqlText(operator_branch) & "','" & SqlText(callsign) & "','" & SqlText(vessel) & "','" & SqlText(voyage) & "','" & CDate(arr_date).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','" + SqlText(pod_pol) & "','" + SqlText(processing_indicator) + "','" & mod_of_transport & "','" & SqlText(xml_user_id) & "','N','" & SqlText(sLoginUser) & "',getdate(),'" + SqlText(sRefno_Edi) + "')"
                 bCorrect = Conn.Update_Insert_Delete_Data(sqlcmd, SqlConn)
                 If bCorrect = True Then
                     sReferenceNo = sRefNo
@@ -308,12 +308,12 @@ Public Class frmChgMMAN
             ' Without a reference, the date range always applies. From runs from 00:00:00 and To
             ' up to 23:59:59, so picking one day for both covers that whole day.
             If sCaseSelect = "VSED" Then
-                strCriteria = strCriteria + " and (cusrep_det_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00") & "' and cusrep_det_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59") & "')"
+                strCriteria = strCriteria + " and (cusrep_det_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "' and cusrep_det_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
             Else
                 If strCriteria = "" Then
-                    strCriteria = " Where (arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00") & "' and arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59") & "')"
+                    strCriteria = " Where (arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "' and arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
                 Else
-                    strCriteria = strCriteria + " and (arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00") & "' and arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59") & "')"
+                    strCriteria = strCriteria + " and (arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "' and arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
                 End If
             End If
         End If
