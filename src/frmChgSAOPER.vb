@@ -165,7 +165,7 @@ Public Class frmChgSAOPER
                 strsql = ""
                 strsql = "Insert INTO rmman_edi(reference_no, doctype, received_ctrn_no, company_tax_no, company_branch, shipagent_tax_no, shipagent_branch, callsign, vessel, voyage, arrival_date, "
                 strsql = strsql & "pod_pol, processing_indicator, mod_of_transport, xml_user_id, status, last_user, last_update, refer_referenceno)values"
-                strsql = strsql & "('" & SqlQuote(sRefno) & "','" & SqlQuote(sDoctype) & "','" & SqlQuote(sReceiveCtrn) & "','" & SqlQuote(sCompanyTaxNo) & "','" & SqlQuote(sCompanyBranch) & "','" & SqlQuote(sShipAgentTaxNo) & "','" & SqlQuote(sShipAgentBranch) & "','" & SqlQuote(sCallsign) & "','" & SqlQuote(sVessel) & "','" & SqlQuote(sVoyage) & "','" & CDate(sArrivalDate).ToString("yyyy-MM-dd HH:mm:ss") & "','"
+                strsql = strsql & "('" & SqlQuote(sRefno) & "','" & SqlQuote(sDoctype) & "','" & SqlQuote(sReceiveCtrn) & "','" & SqlQuote(sCompanyTaxNo) & "','" & SqlQuote(sCompanyBranch) & "','" & SqlQuote(sShipAgentTaxNo) & "','" & SqlQuote(sShipAgentBranch) & "','" & SqlQuote(sCallsign) & "','" & SqlQuote(sVessel) & "','" & SqlQuote(sVoyage) & "','" & CDate(sArrivalDate).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
                 strsql = strsql & SqlQuote(sPodPol) & "','" & SqlQuote(sProcessIndicator) & "','" & SqlQuote(sModTrans) & "','" & SqlQuote(sXMLUserID) & "','N','" & SqlQuote(sLoginUser) & "',getdate(),'" & SqlQuote(sReferNo) & "')"
 
                 bResult = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
@@ -300,14 +300,14 @@ Public Class frmChgSAOPER
             ' The VSED base query already ends in a Where clause, so this branch always adds "
             ' and". The range runs from the start of the From day to 23:59:59 of the To day.
             If sCaseSelect = "VSED" Then
-                sSearch = sSearch & " and (cusrep_det_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00") & "' and cusrep_det_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59") & "')"
+                sSearch = sSearch & " and (cusrep_det_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "' and cusrep_det_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
             Else
                 If sSearch = "" Then
                     ' Without a reference number the date range is always applied, even when
                     ' callsign or voyage is set.
-                    sSearch = " Where (mman_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00") & "' and mman_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59") & "')"
+                    sSearch = " Where (mman_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "' and mman_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
                 Else
-                    sSearch = sSearch & " and (mman_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00") & "' and mman_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59") & "')"
+                    sSearch = sSearch & " and (mman_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "' and mman_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
                 End If
             End If
 
