@@ -186,7 +186,7 @@ Public Class frmChgVSED
                 sSql += "pod_pol, processing_indicator, mod_of_transport, xml_user_id, status, last_user, last_update, refer_referenceno)values"
                 ' Arrival date is re-rendered as yyyy-MM-dd HH:mm:ss, e.g. 05/03/2024 14:30:00
                 ' becomes 2024-03-05 14:30:00.
-                sSql += "('" & SqlText(Refno2) & "','" & DoctypeEx & "','" & SqlText(CTRNrefno) & "','" & SqlText(ComTaxnoEx) & "','" & SqlText(ComBranchEx) & "','" & SqlText(ShipTaxnoEx) & "','" & SqlText(ShipBranchEx) & "','" & SqlText(CallsignEx) & "','" & SqlText(VesselEx) & "','" & SqlText(VoyEx) & "','" & CDate(ArrivalEx).ToString("yyyy-MM-dd HH:mm:ss") & "','"
+                sSql += "('" & SqlText(Refno2) & "','" & DoctypeEx & "','" & SqlText(CTRNrefno) & "','" & SqlText(ComTaxnoEx) & "','" & SqlText(ComBranchEx) & "','" & SqlText(ShipTaxnoEx) & "','" & SqlText(ShipBranchEx) & "','" & SqlText(CallsignEx) & "','" & SqlText(VesselEx) & "','" & SqlText(VoyEx) & "','" & CDate(ArrivalEx).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
                 sSql += SqlText(PODEx) & "','" & SqlText(ProcessInd) & "','" & SqlText(TransMode) & "','" & SqlText(DoctypeEx2) & "','N','" & SqlText(sLoginUser) & "',getdate(),'" & SqlText(ReferRef) & "')"
 
                 bExValue = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
@@ -246,7 +246,7 @@ Public Class frmChgVSED
             If sCaseSelect = "VSED" Then
                 ' The range is inclusive of whole days. From 01/03 to 05/03 gives 2024-03-01
                 ' 00:00:00 through 2024-03-05 23:59:59.
-                sql &= " and (cusrep_det_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00") & "' and cusrep_det_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59") & "')"
+                sql &= " and (cusrep_det_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "' and cusrep_det_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
             End If
         End If
 
