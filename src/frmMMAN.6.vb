@@ -162,7 +162,7 @@ Partial Public Class frmMMAN
                         sSQL = sSQL & "port_of_discharge, shed_no, pol, delivery_place, cargo_type, imo_class, un_number, cargo_movment,"
                         sSQL = sSQL & "goods_desc, marks_no, shipping_code, consignee_code, notify_code, applicant_code,shipper_detail, cnee_detail, notify_detail, applicant_detail,shipper_all_desc, consignee_all_desc, notify_all_desc, applicant_all_desc, "
                         sSQL = sSQL & "last_user, last_update, last_entry, label_status, active_status, label_status_bkk, label_status_lcb, label_status_md,label_status_b2b,shipper_country,cnee_country,notify_country,container_opt_branch)values"
-                        sSQL = sSQL & "(" & ser_no.ToString & "," & ser_no.ToString & ",'" & SqlStr(sRefNo) & "','" & SqlStr(txBLNo.Text) & "','" & SqlStr(txCallsign.Text) & "','" & SqlStr(txVoy.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "',"
+                        sSQL = sSQL & "(" & ser_no.ToString & "," & ser_no.ToString & ",'" & SqlStr(sRefNo) & "','" & SqlStr(txBLNo.Text) & "','" & SqlStr(txCallsign.Text) & "','" & SqlStr(txVoy.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',"
                         sSQL = sSQL & gen.FormatNumber(txGross.Text, "2") & ",'" & SqlStr(cbGUnit.Text) & "'," & gen.FormatNumber(txMeasure.Text, "2") & ",'" & SqlStr(cbMUnit.Text) & "'," & gen.FormatNumber(txPackage.Text, "2") & ",'" & SqlStr(cbPUnit.Text) & "','" & SqlStr(txUCR.Text) & "','"
                         sSQL = sSQL & SqlStr(txPOD.Text) & "','" & SqlStr(cbShed.Text) & "','" & SqlStr(txPOL.Text) & "','" & SqlStr(txDel.Text) & "','" & SqlStr(sCargoType) & "','" & SqlStr(cbIMOClass.Text) & "','" & SqlStr(cbUNNo.Text) & "','" & SqlStr(sMovement) & "','"
 
@@ -207,7 +207,7 @@ Partial Public Class frmMMAN
 
                                     sSQLSub = "Insert INTO hman_cont_det( reference_no,shipagent_code, voyage, callsign, arrival_date, item_no, seq_no, priority_no, bl_no, "
                                     sSQLSub = sSQLSub & "container_no, container_status, rack_indicator, cargo_type,  imo_class, un_no, last_user, last_update, last_entry, active_status)values"
-                                    sSQLSub = sSQLSub & "('" & SqlStr(sRefNo) & "','" & SqlStr(txShipCode.Text) & "','" & SqlStr(txVoy.Text) & "','" & SqlStr(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "'," & ItemNo.ToString & "," & ItemNo.ToString & "," & ItemNo.ToString & ",'" & SqlStr(txBLNo.Text) & "','"
+                                    sSQLSub = sSQLSub & "('" & SqlStr(sRefNo) & "','" & SqlStr(txShipCode.Text) & "','" & SqlStr(txVoy.Text) & "','" & SqlStr(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'," & ItemNo.ToString & "," & ItemNo.ToString & "," & ItemNo.ToString & ",'" & SqlStr(txBLNo.Text) & "','"
                                     sSQLSub = sSQLSub & SqlStr(Container_No) & "','" & SqlStr(TypeSize) & "','" & SqlStr(Ferri) & "','" & SqlStr(ISOCode) & "','" & SqlStr(Oversize) & "','" & SqlStr(Rack_St) & "','"
                                     sSQLSub = sSQLSub & SqlStr(sLoginUser) & "',getdate(),'" & Active_St & "','Y')"
                                     SqlConn = Conn.OpenConnection("")
@@ -340,7 +340,7 @@ Partial Public Class frmMMAN
 
                                 sSQLSub = "Insert INTO hman_cont_det( reference_no,shipagent_code, voyage, callsign, arrival_date, item_no, seq_no, priority_no, bl_no, "
                                 sSQLSub = sSQLSub & "container_no, container_status, rack_indicator, cargo_type,  imo_class, un_no, last_user, last_update, last_entry, active_status)values"
-                                sSQLSub = sSQLSub & "('" & SqlStr(txRefno.Text) & "','" & SqlStr(txShipCode.Text) & "','" & SqlStr(txVoy.Text) & "','" & SqlStr(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "'," & ItemNo.ToString & "," & ItemNo.ToString & "," & ItemNo.ToString & ",'" & SqlStr(txBLNo.Text) & "','"
+                                sSQLSub = sSQLSub & "('" & SqlStr(txRefno.Text) & "','" & SqlStr(txShipCode.Text) & "','" & SqlStr(txVoy.Text) & "','" & SqlStr(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'," & ItemNo.ToString & "," & ItemNo.ToString & "," & ItemNo.ToString & ",'" & SqlStr(txBLNo.Text) & "','"
                                 sSQLSub = sSQLSub & SqlStr(Container_No) & "','" & SqlStr(TypeSize) & "','" & SqlStr(Ferri) & "','" & SqlStr(ISOCode) & "','" & SqlStr(Oversize) & "','" & SqlStr(Rack_St) & "','"
                                 sSQLSub = sSQLSub & SqlStr(sLoginUser) & "',getdate(),'" & Active_St & "','Y')"
                                 SqlConn = Conn.OpenConnection("")
