@@ -44,9 +44,9 @@ Partial Public Class frmMMAN
                     wsql &= "(" & wseqno.ToString & ",'" & SqlStr(wRef) & "','" & SqlStr(txVoy.Text) & "','" & SqlStr(txCallsign.Text) & "','"
                     ' The arrival date is written to both arrival_date and berth_date, so a new
                     ' header always starts with them equal.
-                    wsql &= dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','"
+                    wsql &= dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
                     wsql &= SqlStr(txShipCode.Text) & "','" & SqlStr(cbOperator.Text) & "','" & SqlStr(txShipId.Text) & "','" & SqlStr(txProcess.Text) & "','"
-                    wsql &= SqlStr(txUserId.Text) & "','" & SqlStr(Trim(sLoginUser)) & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "','"
+                    wsql &= SqlStr(txUserId.Text) & "','" & SqlStr(Trim(sLoginUser)) & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
                     wsql &= "Y','" & SqlStr(txRCVNo.Text) & "','" & SqlStr(txOptBranch.Text) & "','" & SqlStr(txShipBranch.Text) & "','" & SqlStr(txBerthNo.Text) & "')"
 
                     wisOK = Conn.Update_Insert_Delete_Data(wsql, SqlConn)
@@ -64,7 +64,7 @@ Partial Public Class frmMMAN
                         ' The vessel_edi row is matched on voyage, callsign, processing indicator
                         ' and the arrival date. The date is formatted exactly as in the insert, so
                         ' a different format would match no row.
-                        wUPsql = "Update vessel_edi Set hman_tran = 'Y' where voyage = '" & SqlStr(txVoy.Text) & "' and callsign = '" & SqlStr(txCallsign.Text) & "' and arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "' and processing_indicator = '" & SqlStr(txProcess.Text) & "'"
+                        wUPsql = "Update vessel_edi Set hman_tran = 'Y' where voyage = '" & SqlStr(txVoy.Text) & "' and callsign = '" & SqlStr(txCallsign.Text) & "' and arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "' and processing_indicator = '" & SqlStr(txProcess.Text) & "'"
                         Conn.CloseConnection(SqlConn)
                         SqlConn = Conn.OpenConnection("")
                         ' wisOK is overwritten with the vessel_edi result, so the success message
@@ -95,13 +95,13 @@ Partial Public Class frmMMAN
                 SqlConn = Conn.OpenConnection("")
                 ' The update branch rewrites only these four header columns. Voyage, callsign,
                 ' berth_date and the rest keep their inserted values.
-                wUhsql = "Update hman_edi Set received_ctrn_no = '" & SqlStr(txRCVNo.Text) & "',container_opt_tax_id = '" & SqlStr(cbOperator.Text) & "',container_opt_branch = '" & SqlStr(txOptBranch.Text) & "',arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                wUhsql = "Update hman_edi Set received_ctrn_no = '" & SqlStr(txRCVNo.Text) & "',container_opt_tax_id = '" & SqlStr(cbOperator.Text) & "',container_opt_branch = '" & SqlStr(txOptBranch.Text) & "',arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
                 wUhsql &= " Where reference_no = '" & SqlStr(txRefno.Text) & "'"
                 wisOK = Conn.Update_Insert_Delete_Data(wUhsql, SqlConn)
 
                 ' Every BL row under the same reference gets the new arrival date, keeping it
                 ' equal to the header's.
-                wUdblsql = "Update hman_bl_edi Set arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                wUdblsql = "Update hman_bl_edi Set arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
                 wUdblsql &= " Where reference_no = '" & SqlStr(txRefno.Text) & "'"
                 ' wisOK now combines the header and BL update outcomes, and both decide the
                 ' message shown.
