@@ -271,7 +271,7 @@ Partial Public Class frmMMAN
             ' inserted first and stay in place if this update fails. The arrival date uses the
             ' fixed yyyy-MM-dd HH:mm:ss pattern, so the stored value does not depend on the client
             ' culture.
-            sql = "Update hman_edi Set received_ctrn_no = '" & SqlQuote(txRCVNo.Text) & "',container_opt_tax_id = '" & SqlQuote(cbOperator.Text) & "',container_opt_branch = '" & SqlQuote(txOptBranch.Text) & "',arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "',company_tax_no = '" & SqlQuote(txShipId.Text) & "'"
+            sql = "Update hman_edi Set received_ctrn_no = '" & SqlQuote(txRCVNo.Text) & "',container_opt_tax_id = '" & SqlQuote(cbOperator.Text) & "',container_opt_branch = '" & SqlQuote(txOptBranch.Text) & "',arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',company_tax_no = '" & SqlQuote(txShipId.Text) & "'"
             sql = sql & ",company_branch = '" & SqlQuote(txShipBranch.Text) & "',user_id = '" & SqlQuote(txUserId.Text) & "',callsign = '" & SqlQuote(txCallsign.Text) & "',voyage = '" & SqlQuote(txVoy.Text) & "'"
             sql = sql & " Where reference_no = '" & SqlQuote(txRefno.Text) & "'"
             CmdOK = Conn.Update_Insert_Delete_Data(sql, SqlConn)
