@@ -267,7 +267,7 @@ Partial Public Class frmTSHIP
                             sPermitNo = gen.FullSpace(Trim(dtr("PermitNo").ToString), 35)
                             ' CDate parses the stored text with the current culture. An empty or
                             ' unparseable date throws, and the Catch below then deletes the file.
-                            sPermitIssueDate = gen.FullSpace(CDate(dtr("IssueDate").ToString).ToString("yyyyMMdd"), 8)
+                            sPermitIssueDate = gen.FullSpace(CDate(dtr("IssueDate").ToString).ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture), 8)
                             sPermitIssueAuth = gen.FullSpace(Trim(dtr("PermitIssueAuthority").ToString), 17)
 
                             ' On a missing permit value, the file is deleted before leaving so no
@@ -403,7 +403,7 @@ Partial Public Class frmTSHIP
                             sPOD = gen.FullSpace(Trim(dtr("POD").ToString), 5)
                             ' An empty or unparseable arrival date throws here, which ends the
                             ' export through the Catch block.
-                            sArrivalDate = gen.FullSpace(CDate(dtr("ArrivalDate").ToString).ToString("yyyyMMdd"), 8)
+                            sArrivalDate = gen.FullSpace(CDate(dtr("ArrivalDate").ToString).ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture), 8)
                             sMBL_NO = gen.FullSpace(Trim(dtr("mbl_no").ToString), 35)
                             sBL_NO = gen.FullSpace(Trim(dtr("bl_no").ToString), 35)
                             sConsineeName = gen.FullSpace(Trim(dtr("ConsineeName").ToString), 70)
@@ -516,7 +516,7 @@ Partial Public Class frmTSHIP
                                 sPOLEx = gen.FullSpace(Trim(drex("POL").ToString), 5)
                                 ' An empty or unparseable departure date throws here, which ends
                                 ' the export through the Catch block.
-                                sDepartureDateEx = gen.FullSpace(CDate(drex("DepartureDate").ToString).ToString("yyyyMMdd"), 8)
+                                sDepartureDateEx = gen.FullSpace(CDate(drex("DepartureDate").ToString).ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture), 8)
                                 sMBL_NO_EX = gen.FullSpace(Trim(drex("mbl_no").ToString), 35)
                                 sBL_NO_EX = gen.FullSpace(Trim(drex("bl_no").ToString), 35)
                                 Dim sShipperName, sShipperAddress, sShipperDistrict, sShipperSubProvince, sShipperProvince As String
