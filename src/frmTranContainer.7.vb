@@ -284,7 +284,7 @@ Partial Public Class frmTranContainer
                             ' yyyyMMdd. ArrivalDate is not in the required checks above. A blank
                             ' or unparsable value makes CDate throw, and the outer handler then
                             ' deletes the file.
-                            ArrivalDate_ic = gen.FullSpace(CDate(drIc("ArrivalDate").ToString).ToString("yyyyMMdd"), 8)
+                            ArrivalDate_ic = gen.FullSpace(CDate(drIc("ArrivalDate").ToString).ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture), 8)
                             Discharge_port = gen.FullSpace(Trim(drIc("DischargePort").ToString), 4)
                             Mbl_ic = gen.FullSpace(Trim(drIc("mbl_no").ToString), 35)
                             Bl_ic = gen.FullSpace(Trim(drIc("bl_no").ToString), 35)
@@ -447,7 +447,7 @@ Partial Public Class frmTranContainer
                                 Voyage_ex = gen.FullSpace(Trim(rw("Voyage").ToString), 17)
                                 ' As with the arrival date: a blank or unparsable DepartureDate
                                 ' throws, and the file is deleted by the outer handler.
-                                Departure_ex = gen.FullSpace(CDate(rw("DepartureDate").ToString).ToString("yyyyMMdd"), 8)
+                                Departure_ex = gen.FullSpace(CDate(rw("DepartureDate").ToString).ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture), 8)
                                 LoadPort_ex = gen.FullSpace(Trim(rw("LoadPort").ToString), 4)
                                 Mbl_ex = gen.FullSpace(Trim(rw("mbl_no").ToString), 35)
                                 Bl_ex = gen.FullSpace(Trim(rw("bl_no").ToString), 35)
