@@ -149,7 +149,7 @@ Partial Public Class frmTranContBLDetail
                                 sql_im = "Insert INTO tgds_imp_edi(ReferenceNo, tship_dec_no, bl_no, mbl_no, ModeofTransport, VesselName, DischargePort, ArrivalDate, ConsineeName, ConsineeCountry"
                                 sql_im &= ", GoodsDesc, Package, PackageUnit, GrossWeight, GrossWeightUnit, NetWeight, NetWeightUnit, Quantity, QuantityUnit, CIFValueForeign"
                                 sql_im &= ", CIFValueBaht, CurrencyCode, ExchangeRate, OriginCountry, ConsigmentCountry, POL, ShedNo, LastEntry,bl_no_ex,Seq)values"
-                                sql_im &= "('" & sReferenceNo & "','" & sItemNo & "','" & blNo & "','" & mblNo & "','" & ModeTran & "','" & Vessel & "','" & Pod & "','" & dtpArrival_im.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','" & cneename & "','" & cneeCn & "'"
+                                sql_im &= "('" & sReferenceNo & "','" & sItemNo & "','" & blNo & "','" & mblNo & "','" & ModeTran & "','" & Vessel & "','" & Pod & "','" & dtpArrival_im.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','" & cneename & "','" & cneeCn & "'"
                                 sql_im &= ",'" & GoodName & "'," & Pkg & ",'" & PUnit & "'," & GrWt & ",'" & GrUnit & "'," & NWt & ",'" & NUnit & "'," & Qty & ",'" & QUnit & "'," & OrgCIF
                                 sql_im &= "," & CIF_inv & ",'" & Curr & "'," & rate_inv & ",'" & Origin & "','" & destination & "','" & Pol & "','" & shed & "','N','" & txBLNo_ex.Text & "'," & txSeq_im.Text & ")"
                                 chk = Conn.Update_Insert_Delete_Data(sql_im, SqlConn)
@@ -157,7 +157,7 @@ Partial Public Class frmTranContBLDetail
 
                             ElseIf txSeq_im.Text <> "" Then
 
-                                sql_im = "Update tgds_imp_edi Set bl_no = '" & blNo & "', mbl_no = '" & txMbl_im.Text & "', ModeofTransport = '" & ModeTran & "', VesselName = '" & Vessel & "', DischargePort = '" & Pod & "', ArrivalDate = '" & dtpArrival_im.Value.ToString("yyyy-MM-dd HH:mm:ss") & "', ConsineeName = '" & cneename & "', ConsineeCountry = '" & cneeCn & "'"
+                                sql_im = "Update tgds_imp_edi Set bl_no = '" & blNo & "', mbl_no = '" & txMbl_im.Text & "', ModeofTransport = '" & ModeTran & "', VesselName = '" & Vessel & "', DischargePort = '" & Pod & "', ArrivalDate = '" & dtpArrival_im.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "', ConsineeName = '" & cneename & "', ConsineeCountry = '" & cneeCn & "'"
                                 sql_im &= ", GoodsDesc = '" & GoodName & "', Package = " & Pkg & ", PackageUnit = '" & PUnit & "', GrossWeight = " & GrWt & ", GrossWeightUnit = '" & GrUnit & "', NetWeight = " & NWt & ", NetWeightUnit = '" & NUnit & "', Quantity = " & Qty & ", QuantityUnit = '" & QUnit & "',CIFValueForeign = " & OrgCIF & ", CIFValueBaht = " & CIF_inv & ", CurrencyCode = '" & Curr & "', ExchangeRate = " & rate_inv & ",OriginCountry = '" & cbOrigin_im.Text & "', ConsigmentCountry = '" & cbConsignment_im.Text & "', POL = '" & Pol & "', ShedNo = '" & shed & "', bl_no_ex = '" & txBLNo_ex.Text & "'"
                                 sql_im &= " Where ReferenceNo = '" & sReferenceNo & "' and tship_dec_no = '" & sItemNo & "' and Seq = " & txSeq_im.Text
                                 chk = Conn.Update_Insert_Delete_Data(sql_im, SqlConn)
@@ -192,13 +192,13 @@ Partial Public Class frmTranContBLDetail
                                 sql_ex = "Insert INTO tgds_exp_edi(ReferenceNo, tship_dec_no, bl_no, mbl_no, ModeofTransport, VesselName, Voyage, DepartureDate, LoadPort, ShipperName, ShipperCountry"
                                 sql_ex &= ", GoodsDesc, Package, PackageUnit, GrossWeight, GrossWeightUnit, NetWeight,NetWeightUnit , Quantity, QuantityUnit"
                                 sql_ex &= ", PurchaseCountry, DestinationCountry, ShedNo, bl_no_im, LastEntry,Seq)values"
-                                sql_ex &= "('" & sReferenceNo & "','" & sItemNo & "','" & blNo & "','" & txMbl_ex.Text & "','" & ModeTran & "','" & Vessel & "','" & txVoy_ex.Text & "','" & dtpDeparture_ex.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','" & Pol & "','" & shipname & "','" & shipCn & "'"
+                                sql_ex &= "('" & sReferenceNo & "','" & sItemNo & "','" & blNo & "','" & txMbl_ex.Text & "','" & ModeTran & "','" & Vessel & "','" & txVoy_ex.Text & "','" & dtpDeparture_ex.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','" & Pol & "','" & shipname & "','" & shipCn & "'"
                                 sql_ex &= ",'" & goodsEx & "'," & Pkg & ",'" & PUnit & "'," & GrWt & ",'" & GrUnit & "'," & NWt & ",'" & NUnit & "'," & Qty & ",'" & QUnit & "'"
                                 sql_ex &= ",'" & cbPurchase_ex.Text & "','" & cbDestination_ex.Text & "','" & shed & "','" & txBLNo_im.Text & "','N'," & txSeq_ex.Text & ")"
                                 chk = Conn.Update_Insert_Delete_Data(sql_ex, SqlConn)
 
                             Else
-                                sql_ex = "Update tgds_exp_edi Set bl_no = '" & blNo & "', mbl_no = '" & txMbl_ex.Text & "', ModeofTransport = '" & ModeTran & "', VesselName = '" & Vessel & "', Voyage = '" & txVoy_ex.Text & "', LoadPort = '" & Pol & "', DepartureDate = '" & dtpDeparture_ex.Value.ToString("yyyy-MM-dd HH:mm:ss") & "', ShipperName = '" & shipname & "', ShipperCountry = '" & shipCn & "'"
+                                sql_ex = "Update tgds_exp_edi Set bl_no = '" & blNo & "', mbl_no = '" & txMbl_ex.Text & "', ModeofTransport = '" & ModeTran & "', VesselName = '" & Vessel & "', Voyage = '" & txVoy_ex.Text & "', LoadPort = '" & Pol & "', DepartureDate = '" & dtpDeparture_ex.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "', ShipperName = '" & shipname & "', ShipperCountry = '" & shipCn & "'"
                                 sql_ex &= ", GoodsDesc = '" & goodsEx & "',Package = " & Pkg & ", PackageUnit = '" & PUnit & "', GrossWeight = " & GrWt & ", GrossWeightUnit = '" & GrUnit & "', NetWeight = " & NWt & ", NetWeightUnit = '" & NUnit & "', Quantity = " & Qty & ", QuantityUnit = '" & QUnit & "'"
                                 sql_ex &= ", PurchaseCountry = '" & cbPurchase_ex.Text & "', DestinationCountry = '" & cbDestination_ex.Text & "',ShedNo = '" & shed & "', bl_no_im = '" & txBLNo_im.Text & "' "
                                 sql_ex &= " Where ReferenceNo = '" & sReferenceNo & "' and tship_dec_no = '" & sItemNo & "' and Seq = " & txSeq_ex.Text
