@@ -131,11 +131,11 @@ Partial Public Class frmCusrep
                     strSQL = "Insert INTO cusrep_edi(reference_no,voyage, callsign, arrival_date, processing_indicator, vessel, transport_mode, master_name, user_id, "
                     strSQL &= " nationality, nrt, grt, dwt, shipIMO_no, port_of_discharge, type_of_transport, "
                     strSQL &= "shipagent_tax_id,shipagent_branch,last_user, last_update, active_status,shipagent_code)values"
-                    strSQL += "('" & strRefno & "','" & .txVoy.Text.Replace("'", "''") & "','" & .cbCallsign.Text.Replace("'", "''") & "','" & .dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','"
+                    strSQL += "('" & strRefno & "','" & .txVoy.Text.Replace("'", "''") & "','" & .cbCallsign.Text.Replace("'", "''") & "','" & .dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
                     strSQL += .cbProcess.SelectedValue.ToString.Replace("'", "''") & "','" & .txVessel.Text.Replace("'", "''") & "','" & .cbModTran.SelectedValue.ToString.Replace("'", "''") & "','" & .txMaster.Text.Replace("'", "''") & "','"
                     strSQL += .txUserid.Text.Replace("'", "''") & "','" & .txNational.Text.Replace("'", "''") & "'," & gen.FormatNumber(.txNet.Text, "2") & "," & gen.FormatNumber(.txGross.Text, "2") & "," & gen.FormatNumber(.txDead.Text, "2") & ",'" & .txShipIMO.Text.Replace("'", "''") & "','"
                     strSQL += .txPOD.Text.Replace("'", "''") & "','" & .cbTypeTran.Text.Replace("'", "''") & "','"
-                    strSQL += .txShipId.Text.Replace("'", "''") & "','" & .txShipBranch.Text.Replace("'", "''") & "','" & Trim(sLoginUser).Replace("'", "''") & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "','" & "Y" & "','" & .txShipId.Text.Replace("'", "''") & "')"
+                    strSQL += .txShipId.Text.Replace("'", "''") & "','" & .txShipBranch.Text.Replace("'", "''") & "','" & Trim(sLoginUser).Replace("'", "''") & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','" & "Y" & "','" & .txShipId.Text.Replace("'", "''") & "')"
                     Success = Conn.Update_Insert_Delete_Data(strSQL, SqlConn)
                     If Success = True Then
                         gen.Updaterefno("CUSREP")
@@ -148,8 +148,8 @@ Partial Public Class frmCusrep
                     strdetSQL &= "message_function, voyage, arrival_date, ad_date, ad_no, next_port,"
                     strdetSQL &= "update_by, update_date, flag_accept, last_entry, active_status, flag_accept_bkk, flag_accept_lcb, flag_accept_md, flag_accept_b2b)values"
                     strdetSQL += "(" & maxseq.ToString & ",'" & strRefno & "','" & .txPOD.Text.Replace("'", "''") & "','" & .txLastport.Text.Replace("'", "''") & "'," & gen.FormatNumber(.txMBLNo.Text, "2") & "," & gen.FormatNumber(.txHBLNo.Text, "2") & "," & gen.FormatNumber(.txContNo.Text, "2") & ","
-                    strdetSQL += gen.FormatNumber(.txGWeight.Text, "2") & ",'" & .cbUnit.Text.Replace("'", "''") & "','" & .cbMessage.SelectedValue.ToString.Replace("'", "''") & "','" & .txVoy.Text.Replace("'", "''") & "','" & .dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','"
-                    strdetSQL += .dtpBerth.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','" & .txBerthNo.Text.Replace("'", "''") & "','" & .txNextport.Text.Replace("'", "''") & "','" & sLoginUser.Replace("'", "''") & "',getdate(),'" & "N" & "','" & "Y" & "','" & "Y" & "','" & "N" & "','" & "N" & "','" & "N" & "','" & "N" & "')"
+                    strdetSQL += gen.FormatNumber(.txGWeight.Text, "2") & ",'" & .cbUnit.Text.Replace("'", "''") & "','" & .cbMessage.SelectedValue.ToString.Replace("'", "''") & "','" & .txVoy.Text.Replace("'", "''") & "','" & .dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
+                    strdetSQL += .dtpBerth.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','" & .txBerthNo.Text.Replace("'", "''") & "','" & .txNextport.Text.Replace("'", "''") & "','" & sLoginUser.Replace("'", "''") & "',getdate(),'" & "N" & "','" & "Y" & "','" & "Y" & "','" & "N" & "','" & "N" & "','" & "N" & "','" & "N" & "')"
                     Success = Conn.Update_Insert_Delete_Data(strdetSQL, SqlConn)
                     If Success = True Then
                         .txRefno.Text = strRefno
@@ -160,7 +160,7 @@ Partial Public Class frmCusrep
                         .txStatus_b2b.Text = "New"
                         strSQL = ""
                         SqlConn = Conn.OpenConnection("")
-                        strSQL = "Update vessel_edi Set c_select = 'Y' where voyage = '" & .txVoy.Text.Replace("'", "''") & "' and callsign = '" & .cbCallsign.Text.Replace("'", "''") & "' and arrival_date = '" & .dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "' and processing_indicator = '" & .cbProcess.SelectedValue.ToString.Replace("'", "''") & "'"
+                        strSQL = "Update vessel_edi Set c_select = 'Y' where voyage = '" & .txVoy.Text.Replace("'", "''") & "' and callsign = '" & .cbCallsign.Text.Replace("'", "''") & "' and arrival_date = '" & .dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "' and processing_indicator = '" & .cbProcess.SelectedValue.ToString.Replace("'", "''") & "'"
                         Success = Conn.Update_Insert_Delete_Data(strSQL, SqlConn)
                         Conn.CloseConnection(SqlConn)
                     End If
@@ -168,14 +168,14 @@ Partial Public Class frmCusrep
                     SqlConn = Conn.OpenConnection("")
 
                     strSQL = "Update cusrep_edi Set type_of_transport = '" & .cbTypeTran.Text.Replace("'", "''") & "',transport_mode = '" & .cbModTran.SelectedValue.ToString.Replace("'", "''") & "',shipIMO_no = '" & .txShipIMO.Text.Replace("'", "''") & "'"
-                    strSQL &= ",master_name = '" & .txMaster.Text.Replace("'", "''") & "',arrival_date = '" & .dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                    strSQL &= ",master_name = '" & .txMaster.Text.Replace("'", "''") & "',arrival_date = '" & .dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
                     strSQL &= ",last_user = '" & Trim(sLoginUser).Replace("'", "''") & "'"
                     strSQL &= ",last_update = getdate() "
                     strSQL &= " Where reference_no = '" & .txRefno.Text.Replace("'", "''") & "'"
                     Success = Conn.Update_Insert_Delete_Data(strSQL, SqlConn)
 
-                    strdetSQL = "Update cusrep_det_edi Set voyage = '" & .txVoy.Text.Replace("'", "''") & "',arrival_date = '" & .dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "',next_port = '" & .txNextport.Text.Replace("'", "''") & "'"
-                    strdetSQL &= ",ad_date = '" & .dtpBerth.Value.ToString("yyyy-MM-dd HH:mm:ss") & "',last_port = '" & .txLastport.Text.Replace("'", "''") & "',no_mbl = " & gen.FormatNumber(.txMBLNo.Text, "2") & ",no_hbl = " & gen.FormatNumber(.txHBLNo.Text, "2") & ",no_container = " & gen.FormatNumber(.txContNo.Text, "2") & ""
+                    strdetSQL = "Update cusrep_det_edi Set voyage = '" & .txVoy.Text.Replace("'", "''") & "',arrival_date = '" & .dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',next_port = '" & .txNextport.Text.Replace("'", "''") & "'"
+                    strdetSQL &= ",ad_date = '" & .dtpBerth.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',last_port = '" & .txLastport.Text.Replace("'", "''") & "',no_mbl = " & gen.FormatNumber(.txMBLNo.Text, "2") & ",no_hbl = " & gen.FormatNumber(.txHBLNo.Text, "2") & ",no_container = " & gen.FormatNumber(.txContNo.Text, "2") & ""
                     strdetSQL &= ",gwt = '" & gen.FormatNumber(.txGWeight.Text, "2") & "', unit_of_wt = '" & .cbUnit.Text.Replace("'", "''") & "',message_function = " & .cbMessage.SelectedValue.ToString & ",ad_no = '" & .txBerthNo.Text.Replace("'", "''") & "'"
                     strdetSQL &= ",update_by = '" & Trim(sLoginUser).Replace("'", "''") & "'"
                     strdetSQL &= ",update_date = getdate() "
@@ -193,11 +193,11 @@ Partial Public Class frmCusrep
 
                         strSQL = "Update vessel_edi set berth_no = '" & .txBerthNo.Text.Replace("'", "''") & "'"
                         strSQL &= " where callsign = '" & .cbCallsign.Text.Replace("'", "''") & "' and voyage = '" & .txVoy.Text.Replace("'", "''") & "'"
-                        strSQL &= " and processing_indicator = '" & .cbProcess.SelectedValue.ToString.Replace("'", "''") & "' and port_of_discharge = '" & .txPOD.Text.Replace("'", "''") & "' and ( year(arrival_date) = " & .dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & .dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & .dtpArrival.Value.ToString("dd") & " )"
+                        strSQL &= " and processing_indicator = '" & .cbProcess.SelectedValue.ToString.Replace("'", "''") & "' and port_of_discharge = '" & .txPOD.Text.Replace("'", "''") & "' and ( year(arrival_date) = " & .dtpArrival.Value.ToString("yyyy", System.Globalization.CultureInfo.InvariantCulture) & " and month(arrival_date) = " & .dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & .dtpArrival.Value.ToString("dd") & " )"
                         Conn.Update_Insert_Delete_Data(strSQL, SqlConn)
 
                         modGParam.strsql = " Select * from vessel_edi where callsign = '" & .cbCallsign.Text.Replace("'", "''") & "' and voyage = '" & .txVoy.Text.Replace("'", "''") & "'"
-                        modGParam.strsql &= " and processing_indicator = '" & .cbProcess.SelectedValue.ToString.Replace("'", "''") & "' and port_of_discharge = '" & .txPOD.Text.Replace("'", "''") & "' and ( year(arrival_date) = " & .dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & .dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & .dtpArrival.Value.ToString("dd") & " )"
+                        modGParam.strsql &= " and processing_indicator = '" & .cbProcess.SelectedValue.ToString.Replace("'", "''") & "' and port_of_discharge = '" & .txPOD.Text.Replace("'", "''") & "' and ( year(arrival_date) = " & .dtpArrival.Value.ToString("yyyy", System.Globalization.CultureInfo.InvariantCulture) & " and month(arrival_date) = " & .dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & .dtpArrival.Value.ToString("dd") & " )"
 
                         dSet = Conn.SelectDataset(modGParam.strsql, "vessel_edi1", SqlConn)
                         dtStaffs = dSet.Tables("vessel_edi1")
@@ -211,21 +211,21 @@ Partial Public Class frmCusrep
                                 strSQL = "Update mman_edi set berth_no = '" & .txBerthNo.Text.Replace("'", "''") & "'"
                                 strSQL &= " where callsign = '" & .cbCallsign.Text.Replace("'", "''") & "' and voyage = '" & .txVoy.Text.Replace("'", "''") & "'"
                                 strSQL &= " and port_of_discharge = '" & .txPOD.Text.Replace("'", "''") & "' "
-                                strSQL &= " and ( year(arrival_date) = " & .dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & .dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & .dtpArrival.Value.ToString("dd") & " )"
+                                strSQL &= " and ( year(arrival_date) = " & .dtpArrival.Value.ToString("yyyy", System.Globalization.CultureInfo.InvariantCulture) & " and month(arrival_date) = " & .dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & .dtpArrival.Value.ToString("dd") & " )"
                                 complete = Conn.Update_Insert_Delete_Data(strSQL, SqlConn)
                             End If
                             strmsg = ""
                             If UCase(Trim(struser)) = "Y" Then
                                 strSQL = "Update hman_edi set berth_no = '" & .txBerthNo.Text.Replace("'", "''") & "'"
                                 strSQL &= " where callsign = '" & .cbCallsign.Text.Replace("'", "''") & "' and voyage = '" & .txVoy.Text.Replace("'", "''") & "'"
-                                strSQL &= " and ( year(arrival_date) = " & .dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & .dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & .dtpArrival.Value.ToString("dd") & " )"
+                                strSQL &= " and ( year(arrival_date) = " & .dtpArrival.Value.ToString("yyyy", System.Globalization.CultureInfo.InvariantCulture) & " and month(arrival_date) = " & .dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & .dtpArrival.Value.ToString("dd") & " )"
                                 complete = Conn.Update_Insert_Delete_Data(strSQL, SqlConn)
                             End If
                             strmsg = ""
                             If UCase(Trim(strbapa)) = "Y" Then
                                 strSQL = "Update baplie_edi set berth_no = '" & .txBerthNo.Text.Replace("'", "''") & "'"
                                 strSQL &= " where callsign = '" & .cbCallsign.Text.Replace("'", "''") & "' and voyage = '" & .txVoy.Text.Replace("'", "''") & "' "
-                                strSQL &= " and ( year(arrival_date) = " & .dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & .dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & .dtpArrival.Value.ToString("dd") & " )"
+                                strSQL &= " and ( year(arrival_date) = " & .dtpArrival.Value.ToString("yyyy", System.Globalization.CultureInfo.InvariantCulture) & " and month(arrival_date) = " & .dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & .dtpArrival.Value.ToString("dd") & " )"
                                 complete = Conn.Update_Insert_Delete_Data(strSQL, SqlConn)
                             End If
                         End If
@@ -275,7 +275,7 @@ exitsub:
                 strSQL &= "shipagent_tax_id,shipagent_branch,last_user, last_update, active_status,shipagent_code) "
                 strSQL &= "Select '" & newReference_no & "',voyage, callsign, arrival_date, processing_indicator, vessel, transport_mode, master_name, user_id, "
                 strSQL &= "nationality, nrt, grt, dwt, shipIMO_no, port_of_discharge, type_of_transport, "
-                strSQL &= "shipagent_tax_id,shipagent_branch,'" & Trim(sLoginUser).Replace("'", "''") & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "','" & "Y" & "', shipagent_code "
+                strSQL &= "shipagent_tax_id,shipagent_branch,'" & Trim(sLoginUser).Replace("'", "''") & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','" & "Y" & "', shipagent_code "
                 strSQL &= "from cusrep_edi Where reference_no = '" & .txRefno.Text.Replace("'", "''") & "'"
                 Success = Conn.Update_Insert_Delete_Data(strSQL, SqlConn)
 
