@@ -150,10 +150,10 @@ Partial Public Class frmCusrep_ex
                 sHead_sSQL = sHead_sSQL & "shipagent_tax_id,shipagent_branch,last_user, last_update, active_status,shipagent_code)values"
                 ' Text values are put into single-quoted SQL literals with every apostrophe
                 ' doubled. Dates are written as yyyy-MM-dd HH:mm:ss.
-                sHead_sSQL = sHead_sSQL & "('" & sHead_Reference & "','" & txVoy.Text.Replace("'", "''") & "','" & cbCallsign.Text.Replace("'", "''") & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','"
+                sHead_sSQL = sHead_sSQL & "('" & sHead_Reference & "','" & txVoy.Text.Replace("'", "''") & "','" & cbCallsign.Text.Replace("'", "''") & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
                 sHead_sSQL = sHead_sSQL & cbProcess.SelectedValue.ToString().Replace("'", "''") & "','" & txVessel.Text.Replace("'", "''") & "','" & cbModTran.SelectedValue.ToString().Replace("'", "''") & "','" & txMaster.Text.Replace("'", "''") & "','"
                 sHead_sSQL = sHead_sSQL & txUserid.Text.Replace("'", "''") & "','" & txNational.Text.Replace("'", "''") & "','" & CStr(gen.FormatNumber(txNet.Text, "2")).Replace("'", "''") & "','" & CStr(gen.FormatNumber(txGross.Text, "2")).Replace("'", "''") & "','" & CStr(gen.FormatNumber(txDead.Text, "2")).Replace("'", "''") & "','" & txShipIMO.Text.Replace("'", "''") & "','" & txPOD.Text.Replace("'", "''") & "','" & cbTypeTran.Text.Replace("'", "''") & "','"
-                sHead_sSQL = sHead_sSQL & txShipId.Text.Replace("'", "''") & "','" & txShipBranch.Text.Replace("'", "''") & "','" & Trim(sLoginUser).Replace("'", "''") & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "','Y','" & txShipId.Text.Replace("'", "''") & "')"
+                sHead_sSQL = sHead_sSQL & txShipId.Text.Replace("'", "''") & "','" & txShipBranch.Text.Replace("'", "''") & "','" & Trim(sLoginUser).Replace("'", "''") & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','Y','" & txShipId.Text.Replace("'", "''") & "')"
                 bSSQL = Conn.Update_Insert_Delete_Data(sHead_sSQL, SqlConn)
 
                 If bSSQL = True Then
@@ -171,11 +171,11 @@ Partial Public Class frmCusrep_ex
                 sINT_sSQL = sINT_sSQL & "update_by, update_date, flag_accept, last_entry, active_status, flag_accept_bkk, flag_accept_lcb, flag_accept_md, flag_accept_b2b)values"
                 sINT_sSQL = sINT_sSQL & "(" & iNum.ToString & ",'" & sHead_Reference & "','" & txPOD.Text.Replace("'", "''") & "','" & txLastport.Text.Replace("'", "''") & "','"
                 sINT_sSQL = sINT_sSQL & CStr(gen.FormatNumber(txMBLNo.Text, "2")).Replace("'", "''") & "','" & CStr(gen.FormatNumber(txHBLNo.Text, "2")).Replace("'", "''") & "','" & CStr(gen.FormatNumber(txContNo.Text, "2")).Replace("'", "''") & "','"
-                sINT_sSQL = sINT_sSQL & CStr(gen.FormatNumber(txGWeight.Text, "2")).Replace("'", "''") & "','" & cbUnit.Text.Replace("'", "''") & "','" & cbMessage.SelectedValue.ToString.Replace("'", "''") & "','" & txVoy.Text.Replace("'", "''") & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','"
+                sINT_sSQL = sINT_sSQL & CStr(gen.FormatNumber(txGWeight.Text, "2")).Replace("'", "''") & "','" & cbUnit.Text.Replace("'", "''") & "','" & cbMessage.SelectedValue.ToString.Replace("'", "''") & "','" & txVoy.Text.Replace("'", "''") & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
                 ' A new detail row starts with flag_accept and all four site accept flags 'N', and
                 ' last_entry and active_status 'Y'. The status boxes are set to "New" below to
                 ' match.
-                sINT_sSQL = sINT_sSQL & dtpBerth.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','" & txBerthNo.Text.Replace("'", "''") & "','" & txNextport.Text.Replace("'", "''") & "','" & sLoginUser.Replace("'", "''") & "',getdate(),'N','Y','Y','N','N','N','N')"
+                sINT_sSQL = sINT_sSQL & dtpBerth.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','" & txBerthNo.Text.Replace("'", "''") & "','" & txNextport.Text.Replace("'", "''") & "','" & sLoginUser.Replace("'", "''") & "',getdate(),'N','Y','Y','N','N','N','N')"
 
                 bSSQL = Conn.Update_Insert_Delete_Data(sINT_sSQL, SqlConn)
 
@@ -195,7 +195,7 @@ Partial Public Class frmCusrep_ex
 
                     ' Marks the vessel_edi row as selected. The match uses the arrival date and
                     ' time to the second, together with voyage, callsign and processing indicator.
-                    sUpdateBayplan = "Update vessel_edi Set c_select = 'Y' where voyage = '" & txVoy.Text.Replace("'", "''") & "' and callsign = '" & cbCallsign.Text.Replace("'", "''") & "' and arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "' and processing_indicator = '" & cbProcess.SelectedValue.ToString().Replace("'", "''") & "'"
+                    sUpdateBayplan = "Update vessel_edi Set c_select = 'Y' where voyage = '" & txVoy.Text.Replace("'", "''") & "' and callsign = '" & cbCallsign.Text.Replace("'", "''") & "' and arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "' and processing_indicator = '" & cbProcess.SelectedValue.ToString().Replace("'", "''") & "'"
 
                     bSSQL = Conn.Update_Insert_Delete_Data(sUpdateBayplan, SqlConn)
 
@@ -212,7 +212,7 @@ Partial Public Class frmCusrep_ex
                 '*** Update Header TB ***
 
                 sHead_sSQL = "Update cusrep_edi Set type_of_transport = '" & cbTypeTran.Text.Replace("'", "''") & "',transport_mode = '" & cbModTran.SelectedValue.ToString().Replace("'", "''") & "',shipIMO_no = '" & txShipIMO.Text.Replace("'", "''") & "'"
-                sHead_sSQL = sHead_sSQL & ",master_name = '" & txMaster.Text.Replace("'", "''") & "',arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                sHead_sSQL = sHead_sSQL & ",master_name = '" & txMaster.Text.Replace("'", "''") & "',arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
                 sHead_sSQL = sHead_sSQL & ",last_user = '" & Trim(sLoginUser).Replace("'", "''") & "'"
                 sHead_sSQL = sHead_sSQL & ",last_update = getdate() "
                 sHead_sSQL = sHead_sSQL & " Where reference_no = '" & txRefno.Text.Replace("'", "''") & "'"
@@ -220,8 +220,8 @@ Partial Public Class frmCusrep_ex
 
                 '*** Update Detail TB ***
 
-                sINT_sSQL = "Update cusrep_det_edi Set voyage = '" & txVoy.Text.Replace("'", "''") & "',arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "',next_port = '" & txNextport.Text.Replace("'", "''") & "'"
-                sINT_sSQL = sINT_sSQL & ",ad_date = '" & dtpBerth.Value.ToString("yyyy-MM-dd HH:mm:ss") & "',last_port = '" & txLastport.Text.Replace("'", "''") & "',no_mbl = '" & CStr(gen.FormatNumber(txMBLNo.Text, "2")).Replace("'", "''") & "',no_hbl = '" & CStr(gen.FormatNumber(txHBLNo.Text, "2")).Replace("'", "''") & "',no_container = '" & CStr(gen.FormatNumber(txContNo.Text, "2")).Replace("'", "''") & "'"
+                sINT_sSQL = "Update cusrep_det_edi Set voyage = '" & txVoy.Text.Replace("'", "''") & "',arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',next_port = '" & txNextport.Text.Replace("'", "''") & "'"
+                sINT_sSQL = sINT_sSQL & ",ad_date = '" & dtpBerth.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',last_port = '" & txLastport.Text.Replace("'", "''") & "',no_mbl = '" & CStr(gen.FormatNumber(txMBLNo.Text, "2")).Replace("'", "''") & "',no_hbl = '" & CStr(gen.FormatNumber(txHBLNo.Text, "2")).Replace("'", "''") & "',no_container = '" & CStr(gen.FormatNumber(txContNo.Text, "2")).Replace("'", "''") & "'"
                 sINT_sSQL = sINT_sSQL & ",gwt = '" & CStr(gen.FormatNumber(txGWeight.Text, "2")).Replace("'", "''") & "', unit_of_wt = '" & cbUnit.Text.Replace("'", "''") & "',message_function = '" & cbMessage.SelectedValue.ToString().Replace("'", "''") & "',ad_no = '" & txBerthNo.Text.Replace("'", "''") & "'"
                 sINT_sSQL = sINT_sSQL & ",update_by = '" & Trim(sLoginUser).Replace("'", "''") & "'"
                 sINT_sSQL = sINT_sSQL & ",update_date = getdate() "
@@ -248,7 +248,7 @@ Partial Public Class frmCusrep_ex
                     sHead_sSQL = sHead_sSQL & " where callsign = '" & cbCallsign.Text.Replace("'", "''") & "' and voyage = '" & txVoy.Text.Replace("'", "''") & "'"
                     ' Unlike the insert path, the arrival date is matched by calendar day only.
                     ' Arrivals at 08:00 and at 23:30 on the same day both match.
-                    sHead_sSQL = sHead_sSQL & " and processing_indicator = '" & cbProcess.SelectedValue.ToString().Replace("'", "''") & "' and port_of_discharge = '" & txPOD.Text.Replace("'", "''") & "' and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & dtpArrival.Value.ToString("dd") & " )"
+                    sHead_sSQL = sHead_sSQL & " and processing_indicator = '" & cbProcess.SelectedValue.ToString().Replace("'", "''") & "' and port_of_discharge = '" & txPOD.Text.Replace("'", "''") & "' and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy", System.Globalization.CultureInfo.InvariantCulture) & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & dtpArrival.Value.ToString("dd") & " )"
 
                     ' The result goes into bSSQL, so the final message reports this vessel_edi
                     ' update. The mman, hman and baplie updates below write to bChk and don't
@@ -256,7 +256,7 @@ Partial Public Class frmCusrep_ex
                     bSSQL = Conn.Update_Insert_Delete_Data(sHead_sSQL, SqlConn)
 
                     strsql = " Select * from vessel_edi where callsign = '" & cbCallsign.Text.Replace("'", "''") & "' and voyage = '" & txVoy.Text.Replace("'", "''") & "'"
-                    strsql = strsql & " and processing_indicator = '" & cbProcess.SelectedValue.ToString().Replace("'", "''") & "' and port_of_discharge = '" & txPOD.Text.Replace("'", "''") & "' and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & dtpArrival.Value.ToString("dd") & " )"
+                    strsql = strsql & " and processing_indicator = '" & cbProcess.SelectedValue.ToString().Replace("'", "''") & "' and port_of_discharge = '" & txPOD.Text.Replace("'", "''") & "' and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy", System.Globalization.CultureInfo.InvariantCulture) & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & dtpArrival.Value.ToString("dd") & " )"
 
                     tmpDs = Conn.SelectDataset(strsql, "vessel_edi1", SqlConn)
                     tmpDt = tmpDs.Tables("vessel_edi1")
@@ -277,7 +277,7 @@ Partial Public Class frmCusrep_ex
                             ' Only mman_edi is also filtered by port of discharge. The hman_edi
                             ' and baplie_edi updates below match on callsign, voyage and arrival
                             ' day only.
-                            sHead_sSQL = sHead_sSQL & " where callsign = '" & cbCallsign.Text.Replace("'", "''") & "' and voyage = '" & txVoy.Text.Replace("'", "''") & "' and port_of_discharge = '" & txPOD.Text.Replace("'", "''") & "'  and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & dtpArrival.Value.ToString("dd") & " )"
+                            sHead_sSQL = sHead_sSQL & " where callsign = '" & cbCallsign.Text.Replace("'", "''") & "' and voyage = '" & txVoy.Text.Replace("'", "''") & "' and port_of_discharge = '" & txPOD.Text.Replace("'", "''") & "'  and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy", System.Globalization.CultureInfo.InvariantCulture) & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & dtpArrival.Value.ToString("dd") & " )"
 
                             bChk = Conn.Update_Insert_Delete_Data(sHead_sSQL, SqlConn)
                         End If
@@ -286,7 +286,7 @@ Partial Public Class frmCusrep_ex
                         If UCase(Trim(cHman_tran)) = "Y" Then
 
                             sHead_sSQL = "Update hman_edi set berth_no = '" & txBerthNo.Text.Replace("'", "''") & "'"
-                            sHead_sSQL = sHead_sSQL & " where callsign = '" & cbCallsign.Text.Replace("'", "''") & "' and voyage = '" & txVoy.Text.Replace("'", "''") & "' and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & dtpArrival.Value.ToString("dd") & " )"
+                            sHead_sSQL = sHead_sSQL & " where callsign = '" & cbCallsign.Text.Replace("'", "''") & "' and voyage = '" & txVoy.Text.Replace("'", "''") & "' and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy", System.Globalization.CultureInfo.InvariantCulture) & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & dtpArrival.Value.ToString("dd") & " )"
 
                             bChk = Conn.Update_Insert_Delete_Data(sHead_sSQL, SqlConn)
                         End If
@@ -295,7 +295,7 @@ Partial Public Class frmCusrep_ex
                         If UCase(Trim(cBaplie_tran)) = "Y" Then
 
                             sHead_sSQL = "Update baplie_edi set berth_no = '" & txBerthNo.Text.Replace("'", "''") & "'"
-                            sHead_sSQL = sHead_sSQL & " where callsign = '" & cbCallsign.Text.Replace("'", "''") & "' and voyage = '" & txVoy.Text.Replace("'", "''") & "'  and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy") & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & dtpArrival.Value.ToString("dd") & " )"
+                            sHead_sSQL = sHead_sSQL & " where callsign = '" & cbCallsign.Text.Replace("'", "''") & "' and voyage = '" & txVoy.Text.Replace("'", "''") & "'  and ( year(arrival_date) = " & dtpArrival.Value.ToString("yyyy", System.Globalization.CultureInfo.InvariantCulture) & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & dtpArrival.Value.ToString("dd") & " )"
 
                             bChk = Conn.Update_Insert_Delete_Data(sHead_sSQL, SqlConn)
                         End If
@@ -366,7 +366,7 @@ Partial Public Class frmCusrep_ex
             ' nothing is inserted.
             sSQL_head = sSQL_head & "Select '" & sReference & "',voyage, callsign, arrival_date, processing_indicator, vessel, transport_mode, master_name, user_id, "
             sSQL_head = sSQL_head & "nationality, nrt, grt, dwt, shipIMO_no, port_of_discharge, type_of_transport, "
-            sSQL_head = sSQL_head & "shipagent_tax_id,shipagent_branch,'" & Trim(sLoginUser).Replace("'", "''") & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "','Y', shipagent_code "
+            sSQL_head = sSQL_head & "shipagent_tax_id,shipagent_branch,'" & Trim(sLoginUser).Replace("'", "''") & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','Y', shipagent_code "
             sSQL_head = sSQL_head & "from cusrep_edi Where reference_no = '" & txRefno.Text.Replace("'", "''") & "'"
 
 
