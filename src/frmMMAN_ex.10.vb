@@ -5,7 +5,7 @@ Partial Public Class frmMMAN_ex
     ''' <summary>
     ''' Loads everything shown for one bill of lading: the bill row, its latest customs response,
     ''' party countries, cargo lookups, containers and freight. The bill number comes from column 1
-    ''' of the item that raised the event, and the reference from txRefno.
+    ''' of the first selected item, and the reference from txRefno.
     ''' </summary>
     Private Sub lsMMAN_ItemSelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.ListViewItemSelectionChangedEventArgs) Handles lsMMAN.ItemSelectionChanged
         Dim StrQuery As String = ""
@@ -16,7 +16,7 @@ Partial Public Class frmMMAN_ex
         If lsMMAN.SelectedItems.Count > 0 Then
             SqlConn = Conn.OpenConnection("")
 
-            sBL = lsMMAN.Items(e.ItemIndex).SubItems(1).Text
+            sBL = lsMMAN.SelectedItems(0).SubItems(1).Text
             ' Quotes are doubled so that a reference or bill number containing an apostrophe stays
             ' inside the SQL literal.
             StrQuery = "Select * from hman_bl_edi where reference_no = '" & txRefno.Text.Replace("'", "''") & "' and bl_no = '" & sBL.Replace("'", "''") & "'"
