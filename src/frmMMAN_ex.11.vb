@@ -486,10 +486,8 @@ Partial Public Class frmMMAN_ex
 
                         End If
 
-                        ' Unlike H04 and H05, this takes the untrimmed length of notii, so its
-                        ' trailing padding stays in the record. notii is always 175 characters
-                        ' wide, so the length is never below 2.
-                        HData = "H06" & Notification_country & Mid(notii, 1, Len(notii) - 2)
+                        ' Same rule as H04 for notify_all_desc.
+                        HData = "H06" & Notification_country & Mid(notii, 1, Math.Max(Len(Trim(notii)) - 2, 0))
 
                         If File.Exists(mFile) = True Then
                             Wlog.AppendLog(mFile, HData)
