@@ -502,7 +502,7 @@ Partial Public Class frmMMAN_ex
                                 sNotifyAddr = gen.FullSpace("", 70) & gen.FullSpace("", 35) & gen.FullSpace("", 35) & gen.FullSpace("", 35)
                             End If
                         End If
-                        sFieldData = "H06" & snotifyCountry & gen.FullSpace(Mid(sNotifyAllDesc, 1, Len(sNotifyAllDesc) - 2), 175)
+                        sFieldData = "H06" & snotifyCountry & gen.FullSpace(Mid(sNotifyAllDesc, 1, Math.Max(Len(Trim(sNotifyAllDesc)) - 2, 0)), 175)
                         If System.IO.File.Exists(strFile) = True Then
                             Wlog.AppendLog(strFile, sFieldData)
                         Else
