@@ -89,7 +89,7 @@ Partial Public Class frmMMAN_ex
             sCur_value = ""
             ' The current display text is captured before the reload and reselected afterwards. A
             ' match at index 0 is not applied.
-            sCur_value = SetCursorDDL(strsql, "cargotype", " Where CARGOTYPE_CODE = '" & Replace(cbSCargoType.SelectedValue.ToString, "'", "''") & "'")
+            sCur_value = SetCursorDDL(strsql, "cargotype", " Where CARGOTYPE_CODE = '" & Replace(Convert.ToString(cbSCargoType.SelectedValue), "'", "''") & "'")
             Call Set_Dropdown(strsql, "cargo_type", cbSCargoType, "Show", "CARGOTYPE_CODE")
             retindex = cbSCargoType.FindStringExact(sCur_value, If(cbSCargoType.Items.Count > 2, 1, -1))
             If retindex > 0 Then
@@ -135,7 +135,7 @@ Partial Public Class frmMMAN_ex
             sCur_value = ""
             ' The shed key is taken from SelectedValue, whereas the IMO, UN and status lists key
             ' on the box's Text.
-            sCur_value = SetCursorDDL(strsql, "shed", " Where lodgement_code = '" & Replace(cbShed.SelectedValue.ToString, "'", "''") & "'")
+            sCur_value = SetCursorDDL(strsql, "shed", " Where lodgement_code = '" & Replace(Convert.ToString(cbShed.SelectedValue), "'", "''") & "'")
             Call Set_Dropdown(strsql, "port_lodgement", cbShed, "Show", "lodgement_code")
             retindex = cbShed.FindStringExact(sCur_value, If(cbShed.Items.Count > 2, 1, -1))
             If retindex > 0 Then
@@ -264,7 +264,7 @@ Partial Public Class frmMMAN_ex
             sCur_value = ""
             ' The current movement is captured before the reload and reselected by its exact
             ' display text. A match at index 0 is not applied.
-            sCur_value = SetCursorDDL(strsql, "cargomovement", " Where CARGOMOVE_CODE = '" & Replace(cbMovement.SelectedValue.ToString, "'", "''") & "'")
+            sCur_value = SetCursorDDL(strsql, "cargomovement", " Where CARGOMOVE_CODE = '" & Replace(Convert.ToString(cbMovement.SelectedValue), "'", "''") & "'")
 
             Call Set_Dropdown(strsql, "cargo_movement", cbMovement, "Show", "CARGOMOVE_CODE")
             retindex = cbMovement.FindStringExact(sCur_value, If(cbMovement.Items.Count > 2, 1, -1))
