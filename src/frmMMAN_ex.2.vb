@@ -228,6 +228,7 @@ Partial Public Class frmMMAN_ex
                     dsx = Conn.SelectDataset(strSqlx, "shipagent", SqlConn)
                     dtx = dsx.Tables("shipagent")
                 End If
+                Conn.CloseConnection(SqlConn)
 
                 strFilter = " Select tax_id from shipagent where tax_id = '" & Replace(dr("company_tax_no").ToString, "'", "''") & "'"
                 Set_Dropdown2(strFilter, "container_opt", txShipId, "tax_id")
@@ -242,8 +243,6 @@ Partial Public Class frmMMAN_ex
                         txShipBranch.Text = drx("shipagent_branch").ToString
                     End If
                 Next
-
-                Conn.CloseConnection(SqlConn)
 
                 strFilter = " Select tax_id from shipagent where tax_id = '" & Replace(dr("container_opt_tax_id").ToString, "'", "''") & "'"
                 Set_Dropdown2(strFilter, "container_opt", cbOperator, "tax_id")
