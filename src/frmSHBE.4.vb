@@ -164,6 +164,7 @@ Partial Public Class frmSHBE
                                 ' This is queried again on each pass, so every reason sees the row
                                 ' inserted before it. Item_no iSeq ties the reasons to the line
                                 ' inserted above.
+                                Conn.CloseConnection(SqlConn)
                                 iDseqs = gen.getSeqNoSDetail("rmman_rea_det", txRefNo.Text, "Item_no", iSeq) + 1
                                 ' getSeqNoSDetail closes the shared SqlConn, so it is opened again for the insert.
                                 SqlConn = Conn.OpenConnection("")
@@ -231,8 +232,8 @@ Partial Public Class frmSHBE
             End If
             ' This is shown whenever no exception occurs, whatever iRowdard holds.
             MsgBox("Save Detail Completed")
-            Call Set_DataGrid(txRefNo.Text, "")
             Conn.CloseConnection(SqlConn)
+            Call Set_DataGrid(txRefNo.Text, "")
         Catch ex As Exception
             MsgBox("Save Detail Failed!!!")
             Conn.CloseConnection(SqlConn)
