@@ -555,6 +555,7 @@ Partial Public Class frmMMAN_ex
                     Kill(modGParam.in_path)
                     MsgBox("Export XML File To : " & out_path & " Already")
                 Catch ex As Exception
+                    Conn.CloseConnection(SqlConn)
                     MsgBox(ex.Message)
                 End Try
                 sXML = False
