@@ -760,6 +760,48 @@ Public Class MmanTests
                End Sub)
     End Sub
 
+    ' Export side (issue 37): a cargo type typed but not picked opens its list; of two B/Ls selected,
+    ' the one that stays selected is shown; Search finds a B/L in the first row; Export EDI and
+    ' Export PAT write a B/L whose shipper text is empty, with the notify party's own country when
+    ' the B/L has none.
+    <Fact>
+    Public Sub ExportMmanSearchFirstRowAndEdiPatOfEmptyShipperText()
+        Dim arrival As New Date(2031, 5, 21, 18, 0, 0)
+        Arrange("ZLMM21", 900221, "M221N", arrival, "22")
+        Dim x = App.OpenFromMenu(Of frmMMAN_ex)(App.Main.MasterSeaCargoToolStripMenuItem1)
+        Dim refNo = SaveHeader(x, arrival, "M221N")
+        UI.Run(Sub()
+                   Ctl(x, "cbCargoType").Text = "Gen"
+                   Raise(Cbo(x, "cbCargoType"), "DropDown")
+               End Sub)
+        EnterBL(x, "ZMBL22101", "ZLMU2210101")
+        EnterBL(x, "ZMBL22102", "ZLMU2210201")
+        UI.Run(Sub()
+                   Dim list = Lv(x, "lsMMAN")
+                   list.Items(0).Selected = True
+                   list.Items(1).Selected = True
+                   list.Items(1).Selected = False
+                   Assert.Equal("ZMBL22101", Ctl(x, "txBLNo").Text)
+                   Click(x, "btAdd")
+                   Ctl(x, "txBlSearch").Text = "ZMBL22101"
+                   Click(x, "btSearch")
+                   Assert.Equal("ZMBL22101", Ctl(x, "txBLNo").Text)
+                   Tick(Lv(x, "lsMMAN"), 1, "ZMBL22101")
+               End Sub)
+        App.Exec("Update hman_bl_edi Set shipper_all_desc = '', notify_country = '' Where reference_no = '" & refNo & "' and bl_no = 'ZMBL22101'")
+        For Each button In New String() {"btExpEDI", "btExpPAT"}
+            Dim edi = EdiFile("HMAN.txt")
+            If IO.File.Exists(edi) Then IO.File.Delete(edi)
+            UI.ClearMessages()
+            UI.Run(Sub() Click(x, button))
+            Assert.Contains("Export File Complete : 1 B/L(s)", UI.AllMessages())
+            Dim e = ReadFlat(edi)
+            Assert.Contains(e, Function(l) l.StartsWith("H04CN"))
+            Assert.Contains(e, Function(l) l.StartsWith("H06TH"))
+        Next
+        UI.Run(Sub() x.Close())
+    End Sub
+
     ' The export B/L list and Change Manifest's detail list sort on a column click: ascending first,
     ' descending on the next click (item 8).
     <Fact>
