@@ -195,6 +195,7 @@ Partial Public Class frmMMAN
                     sSQLset = Conn.SelectDataset(sSQL, "shipagent", SqlConn)
                     dtb = sSQLset.Tables("shipagent")
                 End If
+                Conn.CloseConnection(SqlConn)
 
                 sW = " Select tax_id from shipagent where tax_id = '" & Replace(dr("company_tax_no").ToString, "'", "''") & "'"
                 Call Set_Dropdown2(sW, "container_opt", txShipId, "tax_id")
@@ -210,7 +211,6 @@ Partial Public Class frmMMAN
                         txShipBranch.Text = dtrequest("shipagent_branch").ToString
                     End If
                 Next
-                Conn.CloseConnection(SqlConn)
 
                 sW = " Select tax_id from shipagent where tax_id = '" & Replace(dr("container_opt_tax_id").ToString, "'", "''") & "'"
                 ' The operator combo is loaded with the saved operator tax id. Its name and branch
