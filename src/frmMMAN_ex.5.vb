@@ -65,7 +65,7 @@ Partial Public Class frmMMAN_ex
                 If cbMovement.Text = "" Then
                     strContOpt = ""
                 Else
-                    If cbMovement.SelectedValue.ToString = "" Then
+                    If Convert.ToString(cbMovement.SelectedValue) = "" Then
                         strContOpt = ""
                     Else
                         strContOpt = cbMovement.SelectedValue.ToString
@@ -76,7 +76,7 @@ Partial Public Class frmMMAN_ex
                 If cbCargoType.Text = "" Then
                     cargo_type = ""
                 Else
-                    If cbCargoType.SelectedValue.ToString = "" Then
+                    If Convert.ToString(cbCargoType.SelectedValue) = "" Then
                         cargo_type = ""
                     Else
                         cargo_type = cbCargoType.SelectedValue.ToString
