@@ -196,7 +196,7 @@ Partial Public Class frmSHBE
             Dim StrFindSource As String = ""
             ' The base query has no WHERE, so this filter starts with Where. The operator queries
             ' already have one, so theirs start with and.
-            StrFindSource = SetCursorDDL(sSql, "tbl_Port", " Where processing_indicator = '" & Replace(cbProcess.SelectedValue.ToString, "'", "''") & "'")
+            StrFindSource = SetCursorDDL(sSql, "tbl_Port", " Where processing_indicator = '" & Replace(Convert.ToString(cbProcess.SelectedValue), "'", "''") & "'")
             Call Set_Dropdown(sSql, "tblprocessing_indicator", cbProcess, "Show", "processing_indicator")
             ' Only an index above 0 is applied, so no match (-1) and a match on the first item
             ' both keep the selection that Set_Dropdown left.
