@@ -86,9 +86,9 @@ Partial Public Class frmMMAN_ex
 
                     ' Single quotes in every text value are doubled so they stay inside the SQL
                     ' string literals.
-                    sSql = sSql & "(" & nSeq.ToString & ",'" & Replace(sRefNo, "'", "''") & "','" & Replace(txVoy.Text, "'", "''") & "','" & Replace(txCallsign.Text, "'", "''") & "','" & String.Format("{0:yyyy-MM-dd HH:mm:ss}", dtpArrival.Value) & "','" & String.Format("{0:yyyy-MM-dd HH:mm:ss}", dtpArrival.Value) & "','"
+                    sSql = sSql & "(" & nSeq.ToString & ",'" & Replace(sRefNo, "'", "''") & "','" & Replace(txVoy.Text, "'", "''") & "','" & Replace(txCallsign.Text, "'", "''") & "','" & String.Format(System.Globalization.CultureInfo.InvariantCulture, "{0:yyyy-MM-dd HH:mm:ss}", dtpArrival.Value) & "','" & String.Format(System.Globalization.CultureInfo.InvariantCulture, "{0:yyyy-MM-dd HH:mm:ss}", dtpArrival.Value) & "','"
                     sSql = sSql & Replace(txShipCode.Text, "'", "''") & "','" & Replace(cbOperator.Text, "'", "''") & "','" & Replace(txShipId.Text, "'", "''") & "','" & Replace(sBL, "'", "''") & "','"
-                    sSql = sSql & Replace(txUserId.Text, "'", "''") & "','" & Replace(Trim(sLoginUser), "'", "''") & "','" & String.Format("{0:yyyy-MM-dd HH:mm:ss}", Now()) & "','Y','" & Replace(txRCVNo.Text, "'", "''") & "','" & Replace(txOptBranch.Text, "'", "''") & "','" & Replace(txShipBranch.Text, "'", "''") & "','" & Replace(txBerthNo.Text, "'", "''") & "')"
+                    sSql = sSql & Replace(txUserId.Text, "'", "''") & "','" & Replace(Trim(sLoginUser), "'", "''") & "','" & String.Format(System.Globalization.CultureInfo.InvariantCulture, "{0:yyyy-MM-dd HH:mm:ss}", Now()) & "','Y','" & Replace(txRCVNo.Text, "'", "''") & "','" & Replace(txOptBranch.Text, "'", "''") & "','" & Replace(txShipBranch.Text, "'", "''") & "','" & Replace(txBerthNo.Text, "'", "''") & "')"
 
 
                     nRtn = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
@@ -105,7 +105,7 @@ Partial Public Class frmMMAN_ex
                         ' Matches the vessel row on the same voyage, callsign, arrival date text
                         ' and processing indicator just inserted, so the date must be formatted
                         ' exactly as in the insert.
-                        IStrSQL = "Update vessel_edi Set hman_tran = 'Y' where voyage = '" + Replace(txVoy.Text, "'", "''") + "' and callsign = '" + Replace(txCallsign.Text, "'", "''") + "' and arrival_date = '" + String.Format("{0:yyyy-MM-dd HH:mm:ss}", dtpArrival.Value) + "' and processing_indicator = '" & Replace(sBL, "'", "''") & "'"
+                        IStrSQL = "Update vessel_edi Set hman_tran = 'Y' where voyage = '" + Replace(txVoy.Text, "'", "''") + "' and callsign = '" + Replace(txCallsign.Text, "'", "''") + "' and arrival_date = '" + String.Format(System.Globalization.CultureInfo.InvariantCulture, "{0:yyyy-MM-dd HH:mm:ss}", dtpArrival.Value) + "' and processing_indicator = '" & Replace(sBL, "'", "''") & "'"
                         SqlConn = Conn.OpenConnection("")
                         nRtn = Conn.Update_Insert_Delete_Data(IStrSQL, SqlConn)
 
@@ -137,7 +137,7 @@ Partial Public Class frmMMAN_ex
 
                 ' Only these four columns change on later saves; voyage, callsign, agent and the
                 ' other insert-only values keep what the first save wrote.
-                sSql = "Update hman_edi Set received_ctrn_no = '" + Replace(txRCVNo.Text, "'", "''") + "',container_opt_tax_id = '" + Replace(cbOperator.Text, "'", "''") + "',container_opt_branch = '" + Replace(txOptBranch.Text, "'", "''") + "',arrival_date = '" + String.Format("{0:yyyy-MM-dd HH:mm:ss}", dtpArrival.Value) + "'"
+                sSql = "Update hman_edi Set received_ctrn_no = '" + Replace(txRCVNo.Text, "'", "''") + "',container_opt_tax_id = '" + Replace(cbOperator.Text, "'", "''") + "',container_opt_branch = '" + Replace(txOptBranch.Text, "'", "''") + "',arrival_date = '" + String.Format(System.Globalization.CultureInfo.InvariantCulture, "{0:yyyy-MM-dd HH:mm:ss}", dtpArrival.Value) + "'"
                 sSql = sSql & " Where reference_no = '" + Replace(txRefno.Text, "'", "''") + "'"
 
                 nRtn = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
@@ -145,7 +145,7 @@ Partial Public Class frmMMAN_ex
 
                 ' Every BL row under this reference takes the header's new arrival date, so header
                 ' and BL dates stay equal.
-                sbl = "Update hman_bl_edi Set arrival_date = '" + String.Format("{0:yyyy-MM-dd HH:mm:ss}", dtpArrival.Value) + "'"
+                sbl = "Update hman_bl_edi Set arrival_date = '" + String.Format(System.Globalization.CultureInfo.InvariantCulture, "{0:yyyy-MM-dd HH:mm:ss}", dtpArrival.Value) + "'"
                 sbl = sbl & " Where reference_no = '" + Replace(txRefno.Text, "'", "''") + "'"
                 ' nRtn is replaced by this statement's result, so the message reports the
                 ' hman_bl_edi update only.
