@@ -93,7 +93,7 @@ Partial Public Class frmMMAN_ex
                 sqlstr &= "currency_baf, caf, currency_caf, thc_charge, currency_thc, cy_charge, currency_cy, cfs_charge, currency_cfs, last_user, last_update, active_status)values"
                 ' seq_no and item_no are always 1, so this form writes at most one freight row per
                 ' bill while txFSeq guards it.
-                sqlstr &= "('" & Replace(txRefno.Text, "'", "''") & "','" & Replace(txVoy.Text, "'", "''") & "','" & Replace(txCallsign.Text, "'", "''") & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','" & Replace(txBLNo.Text, "'", "''") & "',1,1,"
+                sqlstr &= "('" & Replace(txRefno.Text, "'", "''") & "','" & Replace(txVoy.Text, "'", "''") & "','" & Replace(txCallsign.Text, "'", "''") & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','" & Replace(txBLNo.Text, "'", "''") & "',1,1,"
                 ' Amounts go into the SQL unquoted, so gen.FormatNumber must return a valid
                 ' numeric literal for every field, including empty ones.
                 sqlstr &= gen.FormatNumber(txFrieght.Text, "2") & ",'" & Replace(cbCurrFrieght.Text, "'", "''") & "'," & gen.FormatNumber(txBasic.Text, "2") & ",'" & Replace(cbCurrBasic.Text, "'", "''") & "',"
