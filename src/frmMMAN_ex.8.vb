@@ -54,7 +54,7 @@ Partial Public Class frmMMAN_ex
             sXML_Data = gen.FullSpace(txRefno.Text, 13) + gen.FullSpace(txRCVNo.Text, 17) + gen.FullSpace(txShipId.Text, 17) _
                     + gen.FullZero(txShipBranch.Text, 6)
             sXML_Data += gen.FullSpace(cbOperator.Text, 17) + gen.FullZero(txOptBranch.Text, 6) + gen.FullSpace(txCallsign.Text, 35) + gen.FullSpace(txVoy.Text, 17) _
-                    + gen.FullSpace(dtpArrival.Value.ToString("yyyyMMdd"), 8) _
+                    + gen.FullSpace(dtpArrival.Value.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture), 8) _
                     + gen.FullSpace(txUserId.Text, 35)
             ' After the delete above, the file normally does not exist, so the header starts a new
             ' file.
