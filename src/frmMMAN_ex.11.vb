@@ -71,7 +71,7 @@ Partial Public Class frmMMAN_ex
             HVSL = gen.FullSpace(Mid(txVoy.Text, 1, 10), 10)
             HCALLSIGN = gen.FullSpace(Mid(txCallsign.Text, 1, 7), 7)
             HSPARE = gen.FullSpace("", 4)
-            HETA = gen.FullSpace(dtpArrival.Value.ToString("yyyyMMdd"), 8)
+            HETA = gen.FullSpace(dtpArrival.Value.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture), 8)
             ' Only "EXPORT" and "IMPORT" set a cargo type; the comparison ignores case because
             ' both sides are upper-cased.
             If UCase(txProcess.Text) = "EXPORT" Then
