@@ -90,7 +90,7 @@ Partial Public Class frmMMAN_ex
             ' The arrival time is not captured, so its 4 characters are always blank.
             sTime = gen.FullSpace("", 4)
             ' yyyyMMdd always gives exactly 8 characters, for example 20240105.
-            sArrDate = gen.FullSpace((dtpArrival.Value.ToString("yyyyMMdd")), 8)
+            sArrDate = gen.FullSpace((dtpArrival.Value.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture)), 8)
             ' EXPORT maps to 22 and IMPORT maps to 23. Any other text leaves sProcess empty, and
             ' the header line is then 2 characters short.
             If UCase(txProcess.Text) = "EXPORT" Then
