@@ -282,7 +282,7 @@ Partial Public Class frmMMAN_ex
             str = "Update hman_edi Set received_ctrn_no = '" & Replace(txRCVNo.Text, "'", "''") & "'"
             str = str & ",container_opt_tax_id = '" & Replace(Me.cbOperator.Text, "'", "''") & "'"
             str = str & ",container_opt_branch = '" & Replace(Me.txOptBranch.Text, "'", "''") & "'"
-            str = str & ",arrival_date = '" & Me.dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "'"
+            str = str & ",arrival_date = '" & Me.dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
             str = str & ",company_tax_no = '" & Replace(Me.txShipId.Text, "'", "''") & "'"
             str = str & ",company_branch = '" & Replace(Me.txShipBranch.Text, "'", "''") & "'"
             str = str & ",user_id = '" & Replace(Me.txUserId.Text, "'", "''") & "'"
