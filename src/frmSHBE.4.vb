@@ -79,7 +79,7 @@ Partial Public Class frmSHBE
                 sSql &= "pod_pol, processing_indicator, mod_of_transport, xml_user_id, status, last_user, last_update, refer_referenceno)values" _
                      & "('" & QuoteSql(sRefno) & "','" & QuoteSql(cbDoctype.Text) & "','" & QuoteSql(txRCNNo.Text) & "','" & QuoteSql(txComTaxNo.Text) & "','" & QuoteSql(txComBranch.Text) & "','" & QuoteSql(txShipId.Text) & "','" _
                      & QuoteSql(txShipBranch.Text) & "','" & QuoteSql(txCallsign.Text) & "','" & QuoteSql(txVessel.Text) & "','" & QuoteSql(txVoy.Text) & "','" _
-                     & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss") & "','" _
+                     & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture) & "','" _
                      & QuoteSql(txPOD.Text) & "','" & sProcType & "','" & sModtran & "','" & QuoteSql(txUserId.Text) & "','" _
                      & "N','" & QuoteSql(sLoginUser) & "',getdate(),'" & QuoteSql(txRefNoDoc.Text) & "')"
                 iRowdard = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
@@ -336,7 +336,7 @@ Partial Public Class frmSHBE
             sRtb = gen.FullZero(Trim(txShipBranch.Text), 6)
             sRte = gen.FullSpace(Trim(txVessel.Text), 35)
             sRtd = gen.FullSpace(Trim(txVoy.Text), 17)
-            sCid = gen.FullSpace(dtpArrival.Value.ToString("yyyyMMdd"), 8)
+            sCid = gen.FullSpace(dtpArrival.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture), 8)
             sDat = gen.FullSpace(cbDoctype.Text, 10)
             sProType = gen.FullSpace(txRCNNo.Text, 17)
             sRcneNo = gen.FullSpace(txPOD.Text, 5)
