@@ -120,7 +120,7 @@ Partial Public Class frmTshipXML
                     End If
                     Conn.CloseConnection(SqlConn)
 
-                    If Not node.Item("BerthDate").InnerText Is Nothing Then
+                    If Not node.Item("BerthDate") Is Nothing Then
                         ' The berth date gets a midnight time so that the ETA column holds a full
                         ' date-time string.
                         eta = node.Item("BerthDate").InnerText + " 00:00:00"
@@ -184,10 +184,10 @@ Partial Public Class frmTshipXML
                         ' NameOfShip holds the master BL number, which the messages below report
                         ' as the BL No.
                         NameOfShip = node.Item("MasterBL").InnerText
-                        PortLoading = node.Item("PortOfLoading").InnerText
-                        PortDischarge = node.Item("PortOfDischarge").InnerText
+                        If Not node.Item("PortOfLoading") Is Nothing Then PortLoading = node.Item("PortOfLoading").InnerText
+                        If Not node.Item("PortOfDischarge") Is Nothing Then PortDischarge = node.Item("PortOfDischarge").InnerText
 
-                        DischPort = node.Item("ShedNumberReleasePort").InnerText
+                        If Not node.Item("ShedNumberReleasePort") Is Nothing Then DischPort = node.Item("ShedNumberReleasePort").InnerText
 
                         Dim no_nodes As Xml.XmlNodeList
                         no_nodes = node.SelectNodes(".//TotalGrossWeightInfo")
@@ -232,7 +232,7 @@ Partial Public Class frmTshipXML
                         If Not node.Item("ShedNumberReleasePort") Is Nothing Then
                             DischPort = Trim(node.Item("ShedNumberReleasePort").InnerText)
                         Else
-                            drow(10) = ""
+                            DischPort = ""
                         End If
 
                         '---------------Customer Shipper----------------------------
@@ -304,8 +304,11 @@ Partial Public Class frmTshipXML
                                     strsqls = strsqls & "values('" + ship_code + "','" & name_cust _
                                     & "','" & address_ship & "','" & Replace(country_ship, "'", "''") & "','S')"
                                     SqlConn = Conn.OpenConnection(StrConn)
-                                    Conn.Update_Insert_Delete_Data(strsqls, SqlConn)
-                                    Conn.CloseConnection(SqlConn)
+                                    Try
+                                        Conn.Update_Insert_Delete_Data(strsqls, SqlConn)
+                                    Finally
+                                        Conn.CloseConnection(SqlConn)
+                                    End Try
                                 End If
                             Catch ex As Exception
                                 ship_code = ""
@@ -360,8 +363,11 @@ Partial Public Class frmTshipXML
                                     strsqls = strsqls & "values('" + consign_code + "','" & name_cons _
                                     & "','" & address_line & "','" & Replace(country_code, "'", "''") & "','C')"
                                     SqlConn = Conn.OpenConnection(StrConn)
-                                    Conn.Update_Insert_Delete_Data(strsqls, SqlConn)
-                                    Conn.CloseConnection(SqlConn)
+                                    Try
+                                        Conn.Update_Insert_Delete_Data(strsqls, SqlConn)
+                                    Finally
+                                        Conn.CloseConnection(SqlConn)
+                                    End Try
                                 End If
                             Catch ex As Exception
                                 consign_code = ""
