@@ -70,7 +70,7 @@ Partial Public Class frmTshipXML
                 Dim sc As String
                 Dim brokerflag As String
                 If GroupBox2.Enabled = True Then
-                    imp_tran = lsTranship.Items(0).SubItems(18).Text
+                    imp_tran = lsTranship.CheckedItems(0).SubItems(18).Text
                 ElseIf GroupBox3.Enabled = True Then
                     imp_tran = lsTransit.Items(0).SubItems(18).Text
                 End If
@@ -148,7 +148,7 @@ Partial Public Class frmTshipXML
 
                     sSqlst2 = "Insert INTO tship_bl_edi(ReferenceNo,ItemNo,TariffCode,TariffSequence,StatisticalCode,GoodsDescEN,GoodsDescTH "
                     sSqlst2 &= ",LastEntry,label_status,last_user,last_update,active_status)values"
-                    sSqlst2 &= "('" & lsNewref & "','1','0','00000','0','" & imp_tran & "',''"
+                    sSqlst2 &= "('" & lsNewref & "','1','0','00000','0','" & EscapeSql(imp_tran) & "',''"
                     sSqlst2 &= ",'N','N','" & sLoginUser & "',getdate(),'1')"
                     lbF = Conn.Update_Insert_Delete_Data(sSqlst2, SqlConn)
                 End If
@@ -157,7 +157,7 @@ Partial Public Class frmTshipXML
 
                 '---------------TRANSHIP------------------
                 For a = 0 To lsTranship.Items.Count - 1
-                    If lsTranship.Items(a).Checked = True Then
+                    If Trim(sReferenceNo) <> "" AndAlso lsTranship.Items(a).Checked = True Then
                         Dim sSqlstIMP As String
                         Dim sSqlstIMPt As String
                         Dim upf As String
@@ -264,10 +264,10 @@ Partial Public Class frmTshipXML
                         sSqlstIMP &= ", ConsigneeCode, ConsineeName, ConsineeAddress, ConsineeDistrict, ConsineeSubprovince, ConsineeProvince, ConsineePostcode, ConsineeTel, ConsineeCountry"
                         sSqlstIMP &= ", ShipperCode, ShipperName, ShipperAddress, ShipperDistrict, ShipperSubprovince, ShipperProvince, ShipperPostcode, ShipperTel, ShipperCountry"
                         sSqlstIMP &= ", ShippingMarks, Package, PackageUnit, GrossWeight, GrossWeightUnit, POL, ShedNo, OriginCountry, ConsigmentCountry, LastEntry,bl_no_ex,Seq)values"
-                        sSqlstIMP &= "('" & sReferenceNo & "','1','" & bl_noEXtran & "','1','" & vesselname & "','" & podCode & "','" & CDate(arr_date).ToString("yyyy-MM-dd HH:mm:ss") & "'"
-                        sSqlstIMP &= ",'" & consigneecode & "','" & companyname & "','" & companyaddress1 & "','" & district & "','" & subprovince & "','" & province & "','" & postcode & "','','" & country & "'"
-                        sSqlstIMP &= ",'" & shipperCode & "','" & shippercompanyname & "','" & shippercompanyaddress1 & "','" & shipperdistrict & "','" & shippersubprovince & "','" & shipperprovince & "','" & shipperpostcode & "','','" & shippercountry & "'"
-                        sSqlstIMP &= ",'" & shippingmarks & "'," & Replace(packageamount, ",", "") & ",'" & consigneepackageunit & "'," & Replace(consigneegrossweight, ",", "") & ",'" & consigneegrossweightunit & "','" & polCode & "','" & shedno & "','" & Mid(polCode, 1, 2) & "','" & Mid(polCode, 1, 2) & "','N','dummy'," & seqno & ")"
+                        sSqlstIMP &= "('" & sReferenceNo & "','1','" & EscapeSql(bl_noEXtran) & "','1','" & EscapeSql(vesselname) & "','" & EscapeSql(podCode) & "','" & CDate(arr_date).ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                        sSqlstIMP &= ",'" & EscapeSql(consigneecode) & "','" & EscapeSql(companyname) & "','" & EscapeSql(companyaddress1) & "','" & EscapeSql(district) & "','" & EscapeSql(subprovince) & "','" & EscapeSql(province) & "','" & EscapeSql(postcode) & "','','" & EscapeSql(country) & "'"
+                        sSqlstIMP &= ",'" & EscapeSql(shipperCode) & "','" & EscapeSql(shippercompanyname) & "','" & EscapeSql(shippercompanyaddress1) & "','" & EscapeSql(shipperdistrict) & "','" & EscapeSql(shippersubprovince) & "','" & EscapeSql(shipperprovince) & "','" & EscapeSql(shipperpostcode) & "','','" & EscapeSql(shippercountry) & "'"
+                        sSqlstIMP &= ",'" & EscapeSql(shippingmarks) & "'," & Replace(packageamount, ",", "") & ",'" & EscapeSql(consigneepackageunit) & "'," & Replace(consigneegrossweight, ",", "") & ",'" & EscapeSql(consigneegrossweightunit) & "','" & EscapeSql(polCode) & "','" & EscapeSql(shedno) & "','" & EscapeSql(Mid(polCode, 1, 2)) & "','" & EscapeSql(Mid(polCode, 1, 2)) & "','N','dummy'," & seqno & ")"
                         lbF = Conn.Update_Insert_Delete_Data(sSqlstIMP, SqlConn)
 
                     End If
@@ -449,10 +449,10 @@ Partial Public Class frmTshipXML
                         sSqlstIMP &= ", ConsigneeCode, ConsineeName, ConsineeAddress, ConsineeDistrict, ConsineeSubprovince, ConsineeProvince, ConsineePostcode, ConsineeTel, ConsineeCountry"
                         sSqlstIMP &= ", ShipperCode, ShipperName, ShipperAddress, ShipperDistrict, ShipperSubprovince, ShipperProvince, ShipperPostcode, ShipperTel, ShipperCountry"
                         sSqlstIMP &= ", ShippingMarks, Package, PackageUnit, GrossWeight, GrossWeightUnit, POL, ShedNo, LastEntry,bl_no_ex,Seq)values"
-                        sSqlstIMP &= "('" & sReferenceNo & "','" & max.ToString & "','" & bl_noEXtran & "','1','" & vesselname & "','" & podCode & "','" & CDate(arr_date).ToString("yyyy-MM-dd HH:mm:ss") & "'"
-                        sSqlstIMP &= ",'" & consigneecode & "','" & companyname & "','" & companyaddress1 & "','" & district & "','" & subprovince & "','" & province & "','" & postcode & "','','" & country & "'"
-                        sSqlstIMP &= ",'" & shipperCode & "','" & shippercompanyname & "','" & shippercompanyaddress1 & "','" & shipperdistrict & "','" & shippersubprovince & "','" & shipperprovince & "','" & shipperpostcode & "','','" & shippercountry & "'"
-                        sSqlstIMP &= ",'" & shippingmarks & "'," & Replace(packageamount, ",", "") & ",'" & consigneepackageunit & "'," & Replace(consigneegrossweight, ",", "") & ",'" & consigneegrossweightunit & "','" & polCode & "','" & shedno & "','N','dummy'," & seqno & ")"
+                        sSqlstIMP &= "('" & sReferenceNo & "','" & max.ToString & "','" & EscapeSql(bl_noEXtran) & "','1','" & EscapeSql(vesselname) & "','" & EscapeSql(podCode) & "','" & CDate(arr_date).ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                        sSqlstIMP &= ",'" & EscapeSql(consigneecode) & "','" & EscapeSql(companyname) & "','" & EscapeSql(companyaddress1) & "','" & EscapeSql(district) & "','" & EscapeSql(subprovince) & "','" & EscapeSql(province) & "','" & EscapeSql(postcode) & "','','" & EscapeSql(country) & "'"
+                        sSqlstIMP &= ",'" & EscapeSql(shipperCode) & "','" & EscapeSql(shippercompanyname) & "','" & EscapeSql(shippercompanyaddress1) & "','" & EscapeSql(shipperdistrict) & "','" & EscapeSql(shippersubprovince) & "','" & EscapeSql(shipperprovince) & "','" & EscapeSql(shipperpostcode) & "','','" & EscapeSql(shippercountry) & "'"
+                        sSqlstIMP &= ",'" & EscapeSql(shippingmarks) & "'," & Replace(packageamount, ",", "") & ",'" & EscapeSql(consigneepackageunit) & "'," & Replace(consigneegrossweight, ",", "") & ",'" & EscapeSql(consigneegrossweightunit) & "','" & EscapeSql(polCode) & "','" & EscapeSql(shedno) & "','N','dummy'," & seqno & ")"
                         lbF = Conn.Update_Insert_Delete_Data(sSqlstIMP, SqlConn)
 
                     End If
