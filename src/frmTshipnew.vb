@@ -97,6 +97,8 @@ Partial Public Class frmTSHIP
                 SetDataToUI(sNewRefno)
                 Set_DataGrid(sNewRefno)
                 Call Conn.CloseConnection(SqlConn)
+            Else
+                Throw New Exception("Copy Reference Failed")
             End If
         Catch ex As Exception
             Dim DELAPP As String = "Delete From tship_edi where referenceno = '" & sNewRefno & "' "
