@@ -125,6 +125,7 @@ Public Class frmUpdateBL
         sStr = "Select * from hman_bl_edi where reference_no = '" & SqlText(sReferenceNo) & "' order by CAST(seq_no AS int)"
         SqlConn = Conn.OpenConnection("")
         sSQLrec = Conn.SelectDataset(sStr, "t", SqlConn)
+        Conn.CloseConnection(SqlConn)
 
         dt = sSQLrec.Tables("t")
 
@@ -172,6 +173,7 @@ Public Class frmUpdateBL
             Dim sUpdate As String
             Dim sAdd As String
             Dim sWhere As String
+            Dim bUpdated As Boolean = False
 
             For i = 0 To lsUpdate.Items.Count - 1
 
@@ -280,12 +282,13 @@ Public Class frmUpdateBL
                         sSQL = sUpdate & sAdd & sWhere
 
                         Conn.Update_Insert_Delete_Data(sSQL, SqlConn)
+                        bUpdated = True
                         Conn.CloseConnection(SqlConn)
                     End If
                 End If
             Next
 
-            MsgBox("Update Successful")
+            If bUpdated Then MsgBox("Update Successful")
 
             ' Clears the field boxes and values so the next batch starts with nothing ticked.
             Me.chkPOL.Checked = False
@@ -429,7 +432,6 @@ Public Class frmUpdateBL
     ''' </summary>
     Private Sub SetCheckBl()
         Dim sblno As String
-        Dim iint As Integer
         Dim i As Integer
 
         sStr = "Select * from hman_bl_edi where reference_no = '" & _
@@ -444,17 +446,15 @@ Public Class frmUpdateBL
         dt = sSQLrec.Tables("t")
 
         sblno = ""
-        iint = 0
-        iint = 0
         For Each dr In dt.Rows
 
             sblno = dr.Item("bl_no").ToString
 
-            ' Subitems are searched because the item text in column 0 is blank and the BL number
+            ' Column 1 is compared because the item text in column 0 is blank and the BL number
             ' sits in column 1. Every search starts again from row 0.
-            i = lsUpdate.FindItemWithText(sblno, True, iint).Index
-
-            lsUpdate.Items(i).Checked = True
+            For i = 0 To lsUpdate.Items.Count - 1
+                If lsUpdate.Items(i).SubItems(1).Text = sblno Then lsUpdate.Items(i).Checked = True
+            Next
 
         Next
     End Sub
