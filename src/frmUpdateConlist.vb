@@ -33,13 +33,13 @@ Public Class frmUpdateConlist
         Try
             SqlConn = Conn.OpenConnection("")
             sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
+            Conn.CloseConnection(SqlConn)
             With cb_name
                 .DataSource = sSQLrec.Tables(table_name)
                 .DisplayMember = display_name
                 .ValueMember = value_name
                 .DropDownWidth = 300
             End With
-            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
         End Try
@@ -101,7 +101,7 @@ Public Class frmUpdateConlist
         ' Rows are listed in seq_no order. The CAST makes the sort numeric, so "10" comes after
         ' "9" and not after "1".
         sStr = "Select * from baplie_bl_edi where reference_no = '" & modGParam.sReferenceNo.Replace("'", "''") & "' order by CAST(seq_no AS int)"
-        SqlConn = Conn.OpenConnection("") : sSQLrec = Conn.SelectDataset(sStr, "t", SqlConn) : dt = sSQLrec.Tables("t")
+        SqlConn = Conn.OpenConnection("") : sSQLrec = Conn.SelectDataset(sStr, "t", SqlConn) : dt = sSQLrec.Tables("t") : Conn.CloseConnection(SqlConn)
         Dim vContNo As String = "" : Dim Pol As String = "" : Dim vShedNo As String = "" : Dim vdeliveryPlace As String = "" : Dim vISOType As String = ""
         Dim vGrossUnit As String = ""
         lsUpdate.Items.Clear()
@@ -150,7 +150,6 @@ Public Class frmUpdateConlist
                 strWhere = " where reference_no = '" & modGParam.sReferenceNo.Replace("'", "''") & "' "
                 vContSizeType = ""
                 If lsUpdate.Items.Item(i).Checked = True Then
-                    SqlConn = Conn.OpenConnection("")
                     strUpdate = "Update baplie_bl_edi Set "
                     If chkPOL.Checked = True Then
                         If strSet = "" Then
@@ -271,7 +270,7 @@ Public Class frmUpdateConlist
         DDLshowlist(cbISOType, e)
     End Sub
     Private Sub cbISOType_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbISOType.Leave
-        If cbISOType.Text = "" Then Exit Sub
+        If cbISOType.Text = "" OrElse cbISOType.SelectedValue Is Nothing Then Exit Sub
         Dim sSql As String = ""
         sSql = " Select ISOType_Code from ISOType where ISOType_Code = '" & cbISOType.SelectedValue.ToString.Replace("'", "''") & "'"
         Set_Dropdown2(sSql, "ISOType", cbISOType, "ISOType_Code")
@@ -519,7 +518,7 @@ Public Class frmUpdateConlist
     Private Sub cbContStatus_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbContStatus.DropDown
         Dim sSql As String = ""
         ' With nothing chosen, the list is simply rebound.
-        If cbContStatus.Text = "" Then
+        If cbContStatus.Text = "" OrElse cbContStatus.SelectedValue Is Nothing Then
             sSql = " Select STATUS_DESC as Show,STATUS,seq_no  from container_status "
             Set_Dropdown(sSql, "container_status", cbContStatus, "Show", "seq_no")
         Else
@@ -557,6 +556,7 @@ Public Class frmUpdateConlist
             Conn.CloseConnection(SqlConn)
         Else
             txStatus_seq.Text = ""
+            txCon_status.Text = ""
         End If
     End Sub
     Private Sub cbContStatus_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbContStatus.SelectionChangeCommitted
