@@ -200,6 +200,7 @@ Public Class frmUpdateSDetail
         SqlConn = Conn.OpenConnection("")
         sSQLrec = Conn.SelectDataset(sStr, "t", SqlConn)
         dt = sSQLrec.Tables("t")
+        Conn.CloseConnection(SqlConn)
 
         Dim sContNo As String = ""
         Dim sStatusGrid As String = ""
@@ -225,6 +226,7 @@ Public Class frmUpdateSDetail
         Dim sST As String = ""
         Dim sSC As String = ""
         Dim wHERE As String = ""
+        Dim bUpdated As Boolean = False
 
         If lsUpdate.Items.Count > 0 Then
             For x As Integer = 0 To lsUpdate.Items.Count - 1
@@ -257,7 +259,7 @@ Public Class frmUpdateSDetail
                     ' too.
                     wHERE = wHERE & " and container_no = '" & Replace(lsUpdate.Items(x).SubItems(2).Text, "'", "''") & "'"
 
-                    If chkCargo.Checked = True Then
+                    If chkCargo.Checked = True AndAlso cbSCargoType.SelectedValue IsNot Nothing Then
                         If sSC = "" Then
                             ' Cargo type saves the code bound as SelectedValue, not the
                             ' description shown. Status and rack indicator save whatever text is
@@ -280,12 +282,14 @@ Public Class frmUpdateSDetail
 
                     sStr = sST & sSC & wHERE
 
-                    Conn.Update_Insert_Delete_Data(sStr, SqlConn)
+                    If sSC <> "" Then
+                        Conn.Update_Insert_Delete_Data(sStr, SqlConn)
+                        bUpdated = True
+                    End If
                     Conn.CloseConnection(SqlConn)
                 End If
             Next
-            ' This is shown whenever the list has rows, even if none were ticked.
-            MsgBox("Update Successful")
+            If bUpdated Then MsgBox("Update Successful")
 
             chkCargo.Checked = False
             chkCStatus.Checked = False
