@@ -76,13 +76,13 @@ Public Class frmVessel
         Try
             SqlConn = Conn.OpenConnection("")
             sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
+            Conn.CloseConnection(SqlConn)
             With cb_name
                 .DataSource = sSQLrec.Tables(table_name)
                 .DisplayMember = display_name
                 .ValueMember = value_name
                 .DropDownWidth = 300
             End With
-            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
         End Try
@@ -570,7 +570,7 @@ Public Class frmVessel
                                 ref_no = dtcus.Rows(0).Item("reference_no").ToString
                                 strSql = "Update cusrep_det_edi set voyage = '" & SqlEsc(txVoy.Text) & "' "
                                 strSql = strSql & " where reference_no = '" & SqlEsc(ref_no) & "' and port_of_discharge = '" & SqlEsc(txPOD.Text) & "'" & _
-                                " and (flag_accept <> 'A' or flag_accept <> 'O')"
+                                " and (flag_accept <> 'A' and flag_accept <> 'O')"
                                 ChkUpdate = Conn.Update_Insert_Delete_Data(strSql, SqlConn)
                             End If
                         End If
