@@ -34,6 +34,7 @@ Public Class fromPort
             Conn.CloseConnection(modGParam.SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(modGParam.SqlConn)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -70,7 +71,7 @@ Public Class fromPort
 
     Private Sub lsPort_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lsPort.Click
 
-        If lsPort.Items.Count > 0 Then
+        If lsPort.SelectedItems.Count > 0 Then
             txCode.Text = lsPort.SelectedItems(0).SubItems(1).Text
             txName.Text = lsPort.SelectedItems(0).SubItems(2).Text
         End If
