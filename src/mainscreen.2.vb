@@ -13,8 +13,8 @@ Partial Public Class mainscreen
 
     ''' <summary>
     ''' Fills the list for sCase ("CUSREP", "SAOPER", "MMAN" or "CLIS") with the records for refNo.
-    ''' Any other sCase only opens and closes the connection. Every exception is caught, and no
-    ''' message is shown, so a failure can leave a list partly filled.
+    ''' Any other sCase only opens and closes the connection. Every exception is caught and its
+    ''' message is shown, and a failure can leave a list partly filled.
     ''' </summary>
     Private Sub Setdata_Detail(ByVal refNo As String, ByVal sCase As String)
         Try
@@ -72,11 +72,13 @@ Partial Public Class mainscreen
                     ' position in the row array below decides which list column shows them.
                     VesN = dr("voyage").ToString
                     voy = dr("port_of_discharge").ToString
-                    ' A null arrival_date becomes an empty string, which CDate rejects. The
-                    ' exception then ends the whole load at this row, and the rows after it are
-                    ' not listed.
-                    Dim xdate As Date = CDate(dr("arrival_date").ToString)
-                    portd = xdate.ToString("dd/MM/yyyy hh:mm:ss")
+                    ' A null arrival_date leaves the date column empty.
+                    If IsDBNull(dr("arrival_date")) Then
+                        portd = ""
+                    Else
+                        Dim xdate As Date = CDate(dr("arrival_date").ToString)
+                        portd = xdate.ToString("dd/MM/yyyy HH:mm:ss")
+                    End If
                     adnos = dr("ad_no").ToString
 
                     ' Codes are compared case-sensitively. Any value other than A, O, S, E, C or
@@ -194,8 +196,8 @@ Partial Public Class mainscreen
                     Dim newcomp As String = ""
 
                     ' If several agents share the tax id, the last row read wins. With no match
-                    ' VesN is left unchanged, so it still holds the previous record's agent name,
-                    ' or an empty string for the first record.
+                    ' VesN is an empty string.
+                    VesN = ""
                     For Each dr2 In dt2.Rows
                         VesN = dr2("shipagent_name").ToString
                     Next
@@ -487,9 +489,10 @@ Partial Public Class mainscreen
             ' This closes the connection after the loading branch, even when no branch matched.
             Conn.CloseConnection(modGParam.SqlConn)
         Catch ex As Exception
-            ' The exception is dropped after the connection is closed, so the caller cannot tell a
+            ' The error message is shown after the connection is closed, so the user can tell a
             ' failed load from a reference with no records.
             Conn.CloseConnection(modGParam.SqlConn)
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
