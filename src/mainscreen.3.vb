@@ -198,6 +198,7 @@ Partial Public Class mainscreen
                         PS_status = "New"
                     End If
                     ItemNo = drBl("ItemNo").ToString
+                    Conn.CloseConnection(SqlConn)
                     SqlConn = Conn.OpenConnection("")
                     Dim Bl_im As String = ""
                     Dim Mode_im As String = ""
