@@ -218,15 +218,15 @@ Partial Public Class mainscreen
                     ' Status A or U shows green and E or R yellow. Any other status keeps the
                     ' default background.
                     If vFileOrg = "A" Or vFileOrg = "U" Then
-                        lst_detail.Items(I - 1).BackColor = Color.LimeGreen 'A,U LimeGreen
+                        wItem.BackColor = Color.LimeGreen 'A,U LimeGreen
                     End If
                     If vFileOrg = "E" Or vFileOrg = "R" Then
-                        lst_detail.Items(I - 1).BackColor = Color.Yellow 'E,R Yellow
+                        wItem.BackColor = Color.Yellow 'E,R Yellow
                     End If
                     ' Checked last, so a RED msg_code turns the row red whatever its status colour
                     ' was.
                     If (UCase(vType) = "RED") Then
-                        lst_detail.Items(I - 1).BackColor = Color.Red
+                        wItem.BackColor = Color.Red
                     End If
                 Next
             End If
@@ -234,6 +234,7 @@ Partial Public Class mainscreen
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MessageBox.Show(ex.Message)
         End Try
     End Function
     Private Sub lst_header_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lst_header.ColumnClick
@@ -547,9 +548,9 @@ Partial Public Class mainscreen
         Else
             Qu = " Select vessel+'       | '+callsign as Show,callsign  from callsign "
             Text_H = ""
-            ' Requires a selected value. SelectedValue.ToString throws when text was typed without
-            ' picking an item.
-            Text_H = SetCursorDDL(Qu, "tbl_Port", " Where callsign = '" & cbVessel.SelectedValue.ToString.Replace("'", "''") & "'")
+            ' Uses the selected value, or the typed text when text was typed without picking an
+            ' item.
+            Text_H = SetCursorDDL(Qu, "tbl_Port", " Where callsign = '" & If(cbVessel.SelectedValue Is Nothing, cbVessel.Text, cbVessel.SelectedValue.ToString).Replace("'", "''") & "'")
             Call Set_Dropdown(Qu, "tblPort", cbVessel, "Show", "callsign")
             ' Only a match above index 0 is reselected. Otherwise the selection stays as
             ' Set_Dropdown left it.
