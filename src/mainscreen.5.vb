@@ -166,6 +166,7 @@ Partial Public Class mainscreen
             sSQLrec = Conn.SelectDataset(StrSqlControl, "tblControl", modGParam.SqlConn)
 
             dt = sSQLrec.Tables("tblControl")
+            Conn.CloseConnection(modGParam.SqlConn)
             lst_header_im.Items.Clear()
             For Each dr In dt.Rows
                 dstt = New DataSet
@@ -244,6 +245,7 @@ Partial Public Class mainscreen
 
         Catch ex As Exception
             Conn.CloseConnection(modGParam.SqlConn)
+            MsgBox(ex.Message)
         End Try
     End Sub
 
