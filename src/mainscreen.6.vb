@@ -57,11 +57,14 @@ Partial Public Class mainscreen
                     i += 1
                     SBillwtPol = dr("voyage").ToString
                     SYardL = dr("port_of_discharge").ToString
-                    ' A null arrival_date becomes "" through ToString, and CDate("") throws. That
-                    ' ends the whole loop through the catch block, so one bad date hides every
-                    ' later row. Parsing follows the current culture.
-                    RdDate = CDate(dr("arrival_date").ToString)
-                    SYardP = RdDate.ToString("dd/MM/yyyy hh:mm:ss")
+                    ' A null arrival_date leaves the date column blank. Parsing follows the
+                    ' current culture.
+                    If IsDBNull(dr("arrival_date")) Then
+                        SYardP = ""
+                    Else
+                        RdDate = CDate(dr("arrival_date").ToString)
+                        SYardP = RdDate.ToString("dd/MM/yyyy HH:mm:ss")
+                    End If
                     SSealNo = dr("ad_no").ToString
 
                     ' The status letter is compared case-sensitively. Any value other than A, O,
@@ -164,6 +167,7 @@ Partial Public Class mainscreen
                     ds1 = Conn.SelectDataset(sSQL, "comname", SqlConn)
                     dt1 = ds1.Tables("comname")
                     Dim sCom As String = ""
+                    SBillwtPol = ""
                     For Each dr2 In dt1.Rows
                         SBillwtPol = dr2("shipagent_name").ToString
                     Next dr2
