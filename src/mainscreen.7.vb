@@ -217,8 +217,7 @@ Partial Public Class mainscreen
             If dt.Rows.Count <= 0 Then
             Else
                 For Each dr In dt.Rows
-                    ' irec numbers the rows from 1 in query order, which is newest first. It is
-                    ' also used below to find the row's position in the list.
+                    ' irec numbers the rows from 1 in query order, which is newest first.
                     irec = irec + 1
 
                     gt_doc_no = dr("doc_no").ToString
@@ -243,20 +242,20 @@ Partial Public Class mainscreen
                     AnyData = New String() {"", CStr(irec), gt_doc_no, gt_msg_desc, gt_msg_status, stime, gt_port_code}
                     wItem = New ListViewItem(AnyData)
                     lst_detail.Items.Add(wItem)
-                    ' Colours are set by position. Items(irec - 1) is the row just added only if
-                    ' each Add appends to the end of the list cleared above.
+                    ' Colours are set on the item just added, wherever a sort places it in the
+                    ' list.
                     If gt_msg_status = "A" Then
-                        lst_detail.Items(irec - 1).BackColor = Color.LimeGreen
+                        wItem.BackColor = Color.LimeGreen
                     End If
                     If gt_msg_status = "E" Or gt_msg_status = "R" Then
-                        lst_detail.Items(irec - 1).BackColor = Color.Yellow
+                        wItem.BackColor = Color.Yellow
                     End If
 
                     ' This check comes after the status checks, so a RED message code overrides
                     ' the green or yellow status colour. Statuses other than A, E and R keep the
                     ' default colour.
                     If UCase(gt_msg_code) = "RED" Then
-                        lst_detail.Items(irec - 1).BackColor = Color.Red
+                        wItem.BackColor = Color.Red
                     End If
 
                 Next
@@ -265,6 +264,7 @@ Partial Public Class mainscreen
 
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MessageBox.Show(ex.Message)
         End Try
 
     End Function
@@ -574,8 +574,8 @@ Partial Public Class mainscreen
         Else
             ssql = " Select vessel+'       | '+callsign as Show,callsign  from callsign "
             s = ""
-            ' This needs a picked item; if SelectedValue is Nothing, ToString throws.
-            s = SetCursorDDL(ssql, "tbl_Port", " Where callsign = '" & Replace(cbVessel_im.SelectedValue.ToString, "'", "''") & "'")
+            ' If no item is picked, SelectedValue is Nothing and an empty callsign is used.
+            s = SetCursorDDL(ssql, "tbl_Port", " Where callsign = '" & Replace(Convert.ToString(cbVessel_im.SelectedValue), "'", "''") & "'")
 
             Set_Dropdown(ssql, "tblPort", cbVessel_im, "Show", "callsign")
             ' The search starts after index 1 and returns -1 when there is no match. In that case
@@ -600,12 +600,12 @@ Partial Public Class mainscreen
         Dim i As Integer = UBound(Arr_Port)
 
         If UBound(Arr_Port) > 0 Then
-            ssql = " Select * from callsign where callsign = '" & Replace(Arr_Port(1), "'", "''") & "'"
+            ssql = " Select * from callsign where callsign = '" & Replace(Trim(Arr_Port(1)), "'", "''") & "'"
             ' This fills cbVessel, not cbVessel_im.
             Set_Dropdown2(ssql, "vessel", cbVessel, "vessel")
-            ' Element 1 is not trimmed here, so the callsign keeps the leading space that the
+            ' Element 1 is trimmed here, so the callsign loses the leading space that the
             ' display format puts after "|".
-            txCallsign_im.Text = Arr_Port(1)
+            txCallsign_im.Text = Trim(Arr_Port(1))
         End If
 
     End Sub
