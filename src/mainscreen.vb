@@ -99,6 +99,7 @@ Partial Public Class mainscreen
                 dt_p = ds_p.Tables("vessel")
 
                 ' If several callsign rows match, the vessel from the last one is shown.
+                t_vessel = ""
                 For Each dr_vessel In dt_p.Rows
                     t_vessel = dr_vessel("vessel").ToString
                 Next
