@@ -84,7 +84,7 @@ Public Class tracking
                     vReference_No = dr("reference_no").ToString
                     vTraNo = dr("received_ctrn_no").ToString
                     ' CDate throws on an empty or unparsable arrival_date. The Catch then stops
-                    ' the loop, leaving the rows added so far and showing no message.
+                    ' the loop, leaving the rows added so far and showing the error message.
                     vDate = CDate(dr("arrival_date").ToString).ToString("dd/MM/yyyy HH:mm:ss")
                     PDYear = dr("voyage").ToString
                     infor = dr("callsign").ToString
@@ -96,6 +96,7 @@ Public Class tracking
             End If
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MsgBox(ex.Message)
         End Try
 
     End Function
@@ -136,24 +137,23 @@ Public Class tracking
                     ' missing stamp gives a partial or blank date instead of an error.
                     vDate = Mid(dr("s").ToString, 7, 2) & "/" & Mid(dr("s").ToString, 5, 2) & "/" & Mid(dr("s").ToString, 1, 4) & " " & Mid(dr("s").ToString, 9, 2) & ":" & Mid(dr("s").ToString, 11, 2) & ":" & Mid(dr("s").ToString, 13, 2)
 
-                    ' vSeq is stored as the Seq. column text. Item colours below are applied by
-                    ' position, not by this value.
+                    ' vSeq is stored as the Seq. column text. Item colours below are applied to
+                    ' the item just added, not by this value.
                     AnyData = {"", vSeq, vDocNo, vMeg_desc, vMsg_status, vDate, vPort_Code}
                     wItem = New ListViewItem(AnyData)
                     lst_detail.Items.Add(wItem)
                     If vMsg_status = "A" Then
-                        ' vSeq - 1 finds the item just added, which holds only while lst_detail
-                        ' starts empty and every row is appended in order.
-                        lst_detail.Items.Item(vSeq - 1).BackColor = Color.LimeGreen
+                        ' wItem is the item just added, wherever a sorter places it in the list.
+                        wItem.BackColor = Color.LimeGreen
                     End If
                     ' These checks run in order, so a later match replaces the colour: A turns
                     ' green, E or R turns yellow, and a msg_code of RED (any case) turns red over
                     ' both.
                     If vMsg_status = "E" Or vMsg_status = "R" Then
-                        lst_detail.Items.Item(vSeq - 1).BackColor = Color.Yellow
+                        wItem.BackColor = Color.Yellow
                     End If
                     If UCase(vMeg_Code) = "RED" Then
-                        lst_detail.Items.Item(vSeq - 1).BackColor = Color.Red
+                        wItem.BackColor = Color.Red
                     End If
                 Next
             End If
@@ -162,6 +162,7 @@ Public Class tracking
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MsgBox(ex.Message)
         End Try
     End Function
 
@@ -509,8 +510,8 @@ Public Class tracking
     End Class
 
     ''' <summary>
-    ''' Sorts a ListView by one column. It compares as Decimal when the value parses, otherwise as
-    ''' case-insensitive text, and can be flipped by Order.
+    ''' Sorts a ListView by one column. It compares as Decimal when both values parse, puts numbers
+    ''' before text, otherwise compares as case-insensitive text, and can be flipped by Order.
     ''' </summary>
     Class ListViewColumnSorter
 
@@ -531,12 +532,19 @@ Public Class tracking
             Dim listviewX As ListViewItem = CType(x, ListViewItem)
             Dim listviewY As ListViewItem = CType(y, ListViewItem)
             Dim xx As Decimal = 0
+            Dim yy As Decimal = 0
 
             Try
-                ' Only x decides whether the column is numeric. If x parses but y does not, CDec
-                ' throws, the Catch leaves compareResult at 0, and the two rows count as equal.
-                If Decimal.TryParse(listviewX.SubItems(ColumnToSort).Text, xx) Then
-                    compareResult = Decimal.Compare(CDec(listviewX.SubItems(ColumnToSort).Text), CDec(listviewY.SubItems(ColumnToSort).Text))
+                ' Two numeric values compare as numbers, a numeric value sorts before a
+                ' non-numeric one, and two non-numeric values compare as text.
+                Dim xIsNum As Boolean = Decimal.TryParse(listviewX.SubItems(ColumnToSort).Text, xx)
+                Dim yIsNum As Boolean = Decimal.TryParse(listviewY.SubItems(ColumnToSort).Text, yy)
+                If xIsNum And yIsNum Then
+                    compareResult = Decimal.Compare(xx, yy)
+                ElseIf xIsNum Then
+                    compareResult = -1
+                ElseIf yIsNum Then
+                    compareResult = 1
                 Else
                     compareResult = ObjectCompare.Compare(listviewX.SubItems(ColumnToSort).Text, listviewY.SubItems(ColumnToSort).Text)
                 End If
