@@ -175,6 +175,9 @@ Partial Public Class frmTshipXML
         sSQLrec = Conn.SelectDataset(s, "t", SqlConn)
         dt = sSQLrec.Tables("t")
         lsTranship.Items.Clear()
+        lsTransit.Items.Clear()
+        GroupBox2.Enabled = False
+        GroupBox3.Enabled = False
         Dim BLno, L_D, pol, grweight, Shipper, Consign, Country, strcargo As String
 
         For Each dr In dt.Rows
