@@ -82,12 +82,15 @@ Partial Public Class frmTshipXML
                     ' This query starts at xmlsuppdel, so each row gets the TaxNumber of its own
                     ' FreightForwarderInfo.
                     queryCustomer = xmlsuppdel.SelectNodes("FreightForwarderInfo")
-                    For Each supdel As Object In queryCustomer
-                        customerselect = supdel.Item("TaxNumber").InnerText
-                    Next
-                    Conn.CloseConnection(modGParam.SqlConn)
+                    Try
+                        For Each supdel As Object In queryCustomer
+                            customerselect = supdel.Item("TaxNumber").InnerText
+                        Next
+                    Finally
+                        Conn.CloseConnection(modGParam.SqlConn)
+                    End Try
 
-                    If Not xmlsuppdel("MasterBL").InnerText Is Nothing Then
+                    If Not xmlsuppdel("MasterBL") Is Nothing Then
                         MasterBL = xmlsuppdel("MasterBL").InnerText
 
                     End If
@@ -96,7 +99,7 @@ Partial Public Class frmTshipXML
                     chardecharge = "BY TRUCK"
                     querypurpose = xmlsuppdel.SelectNodes("DateInfo")
                     For Each supdel As Object In querypurpose
-                        If Not supdel.Item("Arrival").InnerText Is Nothing Then
+                        If Not supdel.Item("Arrival") Is Nothing Then
                             ' Arrival is taken as a bare date, and midnight is appended to form a
                             ' date-time string.
                             shDate = supdel.Item("Arrival").InnerText + " 00:00:00"
@@ -104,7 +107,7 @@ Partial Public Class frmTshipXML
                             shDate = ""
                         End If
                     Next
-                    queryPort = doc.SelectNodes("/CustomsCarManifest/DocumentControl/PortInfo")
+                    queryPort = xmlsuppdel.SelectNodes("PortInfo")
                     For Each supdel As Object In queryPort
                         strLoading = supdel.Item("Loading").InnerText
                         strPlace = supdel.Item("Discharge").InnerText
@@ -311,7 +314,7 @@ Partial Public Class frmTshipXML
                                 End If
 
                             Catch ex As Exception
-                                shipsupply = ""
+                                ConsigneeSupply = ""
                             End Try
 
                         Next
