@@ -247,8 +247,11 @@ Partial Public Class frmTshipXML
                                     ' The insert opens its own connection on StrConn and closes it
                                     ' again, reassigning SqlConn.
                                     SqlConn = Conn.OpenConnection(StrConn)
-                                    Conn.Update_Insert_Delete_Data(sqlInsert, SqlConn)
-                                    Conn.CloseConnection(SqlConn)
+                                    Try
+                                        Conn.Update_Insert_Delete_Data(sqlInsert, SqlConn)
+                                    Finally
+                                        Conn.CloseConnection(SqlConn)
+                                    End Try
                                 End If
 
                             Catch ex As Exception
@@ -309,8 +312,11 @@ Partial Public Class frmTshipXML
 
                                     sqlInsert = sqlInsert & "values('" & ConsigneeSupply & "','" & conName & "','" & conaddress & "','" & Replace(ConCountryCode, "'", "''") & "','C')"
                                     SqlConn = Conn.OpenConnection(StrConn)
-                                    Conn.Update_Insert_Delete_Data(sqlInsert, SqlConn)
-                                    Conn.CloseConnection(SqlConn)
+                                    Try
+                                        Conn.Update_Insert_Delete_Data(sqlInsert, SqlConn)
+                                    Finally
+                                        Conn.CloseConnection(SqlConn)
+                                    End Try
                                 End If
 
                             Catch ex As Exception
