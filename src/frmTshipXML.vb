@@ -324,10 +324,10 @@ Partial Public Class frmTshipXML
                 End If
 
                 Dim goodDesc As String
-                goodDesc = lsTranship.Items(0).SubItems(18).Text
+                goodDesc = lsTranship.CheckedItems(0).SubItems(18).Text
                 sSqlst2 = "Insert INTO tship_bl_edi(ReferenceNo,ItemNo,TariffCode,TariffSequence,StatisticalCode,GoodsDescEN,GoodsDescTH "
                 sSqlst2 &= ",LastEntry,label_status,last_user,last_update,active_status)values"
-                sSqlst2 &= "('" & sReferenceNo & "','" & max.ToString & "','0','00000','0','" & goodDesc & "',''"
+                sSqlst2 &= "('" & sReferenceNo & "','" & max.ToString & "','0','00000','0','" & EscapeSql(goodDesc) & "',''"
                 sSqlst2 &= ",'N','N','" & sLoginUser & "',getdate(),'1')"
                 ' The max query above closed the connection again, so it is opened for the insert as in the new-declaration branch.
                 SqlConn = Conn.OpenConnection("")
