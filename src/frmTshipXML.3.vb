@@ -76,7 +76,7 @@ Partial Public Class frmTshipXML
                 dsa = New DataSet
                 dta = New DataTable
 
-                TranshipmentType = lsTransit.Items(0).SubItems(18).Text
+                TranshipmentType = lsTransit.CheckedItems(0).SubItems(18).Text
                 sconapp = " Select * from profile_applicant"
                 broker_flag = ""
                 dsa = Conn.SelectDataset(sconapp, "profile_applicant", SqlConn)
@@ -160,7 +160,7 @@ Partial Public Class frmTshipXML
                 Conn.CloseConnection(SqlConn)
 
                 For y = 0 To lsTransit.Items.Count - 1
-                    If lsTransit.Items(y).Checked Then
+                    If Trim(sReferenceNo) <> "" AndAlso lsTransit.Items(y).Checked Then
                         Dim sSQLIMP, sSQLCont, bl_no_ex, mbl_no_ex, bl_no As String
                         Dim iCount As Integer
                         Dim ImporterCode, ImporterTax, ImporterBranch, ImporterName, ImporterTel, ImporterAddress, ImporterDistrict, ImporterSubprovince, ImporterProvince, ImporterPostcode, ImporterCountry As String
@@ -336,7 +336,7 @@ Partial Public Class frmTshipXML
 
 
                 'Tariff Detail 
-                TranshipmentType = lsTransit.Items(0).SubItems(18).Text
+                TranshipmentType = lsTransit.CheckedItems(0).SubItems(18).Text
                 'Update  tariff detail table
                 sSQLTS2 = "Insert INTO tship_bl_edi(ReferenceNo,ItemNo,TariffCode,TariffSequence,StatisticalCode,GoodsDescEN,GoodsDescTH "
                 sSQLTS2 = sSQLTS2 & ",LastEntry,label_status,last_user,last_update,active_status)values"
