@@ -200,6 +200,37 @@ Public Class TshipTests
         UI.Run(Sub() frm.Close())
     End Sub
 
+    ' Issue 39: only the second transhipment B/L is ticked; the item takes its goods description, an
+    ' apostrophe included.
+    <Fact>
+    Public Sub ImportXmlTakesTheGoodsDescriptionOfTheTickedBl()
+        Tship.Arrange()
+        Dim path = Tship.Folder("mman_zlt39.xml")
+        IO.File.WriteAllText(path, String.Join(vbCrLf, {
+            "<?xml version=""1.0"" encoding=""UTF-8""?>",
+            "<CustomsMasterSeaCargoManifest xmlns=""http://ebxml.customs.go.th/XMLSchema/CustomsMasterSeaCargoManifest_1_00"">",
+            "<DocumentControl><ReferenceNumber>MMANZLT0039</ReferenceNumber><ShipAgentInfo><TaxNumber>0105599999999</TaxNumber></ShipAgentInfo>",
+            "<VoyageNumber>V3901</VoyageNumber><Callsign>ZLTIN01</Callsign><BerthDate>2024-05-09</BerthDate></DocumentControl>",
+            Tship.MmanShipment("ZLT39-T1", "3"),
+            Tship.MmanShipment("ZLT39-T2", "3").Replace("SILK ROLLS", "MEN'S SHIRTS"),
+            "</CustomsMasterSeaCargoManifest>"}))
+
+        Dim frm = App.OpenFromMenu(Of frmTSHIP)(App.Main.TransshipmentMessageToolStripMenuItem)
+        Tship.Dialog("frmTshipXML", Sub(f)
+                                        Dim x = CType(f, frmTshipXML)
+                                        x.txPathSource.Text = path
+                                        x.btList.PerformClick()
+                                        x.lsTranship.Items(1).Checked = True
+                                        x.btImTranship.PerformClick()
+                                    End Sub)
+        UI.Run(Sub() Tship.Ctl(Of Button)(frm, "btImXML").PerformClick())
+        Tship.CheckDialogs()
+        Dim ref = UI.RunGet(Function() frm.txRefno.Text)
+        UI.Run(Sub() frm.Close())
+        Assert.Equal("MEN'S SHIRTS ZLT39-T2", App.Query("Select GoodsDescEN from tship_bl_edi Where ReferenceNo = '" & ref & "'").Rows(0)(0).ToString)
+        Assert.Equal("ZLT39-T2", App.Query("Select bl_no from tship_imp_edi Where ReferenceNo = '" & ref & "'").Rows(0)(0).ToString)
+    End Sub
+
     <Fact>
     Public Sub ImportMmanMakesATransshipmentDeclarationFromAnImportManifest()
         Tship.Arrange()
