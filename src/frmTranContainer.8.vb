@@ -99,11 +99,14 @@ Partial Public Class frmTranContainer
             ' The current reference goes into the shared refno and is used in the output file
             ' name.
             refno = txRefno.Text
-            Gen_XmlFileList(refno, "TGDS", in_path, pathuot)
-            ' Kill runs whatever Gen_XmlFileList returned. An exception here skips the message
-            ' box.
-            Kill(in_path)
-            MsgBox("Export XML File To : " & pathuot & " Already")
+            If Gen_XmlFileList(refno, "TGDS", in_path, pathuot) Then
+                ' Kill runs only after the XML file is written. An exception here is reported
+                ' below.
+                Kill(in_path)
+                MsgBox("Export XML File To : " & pathuot & " Already")
+            Else
+                MsgBox("Export XML File Failed")
+            End If
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -358,7 +361,7 @@ Partial Public Class frmTranContainer
             " from tgds_edi Where ReferenceNo = '" & Replace(txRefno.Text, "'", "''") & "'"
             ck = Conn.Update_Insert_Delete_Data(sSQL, SqlConn)
             ' The details are copied only if the header insert reports success. If it fails
-            ' without throwing, no message is shown and nothing is rolled back.
+            ' without throwing, the connection is closed and a failure message is shown.
             If ck = True Then
 
                 '@ Copy Detail Data
@@ -415,6 +418,9 @@ Partial Public Class frmTranContainer
                 SetDataToUI(refno)
                 Set_DataGrid(refno)
                 Conn.CloseConnection(SqlConn)
+            Else
+                Conn.CloseConnection(SqlConn)
+                MsgBox("Copy Reference : " & txRefno.Text & " Failed ")
             End If
         Catch ex As Exception
 
