@@ -470,13 +470,14 @@ Partial Public Class frmTSHIP
 
             refno = Me.txRefno.Text
 
-            Gen_XmlFileList(refno, "TSHIP", in_path, path4)
+            If Gen_XmlFileList(refno, "TSHIP", in_path, path4) Then
+                ' The source text file is deleted only after the XML file is written.
+                Kill(in_path)
 
-            ' The source text file is deleted whether or not Gen_XmlFileList returned True.
-            ' The False return is not checked, so nothing reports a failed conversion.
-            Kill(in_path)
-
-            MsgBox("Export XML File To : " & path4 & " Already")
+                MsgBox("Export XML File To : " & path4 & " Already")
+            Else
+                MsgBox("Export XML File Failed")
+            End If
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
