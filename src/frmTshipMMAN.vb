@@ -333,7 +333,7 @@ Public Class frmTshipMMAN
 
 
                 For ItemLine = 0 To lsTranship.Items.Count - 1
-                    If lsTranship.Items(ItemLine).Checked Then
+                    If Trim(sReferenceNo) <> "" AndAlso lsTranship.Items(ItemLine).Checked Then
 
                         Dim vtariffCode, vchgunit, ccltrate As String
                         Dim vtariffSeq As Long
@@ -482,11 +482,11 @@ Public Class frmTshipMMAN
                             cmdBL = cmdBL & ",'" & SqlText(consignee_code) & "','" & SqlText(consignee_name) & "','" & SqlText(consignee_addr2) & "','" & SqlText(district) & "','" & SqlText(subprovince) & "','" & SqlText(province) & "','" & SqlText(postcode) & "','','" & SqlText(country) & "'"
                             cmdBL = cmdBL & ",'" & SqlText(shipping_code) & "','" & SqlText(snd_name) & "','" & SqlText(snd_addr2) & "','" & SqlText(snd_district) & "','" & SqlText(snd_subprovince) & "','" & SqlText(snd_province) & "','" & SqlText(snd_postcode) & "','','" & SqlText(snd_country) & "'"
                             ' no_of_pkg, gwt and mseq go in without quotes, so they must be
-                            ' numeric text with a point as decimal separator; an empty value
-                            ' leaves a gap in the value list. OriginCountry and ConsigmentCountry
+                            ' numeric text with a point as decimal separator; an empty no_of_pkg
+                            ' or gwt goes in as NULL. OriginCountry and ConsigmentCountry
                             ' both take the first two characters of the POL, for example SGSIN
                             ' gives SG.
-                            cmdBL = cmdBL & ",'" & SqlText(mark_no) & "'," & no_of_pkg & ",'" & SqlText(pkg_unit) & "'," & gwt & ",'" & SqlText(wt_unit) & "','" & SqlText(myPol) & "','" & SqlText(shedno) & "','" & SqlText(Mid(myPol, 1, 2)) & "','" & SqlText(Mid(myPol, 1, 2)) & "','N','dummy'," & mseq & ")"
+                            cmdBL = cmdBL & ",'" & SqlText(mark_no) & "'," & IIf(no_of_pkg = "", "NULL", no_of_pkg) & ",'" & SqlText(pkg_unit) & "'," & IIf(gwt = "", "NULL", gwt) & ",'" & SqlText(wt_unit) & "','" & SqlText(myPol) & "','" & SqlText(shedno) & "','" & SqlText(Mid(myPol, 1, 2)) & "','" & SqlText(Mid(myPol, 1, 2)) & "','N','dummy'," & mseq & ")"
 
                             myCall = Conn.Update_Insert_Delete_Data(cmdBL, SqlConn)
 
@@ -590,11 +590,12 @@ Public Class frmTshipMMAN
                 NewItem = NewItem & "('" & SqlText(sReferenceNo) & "','" & ikNo.ToString & "','0','00000','0','" & SqlText(bl_no) & "',''"
                 NewItem = NewItem & ",'N','N','" & SqlText(sLoginUser) & "',getdate(),'1')"
                 myCall = Conn.Update_Insert_Delete_Data(NewItem, SqlConn)
+                Dim itemAdded As Boolean = myCall
                 Conn.CloseConnection(SqlConn)
 
                 For ItemLine = 0 To lsTranship.Items.Count - 1
 
-                    If lsTranship.Items(ItemLine).Checked Then
+                    If itemAdded AndAlso lsTranship.Items(ItemLine).Checked Then
 
                         Dim vtariffCode, vchgunit, ccltrate As String
                         Dim vtariffSeq As Long
@@ -1138,9 +1139,9 @@ Public Class frmTshipMMAN
 
                     ''Applicant  from ship
 
-                    cmdstr = " Select top 1 * from hman_bl_edi Where reference_no = '" & SqlText(lsTransit.CheckedItems(0).SubItems(2).Text) & "' and cargo_movment in ('3')"
-                    ' As in the transshipment import, this reads the first cargo_movment '3' bill.
-                    ' A manifest with only transit bills therefore leaves pol, goods description
+                    cmdstr = " Select top 1 * from hman_bl_edi Where reference_no = '" & SqlText(lsTransit.CheckedItems(0).SubItems(2).Text) & "' and cargo_movment in ('7','L')"
+                    ' This reads the first cargo_movment '7' or 'L' bill.
+                    ' A manifest with no transit bill therefore leaves pol, goods description
                     ' and all applicant fields empty.
                     brokerage = Conn.SelectDataset(cmdstr, "detail", SqlConn)
                     bTable = brokerage.Tables("detail")
@@ -1246,7 +1247,7 @@ Public Class frmTshipMMAN
                 Conn.CloseConnection(SqlConn)
 
                 For ItemLine = 0 To lsTransit.Items.Count - 1
-                    If lsTransit.Items(ItemLine).Checked Then
+                    If Trim(sReferenceNo) <> "" AndAlso lsTransit.Items(ItemLine).Checked Then
 
                         Dim vtariffCode, vchgunit, ccltrate As String
                         Dim vtariffSeq As Long
@@ -1441,9 +1442,9 @@ Public Class frmTshipMMAN
 
                 Dim bl_no As String = ""
 
-                ' bl_no carries the goods description for the new item, again from a cargo_movment
-                ' '3' bill. The loop below reuses it for BL numbers.
-                Dim rs As String = " Select top 1 * from hman_bl_edi Where reference_no = '" & SqlText(lsTransit.CheckedItems(0).SubItems(2).Text) & "' and cargo_movment in ('3')"
+                ' bl_no carries the goods description for the new item, from a cargo_movment
+                ' '7' or 'L' bill. The loop below reuses it for BL numbers.
+                Dim rs As String = " Select top 1 * from hman_bl_edi Where reference_no = '" & SqlText(lsTransit.CheckedItems(0).SubItems(2).Text) & "' and cargo_movment in ('7','L')"
                 callsig = Conn.SelectDataset(rs, "detail1", SqlConn)
                 cTable = callsig.Tables("detail1")
                 For Each drow In cTable.Rows
