@@ -732,7 +732,7 @@ Public Class frmTshipMMAN
                             cmdBL = cmdBL & "('" & SqlText(sReferenceNo) & "','" & ikNo.ToString & "','" & SqlText(bl_no) & "','1','" & SqlText(sendert_id) & "','" & SqlText(pod) & "','" & CDate(myDate).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
                             cmdBL = cmdBL & ",'" & SqlText(consignee_code) & "','" & SqlText(consignee_name) & "','" & SqlText(consignee_addr2) & "','" & SqlText(district) & "','" & SqlText(subprovince) & "','" & SqlText(province) & "','" & SqlText(postcode) & "','','" & SqlText(country) & "'"
                             cmdBL = cmdBL & ",'" & SqlText(shipping_code) & "','" & SqlText(snd_name) & "','" & SqlText(snd_addr2) & "','" & SqlText(snd_district) & "','" & SqlText(snd_subprovince) & "','" & SqlText(snd_province) & "','" & SqlText(snd_postcode) & "','','" & SqlText(snd_country) & "'"
-                            cmdBL = cmdBL & ",'" & SqlText(mark_no) & "'," & no_of_pkg & ",'" & SqlText(pkg_unit) & "'," & gwt & ",'" & SqlText(wt_unit) & "','" & SqlText(pol) & "','" & SqlText(shedno) & "','N','dummy'," & mseq & ")"
+                            cmdBL = cmdBL & ",'" & SqlText(mark_no) & "'," & IIf(no_of_pkg = "", "NULL", no_of_pkg) & ",'" & SqlText(pkg_unit) & "'," & IIf(gwt = "", "NULL", gwt) & ",'" & SqlText(wt_unit) & "','" & SqlText(pol) & "','" & SqlText(shedno) & "','N','dummy'," & mseq & ")"
 
                             myCall = Conn.Update_Insert_Delete_Data(cmdBL, SqlConn)
                         Next
@@ -1384,7 +1384,7 @@ Public Class frmTshipMMAN
                             cmdBL = cmdBL & ",'" & SqlText(shipping_code) & "','" & SqlText(snd_name) & "','" & SqlText(snd_addr2) & "','" & SqlText(snd_district) & "','" & SqlText(snd_subprovince) & "','" & SqlText(snd_province) & "','" & SqlText(snd_postcode) & "','','" & SqlText(snd_country) & "'"
                             ' The same unquoted numeric rule and the two-letter country taken from
                             ' the POL apply as in the transshipment import.
-                            cmdBL = cmdBL & ",'" & SqlText(mark_no) & "'," & no_of_pkg & ",'" & SqlText(pkg_unit) & "'," & gwt & ",'" & SqlText(wt_unit) & "','" & SqlText(myPol) & "','" & SqlText(shedno) & "','" & SqlText(Mid(myPol, 1, 2)) & "','" & SqlText(Mid(myPol, 1, 2)) & "','N','dummy'," & mseq & ")"
+                            cmdBL = cmdBL & ",'" & SqlText(mark_no) & "'," & IIf(no_of_pkg = "", "NULL", no_of_pkg) & ",'" & SqlText(pkg_unit) & "'," & IIf(gwt = "", "NULL", gwt) & ",'" & SqlText(wt_unit) & "','" & SqlText(myPol) & "','" & SqlText(shedno) & "','" & SqlText(Mid(myPol, 1, 2)) & "','" & SqlText(Mid(myPol, 1, 2)) & "','N','dummy'," & mseq & ")"
 
                             myCall = Conn.Update_Insert_Delete_Data(cmdBL, SqlConn)
 
@@ -1482,11 +1482,12 @@ Public Class frmTshipMMAN
                 NewItem = NewItem & "('" & SqlText(sReferenceNo) & "','" & ikNo.ToString & "','','','','" & SqlText(bl_no) & "',''"
                 NewItem = NewItem & ",'N','N','" & SqlText(sLoginUser) & "',getdate(),'1')"
                 myCall = Conn.Update_Insert_Delete_Data(NewItem, SqlConn)
+                Dim itemAdded As Boolean = myCall
                 Conn.CloseConnection(SqlConn)
 
                 For ItemLine = 0 To lsTransit.Items.Count - 1
 
-                    If lsTransit.Items(ItemLine).Checked Then
+                    If itemAdded AndAlso lsTransit.Items(ItemLine).Checked Then
 
                         Dim vtariffCode, vchgunit, ccltrate As String
                         Dim vtariffSeq As Long
@@ -1620,7 +1621,7 @@ Public Class frmTshipMMAN
                             cmdBL = cmdBL & "('" & SqlText(sReferenceNo) & "','" & ikNo.ToString & "','" & SqlText(bl_no) & "','1','" & SqlText(sendert_id) & "','" & SqlText(pod) & "','" & CDate(myDate).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
                             cmdBL = cmdBL & ",'" & SqlText(consignee_code) & "','" & SqlText(consignee_name) & "','" & SqlText(consignee_addr2) & "','" & SqlText(district) & "','" & SqlText(subprovince) & "','" & SqlText(province) & "','" & SqlText(postcode) & "','','" & SqlText(country) & "'"
                             cmdBL = cmdBL & ",'" & SqlText(shipping_code) & "','" & SqlText(snd_name) & "','" & SqlText(snd_addr2) & "','" & SqlText(snd_district) & "','" & SqlText(snd_subprovince) & "','" & SqlText(snd_province) & "','" & SqlText(snd_postcode) & "','','" & SqlText(snd_country) & "'"
-                            cmdBL = cmdBL & ",'" & SqlText(mark_no) & "'," & no_of_pkg & ",'" & SqlText(pkg_unit) & "'," & gwt & ",'" & SqlText(wt_unit) & "','" & SqlText(pol) & "','" & SqlText(shedno) & "','N','dummy'," & mseq & ")"
+                            cmdBL = cmdBL & ",'" & SqlText(mark_no) & "'," & IIf(no_of_pkg = "", "NULL", no_of_pkg) & ",'" & SqlText(pkg_unit) & "'," & IIf(gwt = "", "NULL", gwt) & ",'" & SqlText(wt_unit) & "','" & SqlText(pol) & "','" & SqlText(shedno) & "','N','dummy'," & mseq & ")"
 
                             myCall = Conn.Update_Insert_Delete_Data(cmdBL, SqlConn)
                         Next
