@@ -293,6 +293,41 @@ Public Class TshipTests
     End Sub
 
     <Fact>
+    Public Sub ImportMmanMakesATransitDeclarationFromATransitOnlyManifest()
+        Tship.Arrange()
+        ' An import manifest whose only B/L is a transit one (7), with no gross weight.
+        Const mm As String = "ZLTMM0000002"
+        App.Exec("Delete From hman_bl_edi Where reference_no = '" & mm & "'")
+        App.Exec("Delete From hman_edi Where reference_no = '" & mm & "'")
+        App.Exec("Insert INTO hman_edi(seq_no,reference_no,received_ctrn_no,voyage,callsign,arrival_date,processing_indicator,port_of_discharge,company_tax_no,company_branch) " &
+                 "values(2,'" & mm & "','MMANZLT02','V0505','ZLTIN01','2024-05-05 00:00:00','23','THQZ1','0105599999999','000000')")
+        App.Exec("Insert INTO hman_bl_edi(seq_no,reference_no,bl_no,pol,port_of_discharge,cargo_movment,goods_desc,marks_no,no_of_pkg,pkg_unit,wt_unit,shed_no,consignee_code,shipping_code) " &
+                 "values(1,'" & mm & "','ZLTMM-R2','SGQZ2','THQZ1','7','SILK BALES ZLTMM-R2','MARKS',5,'ZP','KGM','ZL01','ZLTCNEE01','ZLTSHPR01')")
+
+        Dim frm = App.OpenFromMenu(Of frmTSHIP)(App.Main.TransshipmentMessageToolStripMenuItem)
+        Tship.Dialog("frmTshipMMAN", Sub(f)
+                                         Dim x = CType(f, frmTshipMMAN)
+                                         x.cbRefno.Text = mm
+                                         x.btList.PerformClick()
+                                         x.lsSelect.Items(0).Selected = True
+                                         Tship.Raise(x.lsSelect, "OnClick")
+                                         x.Button3.PerformClick()
+                                         x.btImTransit.PerformClick()
+                                     End Sub)
+        UI.Run(Sub() Tship.Ctl(Of Button)(frm, "btImMMAN").PerformClick())
+        Tship.CheckDialogs()
+        Dim ref = UI.RunGet(Function() frm.txRefno.Text)
+        ' The header's applicant and the goods item come from the transit B/L; the B/L goes in
+        ' with no gross weight.
+        Assert.Equal("ZLT APPLICANT CO", App.Query("Select ApplicantNameEN from tship_edi Where ReferenceNo = '" & ref & "' and TranshipmentType = '2'").Rows(0)(0).ToString)
+        Assert.Equal("SILK BALES ZLTMM-R2", App.Query("Select GoodsDescEN from tship_bl_edi Where ReferenceNo = '" & ref & "'").Rows(0)(0).ToString)
+        Dim imp = App.Query("Select bl_no, GrossWeight from tship_imp_edi Where ReferenceNo = '" & ref & "'")
+        Assert.Equal("ZLTMM-R2", imp.Rows(0)("bl_no").ToString)
+        Assert.True(IsDBNull(imp.Rows(0)("GrossWeight")))
+        UI.Run(Sub() frm.Close())
+    End Sub
+
+    <Fact>
     Public Sub HeaderAndItemRulesRefuseBeforeSaving()
         Tship.Arrange()
         Dim before = App.Query("Select * from tship_edi").Rows.Count
