@@ -59,14 +59,12 @@ Partial Public Class mainscreen
 
                 sSQLrec = Conn.SelectDataset(ts, "tblRDetail", modGParam.SqlConn)
                 dt = sSQLrec.Tables("tblRDetail")
-                ' Clearing first keeps item indexes in step with Inout and stops a second call
-                ' from appending duplicate rows.
+                ' Clearing first stops a second call from appending duplicate rows.
                 lsCUSREP.Items.Clear()
 
                 For Each dr In dt.Rows
-                    ' Inout is the index of the item added below. This holds only because the list
-                    ' is cleared first, Inout starts at 0, only one branch runs per call, and the
-                    ' item is added before it is coloured.
+                    ' Inout counts the rows read. The colours below are set on the item just added,
+                    ' wherever a sorter places it in the list.
                     Inout = Inout + 1
                     ' VesN holds the voyage and voy holds the port of discharge here. Only their
                     ' position in the row array below decides which list column shows them.
@@ -159,10 +157,10 @@ Partial Public Class mainscreen
                     ' and "Accept(Red)" stay uncoloured, and the other three office statuses are
                     ' never checked.
                     If UCase(sstatus) = "ACCEPT" Then
-                        lsCUSREP.Items(Inout - 1).BackColor = Color.LimeGreen
+                        wItem.BackColor = Color.LimeGreen
                     End If
                     If Ref377 = "1" Then
-                        lsCUSREP.Items(Inout - 1).BackColor = Color.Red
+                        wItem.BackColor = Color.Red
                     End If
 
                 Next
@@ -274,10 +272,10 @@ Partial Public Class mainscreen
 
 
                     If UCase(sstatus) = "ACCEPT" Then
-                        lsSAOPER.Items(Inout - 1).BackColor = Color.LimeGreen
+                        wItem.BackColor = Color.LimeGreen
                     End If
                     If Ref377 = "1" Then
-                        lsSAOPER.Items(Inout - 1).BackColor = Color.Red
+                        wItem.BackColor = Color.Red
                     End If
 
 
@@ -376,13 +374,13 @@ Partial Public Class mainscreen
                     lsMMAN.Items.Add(wItem)
 
                     If UCase(sstatus) = "ACCEPT" Then
-                        lsMMAN.Items(Inout - 1).BackColor = Color.LimeGreen
+                        wItem.BackColor = Color.LimeGreen
                     End If
                     ' This runs after the green check, so red wins when both apply. RedStatus "1"
                     ' also changes the status text to "Accept(Red)", and that text never matches
                     ' "ACCEPT".
                     If Ref377 = "1" Then
-                        lsMMAN.Items(Inout - 1).BackColor = Color.Red
+                        wItem.BackColor = Color.Red
                     End If
                 Next
 
@@ -477,10 +475,10 @@ Partial Public Class mainscreen
 
 
                     If UCase(sstatus) = "ACCEPT" Then
-                        lsCLIS.Items(Inout - 1).BackColor = Color.LimeGreen
+                        wItem.BackColor = Color.LimeGreen
                     End If
                     If Ref377 = "1" Then
-                        lsCLIS.Items(Inout - 1).BackColor = Color.Red
+                        wItem.BackColor = Color.Red
                     End If
 
                 Next
