@@ -23,7 +23,7 @@ Partial Public Class mainscreen
     ''' Fills the list view chosen by sCase ("CUSREP", "SAOPER", "MMAN" or "CLIS") with the detail
     ''' lines for refNo. Any other sCase opens and closes the connection and changes nothing. Each
     ''' list is cleared before it is filled, so calling again with the same case rebuilds it rather
-    ''' than appending. Any exception is swallowed after the connection is closed, and the list
+    ''' than appending. Any exception is shown after the connection is closed, and the list
     ''' keeps only the rows added before the failure.
     ''' </summary>
     Private Sub Setdata_Detail_im(ByVal refNo As String, ByVal sCase As String)
@@ -40,9 +40,8 @@ Partial Public Class mainscreen
             SBillwtPol = "" : SYardL = "" : SYardP = "" : SSealNo = "" : SCriteria = "" : SCBM_SCBF_Weight = ""
             SEstimate = "" : SCrib = "" : sVesselLine = "" : sVoyageC = "" : Sout5 = "" : Sout6 = ""
             Sout1 = "" : Sout2 = "" : Sout3 = "" : Sout4 = "" : SBM = ""
-            ' i counts the rows added in this call and is used as i - 1 to reach the item just
-            ' added. This holds only because the target list is cleared first, i starts at 0 and
-            ' each call fills a single list.
+            ' i counts the rows added in this call. Colours are set on the item just added,
+            ' wherever a sorter places it in the list.
             i = 0
             'detail
             sSQLcmd = ""
@@ -142,10 +141,10 @@ Partial Public Class mainscreen
                     ' "Accept Original" and acceptance at the other three offices leave it
                     ' uncoloured.
                     If UCase(Sout1) = "ACCEPT" Then
-                        lsCUSREP_im.Items(i - 1).BackColor = Color.LimeGreen
+                        wItem.BackColor = Color.LimeGreen
                     End If
                     If SBM = "1" Then
-                        lsCUSREP_im.Items(i - 1).BackColor = Color.Red
+                        wItem.BackColor = Color.Red
                     End If
                 Next dr
 
@@ -240,10 +239,10 @@ Partial Public Class mainscreen
                     wItem = New ListViewItem(AnyData)
                     lsSAOPER_im.Items.Add(wItem)
                     If UCase(Sout1) = "ACCEPT" Then
-                        lsSAOPER_im.Items(i - 1).BackColor = Color.LimeGreen
+                        wItem.BackColor = Color.LimeGreen
                     End If
                     If SBM = "1" Then
-                        lsSAOPER_im.Items(i - 1).BackColor = Color.Red
+                        wItem.BackColor = Color.Red
                     End If
                 Next dr
             ElseIf sCase = "MMAN" Then
@@ -337,10 +336,10 @@ Partial Public Class mainscreen
                     ' Green is applied before red, so on a row that matches both tests the red
                     ' colour is the one that remains.
                     If UCase(Sout1) = "ACCEPT" Then
-                        lsMMAN_im.Items(i - 1).BackColor = Color.LimeGreen
+                        wItem.BackColor = Color.LimeGreen
                     End If
                     If SBM = "1" Then
-                        lsMMAN_im.Items(i - 1).BackColor = Color.Red
+                        wItem.BackColor = Color.Red
                     End If
                 Next dr
             ElseIf sCase = "CLIS" Then
@@ -423,20 +422,21 @@ Partial Public Class mainscreen
                     wItem = New ListViewItem(AnyData)
                     lsCLIS_im.Items.Add(wItem)
                     If UCase(Sout1) = "ACCEPT" Then
-                        lsCLIS_im.Items(i - 1).BackColor = Color.LimeGreen
+                        wItem.BackColor = Color.LimeGreen
                     End If
                     If SBM = "1" Then
-                        lsCLIS_im.Items(i - 1).BackColor = Color.Red
+                        wItem.BackColor = Color.Red
                     End If
                 Next dr
             End If
 
-            ' The connection is closed on both the normal and the error path. No error is reported
-            ' to the user, so an empty list can mean either no rows or a failed query.
+            ' The connection is closed on both the normal and the error path. An error is shown
+            ' to the user, so an empty list means no rows.
             Conn.CloseConnection(SqlConn)
 
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
