@@ -41,9 +41,9 @@ Partial Public Class mainscreen
         xx = UBound(strArr)
         If UBound(strArr) > 0 Then
             ' Quotes are doubled so the call sign stays inside the SQL literal.
-            sSql = " Select * from callsign where callsign = '" & Replace(strArr(1), "'", "''") & "'"
+            sSql = " Select * from callsign where callsign = '" & Replace(Trim(strArr(1)), "'", "''") & "'"
             Set_Dropdown2(sSql, "vessel", cbVessel, "vessel")
-            txCallsign.Text = strArr(1)
+            txCallsign.Text = Trim(strArr(1))
         End If
     End Sub
     Private Function Set_Dropdown2(ByVal str_sql As String, ByVal table_name As String, ByVal cb_name As ComboBox, ByVal display_name As String)
@@ -190,6 +190,7 @@ Partial Public Class mainscreen
                 dsVessel = Conn.SelectDataset(vs, "vessel", modGParam.SqlConn)
                 dtvessel = dsVessel.Tables("vessel")
                 ' If several callsign rows match, the last one read gives the name.
+                VesselName = ""
                 For Each col In dtvessel.Rows
                     VesselName = col("vessel").ToString
                 Next
