@@ -68,6 +68,7 @@ Partial Public Class mainscreen
 
             sSQLrec = Conn.SelectDataset(StrSqlControl, "tblControl", SqlConn)
             dt = sSQLrec.Tables("tblControl")
+            Conn.CloseConnection(SqlConn)
             ' Cleared first so that calling this again replaces the rows instead of appending to
             ' them.
             lst_header.Items.Clear()
@@ -158,10 +159,10 @@ Partial Public Class mainscreen
             Conn.CloseConnection(SqlConn)
 
         Catch ex As Exception
-            ' Also closed on failure; the error is swallowed, so the list may hold only the rows
+            ' Also closed on failure; the error is shown, and the list may hold only the rows
             ' added before it.
             Conn.CloseConnection(SqlConn)
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
