@@ -156,13 +156,12 @@ Partial Public Class frmMMAN
                 ' A red row reads "Accept(Red)", which is not "ACCEPT", so it never turns green;
                 ' the red check below runs last and wins for any status.
                 If UCase(labelStatus) = "ACCEPT" Then
-                    ' The list was cleared before the loop, so countReord - 1 is the index of the
-                    ' item just added.
-                    lsMMAN.Items(countReord - 1).BackColor = Color.LimeGreen
+                    ' wItem is the item just added, wherever a sorter places it in the list.
+                    wItem.BackColor = Color.LimeGreen
                 End If
 
                 If RedStatus = "1" Then
-                    lsMMAN.Items(countReord - 1).BackColor = Color.Red
+                    wItem.BackColor = Color.Red
                 End If
             Next
             ' Once any line of the reference has a submission status, the receive control number
