@@ -171,13 +171,13 @@ Partial Public Class frmMMAN_ex
                 If UCase(lb_st) = "ACCEPT" Then
 
                     ' Red is applied after green, so a row that is accepted and also has RedStatus
-                    ' "1" always shows red. Items(i - 1) is the item just added, because the list
-                    ' was cleared above and i counts rows from 1.
-                    lsMMAN.Items(i - 1).BackColor = Color.LimeGreen
+                    ' "1" always shows red. wItem is the item just added, wherever a sorter places
+                    ' it in the list.
+                    wItem.BackColor = Color.LimeGreen
                 End If
                 If RedStatus = "1" Then
 
-                    lsMMAN.Items(i - 1).BackColor = Color.Red
+                    wItem.BackColor = Color.Red
                 End If
 
 
