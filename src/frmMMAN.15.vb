@@ -466,9 +466,16 @@ Partial Public Class frmMMAN
             decimalY = Nothing
 
             Try
-                'Both values must be numeric values.
-                If (Decimal.TryParse(listviewX.SubItems(ColumnToSort).Text, decimalX) = True) Then
-                    compareResult = Decimal.Compare(CDec(listviewX.SubItems(ColumnToSort).Text), CDec(listviewY.SubItems(ColumnToSort).Text))
+                ' Two numeric values compare as numbers, a numeric value sorts before a
+                ' non-numeric one, and two non-numeric values compare as text.
+                Dim xIsNum As Boolean = Decimal.TryParse(listviewX.SubItems(ColumnToSort).Text, decimalX)
+                Dim yIsNum As Boolean = Decimal.TryParse(listviewY.SubItems(ColumnToSort).Text, decimalY)
+                If xIsNum And yIsNum Then
+                    compareResult = Decimal.Compare(decimalX, decimalY)
+                ElseIf xIsNum Then
+                    compareResult = -1
+                ElseIf yIsNum Then
+                    compareResult = 1
                 Else
                     ' Compare the two items.
                     compareResult = ObjectCompare.Compare(listviewX.SubItems(ColumnToSort).Text, listviewY.SubItems(ColumnToSort).Text)
