@@ -535,15 +535,22 @@ Public Class frmCancelTranship
             Dim listviewX As ListViewItem
             Dim listviewY As ListViewItem
             Dim DecX As Decimal = 0
+            Dim DecY As Decimal = 0
             ' Cast the objects to be compared to ListViewItem objects.
             listviewX = CType(x, ListViewItem)
             listviewY = CType(y, ListViewItem)
             Try
-                ' Only the left value is tested. If it parses but the right value does not, CDec
-                ' throws, the catch leaves compareResult at 0, and the pair counts as equal.
-                If Decimal.TryParse(listviewX.SubItems(ColumnToSort).Text, DecX) Then
+                ' Two numeric values compare as numbers, a numeric value sorts before a
+                ' non-numeric one, and two non-numeric values compare as text.
+                Dim xIsNum As Boolean = Decimal.TryParse(listviewX.SubItems(ColumnToSort).Text, DecX)
+                Dim yIsNum As Boolean = Decimal.TryParse(listviewY.SubItems(ColumnToSort).Text, DecY)
+                If xIsNum And yIsNum Then
                     ' Compare the numbers
-                    compareResult = Decimal.Compare(CDec(listviewX.SubItems(ColumnToSort).Text), CDec(listviewY.SubItems(ColumnToSort).Text))
+                    compareResult = Decimal.Compare(DecX, DecY)
+                ElseIf xIsNum Then
+                    compareResult = -1
+                ElseIf yIsNum Then
+                    compareResult = 1
                 Else
                     ' Compare the two items.
                     compareResult = ObjectCompare.Compare(listviewX.SubItems(ColumnToSort).Text, listviewY.SubItems(ColumnToSort).Text)
