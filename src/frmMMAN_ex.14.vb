@@ -479,13 +479,19 @@ Partial Public Class frmMMAN_ex
             Dim listviewX As ListViewItem = CType(x, ListViewItem)
             Dim listviewY As ListViewItem = CType(y, ListViewItem)
             Dim decValue As Decimal = 0
+            Dim decValueY As Decimal = 0
             Try
-                ' Numeric comparison is chosen from the first item alone. If the second does not
-                ' parse, CDec throws, the exception is swallowed and the two items count as equal.
-                ' Example: "10" and "9" compare as 10 > 9, while a text comparison would put "10"
-                ' first.
-                If Decimal.TryParse(listviewX.SubItems(ColumnToSort).Text, decValue) Then
-                    compareResult = Decimal.Compare(CDec(listviewX.SubItems(ColumnToSort).Text), CDec(listviewY.SubItems(ColumnToSort).Text))
+                ' Two numeric values compare as numbers, a numeric value sorts before a
+                ' non-numeric one, and two non-numeric values compare as text. Example: "10" and
+                ' "9" compare as 10 > 9, while a text comparison would put "10" first.
+                Dim xIsNum As Boolean = Decimal.TryParse(listviewX.SubItems(ColumnToSort).Text, decValue)
+                Dim yIsNum As Boolean = Decimal.TryParse(listviewY.SubItems(ColumnToSort).Text, decValueY)
+                If xIsNum And yIsNum Then
+                    compareResult = Decimal.Compare(decValue, decValueY)
+                ElseIf xIsNum Then
+                    compareResult = -1
+                ElseIf yIsNum Then
+                    compareResult = 1
                 Else
                     compareResult = ObjectCompare.Compare(listviewX.SubItems(ColumnToSort).Text, listviewY.SubItems(ColumnToSort).Text)
                 End If
