@@ -169,6 +169,34 @@ Public Class MainscreenTests
                End Sub)
     End Sub
 
+    ' Manifest-Import tab: a CUSREP detail line without an arrival date is listed, with the others'
+    ' times on the 24-hour clock; after a sort by description the responses keep their own colours
+    ' (issue 39).
+    <Fact>
+    Public Sub ImportTabDetailListsShowUndatedLinesAndKeepColoursAfterSort()
+        App.Start()
+        App.Exec("Insert Into cusrep_edi (reference_no, processing_indicator, callsign, arrival_date) Values ('P39IM00000001', '23', 'P39CSI', '2026-12-21 10:00:00')")
+        App.Exec("Insert Into cusrep_det_edi (reference_no, voyage, arrival_date) Values ('P39IM00000001', 'V391', '2026-12-21 15:30:00')")
+        App.Exec("Insert Into cusrep_det_edi (reference_no, voyage) Values ('P39IM00000001', 'V392')")
+        For Each r In {New String() {"20261221110000", "P39 ZZ ACCEPTED", "A"}, New String() {"20261221100000", "P39 AA ERROR", "E"}}
+            App.Exec("Insert Into response_msg (seq_no, file_name, created_date, doc_no, doc_type, port_code, item_no, msg_code, msg_desc, msg_status, reference_no, DepartID) " &
+                     "Values ('1', '" & ResponseFile("P39IM00000001", r(0)) & "', getdate(), 'D39', 'VSL', 'THBKK', 1, 'OK', '" & r(1) & "', '" & r(2) & "', 'P39IM00000001', 'TCD')")
+        Next
+        Dim frm = OpenMainscreen()
+        UI.Run(Sub()
+                   frm.txt_sdate_im.Value = New Date(2026, 12, 21) : frm.txt_edate_im.Value = New Date(2026, 12, 21)
+                   frm.txCallsign_im.Text = "P39CSI"
+                   frm.btn_list_im.PerformClick()
+                   frm.lst_header_im.Items(0).Selected = True
+                   Fire(frm.lst_header_im, "Click")
+                   Assert.Equal({"21/12/2026 15:30:00", ""}, frm.lsCUSREP_im.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(7).Text).ToArray())
+                   Fire(frm.lst_detail_im, "ColumnClick", New ColumnClickEventArgs(3))
+                   Fire(frm.lst_header_im, "Click")
+                   Assert.Equal({"E|Yellow", "A|LimeGreen"}, frm.lst_detail_im.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(4).Text & "|" & i.BackColor.Name).ToArray())
+                   frm.Close()
+               End Sub)
+    End Sub
+
     ' Transshipment tab: a click on a row of the CANCEL list shows its responses (issue 25, item 8).
     <Fact>
     Public Sub TransshipmentCancelClickShowsItsResponses()
