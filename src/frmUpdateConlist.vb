@@ -138,6 +138,7 @@ Public Class frmUpdateConlist
         Me.Close()
     End Sub
     Private Sub btUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btUpdate.Click
+        Dim bUpdated As Boolean = False
         If lsUpdate.Items.Count > 0 Then
             For i As Integer = 0 To lsUpdate.Items.Count - 1
                 ' strSet starts empty for every row, so each checked container gets its own UPDATE
@@ -222,16 +223,17 @@ Public Class frmUpdateConlist
                         strWhere = strWhere & " and container_no = '" & lsUpdate.Items.Item(i).SubItems.Item(1).Text.Replace("'", "''") & "'"
                         vFields = strUpdate & strSet & strWhere
                         SqlConn = Conn.OpenConnection("") : Conn.Update_Insert_Delete_Data(vFields, SqlConn) : Conn.CloseConnection(SqlConn)
+                        bUpdated = True
                     End If
                 End If
             Next
             ' The check boxes and inputs are reset only after every row is processed. The success
-            ' message shows whenever the list has rows, whether or not any row was checked.
+            ' message shows only when an update was sent.
             chkPOL.Checked = False : chkDel.Checked = False : chkGUnit.Checked = False : chkShed.Checked = False : chkUnit.Checked = False : chkPOD.Checked = False
             chkCStatus.Checked = False : cbShed.SelectedValue = "" : cbShed.Text = "" : cbGUnit.SelectedValue = "" : cbGUnit.Text = ""
             cbISOType.SelectedValue = "" : cbISOType.Text = "" : cbContStatus.SelectedValue = "" : txCon_status.Text = "" : txStatus_seq.Text = ""
             txDel.Text = "" : txISOType.Text = "" : txPOL.Text = "" : txPOD.Text = ""
-            MsgBox("Update Successful")
+            If bUpdated Then MsgBox("Update Successful")
         End If
         ' Reloading clears all ticks and any column sort.
         SetGrid()
@@ -392,12 +394,13 @@ Public Class frmUpdateConlist
         sStr = "Select * from baplie_bl_edi where reference_no = '" & modGParam.sReferenceNo.Replace("'", "''") & "' " & _
         "and (container_no between ('" & cbContFirst.Text.Replace("'", "''") & "') and ('" & cbContLast.Text.Replace("'", "''") & "')) order by container_no "
         SqlConn = Conn.OpenConnection("") : sSQLrec = Conn.SelectDataset(sStr, "t", SqlConn) : Conn.CloseConnection(SqlConn) : dt = sSQLrec.Tables("t")
-        Dim ContNo As String = "" : Dim Seq As Integer = 0 : Dim itemx As Integer : Seq = 0
+        Dim ContNo As String = ""
         For Each dr In dt.Rows
-            ' FindItemWithText returns the first row, searching subitems too, whose text begins
-            ' with ContNo.
-            ContNo = dr.Item("container_no").ToString : itemx = lsUpdate.FindItemWithText(ContNo, True, Seq).Index
-            lsUpdate.Items.Item(itemx).Checked = True
+            ' Column 1 holds the container number; only an exact match is ticked.
+            ContNo = dr.Item("container_no").ToString
+            For itemx As Integer = 0 To lsUpdate.Items.Count - 1
+                If lsUpdate.Items.Item(itemx).SubItems(1).Text = ContNo Then lsUpdate.Items.Item(itemx).Checked = True
+            Next
         Next
     End Sub
     'Sorting
