@@ -25,6 +25,7 @@ Public Class Track_ErrSchema
 
             sSQLrec = Conn.SelectDataset(StrSqlControl, "tblControl", SqlConn)
             dt = sSQLrec.Tables("tblControl")
+            Conn.CloseConnection(SqlConn)
             ' Clearing first makes each List click replace the rows rather than add to them.
             lst_error.Items.Clear()
 
@@ -117,7 +118,7 @@ Public Class Track_ErrSchema
     End Sub
 
     Private Sub lst_error_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lst_error.Click
-        txt_desc.Text = lst_error.SelectedItems(0).SubItems(6).Text
+        If lst_error.SelectedItems.Count > 0 Then txt_desc.Text = lst_error.SelectedItems(0).SubItems(6).Text
     End Sub
 
 End Class
