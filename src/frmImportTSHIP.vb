@@ -657,6 +657,7 @@ Public Class frmImportTSHIP
         SqlConn = Conn.OpenConnection("")
         sSQLrec = Conn.SelectDataset(str_a, "TGDS", SqlConn)
         dt = sSQLrec.Tables("TGDS")
+        Conn.CloseConnection(SqlConn)
         Dim tship_ship As String = ""
         Dim VesselCountry As String = ""
         Dim refno2 As String = ""
@@ -711,7 +712,7 @@ Public Class frmImportTSHIP
     End Sub
 
     Private Sub lsSelect_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lsSelect.Click
-        If lsSelect.Items.Count > 0 Then
+        If lsSelect.SelectedItems.Count > 0 Then
             Dim ReferenceNo As String = lsSelect.SelectedItems(0).SubItems(1).Text
             Call SetGrid(ReferenceNo)
         End If
@@ -775,6 +776,7 @@ Public Class frmImportTSHIP
             wItem = New ListViewItem(AnyData)
             lsTransit.Items.Add(wItem)
         Next
+        Conn.CloseConnection(SqlConn)
     End Sub
 
     Private Sub btSel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btSel.Click
