@@ -271,7 +271,7 @@ Public Class frmPermitDetail
                 lsPermit.Items.Add(wItem)
             Next
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
         Conn.CloseConnection(SqlConn)
     End Sub
@@ -297,7 +297,7 @@ Public Class frmPermitDetail
     End Sub
 
     Private Sub lsPermit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lsPermit.Click
-        SetUI(Me.lsPermit.SelectedItems(0).SubItems(1).Text)
+        If Me.lsPermit.SelectedItems.Count > 0 Then SetUI(Me.lsPermit.SelectedItems(0).SubItems(1).Text)
     End Sub
 
     Private Sub lsPermit_ItemSelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.ListViewItemSelectionChangedEventArgs) Handles lsPermit.ItemSelectionChanged
@@ -327,6 +327,7 @@ Public Class frmPermitDetail
             Catch ex As Exception
 
             End Try
+            Conn.CloseConnection(SqlConn)
             'update Permit
             SetGrid()
             clearDatail()
