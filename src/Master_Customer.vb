@@ -120,6 +120,7 @@ Public Class Master_Customer
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MsgBox(ex.Message)
         End Try
     End Sub
 #End Region
@@ -411,7 +412,7 @@ Public Class Master_Customer
     ''' its list holds only that country until it is opened again.
     ''' </summary>
     Private Sub lst_Customer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lst_Customer.Click
-        If lst_Customer.Items.Count > 0 Then
+        If lst_Customer.SelectedItems.Count > 0 Then
             fAdd = False
             txt_code.Enabled = False
             Dim str_sql As String
