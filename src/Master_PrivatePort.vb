@@ -87,6 +87,7 @@ Public Class Master_PrivatePort
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -255,7 +256,7 @@ Public Class Master_PrivatePort
     End Sub
 
     Private Sub lst_Customer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lst_Customer.Click
-        If lst_Customer.Items.Count > 0 Then
+        If lst_Customer.SelectedItems.Count > 0 Then
             fAdd = False
             ' Locked because SHNAME is the key the update uses; Add unlocks it again through
             ' emtryField.
