@@ -193,7 +193,7 @@ Partial Public Class frmCLIS
     ''' </summary>
     Private Sub lsSubDet_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lsSubDet.Click
         Dim strSQLString As String
-        If lsSubDet.Items.Count > 0 Then
+        If lsSubDet.SelectedItems.Count > 0 Then
             Dim ds As New DataSet
             With lsSubDet
                 txRackNo.Text = .SelectedItems.Item(0).SubItems(3).Text
