@@ -210,7 +210,7 @@ Partial Public Class frmCLIS_ex
     Private Sub lsSubDet_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lsSubDet.Click
         Dim ds As DataSet
 
-        If lsSubDet.Items.Count > 0 Then
+        If lsSubDet.SelectedItems.Count > 0 Then
             ds = New DataSet
             With lsSubDet
                 txRackNo.Text = .SelectedItems(0).SubItems(3).Text
