@@ -393,7 +393,7 @@ Public Class frmChg1
     End Sub
 
     Private Sub lsSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lsSelect.Click
-        If lsSelect.Items.Count > 0 Then
+        If lsSelect.SelectedItems.Count > 0 Then
             Dim ReferenceNo As String = lsSelect.SelectedItems(0).SubItems(1).Text
 
             SetGrid(ReferenceNo)
