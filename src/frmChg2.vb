@@ -354,7 +354,7 @@ Public Class frmChg2
 
     Private Sub lsSelect_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lsSelect.Click
         Dim sRefno As String
-        If lsSelect.Items.Count > 0 Then
+        If lsSelect.SelectedItems.Count > 0 Then
             sRefno = lsSelect.SelectedItems.Item(0).SubItems(1).Text
             SetGrid(sRefno)
         End If
