@@ -489,7 +489,7 @@ Public Class frmChgCLIS
     ''' Clicking a manifest replaces the container list with that manifest's containers.
     ''' </summary>
     Private Sub lsSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lsSelect.Click
-        If lsSelect.Items.Count > 0 Then
+        If lsSelect.SelectedItems.Count > 0 Then
             Dim refno As String = lsSelect.SelectedItems(0).SubItems(1).Text
             SetGrid(refno)
         End If
