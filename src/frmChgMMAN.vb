@@ -476,7 +476,7 @@ Public Class frmChgMMAN
     End Sub
 
     Private Sub lsSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lsSelect.Click
-        If lsSelect.Items.Count > 0 Then
+        If lsSelect.SelectedItems.Count > 0 Then
             ' This local shadows the shared sReferenceNo, so clicking a manifest only refills the
             ' bill list. The amendment that Import appends to stays the same.
             Dim sReferenceNo As String = lsSelect.SelectedItems(0).SubItems(1).Text
