@@ -444,7 +444,7 @@ Public Class frmChgSAOPER
     ''' Reloads the operator list for the manifest clicked in lsSelect.
     ''' </summary>
     Private Sub lsSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lsSelect.Click
-        If lsSelect.Items.Count > 0 Then
+        If lsSelect.SelectedItems.Count > 0 Then
             Dim sReferenceNo As String = ""
             ' This local hides the sReferenceNo that Import checks, so clicking a row does not
             ' change which re-manifest the details go to.
