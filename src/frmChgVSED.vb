@@ -386,7 +386,7 @@ Public Class frmChgVSED
     End Sub
 
     Private Sub lsSelect_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lsSelect.Click
-        If lsSelect.Items.Count > 0 Then
+        If lsSelect.SelectedItems.Count > 0 Then
             Dim sRefno As String = lsSelect.SelectedItems.Item(0).SubItems(1).Text
         End If
     End Sub
