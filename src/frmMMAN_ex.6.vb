@@ -316,7 +316,7 @@ Partial Public Class frmMMAN_ex
     End Sub
 
     Private Sub lsSubDet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lsSubDet.Click
-        If lsSubDet.Items.Count > 0 Then
+        If lsSubDet.SelectedItems.Count > 0 Then
 
             Dim ds As New DataSet
             Dim sSql As String
