@@ -512,7 +512,7 @@ Partial Public Class frmSHBE
     End Sub
 
     Private Sub lsSubDet_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lsSubDet.Click
-        If lsSubDet.Items.Count > 0 Then
+        If lsSubDet.SelectedItems.Count > 0 Then
             Dim oDS As New DataSet
             With lsSubDet
                 txSDSeq.Text = .SelectedItems(0).SubItems(1).Text
