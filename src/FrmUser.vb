@@ -127,6 +127,7 @@ Public Class FrmUser
     End Sub
 
     Private Sub lst_user_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lst_user.Click
+        If lst_user.SelectedItems.Count = 0 Then Exit Sub
         txt_id.Text = lst_user.SelectedItems(0).SubItems(0).Text
         txt_user.Text = lst_user.SelectedItems(0).SubItems(1).Text
         txt_password.Text = decrypt(lst_user.SelectedItems(0).SubItems(2).Text)
