@@ -296,8 +296,7 @@ Public Class FrmBrokerApplicant
 
     Private Sub lsBroker_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lsBroker.Click
         Dim Sql As String = ""
-        ' This throws if the click leaves no item selected, because SelectedItems(0) is then out
-        ' of range.
+        If lsBroker.SelectedItems.Count = 0 Then Exit Sub
         Sql = lsBroker.SelectedItems(0).SubItems(1).Text()
         Set_DataList(Sql)
     End Sub
