@@ -194,6 +194,7 @@ Partial Public Class Profileconfig
         ' match only agents with an empty code.
         sSQL = "Select company_tax_id from shipagent where shipagent_code = '" & EscapeSqlText(cbCompany.SelectedValue) & "'"
         objDS = Conn.SelectDataset(sSQL, "company_tax_id", SqlConn)
+        Conn.CloseConnection(SqlConn)
         objDS_dropdowndata = objDS.Tables("company_tax_id")
         ' If no row matches, the tax ID and agent code boxes keep their old values. If several
         ' rows match, the last one wins.
