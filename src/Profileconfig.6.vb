@@ -208,6 +208,7 @@ Partial Public Class Profileconfig
         SqlConn = Conn.OpenConnection("")
         sqls = "Select company_tax_id from shipagent where shipagent_code = '" & QuoteSql(cbCompany_nb.SelectedValue) & "'"
         ds_check = Conn.SelectDataset(sqls, "company_tax_id", SqlConn)
+        Conn.CloseConnection(SqlConn)
         dt_check = ds_check.Tables("company_tax_id")
 
         ' If no shipagent row matches, neither text box changes. If several rows match, the last
@@ -227,6 +228,7 @@ Partial Public Class Profileconfig
         ' txShipCode_ts.
         sqls = "Select company_tax_id from shipagent where shipagent_code = '" & QuoteSql(cbCompany_ts.SelectedValue) & "'"
         ds_check = Conn.SelectDataset(sqls, "company_tax_id", SqlConn)
+        Conn.CloseConnection(SqlConn)
         dt_check = ds_check.Tables("company_tax_id")
 
         For Each dr In dt_check.Rows
