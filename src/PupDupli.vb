@@ -117,14 +117,13 @@ Public Class PupDupli
             SqlConn = Conn.OpenConnection("")
 
             sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
+            Conn.CloseConnection(SqlConn)
 
             With cb_name
                 .DataSource = sSQLrec.Tables(table_name)
                 .DisplayMember = display_name
                 .ValueMember = value_name
             End With
-
-            Conn.CloseConnection(SqlConn)
 
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
