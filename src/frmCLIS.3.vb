@@ -266,6 +266,7 @@ Partial Public Class frmCLIS
             Conn.CloseConnection(modGParam.SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(modGParam.SqlConn)
+            MessageBox.Show(ex.Message)
         End Try
 
 
@@ -355,13 +356,13 @@ Partial Public Class frmCLIS
         Try
             modGParam.SqlConn = Conn.OpenConnection("")
             sSQLrec = Conn.SelectDataset(str_sql, table_name, modGParam.SqlConn)
+            Conn.CloseConnection(modGParam.SqlConn)
             With cb_name
                 .DataSource = sSQLrec.Tables(table_name)
                 .DisplayMember = display_name
                 .ValueMember = value_name
                 .DropDownWidth = 300
             End With
-            Conn.CloseConnection(modGParam.SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(modGParam.SqlConn)
         End Try
