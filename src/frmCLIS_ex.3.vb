@@ -313,6 +313,7 @@ Partial Public Class frmCLIS_ex
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -405,13 +406,13 @@ Partial Public Class frmCLIS_ex
         Try
             SqlConn = Conn.OpenConnection("")
             sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
+            Conn.CloseConnection(SqlConn)
             With cb_name
                 .DataSource = sSQLrec.Tables(table_name)
                 .DisplayMember = display_name
                 .ValueMember = value_name
                 .DropDownWidth = 300
             End With
-            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
         End Try
