@@ -312,6 +312,7 @@ Partial Public Class frmCusrep
         Try
             SqlConn = Conn.OpenConnection("")
             sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
+            Conn.CloseConnection(SqlConn)
 
             If sSQLrec.Tables(table_name).Rows.Count > 0 Then
                 With cb_name
@@ -323,7 +324,6 @@ Partial Public Class frmCusrep
                     .ForeColor = Color.Black
                 End With
             End If
-            Conn.CloseConnection(SqlConn)
 
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
