@@ -253,6 +253,7 @@ Partial Public Class frmCusrep_ex
         Try
             SqlConn = Conn.OpenConnection()
             sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
+            Conn.CloseConnection(SqlConn)
             ' When nothing matches, the combobox keeps its current data source and text.
             If sSQLrec.Tables(table_name).Rows.Count > 0 Then
                 With cb_name
@@ -262,7 +263,6 @@ Partial Public Class frmCusrep_ex
                     .DropDownWidth = 300
                 End With
             End If
-            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
         End Try
