@@ -250,6 +250,7 @@ Partial Public Class frmMMAN
         Try
             SqlConn = Conn.OpenConnection("")
             sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
+            Call Conn.CloseConnection(SqlConn)
             With cb_name
                 .DataSource = sSQLrec.Tables(table_name)
                 .DisplayMember = display_name
@@ -257,7 +258,6 @@ Partial Public Class frmMMAN
                 ' The list is 350 pixels wide whatever the width of the box.
                 .DropDownWidth = 350
             End With
-            Call Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Call Conn.CloseConnection(SqlConn)
             MessageBox.Show(ex.Message, "Warning!!")
