@@ -276,13 +276,13 @@ Partial Public Class frmMMAN_ex
         Try
             modGParam.SqlConn = Conn.OpenConnection("")
             sSQLrec = Conn.SelectDataset(str_sql, table_name, modGParam.SqlConn)
+            Conn.CloseConnection(modGParam.SqlConn)
             With cb_name
                 .DataSource = sSQLrec.Tables(table_name)
                 .DisplayMember = display_name
                 .ValueMember = value_name
                 .DropDownWidth = 350
             End With
-            Conn.CloseConnection(modGParam.SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(modGParam.SqlConn)
         End Try
