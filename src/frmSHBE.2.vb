@@ -70,6 +70,7 @@ Partial Public Class frmSHBE
         Try
             SqlConn = Conn.OpenConnection("")
             sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
+            Conn.CloseConnection(SqlConn)
 
             ' With no rows the combo is not rebound and keeps its earlier list.
             If sSQLrec.Tables(table_name).Rows.Count > 0 Then
@@ -82,7 +83,6 @@ Partial Public Class frmSHBE
                 End With
             End If
 
-            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
         End Try
