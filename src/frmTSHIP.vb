@@ -170,6 +170,7 @@ Partial Public Class frmTSHIP
         Try
             SqlConn = Conn.OpenConnection("")
             sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
+            Conn.CloseConnection(SqlConn)
 
             ' DisplayMember and ValueMember are set after the data is bound. On error the
             ' exception is swallowed and the combo box keeps its old contents.
@@ -178,7 +179,6 @@ Partial Public Class frmTSHIP
             cb_name.ValueMember = value_name
             ' The drop-down is 300 pixels wide, whatever the control's own width.
             cb_name.DropDownWidth = 300
-            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
         End Try
