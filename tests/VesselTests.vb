@@ -62,6 +62,15 @@ Public Class VesselTests
                    Assert.Equal(arrival, f.dtpArrival.Value)
                End Sub)
 
+        ' Its customs report ticked on the schedule: the update copies the voyage into the report's
+        ' lines at that port, but not into one customs already accepted (A).
+        Const CR As String = "ZLVSCR0000001"
+        App.Exec("Delete From cusrep_det_edi Where reference_no = '" & CR & "'")
+        App.Exec("Delete From cusrep_edi Where reference_no = '" & CR & "'")
+        App.Exec("Update vessel_edi Set c_select = 'Y' Where callsign = '" & CS & "'")
+        App.Exec("Insert Into cusrep_edi (reference_no, callsign, processing_indicator, arrival_date) Values ('" & CR & "','" & CS & "','23','" & arrival.ToString("yyyy-MM-dd HH:mm:ss") & "')")
+        App.Exec("Insert Into cusrep_det_edi (reference_no, voyage, port_of_discharge, flag_accept) Values ('" & CR & "','V100N','" & POD & "','A'),('" & CR & "','V100N','" & POD & "','N')")
+
         ' Saving the same schedule again, answered No (update): the voyage changes in place.
         UI.ClearMessages()
         UI.Answer = DialogResult.No
@@ -72,6 +81,8 @@ Public Class VesselTests
         UI.Answer = DialogResult.Yes
         Assert.Contains("Replace or Update", UI.AllMessages())
         Assert.Equal("1", Scalar("Select count(*) From vessel_edi Where callsign = '" & CS & "'"))
+        Assert.Equal("V100N", Scalar("Select voyage From cusrep_det_edi Where reference_no = '" & CR & "' and flag_accept = 'A'"))
+        Assert.Equal("V101N", Scalar("Select voyage From cusrep_det_edi Where reference_no = '" & CR & "' and flag_accept = 'N'"))
         UI.Run(Sub() f.Close())
     End Sub
 
