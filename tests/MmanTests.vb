@@ -710,8 +710,19 @@ Public Class MmanTests
         Assert.Equal("2", Scalar("Select count(*) From hman_freight_det Where reference_no = '" & refNo & "'"))
         FreightSavedAgainCopiedAndDeleted(f, refNo, "ZMBL21201")
 
-        UI.OnDialog("frmUpdateBL", Sub(d) Click(d, "Button2"))
+        ' A From/To range of one B/L ticks that B/L only, not a B/L whose number begins with it.
+        App.Exec("Insert Into hman_bl_edi (reference_no, bl_no, seq_no) Values ('" & UI.RunGet(Function() Ctl(f, "txRefno").Text) & "','ZMBL2120',9)")
+        Dim ticked As String = ""
+        UI.OnDialog("frmUpdateBL", Sub(d)
+                                       Ctl(d, "cbBLFirst").Text = "ZMBL2120"
+                                       TypeAndLeave(Ctl(d, "cbBLLast"), "ZMBL2120")
+                                       For Each it As ListViewItem In Lv(d, "lsUpdate").Items
+                                           If it.Checked Then ticked &= it.SubItems(1).Text & "/"
+                                       Next
+                                       Click(d, "Button2")
+                                   End Sub)
         UI.Run(Sub() Click(f, "btSetAuto"))
+        Assert.Equal("ZMBL2120/", ticked)
         Dim x = App.OpenFromMenu(Of frmMMAN_ex)(App.Main.MasterSeaCargoToolStripMenuItem1)
         UI.Run(Sub()
                    Assert.Equal("", Ctl(x, "txRefno").Text)
