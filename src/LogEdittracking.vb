@@ -71,6 +71,7 @@ Public Class LogEdittracking
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MsgBox(ex.Message)
         End Try
 
     End Function
