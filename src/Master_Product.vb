@@ -86,7 +86,7 @@ Public Class Master_Product
     ''' <summary>
     ''' Runs the query in StrSql, which the caller sets first, and refills the list. It also loads
     ''' the first returned row into the detail fields and puts the screen in edit mode. When there
-    ''' are no rows, the detail fields keep their previous values. Errors are swallowed after the
+    ''' are no rows, the detail fields keep their previous values. An error is shown after the
     ''' connection is closed.
     ''' </summary>
     Private Sub Set_DataGrid()
@@ -131,6 +131,7 @@ Public Class Master_Product
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -156,6 +157,7 @@ Public Class Master_Product
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     Private Sub Master_Customer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
