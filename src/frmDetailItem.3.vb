@@ -301,6 +301,7 @@ Partial Public Class frmDetailItem
             emptyDetail()
         Catch ex As Exception
             Call Conn.CloseConnection(SqlConn)
+            MsgBox(ex.Message)
         End Try
 
     End Sub
