@@ -209,6 +209,7 @@ Partial Public Class frmSHBE
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MsgBox(ex.Message)
         End Try
     End Sub
 
