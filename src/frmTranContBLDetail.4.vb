@@ -390,6 +390,7 @@ Partial Public Class frmTranContBLDetail
 
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MsgBox(ex.Message)
         End Try
     End Sub
 
