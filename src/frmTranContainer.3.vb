@@ -74,6 +74,7 @@ Partial Public Class frmTranContainer
         Try
             SqlConn = Conn.OpenConnection("")
             sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
+            Conn.CloseConnection(SqlConn)
 
             ' Bind the combo box to the data set.
             With cb_name
@@ -84,7 +85,6 @@ Partial Public Class frmTranContainer
                 .DropDownWidth = 300
             End With
 
-            Conn.CloseConnection(SqlConn)
         Catch ex As Exception
 
             Conn.CloseConnection(SqlConn)
