@@ -932,7 +932,7 @@ Public Class frmTshipMMAN
     End Sub
 
     Private Sub lsSelect_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lsSelect.Click
-        If Me.lsSelect.Items.Count > 0 Then
+        If Me.lsSelect.SelectedItems.Count > 0 Then
             Dim sJobNo As String = ""
 
             ' SubItems(1) is the reference number.
