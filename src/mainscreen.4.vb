@@ -18,8 +18,9 @@ Partial Public Class mainscreen
     Friend WithEvents cbVessel As System.Windows.Forms.ComboBox
 
     Private Sub lst_header_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lst_header.Click
-        ' Assumes a row is selected, because SelectedItems(0) throws on an empty selection. The
-        ' raw reference goes to Setdata_Detail; only the SQL copy below has its quotes doubled.
+        ' A click that leaves no row selected does nothing. The raw reference goes to
+        ' Setdata_Detail; only the SQL copy below has its quotes doubled.
+        If lst_header.SelectedItems.Count = 0 Then Exit Sub
         sReferenceNo = lst_header.SelectedItems(0).SubItems(2).Text
         Call Setdata_Detail(sReferenceNo, cbDoctype.Text)
         Dim DepartID As String
