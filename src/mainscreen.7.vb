@@ -18,8 +18,9 @@ Partial Public Class mainscreen
 
     Private Sub lst_header_im_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lst_header_im.Click
 
-        ' A row must be selected; with no selection SelectedItems(0) throws. The reference number
-        ' is taken from column index 2.
+        ' A click that leaves no row selected does nothing. The reference number is taken from
+        ' column index 2.
+        If lst_header_im.SelectedItems.Count = 0 Then Exit Sub
         sReferenceNo = lst_header_im.SelectedItems(0).SubItems(2).Text
         Setdata_Detail_im(sReferenceNo, cbDoctype_im.Text)
         Dim ssql, s As String
