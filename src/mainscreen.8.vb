@@ -100,6 +100,7 @@ Partial Public Class mainscreen
     ''' detail lookup runs.
     ''' </summary>
     Private Sub lsSelectT_Click(sender As System.Object, e As System.EventArgs) Handles lsSelectT.Click
+        If lsSelectT.SelectedItems.Count = 0 Then Exit Sub
         sReferenceNo = lsSelectT.SelectedItems(0).SubItems(1).Text
         Setdata_DetailT(sReferenceNo, cbTypeT.Text)
 
@@ -187,6 +188,7 @@ Partial Public Class mainscreen
     '-- Lay Logic Cancel
     Private Sub lsCancelT_Click(sender As System.Object, e As System.EventArgs) Handles lsCancelT.Click
         ' In the cancel lists the reference number is in column 2, not column 1.
+        If lsCancelT.SelectedItems.Count = 0 Then Exit Sub
         sReferenceNo = lsCancelT.SelectedItems(0).SubItems(2).Text
 
         Dim StrSqlControl As String = ""
@@ -222,6 +224,7 @@ Partial Public Class mainscreen
 
     'Cancel Export
     Private Sub lsCancelEx_Click(sender As System.Object, e As System.EventArgs) Handles lsCancelEx.Click
+        If lsCancelEx.SelectedItems.Count = 0 Then Exit Sub
         sReferenceNo = lsCancelEx.SelectedItems(0).SubItems(2).Text
 
         Dim StrSqlControl As String = ""
@@ -253,6 +256,7 @@ Partial Public Class mainscreen
 
     'Cancel Import
     Private Sub lsCancelIm_Click(sender As System.Object, e As System.EventArgs) Handles lsCancelIm.Click
+        If lsCancelIm.SelectedItems.Count = 0 Then Exit Sub
         sReferenceNo = lsCancelIm.SelectedItems(0).SubItems(2).Text
 
         Dim StrSqlControl As String = ""
