@@ -295,6 +295,7 @@ Public Class tracking
 
         ' The reference number comes from the hidden-column layout (SubItems(1)). Single quotes
         ' are doubled because the value is placed inside a SQL string literal.
+        If lst_header.SelectedItems.Count = 0 Then Exit Sub
         ReferenceNo = lst_header.SelectedItems(0).SubItems(1).Text
         ReferenceNo = ReferenceNo.Replace("'", "''")
         Dim DepartID As String = ""
@@ -426,6 +427,7 @@ Public Class tracking
         Dim ReferenceNo As String = ""
 
         ' Same layout as lst_header: SubItems(1) holds the reference number.
+        If lst_headerT.SelectedItems.Count = 0 Then Exit Sub
         ReferenceNo = lst_headerT.SelectedItems(0).SubItems(1).Text
         ReferenceNo = ReferenceNo.Replace("'", "''")
         Dim DepartID As String = ""
