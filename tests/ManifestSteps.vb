@@ -1,10 +1,9 @@
 Imports System.Linq
 Imports System.Reflection
-Imports System.Text
 Imports ZenneLin
 
-' Steps the Master Sea Cargo (MMAN) and Container List (CLIS) tests share: what a person does with the
-' mouse and keyboard that PerformClick does not cover (opening a drop-down list, leaving a field,
+' Steps the Master Sea Cargo (MMAN) and Container List (CLIS) tests share, beside DocFormSteps': what a
+' person does with the mouse and keyboard that PerformClick does not cover (opening a drop-down list,
 ' clicking or double-clicking a list row), the master rows a document needs, and the files the forms
 ' write. Many of these forms' controls are Private, so they are reached by name.
 Public MustInherit Class ManifestSteps
@@ -35,13 +34,6 @@ Public MustInherit Class ManifestSteps
         Dim m = ctrl.GetType().GetMethod("On" & eventName, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {If(args, EventArgs.Empty).GetType()}, Nothing)
         If m Is Nothing Then m = ctrl.GetType().GetMethod("On" & eventName, BindingFlags.NonPublic Or BindingFlags.Instance)
         m.Invoke(ctrl, New Object() {If(args, EventArgs.Empty)})
-    End Sub
-
-    ' Types a text into a field and leaves it (its Leave and LostFocus handlers run).
-    Protected Shared Sub TypeAndLeave(ByVal ctrl As Control, ByVal text As String)
-        ctrl.Text = text
-        Raise(ctrl, "Leave")
-        Raise(ctrl, "LostFocus")
     End Sub
 
     ' Opens a combo's list (its DropDown handler loads it) and picks the item whose value is code.
@@ -87,28 +79,12 @@ Public MustInherit Class ManifestSteps
         Throw New InvalidOperationException(value & " not listed in " & lv.Name)
     End Sub
 
-    Protected Shared Function Scalar(ByVal sql As String) As String
-        Dim t = App.Query(sql)
-        If t.Rows.Count = 0 Then Return Nothing
-        Return t.Rows(0)(0).ToString()
-    End Function
-
-    ' Master rows (each is entered on its own master form; here they are arranged directly).
-    Protected Shared Sub ShipAgent(ByVal code As String, ByVal name As String, ByVal taxId As String, ByVal branch As String)
-        App.Exec("Delete From shipagent Where shipagent_code = '" & code & "'")
-        Assert.True(App.Exec("Insert Into shipagent (shipagent_code, shipagent_name, tax_id, company_tax_id, shipagent_branch) Values ('" &
-                             code & "','" & name & "','" & taxId & "','" & taxId & "','" & branch & "')"))
-    End Sub
-
+    ' Master rows (each is entered on its own master form; here they are arranged directly; the ship
+    ' agent and port rows are DocFormSteps').
     Protected Shared Sub Callsign(ByVal cs As String, ByVal vessel As String, ByVal agentCode As String)
         App.Exec("Delete From callsign Where callsign = '" & cs & "'")
         Assert.True(App.Exec("Insert Into callsign (callsign, vessel, shipagent_code, type_transport, nationality) Values ('" &
                              cs & "','" & vessel & "','" & agentCode & "','11','TH')"))
-    End Sub
-
-    Protected Shared Sub Port(ByVal code As String, ByVal name As String)
-        App.Exec("Delete From port Where port_code = '" & code & "'")
-        Assert.True(App.Exec("Insert Into port (port_code, country_code, port_name) Values ('" & code & "','" & Left(code, 2) & "','" & name & "')"))
     End Sub
 
     Protected Shared Sub Shed(ByVal code As String, ByVal name As String)
@@ -203,11 +179,6 @@ Public MustInherit Class ManifestSteps
         If String.IsNullOrEmpty(Scalar("Select pathEDIFile From profile")) Then App.Exec("Update profile Set pathEDIFile = 'EDIFile/'")
         IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(FlatFile(column)))
     End Sub
-
-    ' The flat file as the program wrote it: Thai ANSI, code page 874.
-    Protected Shared Function ReadFlat(ByVal path As String) As String()
-        Return IO.File.ReadAllLines(path, Encoding.GetEncoding(874))
-    End Function
 
     ' The Export XML files (.xml) of a reference, in the program's XML folder (Profile.pathXMLFile or the
     ' XMLFile folder beside the exe).
