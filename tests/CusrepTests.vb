@@ -23,6 +23,19 @@ Public Class CusrepTests
         VesselRow(seq, cs, voy, arrival, proc, "THZCA", AGENT, AGENT_TAX, "")
     End Sub
 
+    ' The import (frmCusrep) or the export (frmCusrep_ex) schedule, opened from its menu.
+    Private Shared Function OpenSchedule(ByVal export As Boolean) As Form
+        If export Then Return App.OpenFromMenu(Of frmCusrep_ex)(App.Main.VesselScheduleToolStripMenuItem2)
+        Return App.OpenFromMenu(Of frmCusrep)(App.Main.VesselScheduleToolStripMenuItem1)
+    End Function
+
+    ' Clicks the buttons of a form, in turn.
+    Private Shared Sub Click(ByVal f As Form, ByVal ParamArray buttons As String())
+        For Each b In buttons
+            UI.Field(Of Button)(f, b).PerformClick()
+        Next
+    End Sub
+
     ' What a person enters after Select Vessel: mode of transport, master, ports, berth, weight, unit.
     Private Sub Fill(ByVal f As Form, ByVal weight As String)
         Dim c = Function(name As String) UI.Field(Of Control)(f, name)
@@ -270,23 +283,17 @@ Public Class CusrepTests
     Public Sub GrossWeightNotANumberLeftAsTyped()
         App.Start()
         modGParam.sReferenceNo = ""
-        Dim f = App.OpenFromMenu(Of frmCusrep)(App.Main.VesselScheduleToolStripMenuItem1)
-        UI.Run(Sub()
-                   TypeAndLeave(f.txGWeight, "12O0")
-                   Assert.Equal("12O0", f.txGWeight.Text)
-                   TypeAndLeave(f.txGWeight, "1234.5")
-                   Assert.Equal("1,234.500", f.txGWeight.Text)
-                   f.Close()
-               End Sub)
-        Dim g = App.OpenFromMenu(Of frmCusrep_ex)(App.Main.VesselScheduleToolStripMenuItem2)
-        UI.Run(Sub()
-                   Dim w = UI.Field(Of TextBox)(g, "txGWeight")
-                   TypeAndLeave(w, "12O0")
-                   Assert.Equal("12O0", w.Text)
-                   TypeAndLeave(w, "1234.5")
-                   Assert.Equal("1,234.500", w.Text)
-                   g.Close()
-               End Sub)
+        For Each export In {False, True}
+            Dim f = OpenSchedule(export)
+            UI.Run(Sub()
+                       Dim w = UI.Field(Of TextBox)(f, "txGWeight")
+                       TypeAndLeave(w, "12O0")
+                       Assert.Equal("12O0", w.Text)
+                       TypeAndLeave(w, "1234.5")
+                       Assert.Equal("1,234.500", w.Text)
+                       f.Close()
+                   End Sub)
+        Next
     End Sub
 
     ' Message Function cleared before Export: refused with its message, and no half-written flat file.
@@ -314,33 +321,22 @@ Public Class CusrepTests
     <Fact>
     Public Sub SaveRefusedWithoutMessageFunction()
         Dim arrival As New Date(2031, 4, 8, 8, 0, 0)
-        Arrange("ZLCR07", 900107, "C207S", arrival, "23")
-        Dim f = App.OpenFromMenu(Of frmCusrep)(App.Main.VesselScheduleToolStripMenuItem1)
-        OnSelectVessel(arrival, "C207S")
-        UI.Run(Sub()
-                   f.btnVessel.PerformClick()
-                   Fill(f, "100")
-                   f.cbMessage.Text = ""
-               End Sub)
-        UI.ClearMessages()
-        UI.Run(Sub() f.btnSave.PerformClick())
-        Assert.Contains("กรุณาใส่ค่า Message Function", UI.AllMessages())
-        Assert.Equal("0", Scalar("Select count(*) From cusrep_edi Where callsign = 'ZLCR07'"))
-        UI.Run(Sub() f.Close())
-
-        Arrange("ZLCR08", 900108, "C208N", arrival, "22")
-        Dim g = App.OpenFromMenu(Of frmCusrep_ex)(App.Main.VesselScheduleToolStripMenuItem2)
-        OnSelectVessel(arrival, "C208N")
-        UI.Run(Sub()
-                   g.btnVessel.PerformClick()
-                   Fill(g, "100")
-                   g.cbMessage.Text = ""
-               End Sub)
-        UI.ClearMessages()
-        UI.Run(Sub() g.btnSave.PerformClick())
-        Assert.Contains("กรุณาใส่ค่า Message Function", UI.AllMessages())
-        Assert.Equal("0", Scalar("Select count(*) From cusrep_edi Where callsign = 'ZLCR08'"))
-        UI.Run(Sub() g.Close())
+        For Each export In {False, True}
+            Dim cs = If(export, "ZLCR08", "ZLCR07"), voy = If(export, "C208N", "C207S")
+            Arrange(cs, If(export, 900108, 900107), voy, arrival, If(export, "22", "23"))
+            Dim f = OpenSchedule(export)
+            OnSelectVessel(arrival, voy)
+            UI.Run(Sub()
+                       Click(f, "btnVessel")
+                       Fill(f, "100")
+                       UI.Field(Of ComboBox)(f, "cbMessage").Text = ""
+                   End Sub)
+            UI.ClearMessages()
+            UI.Run(Sub() Click(f, "btnSave"))
+            Assert.Contains("กรุณาใส่ค่า Message Function", UI.AllMessages())
+            Assert.Equal("0", Scalar("Select count(*) From cusrep_edi Where callsign = '" & cs & "'"))
+            UI.Run(Sub() f.Close())
+        Next
     End Sub
 
     ' Save Edit with a callsign whose master has no net tonnage, import and export: refused with its
@@ -348,62 +344,36 @@ Public Class CusrepTests
     <Fact>
     Public Sub SaveEditRefusedWritesNoLog()
         Dim arrival As New Date(2031, 4, 7, 8, 0, 0)
-        Arrange("ZLCR06", 900106, "C206S", arrival, "23")
-        Callsign("ZLCR6B", "ZL CUSREP MOON", AGENT)
-        App.Exec("Update callsign Set nrt = NULL Where callsign = 'ZLCR6B'")
-        Dim f = App.OpenFromMenu(Of frmCusrep)(App.Main.VesselScheduleToolStripMenuItem1)
-        OnSelectVessel(arrival, "C206S")
-        UI.Run(Sub()
-                   f.btnVessel.PerformClick()
-                   Fill(f, "100")
-                   f.btnSave.PerformClick()
-               End Sub)
-        Dim refNo = UI.RunGet(Function() f.txRefno.Text)
-        Assert.NotEqual("", refNo)
-        OnSelectData(refNo)
-        UI.ClearMessages()
-        UI.Run(Sub()
-                   f.btAdd.PerformClick()
-                   f.btnEdit.PerformClick()
-                   f.btEditH.PerformClick()
-                   PickFromList(f.cbCallsign, "ZLCR6B |")
-                   Raise(f.cbCallsign, "Leave")
-                   Raise(f.cbCallsign, "LostFocus")
-                   Assert.Equal("", f.txNet.Text)
-                   f.btSEdit.PerformClick()
-               End Sub)
-        Assert.Contains("Save Edit Error", UI.AllMessages())
-        Assert.Equal("0", Scalar("Select count(*) From tblLogEditField Where DocType = 'CUSREP' and RefNo = '" & refNo & "'"))
-        Assert.Equal("ZLCR06", Scalar("Select callsign From cusrep_edi Where reference_no = '" & refNo & "'"))
-        UI.Run(Sub() f.Close())
-
-        ' The same on the export schedule.
-        Arrange("ZLCR6E", 900109, "C206N", arrival, "22")
-        Dim g = App.OpenFromMenu(Of frmCusrep_ex)(App.Main.VesselScheduleToolStripMenuItem2)
-        OnSelectVessel(arrival, "C206N")
-        UI.Run(Sub()
-                   g.btnVessel.PerformClick()
-                   Fill(g, "100")
-                   g.btnSave.PerformClick()
-               End Sub)
-        Dim refEx = UI.RunGet(Function() g.txRefno.Text)
-        Assert.NotEqual("", refEx)
-        OnSelectData(refEx)
-        UI.ClearMessages()
-        UI.Run(Sub()
-                   g.btAdd.PerformClick()
-                   g.btnEdit.PerformClick()
-                   g.btEditH.PerformClick()
-                   PickFromList(g.cbCallsign, "ZLCR6B |")
-                   Raise(g.cbCallsign, "Leave")
-                   Raise(g.cbCallsign, "LostFocus")
-                   Assert.Equal("", g.txNet.Text)
-                   g.btSEdit.PerformClick()
-               End Sub)
-        Assert.Contains("Save Edit Error", UI.AllMessages())
-        Assert.Equal("0", Scalar("Select count(*) From tblLogEditField Where DocType = 'CUSREP' and RefNo = '" & refEx & "'"))
-        Assert.Equal("ZLCR6E", Scalar("Select callsign From cusrep_edi Where reference_no = '" & refEx & "'"))
-        UI.Run(Sub() g.Close())
+        For Each export In {False, True}
+            Dim cs = If(export, "ZLCR6E", "ZLCR06"), voy = If(export, "C206N", "C206S")
+            Arrange(cs, If(export, 900109, 900106), voy, arrival, If(export, "22", "23"))
+            Callsign("ZLCR6B", "ZL CUSREP MOON", AGENT)
+            App.Exec("Update callsign Set nrt = NULL Where callsign = 'ZLCR6B'")
+            Dim f = OpenSchedule(export)
+            Dim c = Function(name As String) UI.Field(Of Control)(f, name)
+            OnSelectVessel(arrival, voy)
+            UI.Run(Sub()
+                       Click(f, "btnVessel")
+                       Fill(f, "100")
+                       Click(f, "btnSave")
+                   End Sub)
+            Dim refNo = UI.RunGet(Function() c("txRefno").Text)
+            Assert.NotEqual("", refNo)
+            OnSelectData(refNo)
+            UI.ClearMessages()
+            UI.Run(Sub()
+                       Click(f, "btAdd", "btnEdit", "btEditH")
+                       PickFromList(CType(c("cbCallsign"), ComboBox), "ZLCR6B |")
+                       Raise(c("cbCallsign"), "Leave")
+                       Raise(c("cbCallsign"), "LostFocus")
+                       Assert.Equal("", c("txNet").Text)
+                       Click(f, "btSEdit")
+                   End Sub)
+            Assert.Contains("Save Edit Error", UI.AllMessages())
+            Assert.Equal("0", Scalar("Select count(*) From tblLogEditField Where DocType = 'CUSREP' and RefNo = '" & refNo & "'"))
+            Assert.Equal(cs, Scalar("Select callsign From cusrep_edi Where reference_no = '" & refNo & "'"))
+            UI.Run(Sub() f.Close())
+        Next
     End Sub
 
     Private Shared Function IndexOf(ByVal data As Byte(), ByVal part As Byte()) As Integer
