@@ -299,15 +299,21 @@ Public Class ChangeManifestTests
         P8C.Close(f)
     End Sub
 
+    ' A SAOPER response in the flat layout, a header and one operator line, each ended by lineEnd.
+    Private Shared Function SaoperFlat(ByVal lineEnd As String) As String
+        Dim sFile = Path.Combine(P8C.NewDir(), "p8c_saoper.txt")
+        File.WriteAllText(sFile, "P8CFLAT000001" & "P8CRCN0000006".PadRight(17) & "0105558000011".PadRight(17) & "000000" & "0105558000011".PadRight(17) & "000000" _
+                          & "ZLP8C".PadRight(35) & "P8CV006".PadRight(17) & "20250212" & "THBKK" & "P8CUSER".PadRight(35) & lineEnd _
+                          & "0105558000033".PadRight(17) & "000001" & "00007" & "000002" & "00000800" & "000" & "KGM" & "00000010" & "PK" & "Y" & lineEnd, P8C.Thai)
+        Return sFile
+    End Function
+
     ' Import XML Res reads the flat layout; with no amendment on the form yet, Save makes a new one whose
     ' header comes from the header grid.
     <Fact>
     Public Sub ImportResponseMakesANewAmendment()
         Dim f = P8C.Open()
-        Dim sFile = Path.Combine(P8C.NewDir(), "p8c_saoper.txt")
-        File.WriteAllText(sFile, "P8CFLAT000001" & "P8CRCN0000006".PadRight(17) & "0105558000011".PadRight(17) & "000000" & "0105558000011".PadRight(17) & "000000" _
-                          & "ZLP8C".PadRight(35) & "P8CV006".PadRight(17) & "20250212" & "THBKK" & "P8CUSER".PadRight(35) & vbCrLf _
-                          & "0105558000033".PadRight(17) & "000001" & "00007" & "000002" & "00000800" & "000" & "KGM" & "00000010" & "PK" & "Y" & vbCrLf, P8C.Thai)
+        Dim sFile = SaoperFlat(vbCrLf)
         UI.Run(Sub() P8C.PickDoctype(f, "SAOPER"))
         Dim r = P8C.ImportInDialog(f, f.btImResData, sFile, True)
         Assert.Equal({"SAOPER", "1", "Y"}, {r.sDoctype, r.nDetail.ToString, r.sLastEntry})
@@ -326,10 +332,7 @@ Public Class ChangeManifestTests
     <Fact>
     Public Sub ImportResponseReadsLfOnlyLineBreaks()
         Dim f = P8C.Open()
-        Dim sFile = Path.Combine(P8C.NewDir(), "p8c_saoper.txt")
-        File.WriteAllText(sFile, "P8CFLAT000001" & "P8CRCN0000006".PadRight(17) & "0105558000011".PadRight(17) & "000000" & "0105558000011".PadRight(17) & "000000" _
-                          & "ZLP8C".PadRight(35) & "P8CV006".PadRight(17) & "20250212" & "THBKK" & "P8CUSER".PadRight(35) & vbLf _
-                          & "0105558000033".PadRight(17) & "000001" & "00007" & "000002" & "00000800" & "000" & "KGM" & "00000010" & "PK" & "Y" & vbLf, P8C.Thai)
+        Dim sFile = SaoperFlat(vbLf)
         UI.Run(Sub() P8C.PickDoctype(f, "SAOPER"))
         Dim r = P8C.ImportInDialog(f, f.btImResData, sFile, False)
         Assert.Equal({"SAOPER", "1", "Y"}, {r.sDoctype, r.nDetail.ToString, r.sLastEntry})
