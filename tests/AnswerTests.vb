@@ -29,7 +29,7 @@ Public Class AnswerTests
                                            imp.cbRefno.Text = ref
                                            imp.btList.PerformClick()
                                            imp.lsSelect.Items(0).Selected = True
-                                           Tship.Raise(imp.lsSelect, "OnClick")
+                                           Raise(imp.lsSelect, "Click")
                                            listed = imp.lsTransit.Items.Count
                                            imp.btSel.PerformClick()
                                            imp.btImTransit.PerformClick()
@@ -61,7 +61,7 @@ Public Class AnswerTests
                                   ms.txCallsign_im.Text = "ZLP10A"
                                   ms.btn_list_im.PerformClick()
                                   ms.lst_header_im.Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(2).Text = refIm).Selected = True
-                                  Tship.Raise(ms.lst_header_im, "OnClick")
+                                  Raise(ms.lst_header_im, "Click")
                                   a.Add(ms.lst_detail_im.Items(0).SubItems(5).Text)
 
                                   ' Manifest-Export tab, the same way.
@@ -71,7 +71,7 @@ Public Class AnswerTests
                                   ms.txCallsign.Text = "ZLP10A"
                                   ms.btn_list.PerformClick()
                                   ms.lst_header.Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(2).Text = refEx).Selected = True
-                                  Tship.Raise(ms.lst_header, "OnClick")
+                                  Raise(ms.lst_header, "Click")
                                   a.Add(ms.lst_detail.Items(0).SubItems(5).Text)
 
                                   ' Transshipment tab: TSHIP, the reference, Search, click.
@@ -85,7 +85,7 @@ Public Class AnswerTests
                                   ms.txRef.Text = refTs
                                   ms.btTran.PerformClick()
                                   ms.lsSelectT.Items(0).Selected = True
-                                  Tship.Raise(ms.lsSelectT, "OnClick")
+                                  Raise(ms.lsSelectT, "Click")
                                   a.Add(ms.lsResponseT.Items(0).SubItems(5).Text)
                                   Return a
                               End Function)

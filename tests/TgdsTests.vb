@@ -27,7 +27,7 @@ Public Class TgdsTests
                                            imp.cbRefno.Text = tshipRef
                                            imp.btList.PerformClick()
                                            imp.lsSelect.Items(0).Selected = True
-                                           Tship.Raise(imp.lsSelect, "OnClick")
+                                           Raise(imp.lsSelect, "Click")
                                            listed = imp.lsTransit.Items.Count
                                            imp.btSel.PerformClick()
                                            imp.btImTransit.PerformClick()
@@ -56,7 +56,7 @@ Public Class TgdsTests
         UI.ClearMessages()
         UI.Run(Sub()
                    App.Pick(frm.txMovement, 0)
-                   Tship.Raise(frm.txMovement, "OnLeave")
+                   Raise(frm.txMovement, "Leave")
                    frm.cbVessel.Text = "ZLT OUTBOUND"
                    frm.txVoy.Text = "V0502"
                    frm.cbShed_im.Text = "ZL01"
@@ -66,7 +66,7 @@ Public Class TgdsTests
                    ' The container: number, size type and a status picked from its list.
                    Tship.Ctl(Of TextBox)(frm, "txContainerNo").Text = "ZLTU1234567"
                    frm.txContSizeType.Text = "22G1"
-                   Tship.Raise(frm.cbContStatus, "OnDropDown")
+                   Raise(frm.cbContStatus, "DropDown")
                    App.Pick(frm.cbContStatus, 0)
                    status = frm.cbContStatus.SelectedValue.ToString
                    Tship.Ctl(Of Button)(frm, "btHSave").PerformClick()
@@ -92,7 +92,7 @@ Public Class TgdsTests
                                             End Sub)
         UI.Run(Sub()
                    frm.lsDetail.Items(0).Selected = True
-                   Tship.Raise(frm.lsDetail, "OnClick")
+                   Raise(frm.lsDetail, "Click")
                    frm.btFDA.PerformClick()
                End Sub)
         Tship.CheckDialogs()
@@ -205,7 +205,7 @@ Public Class TgdsTests
         ' A vessel typed rather than picked from the list is found when the list opens.
         Assert.Equal("ZLT OUTBOUND", UI.RunGet(Function()
                                                   frm.cbVessel.Text = "ZLT OUTBOUND"
-                                                  Tship.Raise(frm.cbVessel, "OnDropDown")
+                                                  Raise(frm.cbVessel, "DropDown")
                                                   Return frm.cbVessel.Text
                                               End Function))
         UI.Run(Sub() frm.Close())
@@ -233,7 +233,7 @@ Public Class TgdsTests
         Assert.Equal("JOB-ZLTG", UI.RunGet(Function() frm.txJobno.Text))
         UI.Run(Sub()
                    frm.lsDetail.Items(0).Selected = True
-                   Tship.Raise(frm.lsDetail, "OnClick")
+                   Raise(frm.lsDetail, "Click")
                    Tship.Ctl(Of Button)(frm, "btAdd").PerformClick()
                    Tship.Ctl(Of TextBox)(frm, "txTranDecNo").Text = "A0280ZLT00012"
                    frm.txNoBl.Text = "2"

@@ -38,14 +38,8 @@ Public Class ThaiFileTests
     <Fact>
     Public Sub ThaiManifestXmlIsReadIntoATransshipment()
         Tship.Arrange()
-        Dim sXml = Tship.Folder("mman_thai.xml")
-        File.WriteAllText(sXml, String.Join(vbCrLf, {
-            "<?xml version=""1.0"" encoding=""UTF-8""?>",
-            "<CustomsMasterSeaCargoManifest xmlns=""http://ebxml.customs.go.th/XMLSchema/CustomsMasterSeaCargoManifest_1_00"">",
-            "<DocumentControl><ReferenceNumber>MMANZLT0016</ReferenceNumber><ShipAgentInfo><TaxNumber>0105599999999</TaxNumber></ShipAgentInfo>",
-            "<VoyageNumber>V1601</VoyageNumber><Callsign>ZLTIN01</Callsign><BerthDate>2024-05-16</BerthDate></DocumentControl>",
-            Tship.MmanShipment("ZLTTH-T1", "3").Replace("ZLT CONSIGNEE CO", CONSIGNEE_TH),
-            "</CustomsMasterSeaCargoManifest>"}))
+        Dim sXml = Tship.MmanFile("mman_thai.xml", "MMANZLT0016", "V1601", "2024-05-16",
+                                  Tship.MmanShipment("ZLTTH-T1", "3").Replace("ZLT CONSIGNEE CO", CONSIGNEE_TH))
 
         Dim frm = App.OpenFromMenu(Of frmTSHIP)(App.Main.TransshipmentMessageToolStripMenuItem)
         Dim counts As String = ""

@@ -111,7 +111,7 @@ Public Class TshipTests
         ' with it; the deleted item's permit goes.
         UI.Run(Sub()
                    frm.lsDetail.Items(0).Selected = True
-                   Tship.Raise(frm.lsDetail, "OnClick")
+                   Raise(frm.lsDetail, "Click")
                    Tship.Ctl(Of Button)(frm, "btDel").PerformClick()
                End Sub)
         Dim left = App.Query("Select ItemNo, GoodsDescEN from tship_bl_edi Where ReferenceNo = '" & copy & "'")
@@ -128,15 +128,8 @@ Public Class TshipTests
     Public Sub ImportXmlMakesTransshipmentAndTransitDeclarationsFromAnMmanFile()
         Tship.Arrange()
         ' An MMAN XML file as customs sends it: one transhipment (3) and one transit (7) B/L.
-        Dim path = Tship.Folder("mman_zlt.xml")
-        IO.File.WriteAllText(path, String.Join(vbCrLf, {
-            "<?xml version=""1.0"" encoding=""UTF-8""?>",
-            "<CustomsMasterSeaCargoManifest xmlns=""http://ebxml.customs.go.th/XMLSchema/CustomsMasterSeaCargoManifest_1_00"">",
-            "<DocumentControl><ReferenceNumber>MMANZLT0001</ReferenceNumber><ShipAgentInfo><TaxNumber>0105599999999</TaxNumber></ShipAgentInfo>",
-            "<VoyageNumber>V0503</VoyageNumber><Callsign>ZLTIN01</Callsign><BerthDate>2024-05-03</BerthDate></DocumentControl>",
-            Tship.MmanShipment("ZLTXML-T1", "3"),
-            Tship.MmanShipment("ZLTXML-R1", "7"),
-            "</CustomsMasterSeaCargoManifest>"}))
+        Dim path = Tship.MmanFile("mman_zlt.xml", "MMANZLT0001", "V0503", "2024-05-03",
+                                  Tship.MmanShipment("ZLTXML-T1", "3"), Tship.MmanShipment("ZLTXML-R1", "7"))
 
         Dim frm = App.OpenFromMenu(Of frmTSHIP)(App.Main.TransshipmentMessageToolStripMenuItem)
         Dim counts As String = ""
@@ -205,15 +198,8 @@ Public Class TshipTests
     <Fact>
     Public Sub ImportXmlTakesTheGoodsDescriptionOfTheTickedBl()
         Tship.Arrange()
-        Dim path = Tship.Folder("mman_zlt39.xml")
-        IO.File.WriteAllText(path, String.Join(vbCrLf, {
-            "<?xml version=""1.0"" encoding=""UTF-8""?>",
-            "<CustomsMasterSeaCargoManifest xmlns=""http://ebxml.customs.go.th/XMLSchema/CustomsMasterSeaCargoManifest_1_00"">",
-            "<DocumentControl><ReferenceNumber>MMANZLT0039</ReferenceNumber><ShipAgentInfo><TaxNumber>0105599999999</TaxNumber></ShipAgentInfo>",
-            "<VoyageNumber>V3901</VoyageNumber><Callsign>ZLTIN01</Callsign><BerthDate>2024-05-09</BerthDate></DocumentControl>",
-            Tship.MmanShipment("ZLT39-T1", "3"),
-            Tship.MmanShipment("ZLT39-T2", "3").Replace("SILK ROLLS", "MEN'S SHIRTS"),
-            "</CustomsMasterSeaCargoManifest>"}))
+        Dim path = Tship.MmanFile("mman_zlt39.xml", "MMANZLT0039", "V3901", "2024-05-09",
+                                  Tship.MmanShipment("ZLT39-T1", "3"), Tship.MmanShipment("ZLT39-T2", "3").Replace("SILK ROLLS", "MEN'S SHIRTS"))
 
         Dim frm = App.OpenFromMenu(Of frmTSHIP)(App.Main.TransshipmentMessageToolStripMenuItem)
         Tship.Dialog("frmTshipXML", Sub(f)
@@ -254,7 +240,7 @@ Public Class TshipTests
                                                                 x.cbRefno.Text = mm
                                                                 x.btList.PerformClick()
                                                                 x.lsSelect.Items(0).Selected = True
-                                                                Tship.Raise(x.lsSelect, "OnClick")
+                                                                Raise(x.lsSelect, "Click")
                                                             End Sub
                                          pickManifest()
                                          seen.Add(x.lsTranship.Items.Count & "/" & x.lsTransit.Items.Count)
@@ -310,7 +296,7 @@ Public Class TshipTests
                                          x.cbRefno.Text = mm
                                          x.btList.PerformClick()
                                          x.lsSelect.Items(0).Selected = True
-                                         Tship.Raise(x.lsSelect, "OnClick")
+                                         Raise(x.lsSelect, "Click")
                                          x.Button3.PerformClick()
                                          x.btImTransit.PerformClick()
                                      End Sub)
@@ -373,7 +359,7 @@ Public Class TshipTests
                                            Tship.Ctl(Of Button)(p, "btn_list").PerformClick()
                                            Dim ls = Tship.Ctl(Of ListView)(p, "lst_Customer")
                                            ls.Items(0).Selected = True
-                                           Tship.Raise(ls, "OnClick")
+                                           Raise(ls, "Click")
                                            Tship.Ctl(Of Button)(p, "btn_select").PerformClick()
                                        End Sub)
         Dim ref = UI.RunGet(Function()
@@ -455,11 +441,6 @@ Friend NotInheritable Class Tship
         Return UI.Field(Of T)(owner, name)
     End Function
 
-    ' Raises a control's event the way the mouse or the keyboard does (OnClick, OnDoubleClick, OnLeave, OnDropDown).
-    Public Shared Sub Raise(ByVal c As Control, ByVal method As String)
-        c.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {EventArgs.Empty})
-    End Sub
-
     ' A modal dialog's steps; a failure closes the dialog and is reported by CheckDialogs.
     Public Shared Sub Dialog(ByVal formName As String, ByVal steps As Action(Of Form))
         UI.OnDialog(formName, Sub(f)
@@ -535,7 +516,7 @@ Friend NotInheritable Class Tship
     Public Shared Sub NewHeader(ByVal frm As frmTSHIP)
         Ctl(Of Button)(frm, "btNew").PerformClick()
         App.Pick(frm.cbIndicator, 1)
-        Raise(frm.cbIndicator, "OnLeave")
+        Raise(frm.cbIndicator, "Leave")
         frm.txJobno.Text = "JOB-ZLT"
         Ctl(Of Button)(frm, "btHSave").PerformClick()
     End Sub
@@ -580,7 +561,7 @@ Friend NotInheritable Class Tship
                    NewHeader(frm)
                    SaveItem(frm, "SILK FABRIC")
                    frm.lsDetail.Items(0).Selected = True
-                   Raise(frm.lsDetail, "OnClick")
+                   Raise(frm.lsDetail, "Click")
                End Sub)
         Dim ref = UI.RunGet(Function() frm.txRefno.Text)
         Assert.Contains("Save Header Completed To Reference No : " & ref, UI.AllMessages())
@@ -648,6 +629,21 @@ Friend NotInheritable Class Tship
         Return ref
     End Function
 
+    ' An MMAN XML file as customs sends it, in the test folder: one DocumentControl of Arrange's agent
+    ' and vessel, then the shipments.
+    Public Shared Function MmanFile(ByVal name As String, ByVal ref As String, ByVal voyage As String, ByVal berthDate As String, ByVal ParamArray shipments As String()) As String
+        Dim lines As New List(Of String) From {
+            "<?xml version=""1.0"" encoding=""UTF-8""?>",
+            "<CustomsMasterSeaCargoManifest xmlns=""http://ebxml.customs.go.th/XMLSchema/CustomsMasterSeaCargoManifest_1_00"">",
+            "<DocumentControl><ReferenceNumber>" & ref & "</ReferenceNumber><ShipAgentInfo><TaxNumber>0105599999999</TaxNumber></ShipAgentInfo>",
+            "<VoyageNumber>" & voyage & "</VoyageNumber><Callsign>ZLTIN01</Callsign><BerthDate>" & berthDate & "</BerthDate></DocumentControl>"}
+        lines.AddRange(shipments)
+        lines.Add("</CustomsMasterSeaCargoManifest>")
+        Dim path = Folder(name)
+        IO.File.WriteAllText(path, String.Join(vbCrLf, lines))
+        Return path
+    End Function
+
     ' One GoodsShipment of an MMAN XML file, with the parties of Arrange.
     Public Shared Function MmanShipment(ByVal bl As String, ByVal movement As String) As String
         Return "<GoodsShipment><MasterBL>" & bl & "</MasterBL><PortOfLoading>SGQZ2</PortOfLoading><PortOfDischarge>THQZ1</PortOfDischarge>" &
@@ -673,7 +669,7 @@ Friend NotInheritable Class Tship
                              ms.txRef.Text = ref
                              ms.btTran.PerformClick()
                              ms.lsSelectT.Items(0).Selected = True
-                             Raise(ms.lsSelectT, "OnDoubleClick")
+                             Raise(ms.lsSelectT, "DoubleClick")
                              For Each f In App.Main.MdiChildren
                                  If f.Visible AndAlso (TypeOf f Is frmTSHIP OrElse TypeOf f Is frmTranContainer) Then Return f
                              Next
