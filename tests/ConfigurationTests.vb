@@ -6,10 +6,6 @@ Imports ZenneLin
 ' its Applicant List, FrmBrokerApplicant). The folder dialogs cannot be driven by a test, so the
 ' path boxes are filled as the "..." buttons fill them. Each test puts the settings tables back.
 Public Class ConfigurationTests
-    Private Shared Sub Fire(ByVal ctl As Control, ByVal name As String)
-        ctl.GetType().GetMethod("On" & name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, New Object() {EventArgs.Empty})
-    End Sub
-
     Private Shared Function Snapshot(ByVal ParamArray tables() As String) As Dictionary(Of String, DataTable)
         App.Start()
         Dim snap As New Dictionary(Of String, DataTable)
@@ -59,7 +55,7 @@ Public Class ConfigurationTests
             UI.ClearMessages()
             UI.Run(Sub()
                        Assert.True(frm.chkCAT.Checked)
-                       Fire(frm.cbCompany, "DropDown")
+                       Raise(frm.cbCompany, "DropDown")
                        App.Pick(frm.cbCompany, frm.cbCompany.FindStringExact("P6 PROFILE AGENT"))
                        Assert.Equal("0105500000071", frm.txt_tax.Text)
                        Assert.Equal("P6PC1", frm.txShipCode.Text)
@@ -194,7 +190,7 @@ Public Class ConfigurationTests
                                                                                         Next
                                                                                         Dim item = dlg.lsBroker.Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(1).Text = "0105500000093")
                                                                                         item.Selected = True
-                                                                                        Fire(dlg.lsBroker, "Click")
+                                                                                        Raise(dlg.lsBroker, "Click")
                                                                                         dlg.btDel.PerformClick()
                                                                                         dlg.btClose.PerformClick()
                                                                                     End Sub))

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports Xunit
 Imports ZenneLin
 
@@ -6,10 +5,6 @@ Imports ZenneLin
 ' department on click and open the document form on double-click.
 Public Class MainscreenTests
     ' Raises a control's event as the mouse or the focus change does (OnClick, OnDoubleClick, ...).
-    Private Shared Sub Fire(ByVal ctl As Control, ByVal name As String, Optional ByVal e As EventArgs = Nothing)
-        ctl.GetType().GetMethod("On" & name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, New Object() {If(e, EventArgs.Empty)})
-    End Sub
-
     ' A response file name whose 7th "_" part, which is also characters 41-54, is the stamp.
     Private Shared Function ResponseFile(ByVal ref As String, ByVal stamp As String) As String
         Dim head = "RESP_" & ref & "_A_B_C_D_"
@@ -53,11 +48,11 @@ Public Class MainscreenTests
                    Assert.Equal("P6IM000000002", rows(0).SubItems(2).Text)
                    Assert.Equal({"P6CSIM", "P6 IMPORT VESSEL", "V61", "P6 IMPORT AGENT"}, {rows(0).SubItems(3).Text, rows(0).SubItems(4).Text, rows(0).SubItems(5).Text, rows(0).SubItems(6).Text})
                    ' Sorting on the reference column puts ...001 first.
-                   Fire(frm.lst_header_im, "ColumnClick", New ColumnClickEventArgs(2))
+                   Raise(frm.lst_header_im, "ColumnClick", New ColumnClickEventArgs(2))
                    Assert.Equal("P6IM000000001", frm.lst_header_im.Items(0).SubItems(2).Text)
 
                    frm.lst_header_im.Items(0).Selected = True
-                   Fire(frm.lst_header_im, "Click")
+                   Raise(frm.lst_header_im, "Click")
                    Assert.Equal("P6IM000000001", modGParam.sReferenceNo)
                    Assert.Equal(1, frm.lst_detail_im.Items.Count)
                    Assert.Equal("ACCEPTED BY CUSTOMS", frm.lst_detail_im.Items(0).SubItems(3).Text)
@@ -75,7 +70,7 @@ Public Class MainscreenTests
                    frm.cbDoctype_im.Text = "CUSREP"
                    frm.btn_list_im.PerformClick()
                    frm.lst_header_im.Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(2).Text = "P6IM000000002").Selected = True
-                   Fire(frm.lst_header_im, "DoubleClick")
+                   Raise(frm.lst_header_im, "DoubleClick")
                End Sub)
         Dim doc = UI.RunGet(Function() App.Main.MdiChildren.OfType(Of frmCusrep).FirstOrDefault())
         Assert.NotNull(doc)
@@ -106,12 +101,12 @@ Public Class MainscreenTests
                    Assert.Equal({"P6EX000000001", "P6 EXPORT VESSEL", "E62", "P6 EXPORT AGENT", "1"}, {row.SubItems(2).Text, row.SubItems(4).Text, row.SubItems(5).Text, row.SubItems(6).Text, row.SubItems(8).Text})
 
                    row.Selected = True
-                   Fire(frm.lst_header, "Click")
+                   Raise(frm.lst_header, "Click")
                    Assert.Equal(0, frm.lst_detail.Items.Count)
                    Assert.Equal("MARINE DEPT OK", frm.lst_detail_md.Items(0).SubItems(3).Text)
                    Assert.Equal("14/12/2026 10:30:00", frm.lst_detail_md.Items(0).SubItems(5).Text)
                    Assert.Equal("PRIVATE PORT ERROR", frm.lst_detail_ops.Items(0).SubItems(3).Text)
-                   Fire(frm.lst_header, "DoubleClick")
+                   Raise(frm.lst_header, "DoubleClick")
                End Sub)
         Dim doc = UI.RunGet(Function() App.Main.MdiChildren.OfType(Of frmSOAMAN_ex).FirstOrDefault())
         Assert.NotNull(doc)
@@ -127,18 +122,18 @@ Public Class MainscreenTests
         AddVesselAndAgent("P6CSVP", "P6 PICKED VESSEL", "P6AGVP", "P6 PICK AGENT", "0105500000063")
         Dim frm = OpenMainscreen()
         UI.Run(Sub()
-                   Fire(frm.cbVessel_im, "DropDown")
+                   Raise(frm.cbVessel_im, "DropDown")
                    Dim idx = frm.cbVessel_im.FindString("P6 PICKED VESSEL")
                    Assert.True(idx >= 0)
                    frm.cbVessel_im.SelectedIndex = idx
-                   Fire(frm.cbVessel_im, "Leave")
-                   Fire(frm.cbVessel_im, "LostFocus")
+                   Raise(frm.cbVessel_im, "Leave")
+                   Raise(frm.cbVessel_im, "LostFocus")
                    Assert.Equal("P6CSVP", frm.txCallsign_im.Text)
                    Assert.Equal("P6 PICKED VESSEL", frm.cbVessel_im.Text)
                    ' Another name typed over it no longer filters by the picked call sign.
                    frm.cbVessel_im.Text = "P6 OTHER VESSEL"
-                   Fire(frm.cbVessel_im, "Leave")
-                   Fire(frm.cbVessel_im, "LostFocus")
+                   Raise(frm.cbVessel_im, "Leave")
+                   Raise(frm.cbVessel_im, "LostFocus")
                    Assert.Equal("", frm.txCallsign_im.Text)
                    frm.Close()
                End Sub)
@@ -160,7 +155,7 @@ Public Class MainscreenTests
                        frm.cbDoctype_im.SelectedIndex = frm.cbDoctype_im.Items.IndexOf(pair.Item1)
                        frm.btn_list_im.PerformClick()
                        frm.lst_header_im.Items(0).Selected = True
-                       Fire(frm.lst_header_im, "Click")
+                       Raise(frm.lst_header_im, "Click")
                        Dim lv = pair.Item2
                        Dim shown = Function(header As String) lv.Items(0).SubItems(lv.Columns.Cast(Of ColumnHeader).Single(Function(c) c.Text = header).Index).Text
                        Assert.Equal({"CNSHA", "THBKK", "THLKR"}, {shown("POL"), shown("POD"), shown("DEL")})
@@ -188,10 +183,10 @@ Public Class MainscreenTests
                    frm.txCallsign_im.Text = "P39CSI"
                    frm.btn_list_im.PerformClick()
                    frm.lst_header_im.Items(0).Selected = True
-                   Fire(frm.lst_header_im, "Click")
+                   Raise(frm.lst_header_im, "Click")
                    Assert.Equal({"21/12/2026 15:30:00", ""}, frm.lsCUSREP_im.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(7).Text).ToArray())
-                   Fire(frm.lst_detail_im, "ColumnClick", New ColumnClickEventArgs(3))
-                   Fire(frm.lst_header_im, "Click")
+                   Raise(frm.lst_detail_im, "ColumnClick", New ColumnClickEventArgs(3))
+                   Raise(frm.lst_header_im, "Click")
                    Assert.Equal({"E|Yellow", "A|LimeGreen"}, frm.lst_detail_im.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(4).Text & "|" & i.BackColor.Name).ToArray())
                    frm.Close()
                End Sub)
@@ -211,7 +206,7 @@ Public Class MainscreenTests
                    frm.txRef.Text = "P25TC0000001"
                    frm.btTran.PerformClick()
                    frm.lsCancelT.Items(0).Selected = True
-                   Fire(frm.lsCancelT, "Click")
+                   Raise(frm.lsCancelT, "Click")
                    Assert.Equal({"TSHIP CANCEL ACCEPTED"}, frm.lsResponseT.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(3).Text).ToArray())
                    frm.Close()
                End Sub)

@@ -1,30 +1,46 @@
-Imports System.Reflection
 Imports Xunit
 Imports ZenneLin
 
 ' Job 3: Management: User Management (FrmUser), Re-Build Index Response, Update Database.
 Public Class ManagementTests
-    Private Shared Sub Fire(ByVal ctl As Control, ByVal name As String)
-        ctl.GetType().GetMethod("On" & name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, New Object() {EventArgs.Empty})
-    End Sub
-
     Private Shared Sub PickUser(ByVal frm As FrmUser, ByVal userId As String)
         Dim item = frm.lst_user.Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(1).Text = userId)
         item.Selected = True
-        Fire(frm.lst_user, "Click")
+        Raise(frm.lst_user, "Click")
     End Sub
+
+    ' Add, the new user's fields typed (role user), Save: saved.
+    Private Shared Sub AddUser(ByVal frm As FrmUser, ByVal userId As String, ByVal password As String, ByVal name As String)
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   frm.btn_add.PerformClick()
+                   frm.txt_user.Text = userId : frm.txt_password.Text = password
+                   frm.txt_name.Text = name : frm.cb_role.Text = "user"
+                   frm.btn_save.PerformClick()
+               End Sub)
+        Assert.Equal("Update Success", UI.AllMessages())
+    End Sub
+
+    ' Logs in through the login dialog; returns the name and role logged in (Nothing when refused)
+    ' and puts back the tests' own login.
+    Private Shared Function LoginAs(ByVal userId As String, ByVal password As String) As String()
+        Dim role = modGParam.sLoginRole, user = modGParam.sLoginUser
+        modGParam.sFlaglog = False
+        UI.OnDialog("Select_company", Sub(f) App.Login(CType(f, Select_company), userId, password))
+        UI.Run(Sub()
+                   Using d As New Select_company
+                       d.ShowDialog()
+                   End Using
+               End Sub)
+        Dim who = If(modGParam.sFlaglog, New String() {modGParam.sLoginUser, modGParam.sLoginRole}, Nothing)
+        modGParam.sLoginRole = role : modGParam.sLoginUser = user
+        Return who
+    End Function
 
     <Fact>
     Public Sub UserAddEditDelete()
         Dim frm = App.OpenFromMenu(Of FrmUser)(App.Main.UserManagementToolStripMenuItem)
-        UI.ClearMessages()
-        UI.Run(Sub()
-                   frm.btn_add.PerformClick()
-                   frm.txt_user.Text = "p6clerk" : frm.txt_password.Text = "clerk61"
-                   frm.txt_name.Text = "P6 Clerk" : frm.cb_role.Text = "user"
-                   frm.btn_save.PerformClick()
-               End Sub)
-        Assert.Equal("Update Success", UI.AllMessages())
+        AddUser(frm, "p6clerk", "clerk61", "P6 Clerk")
         Dim row = App.Query("select * from users where user_id = 'p6clerk'").Rows(0)
         Dim scrambled = row("password").ToString
         Assert.Equal(10, scrambled.Length)
@@ -32,16 +48,7 @@ Public Class ManagementTests
         Assert.Equal({"P6 Clerk", "2"}, {row("user_name").ToString, row("role").ToString})
 
         ' The scrambled password is the one the login dialog checks.
-        Dim role = modGParam.sLoginRole, user = modGParam.sLoginUser
-        UI.OnDialog("Select_company", Sub(f) App.Login(CType(f, Select_company), "p6clerk", "clerk61"))
-        UI.Run(Sub()
-                   Using d As New Select_company
-                       d.ShowDialog()
-                   End Using
-               End Sub)
-        Assert.True(modGParam.sFlaglog)
-        Assert.Equal({"P6 Clerk", ""}, {modGParam.sLoginUser, modGParam.sLoginRole})
-        modGParam.sLoginRole = role : modGParam.sLoginUser = user
+        Assert.Equal({"P6 Clerk", ""}, LoginAs("p6clerk", "clerk61"))
 
         ' Edit: the list shows the password unscrambled; a blank password keeps the stored one.
         UI.ClearMessages()
@@ -70,25 +77,8 @@ Public Class ManagementTests
     Public Sub ShortPasswordSavesAndLogsIn()
         Dim frm = App.OpenFromMenu(Of FrmUser)(App.Main.UserManagementToolStripMenuItem)
         App.Exec("delete from users where user_id = 'p35short'")
-        UI.ClearMessages()
-        UI.Run(Sub()
-                   frm.btn_add.PerformClick()
-                   frm.txt_user.Text = "p35short" : frm.txt_password.Text = "ab1"
-                   frm.txt_name.Text = "P35 Short" : frm.cb_role.Text = "user"
-                   frm.btn_save.PerformClick()
-               End Sub)
-        Assert.Equal("Update Success", UI.AllMessages())
-        Dim role = modGParam.sLoginRole, user = modGParam.sLoginUser
-        modGParam.sFlaglog = False
-        UI.OnDialog("Select_company", Sub(f) App.Login(CType(f, Select_company), "p35short", "ab1"))
-        UI.Run(Sub()
-                   Using d As New Select_company
-                       d.ShowDialog()
-                   End Using
-               End Sub)
-        Assert.True(modGParam.sFlaglog)
-        Assert.Equal("P35 Short", modGParam.sLoginUser)
-        modGParam.sLoginRole = role : modGParam.sLoginUser = user
+        AddUser(frm, "p35short", "ab1", "P35 Short")
+        Assert.Equal("P35 Short", LoginAs("p35short", "ab1")(0))
         UI.Run(Sub()
                    PickUser(frm, "p35short")
                    Assert.Equal("ab1", frm.txt_password.Text)

@@ -1,14 +1,9 @@
-Imports System.Reflection
 Imports Xunit
 Imports ZenneLin
 
 ' Job 5: View: Message Error Schema, Log Edit Data, Tracking Send & Receive and the audit log show
 ' their rows.
 Public Class ViewTests
-    Private Shared Sub Fire(ByVal ctl As Control, ByVal name As String)
-        ctl.GetType().GetMethod("On" & name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, New Object() {EventArgs.Empty})
-    End Sub
-
     Private Shared Function Row(ByVal lst As ListView, ByVal col As Integer, ByVal key As String) As ListViewItem
         Return lst.Items.Cast(Of ListViewItem).SingleOrDefault(Function(i) i.SubItems(col).Text = key)
     End Function
@@ -27,7 +22,7 @@ Public Class ViewTests
                    Assert.NotNull(item)
                    Assert.Equal({"P6TR1", "SCHEMA", "ITEM 7", "14/12/2026"}, {item.SubItems(1).Text, item.SubItems(3).Text, item.SubItems(4).Text, item.SubItems(5).Text})
                    item.Selected = True
-                   Fire(frm.lst_error, "Click")
+                   Raise(frm.lst_error, "Click")
                    Assert.Equal("P6 element VoyageNo is missing", frm.txt_desc.Text)
                    frm.Close()
                End Sub)
@@ -46,7 +41,7 @@ Public Class ViewTests
                    frm.btn_list.PerformClick()
                    Assert.Equal(0, frm.lst_header.Items.Count)
                    frm.cbDoctype.Text = "CUSREP"
-                   Fire(frm.cbRefno, "DropDown")
+                   Raise(frm.cbRefno, "DropDown")
                    ' A reference with two logged fields is listed once.
                    Assert.Equal(1, frm.cbRefno.Items.Cast(Of Object).Count(Function(i) frm.cbRefno.GetItemText(i) = "P6LOG00000002"))
                    frm.cbRefno.SelectedIndex = frm.cbRefno.FindStringExact("P6LOG00000001")
@@ -80,7 +75,7 @@ Public Class ViewTests
                    Assert.NotNull(item)
                    Assert.Equal({"CTRN-P6", "P6CSTR", "14/12/2026 07:00:00"}, {item.SubItems(2).Text, item.SubItems(4).Text, item.SubItems(5).Text})
                    item.Selected = True
-                   Fire(frm.lst_header, "Click")
+                   Raise(frm.lst_header, "Click")
                    Assert.Equal(1, frm.lst_detail.Items.Count)
                    Assert.Equal({"DOC61", "P6 VESSEL ACCEPTED", "A", "14/12/2026 08:30:00", "THBKK"}, frm.lst_detail.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem).Skip(2).Select(Function(s) s.Text).ToArray())
                    frm.Close()
