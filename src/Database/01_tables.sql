@@ -618,7 +618,7 @@ CREATE TABLE [dbo].[baplie_edi] (
 )
 GO
 
--- CLIS containers (flat layout frmCLIS.6, form MaxLength). gwt as AlterField alters it.
+-- CLIS containers (flat layout frmCLIS.ExportAndPortLookup, form MaxLength). gwt as AlterField alters it.
 -- AlterField adds container_opt_tax_id, conrtainer_opt_branch, overlength_fore,
 -- overlength_after, seal_no, commodity_name and label_status, _bkk, _lcb, _md, _ops, _b2b.
 CREATE TABLE [dbo].[baplie_bl_edi] (
