@@ -276,27 +276,27 @@ Partial Public Class frmCLIS_ex
             ' character is left empty.
             Select Case cbLen.Text
                 Case "10'"
-                    iso = CStr("1")
+                    iso = "1"
                 Case "20'"
-                    iso = CStr("2")
+                    iso = "2"
                 Case "30'"
-                    iso = CStr("3")
+                    iso = "3"
                 Case "40'"
-                    iso = CStr("4")
+                    iso = "4"
                 Case "24'"
-                    iso = CStr("B")
+                    iso = "B"
                 Case "24'6''"
-                    iso = CStr("C")
+                    iso = "C"
                 Case "41'"
-                    iso = CStr("G")
+                    iso = "G"
                 Case "43'"
-                    iso = CStr("H")
+                    iso = "H"
                 Case "45'"
-                    iso = CStr("L")
+                    iso = "L"
                 Case "48'"
-                    iso = CStr("M")
+                    iso = "M"
                 Case "49'"
-                    iso = CStr("N")
+                    iso = "N"
             End Select
             ' These labels must match the text that conHighToCode puts into cbHigh.
             Select Case cbHigh.Text
@@ -305,40 +305,40 @@ Partial Public Class frmCLIS_ex
                     ' including blank, selects the letter codes, and 8' and the two low heights
                     ' then add no character.
                     If txW.Text = "8" Then
-                        Code1 = CStr("0")
+                        Code1 = "0"
                     End If
                 Case "8'6''"
                     If txW.Text = "8" Then
-                        Code1 = CStr("2")
+                        Code1 = "2"
                     Else
-                        Code1 = CStr("C")
+                        Code1 = "C"
                     End If
                 Case "9'"
                     If txW.Text = "8" Then
-                        Code1 = CStr("4")
+                        Code1 = "4"
                     Else
-                        Code1 = CStr("D")
+                        Code1 = "D"
                     End If
                 Case "9'6''"
                     If txW.Text = "8" Then
-                        Code1 = CStr("5")
+                        Code1 = "5"
                     Else
-                        Code1 = CStr("E")
+                        Code1 = "E"
                     End If
                 Case ">9'6''"
                     If txW.Text = "8" Then
-                        Code1 = CStr("6")
+                        Code1 = "6"
                     Else
-                        Code1 = CStr("F")
+                        Code1 = "F"
                     End If
                 ' 4'3'' shares code "6" with >9'6'' when 8 ft wide.
                 Case "4'3''"
                     If txW.Text = "8" Then
-                        Code1 = CStr("6")
+                        Code1 = "6"
                     End If
                 Case "<=4'"
                     If txW.Text = "8" Then
-                        Code1 = CStr("8")
+                        Code1 = "8"
                     End If
             End Select
 
@@ -365,39 +365,39 @@ Partial Public Class frmCLIS_ex
             Select Case cbHigh.Text
                 Case "8'"
                     If txW.Text = "8" Then
-                        Code1 = CStr("0")
+                        Code1 = "0"
                     End If
                 Case "8'6''"
                     If txW.Text = "8" Then
-                        Code1 = CStr("2")
+                        Code1 = "2"
                     Else
-                        Code1 = CStr("C")
+                        Code1 = "C"
                     End If
                 Case "9'"
                     If txW.Text = "8" Then
-                        Code1 = CStr("4")
+                        Code1 = "4"
                     Else
-                        Code1 = CStr("D")
+                        Code1 = "D"
                     End If
                 Case "9'6''"
                     If txW.Text = "8" Then
-                        Code1 = CStr("5")
+                        Code1 = "5"
                     Else
-                        Code1 = CStr("E")
+                        Code1 = "E"
                     End If
                 Case ">9'6''"
                     If txW.Text = "8" Then
-                        Code1 = CStr("6")
+                        Code1 = "6"
                     Else
-                        Code1 = CStr("F")
+                        Code1 = "F"
                     End If
                 Case "4'3''"
                     If txW.Text = "8" Then
-                        Code1 = CStr("6")
+                        Code1 = "6"
                     End If
                 Case "<=4'"
                     If txW.Text = "8" Then
-                        Code1 = CStr("8")
+                        Code1 = "8"
                     End If
             End Select
             cbContSizeType.Text = iso + Code1 + cbISOType.Text
@@ -407,48 +407,48 @@ Partial Public Class frmCLIS_ex
             Dim Code2 As String = ""
             Select Case cbLen.Text
                 Case "20'"
-                    iso = CStr("2")
+                    iso = "2"
                 Case "40'"
-                    iso = CStr("4")
+                    iso = "4"
                 Case "45'"
-                    iso = CStr("L")
+                    iso = "L"
             End Select
             Select Case cbHigh.Text
                 Case "8'"
                     If txW.Text = "8" Then
-                        Code1 = CStr("0")
+                        Code1 = "0"
                     End If
                 Case "8'6''"
                     If txW.Text = "8" Then
-                        Code1 = CStr("2")
+                        Code1 = "2"
                     Else
-                        Code1 = CStr("C")
+                        Code1 = "C"
                     End If
                 Case "9'"
                     If txW.Text = "8" Then
-                        Code1 = CStr("4")
+                        Code1 = "4"
                     Else
-                        Code1 = CStr("D")
+                        Code1 = "D"
                     End If
                 Case "9'6''"
                     If txW.Text = "8" Then
-                        Code1 = CStr("5")
+                        Code1 = "5"
                     Else
-                        Code1 = CStr("E")
+                        Code1 = "E"
                     End If
                 Case ">9'6''"
                     If txW.Text = "8" Then
-                        Code1 = CStr("6")
+                        Code1 = "6"
                     Else
-                        Code1 = CStr("F")
+                        Code1 = "F"
                     End If
                 Case "4'3''"
                     If txW.Text = "8" Then
-                        Code1 = CStr("6")
+                        Code1 = "6"
                     End If
                 Case "<=4'"
                     If txW.Text = "8" Then
-                        Code1 = CStr("8")
+                        Code1 = "8"
                     End If
             End Select
             cbContSizeType.Text = iso + Code1 + "00"
