@@ -11,7 +11,7 @@ Partial Public Class frmImportData
         Dim ff As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874))
         ' CRLF and LF become CR and the text is split on CR, so CR, CRLF and LF files all give
         ' one record per line.
-        Dim str() As String = ff.Replace(vbCrLf, vbCr).Replace(vbLf, vbCr).Split(CType(Chr(13), Char))
+        Dim str() As String = ff.Replace(vbCrLf, vbCr).Replace(vbLf, vbCr).Split(Chr(13))
         Dim dr_head As DataRow, dr_detail As DataRow, aerline As New DataTable("HCUSREP"), detail As New DataTable("DCUSREP")
         Dim callSign As String = "", bound As String = "", mawb As String = "", acType As String = "", hawb As String = "", tax As String = "", Branch As String = "", ship As String = ""
         Dim total As Integer = 0
