@@ -20,12 +20,12 @@ Partial Public Class frmImportData
     ''' </summary>
     Private Sub ImportCLIS(ByVal path As String)
 
-        Dim xxx As String
+        Dim fileText As String
 
         ' Windows code page 874 is Thai. CRLF and LF become CR first because Split gets vbCrLf as
         ' a single Char, so it splits on CR only. A trailing LF would add one to every line length
         ' and make every record fail the length checks.
-        xxx = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
+        fileText = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
 
         Dim drrow As DataRow
         Dim xName, xStr As String
@@ -35,7 +35,7 @@ Partial Public Class frmImportData
         Dim xCallLayout As String
 
         Dim re() As String
-        re = xxx.Split(vbCrLf)
+        re = fileText.Split(vbCrLf)
 
         Dim temp, tempbook, xxshipcode As String
         Dim counter, counter2 As Integer
