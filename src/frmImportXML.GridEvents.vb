@@ -37,7 +37,7 @@ Partial Public Class frmImportXML
     Private Sub dghead_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dghead.CellValueChanged
         If cbDoctype.Text = "CUSREP" Then 'เรือเข้า
             If e.ColumnIndex = 0 Then '1=1
-                Dim statr As String = ""
+                Dim shipagent_code As String = ""
                 SqlConn = Conn.OpenConnection(StrConn)
                 Dim callsignConn = SqlConn
                 ' Single quotes are doubled so that a call sign containing an apostrophe stays
@@ -50,13 +50,13 @@ Partial Public Class frmImportXML
                     dghead.Rows(0).Cells(9).Value = dt.Rows(0).Item("dwt").ToString
                     dghead.Rows(0).Cells(10).Value = dt.Rows(0).Item("nrt").ToString
                     dghead.Rows(0).Cells(11).Value = dt.Rows(0).Item("grt").ToString
-                    statr = dt.Rows(0).Item("shipagent_code").ToString
+                    shipagent_code = dt.Rows(0).Item("shipagent_code").ToString
 
                     Dim dsagent As New DataSet
                     Dim dtagent As New DataTable
                     Dim sqlagent As String
 
-                    sqlagent = " Select * from shipagent where shipagent_code = '" & statr.Replace("'", "''") & "'"
+                    sqlagent = " Select * from shipagent where shipagent_code = '" & shipagent_code.Replace("'", "''") & "'"
                     dsagent = Conn.SelectDataset(sqlagent, "shipagent", SqlConn)
                     dtagent = dsagent.Tables("shipagent")
 
