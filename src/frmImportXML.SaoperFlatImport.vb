@@ -20,7 +20,7 @@ Partial Public Class frmImportXML
         ' with code page 874, not in bytes.
         Dim FileReader As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
         Dim rowX As DataRow
-        Dim companyTaxNo, brach As String
+        Dim companyTaxNo, day As String
         Dim Imdgx As DataGridViewCell
         Dim rsRowX As DataGridViewRow
         Dim DSAOPER As DataTable
@@ -28,12 +28,12 @@ Partial Public Class frmImportXML
         Dim HSAOPER As DataTable
         Dim Arr() As String
 
-        Dim strHouseBlNo, band As String
+        Dim strHouseBlNo, month As String
         Dim idx As Integer
 
         Dim strVslsn, username, year2 As String
         Arr = FileReader.Split(vbCr)
-        brach = "" : band = "" : year2 = "" : FirstIn = "" : strHouseBlNo = "" : strVslsn = "" : username = "" : companyTaxNo = ""
+        day = "" : month = "" : year2 = "" : FirstIn = "" : strHouseBlNo = "" : strVslsn = "" : username = "" : companyTaxNo = ""
         SqlConn = Conn.OpenConnection(StrConn)
         ' At least one profile row with flag '1' must exist, or Rows(0) throws. Only the first
         ' such row supplies the user id and company tax id.
@@ -135,9 +135,9 @@ Partial Public Class frmImportXML
                 ' The eight characters yyyyMMdd become "yyyy-MM-dd 00:00:00". They are not checked
                 ' to be a valid date.
                 year2 = Mid(row, 129, 4)
-                band = Mid(row, 133, 2)
-                brach = Mid(row, 135, 2)
-                rowX(8) = year2 & "-" & band & "-" & brach & " 00:00:00"
+                month = Mid(row, 133, 2)
+                day = Mid(row, 135, 2)
+                rowX(8) = year2 & "-" & month & "-" & day & " 00:00:00"
 
                 SqlConn = Conn.OpenConnection(StrConn)
                 ' An unknown port leaves the column blank without any message, unlike the call
@@ -219,9 +219,9 @@ Partial Public Class frmImportXML
                 Conn.CloseConnection(SqlConn)
                 rowX(7) = "000000"
                 year2 = Mid(row, 117, 4)
-                band = Mid(row, 121, 2)
-                brach = Mid(row, 123, 2)
-                rowX(8) = year2 & "-" & band & "-" & brach & " 00:00:00"
+                month = Mid(row, 121, 2)
+                day = Mid(row, 123, 2)
+                rowX(8) = year2 & "-" & month & "-" & day & " 00:00:00"
 
                 SqlConn = Conn.OpenConnection(StrConn)
                 If Conn.SelectData("Select * from port Where port_code = '" & SqlText(Trim(Mid(row, 125, 5))) & "'", "port", SqlConn) > 0 Then
