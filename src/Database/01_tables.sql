@@ -724,7 +724,7 @@ CREATE TABLE [dbo].[response_msg] (
 )
 GO
 
--- Schema errors from the answer text files (SendReceive.5, Track_ErrSchema).
+-- Schema errors from the answer text files (SendReceive.ReceiveResponses, Track_ErrSchema).
 CREATE TABLE [dbo].[err_msg] (
     [Transaction_No] varchar(35) NULL,
     [Reference_No] varchar(35) NULL,
@@ -735,7 +735,7 @@ CREATE TABLE [dbo].[err_msg] (
 )
 GO
 
--- Audit database table (dw_auditlog, SendReceive.9 with AudiFg 'D'); written by the gateway.
+-- Audit database table (dw_auditlog, SendReceive.AuditAndPreManifest with AudiFg 'D'); written by the gateway.
 CREATE TABLE [dbo].[tblAudilog] (
     [ID] bigint IDENTITY(1,1) NOT NULL,
     [MailBox] varchar(10) NULL,
@@ -748,7 +748,7 @@ CREATE TABLE [dbo].[tblAudilog] (
 )
 GO
 
--- Read by SendReceive.3 Setdata_detail (lst_cancel ItemChecked); nothing writes them.
+-- Read by SendReceive.PathsAndSend Setdata_detail (lst_cancel ItemChecked); nothing writes them.
 CREATE TABLE [dbo].[tblPreArrivalDetail] (
     [ReferenceNo] varchar(35) NULL,
     [MasterAirwaybill] varchar(35) NULL,
