@@ -1,8 +1,9 @@
 -- ZenneLin database schema: the tables the program uses but does not create itself.
 -- Applied in name order with 02_seed.sql when a new database (main or audit) is created.
--- Tables and columns that the start creates (MainMenu.6 AlterField, MainMenu.5
--- UpdateMasterData, MainMenu.3 UpdateStructure19, the container_opt_branch step in
--- MainMenu_Load) are left out on purpose, so those steps run for real on a new database.
+-- Tables and columns that the start creates (MainMenu.SchemaUpgrade AlterField,
+-- MainMenu.MasterDataUpdate UpdateMasterData, MainMenu.LaterStructureUpdates UpdateStructure19,
+-- the container_opt_branch step in MainMenu_Load) are left out on purpose, so those steps run
+-- for real on a new database.
 -- Lengths follow the code: FrmUpdateVersion/AlterField DDL, the typed DataSets of
 -- hman_edi/hman_bl_edi, the fixed-width flat-file layouts and the forms' MaxLength.
 
