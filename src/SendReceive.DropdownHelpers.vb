@@ -19,7 +19,7 @@ Partial Public Class SendReceive
         With cbo
             ' Key codes below 32 (Backspace, Tab, Enter, Escape, Shift, Ctrl) close the list.
             ' Space and every higher code open it.
-            If e.KeyCode < 32 Then
+            If e.KeyCode < Keys.Space Then
                 DropList(cbo, False)
             Else
                 If Not .DroppedDown Then
