@@ -15,8 +15,8 @@ Partial Public Class SendReceive
             Dim vRows As Integer
             Dim sstr, S_Master, S_House, S_ArDate, S_Vessel, S_Rcv, TS_Rcv As String
             Dim StrDetail As String
-            Dim StrTransPORTMODE1 As String
-            Dim TRanspOrtMode As String
+            Dim StrTransportMode As String
+            Dim TransportMode As String
             S_Master = ""
             S_House = ""
             S_ArDate = ""
@@ -24,8 +24,8 @@ Partial Public Class SendReceive
             TS_Rcv = ""
             S_Vessel = ""
             sstr = ""
-            StrTransPORTMODE1 = ""
-            TRanspOrtMode = ""
+            StrTransportMode = ""
+            TransportMode = ""
             sSQLrec = Conn.SelectDataset(StrSqlControl, "tblControl", SqlConn)
             dt = sSQLrec.Tables("tblControl")
             lst_header.Items.Clear()
@@ -38,16 +38,16 @@ Partial Public Class SendReceive
                 S_ArDate = Format(CDate(dr.Item("ArrivalDate").ToString), "dd/MM/yyyy")
                 S_Vessel = dr.Item("VesselName").ToString
                 S_Rcv = dr.Item("Rcv_no").ToString
-                TRanspOrtMode = dr.Item("TransportMode").ToString
-                StrTransPORTMODE1 = "select * from tblTransportMode where TransportModeNo = '" & TRanspOrtMode.Replace("'", "''") & "'"
+                TransportMode = dr.Item("TransportMode").ToString
+                StrTransportMode = "select * from tblTransportMode where TransportModeNo = '" & TransportMode.Replace("'", "''") & "'"
                 ' This reassigns sSQLrec while the outer loop is running. The outer loop still
                 ' works because dt already holds its own reference to the control table.
-                sSQLrec = Conn.SelectDataset(StrTransPORTMODE1, "tblTransportMode", SqlConn)
+                sSQLrec = Conn.SelectDataset(StrTransportMode, "tblTransportMode", SqlConn)
                 dt2 = sSQLrec.Tables("tblTransportMode")
                 ' If several transport modes match, the last name wins. If none match, the code
                 ' value is kept.
                 For Each dr2 In dt2.Rows
-                    TRanspOrtMode = dr2.Item("TransportModeName").ToString
+                    TransportMode = dr2.Item("TransportModeName").ToString
                 Next
                 ' Only declarations with at least one detail row are listed. The row count goes in
                 ' the last column.
