@@ -307,14 +307,14 @@ Partial Public Class SendReceive
 
     Public Sub ShellandWait(ByVal ProcessPath As String)
         Try
-            Dim biter As New Process
-            biter.StartInfo.FileName = ProcessPath
-            biter.StartInfo.WindowStyle = ProcessWindowStyle.Normal
-            biter.Start()
+            Dim shellProcess As New Process
+            shellProcess.StartInfo.FileName = ProcessPath
+            shellProcess.StartInfo.WindowStyle = ProcessWindowStyle.Normal
+            shellProcess.Start()
             ' WaitForExit blocks the calling thread, so the form stops responding until the
             ' process ends. A failure while waiting shows the same message as a failed start.
-            biter.WaitForExit()
-            biter.Close()
+            shellProcess.WaitForExit()
+            shellProcess.Close()
         Catch
             MessageBox.Show("Could not start process " + ProcessPath, "Error")
         End Try
