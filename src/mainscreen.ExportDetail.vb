@@ -28,7 +28,7 @@ Partial Public Class mainscreen
             Dim seq, sstatus2 As String
             Dim Inout As Integer
             Dim sstatus As String
-            Dim sshring, Ref377 As String
+            Dim sshring, RedStatus As String
 
             VesN = ""
             voy = ""
@@ -46,7 +46,7 @@ Partial Public Class mainscreen
             sstatus2 = ""
             DescL = ""
             DescM = ""
-            Ref377 = ""
+            RedStatus = ""
             Inout = 0
 
             ts = ""
@@ -159,7 +159,7 @@ Partial Public Class mainscreen
                     If UCase(sstatus) = "ACCEPT" Then
                         wItem.BackColor = Color.LimeGreen
                     End If
-                    If Ref377 = "1" Then
+                    If RedStatus = "1" Then
                         wItem.BackColor = Color.Red
                     End If
 
@@ -274,7 +274,7 @@ Partial Public Class mainscreen
                     If UCase(sstatus) = "ACCEPT" Then
                         wItem.BackColor = Color.LimeGreen
                     End If
-                    If Ref377 = "1" Then
+                    If RedStatus = "1" Then
                         wItem.BackColor = Color.Red
                     End If
 
@@ -288,19 +288,19 @@ Partial Public Class mainscreen
                 dt = sSQLrec.Tables("tblRDetail")
                 lsMMAN.Items.Clear()
                 For Each dr In dt.Rows
-                    Ref377 = ""
+                    RedStatus = ""
                     VesN = dr("bl_no").ToString
                     voy = dr("pol").ToString
                     portd = dr("port_of_discharge").ToString
                     adnos = dr("delivery_place").ToString
                     ' RedStatus is read for every record, so no flag carries over from an earlier
                     ' record.
-                    Ref377 = dr("RedStatus").ToString
+                    RedStatus = dr("RedStatus").ToString
 
                     Inout = Inout + 1
 
                     If dr("label_status").ToString = "A" Then
-                        If Ref377 = "1" Then
+                        If RedStatus = "1" Then
                             sstatus = "Accept(Red)"
                         Else
                             sstatus = "Accept"
@@ -379,7 +379,7 @@ Partial Public Class mainscreen
                     ' This runs after the green check, so red wins when both apply. RedStatus "1"
                     ' also changes the status text to "Accept(Red)", and that text never matches
                     ' "ACCEPT".
-                    If Ref377 = "1" Then
+                    If RedStatus = "1" Then
                         wItem.BackColor = Color.Red
                     End If
                 Next
@@ -477,7 +477,7 @@ Partial Public Class mainscreen
                     If UCase(sstatus) = "ACCEPT" Then
                         wItem.BackColor = Color.LimeGreen
                     End If
-                    If Ref377 = "1" Then
+                    If RedStatus = "1" Then
                         wItem.BackColor = Color.Red
                     End If
 
