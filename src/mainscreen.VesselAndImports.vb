@@ -33,12 +33,10 @@ Partial Public Class mainscreen
     End Function
     Private Sub cbVessel_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbVessel.Leave
         Dim strArr() As String
-        Dim xx As Integer
         Dim sSql As String = ""
         ' The entry is "name | call sign". UBound > 0 means at least one bar is present, and only
         ' the text after the first bar is used.
         strArr = Split(cbVessel.Text, "|")
-        xx = UBound(strArr)
         If UBound(strArr) > 0 Then
             ' Quotes are doubled so the call sign stays inside the SQL literal.
             sSql = " Select * from callsign where callsign = '" & Replace(Trim(strArr(1)), "'", "''") & "'"
@@ -66,10 +64,8 @@ Partial Public Class mainscreen
     End Function
     Private Sub cbVessel_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbVessel.LostFocus
         Dim strArr() As String
-        Dim xx As Integer
         Dim sSql As String = ""
         strArr = Split(cbVessel.Text, "|")
-        xx = UBound(strArr)
         If UBound(strArr) > 0 Then
             ' Trim drops the spaces around the bar, so "NAME | ABCD" looks up "ABCD".
             sSql = " Select vessel from callsign where callsign = '" & Replace(Trim(strArr(1)), "'", "''") & "'"
