@@ -598,7 +598,6 @@ Partial Public Class mainscreen
         ' cbVessel_im_TextChanged has already cleared the call sign. A "|"
         ' inside a vessel name would move part of the name into element 1.
         Arr_Port = Split(cbVessel_im.Text, "|")
-        Dim i As Integer = UBound(Arr_Port)
 
         If UBound(Arr_Port) > 0 Then
             ssql = " Select * from callsign where callsign = '" & Replace(Trim(Arr_Port(1)), "'", "''") & "'"
@@ -615,7 +614,6 @@ Partial Public Class mainscreen
         Dim Arr_Port() As String
         ssql = ""
         Arr_Port = Split(cbVessel_im.Text, "|")
-        Dim i As Integer = UBound(Arr_Port)
 
         If UBound(Arr_Port) > 0 Then
             ' Trimming removes the space after "|", so the lookup matches the stored callsign.
