@@ -298,8 +298,6 @@ Partial Public Class Companyconfig
         Dim rtn As Boolean
         Dim msplit() As String = Split(cbCountry.Text, "|")
 
-        Dim iUBound As Integer
-        iUBound = UBound(msplit)
         If msplit.Length > 0 Then
             If msplit(0) = "" Then
                 Exit Sub
@@ -327,8 +325,6 @@ Partial Public Class Companyconfig
         Dim sSQL As String = ""
         Dim msplit() As String = Split(cbCountry.Text, "|")
 
-        Dim iUBound As Integer
-        iUBound = UBound(msplit)
         If msplit.Length > 0 Then
             If msplit(0) = "" Then
                 Exit Sub
