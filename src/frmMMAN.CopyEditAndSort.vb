@@ -16,7 +16,6 @@ Partial Public Class frmMMAN
         Dim cmd1 As String = ""
         Dim bCheck As Boolean = False
         Dim strRefno As String = ""
-        Dim chk As Integer = 0
         ' The new header's seq_no is one more than what getSeqNo returns, e.g. 41 gives 42.
         Dim x As Integer = gen.getSeqNo("hman_edi")
 
@@ -130,11 +129,10 @@ Partial Public Class frmMMAN
     End Sub
 
     Private Sub btSaveH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btSaveH.Click
-        Dim cmd1 As String
         Dim CmdOK As Boolean = False
         Dim chkRCVNo, chkCallsign, chkVoy, chkUserId, chkShipId, chkShipBranch, chkOperator, chkOptBranch As String
         Dim chkArrival As Date
-        Dim chkUpdate, chkEntry As String
+        Dim chkUpdate As String
         Dim sql As String = ""
         chkRCVNo = ""
         chkCallsign = ""
