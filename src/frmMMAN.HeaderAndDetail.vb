@@ -11,7 +11,6 @@ Partial Public Class frmMMAN
     ''' </summary>
     Private Sub btHSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btHSave.Click
         Dim wsql As String = ""
-        Dim wUSql As String = ""
         Dim wisOK As Boolean = False
         Dim wRef As String = ""
         Try
@@ -291,8 +290,6 @@ Partial Public Class frmMMAN
     End Sub
     Private Sub lsSubDet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lsSubDet.Click
         If lsSubDet.SelectedItems.Count > 0 Then
-
-            Dim wds As New DataSet
 
             With lsSubDet
 
