@@ -343,15 +343,15 @@ Partial Public Class frmMMAN
     ''' list and freight.
     ''' </summary>
     Private Sub lsMMAN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lsMMAN.Click
-        Dim wUnno As String = ""
+        Dim wSql As String = ""
         Dim wBl As String = ""
         If lsMMAN.SelectedItems.Count > 0 Then
 
             SqlConn = Conn.OpenConnection("")
             wBl = lsMMAN.SelectedItems(0).SubItems(1).Text
-            wUnno = "Select * from hman_bl_edi where reference_no = '" & SqlStr(txRefno.Text) & "' and bl_no = '" & SqlStr(wBl) & "'"
+            wSql = "Select * from hman_bl_edi where reference_no = '" & SqlStr(txRefno.Text) & "' and bl_no = '" & SqlStr(wBl) & "'"
 
-            ds = Conn.SelectDataset(wUnno, "SelBL", SqlConn)
+            ds = Conn.SelectDataset(wSql, "SelBL", SqlConn)
             dt = ds.Tables("SelBL")
 
             EmptyField()
@@ -527,8 +527,8 @@ Partial Public Class frmMMAN
             ' reloaded list.
             emptySDetail()
 
-            wUnno = "Select * from hman_cont_det where reference_no = '" & SqlStr(txRefno.Text) & "' and bl_no = '" & SqlStr(wBl) & "'"
-            ds = Conn.SelectDataset(wUnno, "Selcont", SqlConn)
+            wSql = "Select * from hman_cont_det where reference_no = '" & SqlStr(txRefno.Text) & "' and bl_no = '" & SqlStr(wBl) & "'"
+            ds = Conn.SelectDataset(wSql, "Selcont", SqlConn)
             dt = ds.Tables("Selcont")
             ' The container list is cleared, then rebuilt from hman_cont_det for this reference
             ' and BL.
@@ -545,8 +545,8 @@ Partial Public Class frmMMAN
             emptyFgroup()
 
 
-            wUnno = "Select * from hman_freight_det where reference_no = '" & SqlStr(txRefno.Text) & "' and bl_no = '" & SqlStr(wBl) & "'"
-            ds = Conn.SelectDataset(wUnno, "SelF", SqlConn)
+            wSql = "Select * from hman_freight_det where reference_no = '" & SqlStr(txRefno.Text) & "' and bl_no = '" & SqlStr(wBl) & "'"
+            ds = Conn.SelectDataset(wSql, "SelF", SqlConn)
             dt = ds.Tables("SelF")
 
 
