@@ -84,11 +84,8 @@ Partial Public Class frmMMAN
             For i As Integer = 0 To lsMMAN.Items.Count - 1
                 Dim sSQL As String = ""
                 Dim Cnt As Integer
-                Dim sRow As String = "N"
                 Dim sBL As String = ""
                 Dim sBL127 As String = ""
-                Dim sBLNo As String = ""
-                Dim sBLNo9 As String = ""
                 Dim sDeliveryPlace As String = ""
                 Dim sPackageNo As String = ""
                 Dim sShipper As String = ""
@@ -105,13 +102,8 @@ Partial Public Class frmMMAN
                 Dim sNotifyAddress2 As String = gen.FullSpace("", 175)
                 Dim GoodsDesc As String = ""
                 Dim MarkNo As String = ""
-                Dim sGoods As String = ""
-                Dim sMark As String = ""
                 Dim sCargoType As String = ""
                 Dim sCargoMove As String = ""
-                Dim sLineBL As String = ""
-                Dim sGrosswtK As String = ""
-                Dim sTotal As String = ""
                 Dim sWtUnit As String = ""
                 Dim sMeasureUnit As String = ""
                 Dim sPackageType As String = ""
