@@ -318,7 +318,6 @@ Partial Public Class frmMMAN_ex
     Private Sub lsSubDet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lsSubDet.Click
         If lsSubDet.SelectedItems.Count > 0 Then
 
-            Dim ds As New DataSet
             Dim sSql As String
             With lsSubDet
                 txContainerNo.Text = .SelectedItems(0).SubItems(4).Text
