@@ -17,7 +17,6 @@ Partial Public Class frmMMAN_ex
             Dim lb_stl As String = ""
             Dim lb_std As String = ""
             Dim lb_stm As String = ""
-            Dim issamended As String = ""
             Dim RedStatus As String = ""
 
             modGParam.SqlConn = Conn.OpenConnection()
