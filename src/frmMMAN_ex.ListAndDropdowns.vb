@@ -237,7 +237,7 @@ Partial Public Class frmMMAN_ex
         With cbo
             ' Key codes below 32 (for example Back 8, Tab 9, Enter 13, Escape 27) close the list.
             ' Any other key opens it, so typing shows matches.
-            If e.KeyCode < 32 Then
+            If e.KeyCode < Keys.Space Then
                 DropList(cbo, False)
             ElseIf .DroppedDown = False Then
                 DropList(cbo, True)
