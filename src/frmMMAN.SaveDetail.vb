@@ -207,7 +207,7 @@ Partial Public Class frmMMAN
 
                                     sSQLSub = "Insert INTO hman_cont_det( reference_no,shipagent_code, voyage, callsign, arrival_date, item_no, seq_no, priority_no, bl_no, "
                                     sSQLSub = sSQLSub & "container_no, container_status, rack_indicator, cargo_type,  imo_class, un_no, last_user, last_update, last_entry, active_status)values"
-                                    sSQLSub = sSQLSub & "('" & SqlStr(sRefNo) & "','" & SqlStr(txShipCode.Text) & "','" & SqlStr(txVoy.Text) & "','" & SqlStr(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'," & ItemNo.ToString & "," & ItemNo.ToString & "," & ItemNo.ToString & ",'" & SqlStr(txBLNo.Text) & "','"
+                                    sSQLSub = sSQLSub & "('" & SqlStr(sRefNo) & "','" & SqlStr(txShipCode.Text) & "','" & SqlStr(txVoy.Text) & "','" & SqlStr(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'," & ItemNo & "," & ItemNo & "," & ItemNo & ",'" & SqlStr(txBLNo.Text) & "','"
                                     sSQLSub = sSQLSub & SqlStr(Container_No) & "','" & SqlStr(TypeSize) & "','" & SqlStr(Ferri) & "','" & SqlStr(ISOCode) & "','" & SqlStr(Oversize) & "','" & SqlStr(Rack_St) & "','"
                                     sSQLSub = sSQLSub & SqlStr(sLoginUser) & "',getdate(),'" & Active_St & "','Y')"
                                     SqlConn = Conn.OpenConnection("")
@@ -340,7 +340,7 @@ Partial Public Class frmMMAN
 
                                 sSQLSub = "Insert INTO hman_cont_det( reference_no,shipagent_code, voyage, callsign, arrival_date, item_no, seq_no, priority_no, bl_no, "
                                 sSQLSub = sSQLSub & "container_no, container_status, rack_indicator, cargo_type,  imo_class, un_no, last_user, last_update, last_entry, active_status)values"
-                                sSQLSub = sSQLSub & "('" & SqlStr(txRefno.Text) & "','" & SqlStr(txShipCode.Text) & "','" & SqlStr(txVoy.Text) & "','" & SqlStr(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'," & ItemNo.ToString & "," & ItemNo.ToString & "," & ItemNo.ToString & ",'" & SqlStr(txBLNo.Text) & "','"
+                                sSQLSub = sSQLSub & "('" & SqlStr(txRefno.Text) & "','" & SqlStr(txShipCode.Text) & "','" & SqlStr(txVoy.Text) & "','" & SqlStr(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'," & ItemNo & "," & ItemNo & "," & ItemNo & ",'" & SqlStr(txBLNo.Text) & "','"
                                 sSQLSub = sSQLSub & SqlStr(Container_No) & "','" & SqlStr(TypeSize) & "','" & SqlStr(Ferri) & "','" & SqlStr(ISOCode) & "','" & SqlStr(Oversize) & "','" & SqlStr(Rack_St) & "','"
                                 sSQLSub = sSQLSub & SqlStr(sLoginUser) & "',getdate(),'" & Active_St & "','Y')"
                                 SqlConn = Conn.OpenConnection("")
