@@ -272,8 +272,6 @@ Partial Public Class frmMMAN
         End Try
     End Sub
     Private Sub getDataBlno(ByVal bl As String)
-        Dim blno As String = bl
-
         Dim SelectString As String = ""
         Dim sb As New DataSet
         Dim mt As New DataTable
@@ -289,7 +287,7 @@ Partial Public Class frmMMAN
             ' SqlText doubles every single quote so the value stays inside its quoted literal, for
             ' example O'Neil is sent as O''Neil. Every value built into SQL on this screen goes
             ' through it.
-            SelectString = "Select * from hman_bl_edi where reference_no = '" & SqlText(txRefno.Text) & "' and bl_no = '" & SqlText(blno) & "'"
+            SelectString = "Select * from hman_bl_edi where reference_no = '" & SqlText(txRefno.Text) & "' and bl_no = '" & SqlText(bl) & "'"
             ds = Conn.SelectDataset(SelectString, "SelBL", SqlConn)
             dt = ds.Tables("SelBL")
             ' The form is cleared first, so a bill number with no row in hman_bl_edi leaves the
@@ -424,7 +422,7 @@ Partial Public Class frmMMAN
             ' Container lines are reloaded from scratch, so old lines never mix with this bill's
             ' lines.
             emptySDetail()
-            SelectString = "Select * from hman_cont_det where reference_no = '" & SqlText(txRefno.Text) & "' and bl_no = '" & SqlText(blno) & "'"
+            SelectString = "Select * from hman_cont_det where reference_no = '" & SqlText(txRefno.Text) & "' and bl_no = '" & SqlText(bl) & "'"
             ds = Conn.SelectDataset(SelectString, "Selcont", SqlConn)
             dt = ds.Tables("Selcont")
             lsSubDet.Items.Clear()
@@ -437,7 +435,7 @@ Partial Public Class frmMMAN
             Next
 
             emptyFgroup()
-            SelectString = "Select * from hman_freight_det where reference_no = '" & SqlText(txRefno.Text) & "' and bl_no = '" & SqlText(blno) & "'"
+            SelectString = "Select * from hman_freight_det where reference_no = '" & SqlText(txRefno.Text) & "' and bl_no = '" & SqlText(bl) & "'"
             ds = Conn.SelectDataset(SelectString, "SelF", SqlConn)
             dt = ds.Tables("SelF")
             ' If there are several freight rows, the last one read fills the fields, and txFSeq
