@@ -273,7 +273,6 @@ Partial Public Class frmMMAN_ex
         End Try
     End Sub
     Private Sub getDataBlno(ByVal bl As String)
-        Dim vBL As String = bl
         Dim SQL As String = ""
         Dim strStatus_desc As String
         Dim strCargoType As String
@@ -284,7 +283,7 @@ Partial Public Class frmMMAN_ex
             Try
             ' Apostrophes are doubled here and in every query below so that values stay inside
             ' their quoted SQL literals.
-            SQL = "Select * from hman_bl_edi where reference_no = '" & Replace(txRefno.Text, "'", "''") & "' and bl_no = '" & Replace(vBL, "'", "''") & "'"
+            SQL = "Select * from hman_bl_edi where reference_no = '" & Replace(txRefno.Text, "'", "''") & "' and bl_no = '" & Replace(bl, "'", "''") & "'"
             ds = Conn.SelectDataset(SQL, "SelBL", SqlConn)
             dt = ds.Tables("SelBL")
             Call EmptyField()
@@ -432,7 +431,7 @@ Partial Public Class frmMMAN_ex
             Call emptySDetail()
             strStatus_desc = ""
             strCargoType = ""
-            SQL = "Select * from hman_cont_det where reference_no = '" & Replace(txRefno.Text, "'", "''") & "' and bl_no = '" & Replace(vBL, "'", "''") & "'"
+            SQL = "Select * from hman_cont_det where reference_no = '" & Replace(txRefno.Text, "'", "''") & "' and bl_no = '" & Replace(bl, "'", "''") & "'"
             ds = Conn.SelectDataset(SQL, "Selcont", SqlConn)
             dt = ds.Tables("Selcont")
             lsSubDet.Items.Clear()
@@ -477,7 +476,7 @@ Partial Public Class frmMMAN_ex
 
 
             Call emptyFgroup()
-            SQL = "Select * from hman_freight_det where reference_no = '" & Replace(txRefno.Text, "'", "''") & "' and bl_no = '" & Replace(vBL, "'", "''") & "'"
+            SQL = "Select * from hman_freight_det where reference_no = '" & Replace(txRefno.Text, "'", "''") & "' and bl_no = '" & Replace(bl, "'", "''") & "'"
             ds = Conn.SelectDataset(SQL, "SelF", SqlConn)
             dt = ds.Tables("SelF")
 
