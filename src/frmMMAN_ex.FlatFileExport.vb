@@ -15,17 +15,17 @@ Partial Public Class frmMMAN_ex
         strSql = ""
         sXmlFile = ""
         Dim sXML_Data As String = "", sBLData As String = "", sValue As String = ""
-        Dim dsXERROut As DataSet = New DataSet, dtXERROut As DataTable = New DataTable
+        Dim dsProfile As DataSet = New DataSet, dtProfile As DataTable = New DataTable
         Dim sSpecialChar As String = "", sFieldName As String = ""
 
         Try
             strSql = " Select * from profile "
             SqlConn = Conn.OpenConnection("")
-            dsXERROut = Conn.SelectDataset(strSql, "Type", SqlConn)
-            dtXERROut = dsXERROut.Tables("Type")
+            dsProfile = Conn.SelectDataset(strSql, "Type", SqlConn)
+            dtProfile = dsProfile.Tables("Type")
             ' When profile has several rows, the path from the last row is used. When it has none,
             ' sXmlFile stays empty.
-            For Each loopRow In dtXERROut.Rows
+            For Each loopRow In dtProfile.Rows
                 sXmlFile = loopRow("hman_xml_file").ToString
             Next
             Conn.CloseConnection(SqlConn)
