@@ -571,7 +571,7 @@ CREATE TABLE [dbo].[hman_cont_det] (
 )
 GO
 
--- MMAN freight per bill (frmFreightCharge / frmMMAN.8); amounts as in hman_bl_edi.
+-- MMAN freight per bill (frmFreightCharge / frmMMAN.DeleteAndFreight); amounts as in hman_bl_edi.
 CREATE TABLE [dbo].[hman_freight_det] (
     [reference_no] varchar(13) NULL,
     [voyage] varchar(17) NULL,
