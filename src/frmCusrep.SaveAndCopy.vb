@@ -91,21 +91,21 @@ Partial Public Class frmCusrep
                     .txDead.Text = "0"
                 End If
                
-                If CStr(.txMBLNo.Text) = "" Then
+                If .txMBLNo.Text = "" Then
                     .txMBLNo.Text = "0"
                 End If
-                If CStr(.txHBLNo.Text) = "" Then
+                If .txHBLNo.Text = "" Then
                     .txHBLNo.Text = "0"
                 End If
-                If CStr(.txContNo.Text) = "" Then
+                If .txContNo.Text = "" Then
                     .txContNo.Text = "0"
                 End If
 
-                If CStr(.txGWeight.Text) = "" Then
+                If .txGWeight.Text = "" Then
                     MsgBox("กรุณาใส่ค่า Gross Weight ก่อนทำการบันทึก ")
                     .txGWeight.Select()
                     GoTo exitsub
-                ElseIf CStr(.cbUnit.Text) = "" Then
+                ElseIf .cbUnit.Text = "" Then
                     MsgBox("กรุณาใส่ค่าหน่วย Gross Weight ก่อนทำการบันทึก ")
                     .cbUnit.Select()
                     GoTo exitsub
