@@ -152,7 +152,7 @@ Partial Public Class frmCusrep_ex
                 ' doubled. Dates are written as yyyy-MM-dd HH:mm:ss.
                 sHead_sSQL = sHead_sSQL & "('" & sHead_Reference & "','" & txVoy.Text.Replace("'", "''") & "','" & cbCallsign.Text.Replace("'", "''") & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
                 sHead_sSQL = sHead_sSQL & cbProcess.SelectedValue.ToString().Replace("'", "''") & "','" & txVessel.Text.Replace("'", "''") & "','" & cbModTran.SelectedValue.ToString().Replace("'", "''") & "','" & txMaster.Text.Replace("'", "''") & "','"
-                sHead_sSQL = sHead_sSQL & txUserid.Text.Replace("'", "''") & "','" & txNational.Text.Replace("'", "''") & "','" & CStr(gen.FormatNumber(txNet.Text, "2")).Replace("'", "''") & "','" & CStr(gen.FormatNumber(txGross.Text, "2")).Replace("'", "''") & "','" & CStr(gen.FormatNumber(txDead.Text, "2")).Replace("'", "''") & "','" & txShipIMO.Text.Replace("'", "''") & "','" & txPOD.Text.Replace("'", "''") & "','" & cbTypeTran.Text.Replace("'", "''") & "','"
+                sHead_sSQL = sHead_sSQL & txUserid.Text.Replace("'", "''") & "','" & txNational.Text.Replace("'", "''") & "','" & gen.FormatNumber(txNet.Text, "2").Replace("'", "''") & "','" & gen.FormatNumber(txGross.Text, "2").Replace("'", "''") & "','" & gen.FormatNumber(txDead.Text, "2").Replace("'", "''") & "','" & txShipIMO.Text.Replace("'", "''") & "','" & txPOD.Text.Replace("'", "''") & "','" & cbTypeTran.Text.Replace("'", "''") & "','"
                 sHead_sSQL = sHead_sSQL & txShipId.Text.Replace("'", "''") & "','" & txShipBranch.Text.Replace("'", "''") & "','" & Trim(sLoginUser).Replace("'", "''") & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','Y','" & txShipId.Text.Replace("'", "''") & "')"
                 bSSQL = Conn.Update_Insert_Delete_Data(sHead_sSQL, SqlConn)
 
@@ -170,8 +170,8 @@ Partial Public Class frmCusrep_ex
                 sINT_sSQL = sINT_sSQL & "message_function, voyage, arrival_date, ad_date, ad_no, next_port,"
                 sINT_sSQL = sINT_sSQL & "update_by, update_date, flag_accept, last_entry, active_status, flag_accept_bkk, flag_accept_lcb, flag_accept_md, flag_accept_b2b)values"
                 sINT_sSQL = sINT_sSQL & "(" & iNum.ToString & ",'" & sHead_Reference & "','" & txPOD.Text.Replace("'", "''") & "','" & txLastport.Text.Replace("'", "''") & "','"
-                sINT_sSQL = sINT_sSQL & CStr(gen.FormatNumber(txMBLNo.Text, "2")).Replace("'", "''") & "','" & CStr(gen.FormatNumber(txHBLNo.Text, "2")).Replace("'", "''") & "','" & CStr(gen.FormatNumber(txContNo.Text, "2")).Replace("'", "''") & "','"
-                sINT_sSQL = sINT_sSQL & CStr(gen.FormatNumber(txGWeight.Text, "2")).Replace("'", "''") & "','" & cbUnit.Text.Replace("'", "''") & "','" & cbMessage.SelectedValue.ToString.Replace("'", "''") & "','" & txVoy.Text.Replace("'", "''") & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
+                sINT_sSQL = sINT_sSQL & gen.FormatNumber(txMBLNo.Text, "2").Replace("'", "''") & "','" & gen.FormatNumber(txHBLNo.Text, "2").Replace("'", "''") & "','" & gen.FormatNumber(txContNo.Text, "2").Replace("'", "''") & "','"
+                sINT_sSQL = sINT_sSQL & gen.FormatNumber(txGWeight.Text, "2").Replace("'", "''") & "','" & cbUnit.Text.Replace("'", "''") & "','" & cbMessage.SelectedValue.ToString.Replace("'", "''") & "','" & txVoy.Text.Replace("'", "''") & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
                 ' A new detail row starts with flag_accept and all four site accept flags 'N', and
                 ' last_entry and active_status 'Y'. The status boxes are set to "New" below to
                 ' match.
@@ -221,8 +221,8 @@ Partial Public Class frmCusrep_ex
                 '*** Update Detail TB ***
 
                 sINT_sSQL = "Update cusrep_det_edi Set voyage = '" & txVoy.Text.Replace("'", "''") & "',arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',next_port = '" & txNextport.Text.Replace("'", "''") & "'"
-                sINT_sSQL = sINT_sSQL & ",ad_date = '" & dtpBerth.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',last_port = '" & txLastport.Text.Replace("'", "''") & "',no_mbl = '" & CStr(gen.FormatNumber(txMBLNo.Text, "2")).Replace("'", "''") & "',no_hbl = '" & CStr(gen.FormatNumber(txHBLNo.Text, "2")).Replace("'", "''") & "',no_container = '" & CStr(gen.FormatNumber(txContNo.Text, "2")).Replace("'", "''") & "'"
-                sINT_sSQL = sINT_sSQL & ",gwt = '" & CStr(gen.FormatNumber(txGWeight.Text, "2")).Replace("'", "''") & "', unit_of_wt = '" & cbUnit.Text.Replace("'", "''") & "',message_function = '" & cbMessage.SelectedValue.ToString().Replace("'", "''") & "',ad_no = '" & txBerthNo.Text.Replace("'", "''") & "'"
+                sINT_sSQL = sINT_sSQL & ",ad_date = '" & dtpBerth.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',last_port = '" & txLastport.Text.Replace("'", "''") & "',no_mbl = '" & gen.FormatNumber(txMBLNo.Text, "2").Replace("'", "''") & "',no_hbl = '" & gen.FormatNumber(txHBLNo.Text, "2").Replace("'", "''") & "',no_container = '" & gen.FormatNumber(txContNo.Text, "2").Replace("'", "''") & "'"
+                sINT_sSQL = sINT_sSQL & ",gwt = '" & gen.FormatNumber(txGWeight.Text, "2").Replace("'", "''") & "', unit_of_wt = '" & cbUnit.Text.Replace("'", "''") & "',message_function = '" & cbMessage.SelectedValue.ToString().Replace("'", "''") & "',ad_no = '" & txBerthNo.Text.Replace("'", "''") & "'"
                 sINT_sSQL = sINT_sSQL & ",update_by = '" & Trim(sLoginUser).Replace("'", "''") & "'"
                 sINT_sSQL = sINT_sSQL & ",update_date = getdate() "
                 sINT_sSQL = sINT_sSQL & " Where reference_no = '" & txRefno.Text.Replace("'", "''") & "'"
