@@ -20,7 +20,6 @@ Partial Public Class frmCusrep_ex
         Dim iNum As Integer
         Dim tmpDt As DataTable
         Dim tmpDs As DataSet
-        Dim ATF As String
 
         Try
             If cbCallsign.Text = "" Then
@@ -242,7 +241,6 @@ Partial Public Class frmCusrep_ex
                     Dim cBaplie_tran As String = ""
 
 
-                    ATF = ""
 
                     sHead_sSQL = "Update vessel_edi set berth_no = '" & txBerthNo.Text.Replace("'", "''") & "'"
                     sHead_sSQL = sHead_sSQL & " where callsign = '" & cbCallsign.Text.Replace("'", "''") & "' and voyage = '" & txVoy.Text.Replace("'", "''") & "'"
@@ -270,7 +268,6 @@ Partial Public Class frmCusrep_ex
                         cHman_tran = tmpDt.Rows(0)("hman_tran").ToString()
                         cBaplie_tran = tmpDt.Rows(0)("baplie_tran").ToString()
 
-                        ATF = ""
 
                         If UCase(Trim(cMan_tran)) = "Y" Then
                             sHead_sSQL = "Update mman_edi set berth_no = '" & txBerthNo.Text.Replace("'", "''") & "'"
@@ -282,7 +279,6 @@ Partial Public Class frmCusrep_ex
                             bChk = Conn.Update_Insert_Delete_Data(sHead_sSQL, SqlConn)
                         End If
 
-                        ATF = ""
                         If UCase(Trim(cHman_tran)) = "Y" Then
 
                             sHead_sSQL = "Update hman_edi set berth_no = '" & txBerthNo.Text.Replace("'", "''") & "'"
@@ -291,7 +287,6 @@ Partial Public Class frmCusrep_ex
                             bChk = Conn.Update_Insert_Delete_Data(sHead_sSQL, SqlConn)
                         End If
 
-                        ATF = ""
                         If UCase(Trim(cBaplie_tran)) = "Y" Then
 
                             sHead_sSQL = "Update baplie_edi set berth_no = '" & txBerthNo.Text.Replace("'", "''") & "'"
