@@ -189,14 +189,14 @@ Partial Public Class frmCusrep_ex
                     txStatus_lcb.Text = "New"
                     txStatus_md.Text = "New"
                     txStatus_b2b.Text = "New"
-                    Dim sUpdateBayplan As String = ""
+                    Dim sUpdateVessel As String = ""
                     SqlConn = Conn.OpenConnection("")
 
                     ' Marks the vessel_edi row as selected. The match uses the arrival date and
                     ' time to the second, together with voyage, callsign and processing indicator.
-                    sUpdateBayplan = "Update vessel_edi Set c_select = 'Y' where voyage = '" & txVoy.Text.Replace("'", "''") & "' and callsign = '" & cbCallsign.Text.Replace("'", "''") & "' and arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "' and processing_indicator = '" & cbProcess.SelectedValue.ToString().Replace("'", "''") & "'"
+                    sUpdateVessel = "Update vessel_edi Set c_select = 'Y' where voyage = '" & txVoy.Text.Replace("'", "''") & "' and callsign = '" & cbCallsign.Text.Replace("'", "''") & "' and arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "' and processing_indicator = '" & cbProcess.SelectedValue.ToString().Replace("'", "''") & "'"
 
-                    bSSQL = Conn.Update_Insert_Delete_Data(sUpdateBayplan, SqlConn)
+                    bSSQL = Conn.Update_Insert_Delete_Data(sUpdateVessel, SqlConn)
 
                     Conn.CloseConnection(SqlConn)
 
@@ -395,12 +395,12 @@ Partial Public Class frmCusrep_ex
 
         Catch ex As Exception
             Dim sSqlDet As String
-            Dim sCk_IT As String
+            Dim sDelHead As String
 
             ' If an exception occurs, any header and detail rows already written under the new
             ' reference are deleted, so no partial copy stays behind.
-            sCk_IT = "Delete From cusrep_edi where reference_no = '" & sReference & "' "
-            Conn.Update_Insert_Delete_Data(sCk_IT, SqlConn)
+            sDelHead = "Delete From cusrep_edi where reference_no = '" & sReference & "' "
+            Conn.Update_Insert_Delete_Data(sDelHead, SqlConn)
 
             sSqlDet = "Delete From cusrep_det_edi where reference_no = '" & sReference & "' "
             Conn.Update_Insert_Delete_Data(sSqlDet, SqlConn)
