@@ -81,8 +81,8 @@ Partial Public Class frmCusrep_ex
             dt1_1 = dts1.Tables("cusrep_det_edi")
             Conn.CloseConnection(SqlConn)
             For Each dr1_1 As Object In dt1_1.Rows
-                Dim Nextport As String
-                Nextport = ""
+                Dim Status As String
+                Status = ""
 
                 txVoy.Text = dr1_1("voyage").ToString
                 txPOD.Text = dr1_1("port_of_discharge").ToString
@@ -110,93 +110,93 @@ Partial Public Class frmCusrep_ex
                 ' Flag codes map to A Accept, O Accept Original, S Send, E Error, C Cancel and R
                 ' Resend. Any other value, including empty, shows "New".
                 If dr1_1("flag_accept").ToString = "A" Then
-                    Nextport = "Accept"
+                    Status = "Accept"
                 ElseIf dr1_1("flag_accept").ToString = "O" Then
-                    Nextport = "Accept Original"
+                    Status = "Accept Original"
                 ElseIf dr1_1("flag_accept").ToString = "S" Then
-                    Nextport = "Send"
+                    Status = "Send"
                 ElseIf dr1_1("flag_accept").ToString = "E" Then
-                    Nextport = "Error"
+                    Status = "Error"
                 ElseIf dr1_1("flag_accept").ToString = "C" Then
-                    Nextport = "Cancel"
+                    Status = "Cancel"
                 ElseIf dr1_1("flag_accept").ToString = "R" Then
-                    Nextport = "Resend"
+                    Status = "Resend"
                 Else
-                    Nextport = "New"
+                    Status = "New"
                 End If
-                txStatus.Text = Nextport
+                txStatus.Text = Status
 
                 ' Uses the same code-to-text mapping for the flag_accept_bkk column.
                 If dr1_1("flag_accept_bkk").ToString = "A" Then
-                    Nextport = "Accept"
+                    Status = "Accept"
                 ElseIf dr1_1("flag_accept_bkk").ToString = "O" Then
-                    Nextport = "Accept Original"
+                    Status = "Accept Original"
                 ElseIf dr1_1("flag_accept_bkk").ToString = "S" Then
-                    Nextport = "Send"
+                    Status = "Send"
                 ElseIf dr1_1("flag_accept_bkk").ToString = "E" Then
-                    Nextport = "Error"
+                    Status = "Error"
                 ElseIf dr1_1("flag_accept_bkk").ToString = "C" Then
-                    Nextport = "Cancel"
+                    Status = "Cancel"
                 ElseIf dr1_1("flag_accept_bkk").ToString = "R" Then
-                    Nextport = "Resend"
+                    Status = "Resend"
                 Else
-                    Nextport = "New"
+                    Status = "New"
                 End If
-                txStatus_bkk.Text = Nextport
+                txStatus_bkk.Text = Status
 
                 ' Uses the same mapping for flag_accept_lcb.
                 If dr1_1("flag_accept_lcb").ToString = "A" Then
-                    Nextport = "Accept"
+                    Status = "Accept"
                 ElseIf dr1_1("flag_accept_lcb").ToString = "O" Then
-                    Nextport = "Accept Original"
+                    Status = "Accept Original"
                 ElseIf dr1_1("flag_accept_lcb").ToString = "S" Then
-                    Nextport = "Send"
+                    Status = "Send"
                 ElseIf dr1_1("flag_accept_lcb").ToString = "E" Then
-                    Nextport = "Error"
+                    Status = "Error"
                 ElseIf dr1_1("flag_accept_lcb").ToString = "C" Then
-                    Nextport = "Cancel"
+                    Status = "Cancel"
                 ElseIf dr1_1("flag_accept_lcb").ToString = "R" Then
-                    Nextport = "Resend"
+                    Status = "Resend"
                 Else
-                    Nextport = "New"
+                    Status = "New"
                 End If
-                txStatus_lcb.Text = Nextport
+                txStatus_lcb.Text = Status
 
                 ' Uses the same mapping for flag_accept_md.
                 If dr1_1("flag_accept_md").ToString = "A" Then
-                    Nextport = "Accept"
+                    Status = "Accept"
                 ElseIf dr1_1("flag_accept_md").ToString = "O" Then
-                    Nextport = "Accept Original"
+                    Status = "Accept Original"
                 ElseIf dr1_1("flag_accept_md").ToString = "S" Then
-                    Nextport = "Send"
+                    Status = "Send"
                 ElseIf dr1_1("flag_accept_md").ToString = "E" Then
-                    Nextport = "Error"
+                    Status = "Error"
                 ElseIf dr1_1("flag_accept_md").ToString = "C" Then
-                    Nextport = "Cancel"
+                    Status = "Cancel"
                 ElseIf dr1_1("flag_accept_md").ToString = "R" Then
-                    Nextport = "Resend"
+                    Status = "Resend"
                 Else
-                    Nextport = "New"
+                    Status = "New"
                 End If
-                txStatus_md.Text = Nextport
+                txStatus_md.Text = Status
 
                 ' Uses the same mapping for flag_accept_b2b.
                 If dr1_1("flag_accept_b2b").ToString = "A" Then
-                    Nextport = "Accept"
+                    Status = "Accept"
                 ElseIf dr1_1("flag_accept_b2b").ToString = "O" Then
-                    Nextport = "Accept Original"
+                    Status = "Accept Original"
                 ElseIf dr1_1("flag_accept_b2b").ToString = "S" Then
-                    Nextport = "Send"
+                    Status = "Send"
                 ElseIf dr1_1("flag_accept_b2b").ToString = "E" Then
-                    Nextport = "Error"
+                    Status = "Error"
                 ElseIf dr1_1("flag_accept_b2b").ToString = "C" Then
-                    Nextport = "Cancel"
+                    Status = "Cancel"
                 ElseIf dr1_1("flag_accept_b2b").ToString = "R" Then
-                    Nextport = "Resend"
+                    Status = "Resend"
                 Else
-                    Nextport = "New"
+                    Status = "New"
                 End If
-                txStatus_b2b.Text = Nextport
+                txStatus_b2b.Text = Status
 
                 Dim dr2 As Object
                 Dim dts2 As New DataSet
@@ -234,7 +234,7 @@ Partial Public Class frmCusrep_ex
         End With
     End Function
     Private Function SetCursorDDL(ByVal str_sql As String, ByVal table_name As String, ByVal strWhere As String)
-        Dim path_implement As String = ""
+        Dim showlist As String = ""
         ' The two strings are joined as given, so strWhere must supply its own leading space.
         Dim str_sql_cre As String = str_sql & strWhere
         SqlConn = Conn.OpenConnection()
@@ -243,11 +243,11 @@ Partial Public Class frmCusrep_ex
 
         ' Returns the "Show" column of the first row, or an empty string when no row matches.
         If dt.Rows.Count > 0 Then
-            path_implement = dt.Rows(0)("Show").ToString
+            showlist = dt.Rows(0)("Show").ToString
         End If
 
         Conn.CloseConnection(SqlConn)
-        Return path_implement
+        Return showlist
     End Function
     Private Function Set_Dropdown(ByVal str_sql As String, ByVal table_name As String, ByVal cb_name As ComboBox, ByVal display_name As String, ByVal value_name As String)
         Try
