@@ -224,7 +224,7 @@ Partial Public Class frmCusrep_ex
         With cbo
             ' Key codes below 32 close the list and any other key opens it. The function sets no
             ' return value, so it returns Nothing.
-            If e.KeyCode < 32 Then
+            If e.KeyCode < Keys.Space Then
                 DropList(cbo, False)
             Else
                 If .DroppedDown = False Then
