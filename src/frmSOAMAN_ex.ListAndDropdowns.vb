@@ -238,7 +238,7 @@ Partial Public Class frmSOAMAN_ex
     ''' </summary>
     Private Function DDLshowlist(ByVal cbo As ComboBox, ByVal e As KeyEventArgs)
         With cbo
-            If e.KeyCode < 32 Then
+            If e.KeyCode < Keys.Space Then
                 DropList(cbo, False)
             ElseIf Not (.DroppedDown) Then
                 DropList(cbo, True)
