@@ -136,7 +136,7 @@ Partial Public Class frmSHBE
             ' Key codes under 32 are control keys such as Tab, Enter, Escape, Backspace, Shift and
             ' Ctrl, and they close the list; any other key, Space and the arrow keys included,
             ' opens it so matches show while typing.
-            If e.KeyCode < 32 Then
+            If e.KeyCode < Keys.Space Then
                 DropList(cbo, False)
             Else
                 ' The list is opened only when it is closed, so further keys leave an open list as
