@@ -29,7 +29,7 @@ Partial Public Class frmSOAMAN_ex
             Dim label_status_lcb As String = ""
             Dim label_status_md As String = ""
             Dim label_status_b2b As String = ""
-            Dim stopcer As Boolean
+            Dim ck_resend As Boolean
 
 
             ' Single quotes are doubled so the value stays inside the SQL string literal.
@@ -38,7 +38,7 @@ Partial Public Class frmSOAMAN_ex
             dt = sSQLrec.Tables("mman_bl_edi")
 
             lsSAOMAN.Items.Clear()
-            stopcer = False
+            ck_resend = False
 
             ' Variables are declared outside the loop; ship_name is cleared for each row, so it is
             ' left empty when no shipagent row is found for this one.
@@ -84,101 +84,101 @@ Partial Public Class frmSOAMAN_ex
                 ' column below.
                 If label_status = "A" Then
                     label_status = "Accept"
-                    stopcer = True
+                    ck_resend = True
                 ElseIf label_status = "E" Then
                     label_status = "Error"
-                    stopcer = True
+                    ck_resend = True
                 ElseIf label_status = "R" Then
                     label_status = "Resend"
-                    stopcer = True
+                    ck_resend = True
                 ElseIf label_status = "N" Then
                     label_status = "New"
                 ElseIf label_status = "C" Then
                     label_status = "Cancel"
-                    stopcer = True
+                    ck_resend = True
                 ElseIf label_status = "S" Then
                     label_status = "Send"
-                    stopcer = True
+                    ck_resend = True
                 End If
 
                 label_status_bkk = dr("label_status_bkk").ToString
                 If label_status_bkk = "A" Then
                     label_status_bkk = "Accept"
-                    stopcer = True
+                    ck_resend = True
                 ElseIf label_status_bkk = "E" Then
                     label_status_bkk = "Error"
-                    stopcer = True
+                    ck_resend = True
                 ElseIf label_status_bkk = "R" Then
                     label_status_bkk = "Resend"
-                    stopcer = True
+                    ck_resend = True
                 ElseIf label_status_bkk = "N" Then
                     label_status_bkk = "New"
                 ElseIf label_status_bkk = "C" Then
                     label_status_bkk = "Cancel"
-                    stopcer = True
+                    ck_resend = True
                 ElseIf label_status_bkk = "S" Then
                     label_status_bkk = "Send"
-                    stopcer = True
+                    ck_resend = True
                 End If
 
                 label_status_lcb = dr("label_status_lcb").ToString
                 If label_status_lcb = "A" Then
                     label_status_lcb = "Accept"
-                    stopcer = True
+                    ck_resend = True
                 ElseIf label_status_lcb = "E" Then
                     label_status_lcb = "Error"
-                    stopcer = True
+                    ck_resend = True
                 ElseIf label_status_lcb = "R" Then
                     label_status_lcb = "Resend"
-                    stopcer = True
+                    ck_resend = True
                 ElseIf label_status_lcb = "N" Then
                     label_status_lcb = "New"
                 ElseIf label_status_lcb = "C" Then
                     label_status_lcb = "Cancel"
-                    stopcer = True
+                    ck_resend = True
                 ElseIf label_status_lcb = "S" Then
                     label_status_lcb = "Send"
-                    stopcer = True
+                    ck_resend = True
                 End If
 
                 label_status_md = dr("label_status_md").ToString
                 If label_status_md = "A" Then
                     label_status_md = "Accept"
-                    stopcer = True
+                    ck_resend = True
                 ElseIf label_status_md = "E" Then
                     label_status_md = "Error"
-                    stopcer = True
+                    ck_resend = True
                 ElseIf label_status_md = "R" Then
                     label_status_md = "Resend"
-                    stopcer = True
+                    ck_resend = True
                 ElseIf label_status_md = "N" Then
                     label_status_md = "New"
                 ElseIf label_status_md = "C" Then
                     label_status_md = "Cancel"
-                    stopcer = True
+                    ck_resend = True
                 ElseIf label_status_md = "S" Then
                     label_status_md = "Send"
-                    stopcer = True
+                    ck_resend = True
                 End If
 
                 label_status_b2b = dr("label_status_b2b").ToString
                 If label_status_b2b = "A" Then
                     label_status_b2b = "Accept"
-                    stopcer = True
+                    ck_resend = True
                 ElseIf label_status_b2b = "E" Then
                     label_status_b2b = "Error"
-                    stopcer = True
+                    ck_resend = True
                 ElseIf label_status_b2b = "R" Then
                     label_status_b2b = "Resend"
-                    stopcer = True
+                    ck_resend = True
                 ElseIf label_status_b2b = "N" Then
                     label_status_b2b = "New"
                 ElseIf label_status_b2b = "C" Then
                     label_status_b2b = "Cancel"
-                    stopcer = True
+                    ck_resend = True
                 ElseIf label_status_b2b = "S" Then
                     label_status_b2b = "Send"
-                    stopcer = True
+                    ck_resend = True
                 End If
 
                 ' The first element becomes the item text and the rest become subitems, so this
@@ -193,7 +193,7 @@ Partial Public Class frmSOAMAN_ex
 
             ' Decided after all rows are read: one sent row in any port column is enough to lock
             ' receipt entry for the whole reference.
-            If stopcer Then
+            If ck_resend Then
                 txRCVNo.ReadOnly = True
                 btRCV.Enabled = False
             Else
@@ -253,10 +253,10 @@ Partial Public Class frmSOAMAN_ex
     ''' </summary>
     Private Function SetCursorDDL(ByVal str_sql As String, ByVal table_name As String, ByVal strWhere As String)
         Dim chkCursor As String = ""
-        Dim strOrderBy As String = str_sql & strWhere
+        Dim sqlStr1 As String = str_sql & strWhere
 
         SqlConn = Conn.OpenConnection("")
-        sSQLrec = Conn.SelectDataset(strOrderBy, table_name, SqlConn)
+        sSQLrec = Conn.SelectDataset(sqlStr1, table_name, SqlConn)
         dt = sSQLrec.Tables(table_name)
         If dt.Rows.Count > 0 Then
             chkCursor = dt.Rows(0).Item("Show").ToString
