@@ -94,9 +94,9 @@ Partial Public Class frmSOAMAN_ex
 
     Private Function ValidatePort(ByVal Port As String) As Boolean
         Try
-            Dim sSQLvessel As String
+            Dim ssql As String
 
-            Dim dtvessel As Integer
+            Dim CNT As Integer
 
             SqlConn = Conn.OpenConnection("")
 
@@ -105,11 +105,11 @@ Partial Public Class frmSOAMAN_ex
                 ValidatePort = True
             Else
                 ' Single quotes are doubled so the code can sit inside the SQL string literal.
-                sSQLvessel = "Select * From port Where port_code = '" & Replace(Port, "'", "''") & "'"
+                ssql = "Select * From port Where port_code = '" & Replace(Port, "'", "''") & "'"
 
-                dtvessel = Conn.SelectData(sSQLvessel, "cnt", SqlConn)
+                CNT = Conn.SelectData(ssql, "cnt", SqlConn)
                 ' A result above zero counts as found.
-                If dtvessel > 0 Then
+                If CNT > 0 Then
                     ValidatePort = True
                 Else
                     ValidatePort = False
@@ -155,9 +155,9 @@ Partial Public Class frmSOAMAN_ex
 
     Private Function ValidatePack(ByVal pk As String) As Boolean
         Try
-            Dim sSQLvessel As String
+            Dim ssql As String
 
-            Dim dtvessel As Integer
+            Dim CNT As Integer
 
             SqlConn = Conn.OpenConnection("")
 
@@ -165,10 +165,10 @@ Partial Public Class frmSOAMAN_ex
             If pk = "" Then
                 ValidatePack = True
             Else
-                sSQLvessel = "Select * From RFPKG Where G_UNITC = '" & Replace(pk, "'", "''") & "'"
+                ssql = "Select * From RFPKG Where G_UNITC = '" & Replace(pk, "'", "''") & "'"
 
-                dtvessel = Conn.SelectData(sSQLvessel, "cnt", SqlConn)
-                If dtvessel > 0 Then
+                CNT = Conn.SelectData(ssql, "cnt", SqlConn)
+                If CNT > 0 Then
                     ValidatePack = True
                 Else
                     ValidatePack = False
