@@ -41,9 +41,9 @@ Partial Public Class frmCusrep_ex
         Dim txid As String = ""
         Dim shagbrch As String = ""
         Dim nat As String = ""
-        Dim ntr As String = ""
-        Dim dtr As String = ""
-        Dim gtr As String = ""
+        Dim nrt As String = ""
+        Dim grt As String = ""
+        Dim dwt As String = ""
 
         Dim sql As String
         Dim fn As String
@@ -64,12 +64,10 @@ Partial Public Class frmCusrep_ex
                 userid = dr.Item("user_id").ToString
                 txid = dr.Item("shipagent_tax_id").ToString
                 shagbrch = dr.Item("shipagent_branch").ToString
-                ntr = dr.Item("nrt").ToString
+                nrt = dr.Item("nrt").ToString
                 nat = dr.Item("nationality").ToString
-                ' dtr holds grt and gtr holds dwt. The checks below pair them with txGross and
-                ' txDead.
-                dtr = dr.Item("grt").ToString
-                gtr = dr.Item("dwt").ToString
+                grt = dr.Item("grt").ToString
+                dwt = dr.Item("dwt").ToString
             Next
 
             sql = ""
@@ -178,30 +176,30 @@ Partial Public Class frmCusrep_ex
 
             ' The comparison is on text only, so "1234.5" against "1234.50" counts as a change and
             ' gets logged.
-            If ntr = txNet.Text Then
+            If nrt = txNet.Text Then
 
             Else
                 fn = "Net Register Tonnage"
                 sql = "INSERT INTO tblLogEditField(DocType,RefNo,FieldNameEdit,OldData,NewData,LastUser,LastUpdate) "
-                sql = sql & "VALUES('CUSREP','" & SqlStr(txRefno.Text) & "','" & fn & "','" & SqlStr(ntr) & "','" & SqlStr(txNet.Text) & "','" & SqlStr(sLoginUser) & "',getdate())"
+                sql = sql & "VALUES('CUSREP','" & SqlStr(txRefno.Text) & "','" & fn & "','" & SqlStr(nrt) & "','" & SqlStr(txNet.Text) & "','" & SqlStr(sLoginUser) & "',getdate())"
                 Conn.Update_Insert_Delete_Data(sql, SqlConn)
             End If
 
-            If dtr = txGross.Text Then
+            If grt = txGross.Text Then
 
             Else
                 fn = "Gross Register Tonnage"
                 sql = "INSERT INTO tblLogEditField(DocType,RefNo,FieldNameEdit,OldData,NewData,LastUser,LastUpdate) "
-                sql = sql & "VALUES('CUSREP','" & SqlStr(txRefno.Text) & "','" & fn & "','" & SqlStr(dtr) & "','" & SqlStr(txGross.Text) & "','" & SqlStr(sLoginUser) & "',getdate())"
+                sql = sql & "VALUES('CUSREP','" & SqlStr(txRefno.Text) & "','" & fn & "','" & SqlStr(grt) & "','" & SqlStr(txGross.Text) & "','" & SqlStr(sLoginUser) & "',getdate())"
                 Conn.Update_Insert_Delete_Data(sql, SqlConn)
             End If
 
-            If gtr = txDead.Text Then
+            If dwt = txDead.Text Then
 
             Else
                 fn = "Dead Weight Tonnage"
                 sql = "INSERT INTO tblLogEditField(DocType,RefNo,FieldNameEdit,OldData,NewData,LastUser,LastUpdate) "
-                sql = sql & "VALUES('CUSREP','" & SqlStr(txRefno.Text) & "','" & fn & "','" & SqlStr(gtr) & "','" & SqlStr(txDead.Text) & "','" & SqlStr(sLoginUser) & "',getdate())"
+                sql = sql & "VALUES('CUSREP','" & SqlStr(txRefno.Text) & "','" & fn & "','" & SqlStr(dwt) & "','" & SqlStr(txDead.Text) & "','" & SqlStr(sLoginUser) & "',getdate())"
                 Conn.Update_Insert_Delete_Data(sql, SqlConn)
             End If
 
