@@ -11,25 +11,25 @@ Partial Public Class frmCusrep_ex
     ''' calls it with sXML set.
     ''' </summary>
     Private Sub btnExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExport.Click
-        Dim TotalRows As String = ""
+        Dim sSql As String = ""
         Dim f_path As String = ""
-        Dim columns As String = ""
-        Dim charac As String = ""
+        Dim sLine2 As String = ""
+        Dim sLine1 As String = ""
         Dim ds As New DataSet
         Dim dt As New DataTable
         Dim Array1 As Array
         Dim Array2 As Array
-        Dim Battery_1 As String
-        Dim Battery_2 As String
-        Dim sEng1 As String
-        Dim sEng2 As String
+        Dim sNetWhole As String
+        Dim sNetFraction As String
+        Dim sWeightWhole As String
+        Dim sWeightFraction As String
         Try
 
             '---------------------------- Check Blank Profile------------------
-            TotalRows = " Select * from profile "
+            sSql = " Select * from profile "
             ' With several profile rows, the path from the last row wins.
             SqlConn = Conn.OpenConnection("")
-            ds = Conn.SelectDataset(TotalRows, "Type", SqlConn)
+            ds = Conn.SelectDataset(sSql, "Type", SqlConn)
             dt = ds.Tables("Type")
             For Each row As DataRow In dt.Rows
                 f_path = row.Item("cusrep_xml_file").ToString
@@ -140,45 +140,45 @@ Partial Public Class frmCusrep_ex
             txNet.Text = gen.FormatNumber(txNet.Text, "2")
             Array1 = Split(txNet.Text, ".")
             If UBound(Array1) > 0 Then
-                Battery_1 = Array1.GetValue(0)
-                Battery_2 = gen.FullZero(Mid(Array1.GetValue(1), 1, 3), 3)
+                sNetWhole = Array1.GetValue(0)
+                sNetFraction = gen.FullZero(Mid(Array1.GetValue(1), 1, 3), 3)
             ElseIf UBound(Array1) = 0 Then
-                Battery_1 = Array1.GetValue(0)
-                Battery_2 = "000"
+                sNetWhole = Array1.GetValue(0)
+                sNetFraction = "000"
             End If
 
             txGross.Text = gen.FormatNumber(txGross.Text, "2")
             Array2 = Split(txGross.Text, ".")
 
             If UBound(Array2) > 0 Then
-                sEng1 = Array2.GetValue(0)
-                sEng2 = gen.FullZero(Mid(Array2.GetValue(1), 1, 3), 3)
+                sWeightWhole = Array2.GetValue(0)
+                sWeightFraction = gen.FullZero(Mid(Array2.GetValue(1), 1, 3), 3)
             ElseIf UBound(Array2) = 0 Then
-                sEng1 = Array2.GetValue(0)
-                sEng2 = "000"
+                sWeightWhole = Array2.GetValue(0)
+                sWeightFraction = "000"
             End If
             txDead.Text = gen.FormatNumber(txDead.Text, "2")
 
             ' Record one starts with the selected codes, not the display text. If a combo's
             ' SelectedValue is Nothing, ToString throws and the Catch at the end shows it.
-            charac = gen.FullSpace(txRefno.Text, 13) + gen.FullSpace(cbModTran.SelectedValue.ToString, 1) + gen.FullSpace(cbProcess.SelectedValue.ToString, 2) + gen.FullSpace(cbTypeTran.SelectedValue.ToString, 2)
+            sLine1 = gen.FullSpace(txRefno.Text, 13) + gen.FullSpace(cbModTran.SelectedValue.ToString, 1) + gen.FullSpace(cbProcess.SelectedValue.ToString, 2) + gen.FullSpace(cbTypeTran.SelectedValue.ToString, 2)
             '-------------------------------------------------------------- Ex. Data-------------------------------
 
-            charac = charac + gen.FullSpace(txShipId.Text, 17) + gen.FullSpace(txShipBranch.Text, 6) + gen.FullSpace(cbCallsign.Text, 35) + gen.FullSpace(txVessel.Text, 35)
+            sLine1 = sLine1 + gen.FullSpace(txShipId.Text, 17) + gen.FullSpace(txShipBranch.Text, 6) + gen.FullSpace(cbCallsign.Text, 35) + gen.FullSpace(txVessel.Text, 35)
 
             ' The two blank fields of 17 and 8 keep their positions. Each weight is split into an
             ' 11-wide right-aligned whole part and a 3-wide fraction. The record's declared widths
             ' total 299.
-            charac = charac + gen.FullSpace(txMaster.Text, 70) + gen.FullSpace(txNational.Text, 2) + gen.FullSpace("", 17) + _
-            gen.FullSpace("", 8) + gen.FullSpaceFront(Battery_1, 11) + gen.FullSpace(Battery_2, 3) + gen.FullSpaceFront(sEng1, 11) + gen.FullSpace(sEng2, 3)
+            sLine1 = sLine1 + gen.FullSpace(txMaster.Text, 70) + gen.FullSpace(txNational.Text, 2) + gen.FullSpace("", 17) + _
+            gen.FullSpace("", 8) + gen.FullSpaceFront(sNetWhole, 11) + gen.FullSpace(sNetFraction, 3) + gen.FullSpaceFront(sWeightWhole, 11) + gen.FullSpace(sWeightFraction, 3)
 
 
-            charac = charac + gen.FullSpaceFront(txDead.Text, 18) + gen.FullSpace(txShipIMO.Text, 10) + _
+            sLine1 = sLine1 + gen.FullSpaceFront(txDead.Text, 18) + gen.FullSpace(txShipIMO.Text, 10) + _
                     gen.FullSpace(txUserid.Text, 35)
             If File.Exists(f_path) Then
-                Wlog.AppendLog(f_path, charac)
+                Wlog.AppendLog(f_path, sLine1)
             Else
-                Wlog.WriteLog(f_path, charac)
+                Wlog.WriteLog(f_path, sLine1)
             End If
             '-------------------------------------------------------------------------------------------------------------------------------
 
@@ -186,31 +186,31 @@ Partial Public Class frmCusrep_ex
             txGWeight.Text = gen.FormatNumber(txGWeight.Text, "2")
             Array2 = Split(txGWeight.Text, ".")
             If UBound(Array2) > 0 Then
-                sEng1 = Array2.GetValue(0)
-                sEng2 = gen.FullZero(Mid(Array2.GetValue(1), 1, 3), 3)
+                sWeightWhole = Array2.GetValue(0)
+                sWeightFraction = gen.FullZero(Mid(Array2.GetValue(1), 1, 3), 3)
             ElseIf UBound(Array2) = 0 Then
-                sEng1 = Array2.GetValue(0)
-                sEng2 = "000"
+                sWeightWhole = Array2.GetValue(0)
+                sWeightFraction = "000"
             End If
 
             ' Record two uses the declared widths 5+17+8+8, then berth 8+8+5+5, then ports, counts
             ' and weight 35, then flags 2, for 101 in total.
-            columns = gen.FullSpace(txPOD.Text, 5) + gen.FullSpace(txVoy.Text, 17) + gen.FullSpace(dtpArrival.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture), 8) + _
+            sLine2 = gen.FullSpace(txPOD.Text, 5) + gen.FullSpace(txVoy.Text, 17) + gen.FullSpace(dtpArrival.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture), 8) + _
             gen.FullSpace(dtpArrival.Value.ToString("HH:mm:ss"), 8)
 
 
-            columns = columns + gen.FullSpace(dtpBerth.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture), 8) + gen.FullSpace(dtpBerth.Value.ToString("HH:mm:ss"), 8) + _
+            sLine2 = sLine2 + gen.FullSpace(dtpBerth.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture), 8) + gen.FullSpace(dtpBerth.Value.ToString("HH:mm:ss"), 8) + _
                                   gen.FullSpace(txBerthNo.Text, 5) + gen.FullSpace(txLastport.Text, 5)
 
-            columns = columns + gen.FullSpace(txNextport.Text, 5) + gen.FullSpace(gen.FormatNumber(txMBLNo.Text, "2"), 5) + gen.FullSpace(gen.FormatNumber(txHBLNo.Text, "2"), 5) + _
-                gen.FullSpace(gen.FormatNumber(txContNo.Text, "2"), 6) + gen.FullSpaceFront(sEng1, 8) + gen.FullSpace(sEng2, 3) + gen.FullSpace(cbUnit.Text, 3)
+            sLine2 = sLine2 + gen.FullSpace(txNextport.Text, 5) + gen.FullSpace(gen.FormatNumber(txMBLNo.Text, "2"), 5) + gen.FullSpace(gen.FormatNumber(txHBLNo.Text, "2"), 5) + _
+                gen.FullSpace(gen.FormatNumber(txContNo.Text, "2"), 6) + gen.FullSpaceFront(sWeightWhole, 8) + gen.FullSpace(sWeightFraction, 3) + gen.FullSpace(cbUnit.Text, 3)
 
             ' The last field is always the constant "Y".
-            columns = columns + gen.FullSpace(cbMessage.SelectedValue.ToString, 1) + gen.FullSpace("Y", 1)
+            sLine2 = sLine2 + gen.FullSpace(cbMessage.SelectedValue.ToString, 1) + gen.FullSpace("Y", 1)
             If File.Exists(f_path) Then
-                Wlog.AppendLog(f_path, columns)
+                Wlog.AppendLog(f_path, sLine2)
             Else
-                Wlog.WriteLog(f_path, columns)
+                Wlog.WriteLog(f_path, sLine2)
             End If
             If sXML = False Then
                 MsgBox("Export File Complete : 1 Port")
