@@ -323,11 +323,11 @@ Partial Public Class frmCusrep_ex
             Dim sSQL As String
             Dim sSQL_agent As String
             Dim ds As New DataSet
-            Dim ds2, ds_port As DataSet
+            Dim ds2, ds_agent As DataSet
             Dim dt As New DataTable
-            Dim dt2, dt_port As DataTable
+            Dim dt2, dt_agent As DataTable
             Dim dr_vsl As Object
-            Dim dr_port As Object
+            Dim dr_agent As Object
             ' sSeq goes into the query unquoted, so seq_no is treated as a number.
             sSQL = " Select * from vessel_edi Where seq_no = " & sSeq
             SqlConn = Conn.OpenConnection("")
@@ -382,18 +382,18 @@ Partial Public Class frmCusrep_ex
                 Call Set_Dropdown3(sSQL2, "type_of_transport", cbTypeTran, "type_of_transport", txTypeTran, "type_desc")
 
                 ' -------------- search shipagent for Name TextBox
-                ds_port = New DataSet
-                dt_port = New DataTable
+                ds_agent = New DataSet
+                dt_agent = New DataTable
                 sSQL_agent = " Select * from shipagent where shipagent_code = '" & Replace(dr_vsl("shipagent_code").ToString, "'", "''") & "'"
 
                 SqlConn = Conn.OpenConnection("")
-                ds_port = Conn.SelectDataset(sSQL_agent, "shipagent", SqlConn)
-                dt_port = ds_port.Tables("shipagent")
+                ds_agent = Conn.SelectDataset(sSQL_agent, "shipagent", SqlConn)
+                dt_agent = ds_agent.Tables("shipagent")
 
                 ' If several agents share the code, the last name read stays in the box.
-                For Each dr_port In dt_port.Rows
+                For Each dr_agent In dt_agent.Rows
 
-                    txShipName.Text = dr_port("shipagent_name").ToString
+                    txShipName.Text = dr_agent("shipagent_name").ToString
 
                 Next
                 Conn.CloseConnection(SqlConn)
