@@ -553,17 +553,17 @@ Partial Public Class frmSHBE
         End If
     End Sub
     Private Sub cbAction_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbAction.Leave
-        Dim stxModTran As String()
+        Dim stxAction As String()
         Dim stxCode As String = ""
-        stxModTran = Split(cbAction.Text, "|")
-        Dim ub As Integer = UBound(stxModTran)
+        stxAction = Split(cbAction.Text, "|")
+        Dim ub As Integer = UBound(stxAction)
 
         If Trim(cbAction.Text) <> "" Then
 
-            If UBound(stxModTran) >= 0 Then
+            If UBound(stxAction) >= 0 Then
                 ' Keeps only the part before "|", e.g. "C  |  ..." becomes "C  ". Text without "|"
                 ' stays whole, and a code other than A, C or D leaves txAction unchanged.
-                cbAction.Text = stxModTran(0)
+                cbAction.Text = stxAction(0)
                 If Trim(cbAction.Text) = "A" Then
                     txAction.Text = "ขอเพิ่ม"
                 ElseIf Trim(cbAction.Text) = "C" Then
