@@ -24,7 +24,7 @@ Partial Public Class frmSHBE
     Private Sub btSave_Click(sender As System.Object, e As System.EventArgs) Handles btSave.Click
         Dim sSql As String = ""
         Dim sRefno As String = ""
-        Dim iRowdard As Boolean = False
+        Dim bSaved As Boolean = False
         Dim sAction As String = ""
         Dim sOperator As String = ""
         Dim sBranch As String = ""
@@ -82,11 +82,11 @@ Partial Public Class frmSHBE
                      & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture) & "','" _
                      & QuoteSql(txPOD.Text) & "','" & sProcType & "','" & sModtran & "','" & QuoteSql(txUserId.Text) & "','" _
                      & "N','" & QuoteSql(sLoginUser) & "',getdate(),'" & QuoteSql(txRefNoDoc.Text) & "')"
-                iRowdard = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
+                bSaved = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
 
                 ' The reference is shown and Updaterefno is called only after the header insert
                 ' reports success.
-                If iRowdard = True Then
+                If bSaved = True Then
                     ' Once txRefNo is filled, the next save takes the Else branch and adds lines
                     ' to this same reference.
                     txRefNo.Text = sRefno
@@ -99,9 +99,9 @@ Partial Public Class frmSHBE
                          & QuoteSql(cbAction.Text) & "','" & QuoteSql(cbOperator.Text) & "','" & QuoteSql(txOptBranch.Text) & "'," _
                          & sNoHb & ",'" _
                          & QuoteSql(txContainerNo.Text) & "','" & QuoteSql(txBLNo.Text) & "','" & "N" & "','" & QuoteSql(sLoginUser) & "',getdate(),'N')"
-                    iRowdard = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
+                    bSaved = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
 
-                    If iRowdard = True Then
+                    If bSaved = True Then
                         ''''''Sub DetailCon
                         If lsSubDet.Items.Count > 0 Then
                             Dim sValue As String
@@ -123,15 +123,15 @@ Partial Public Class frmSHBE
                                 sSql = "Insert INTO rmman_rea_det(reference_no,Item_no,seq_no,keyDdata,doctype,reatype,reacode,last_entry) "
                                 sSql &= "values('" & QuoteSql(sRefno) & "',1," & (i + 1).ToString & ",'" & QuoteSql(sValue) & "','" _
                                         & QuoteSql(cbDoctype.Text) & "','" & QuoteSql(lsSubDet.Items(i).SubItems(5).Text) & "','" & QuoteSql(lsSubDet.Items(i).SubItems(6).Text) & "','" & "N" & "')"
-                                iRowdard = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
+                                bSaved = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
                             Next i
                         End If
                     End If
 
                 End If
-                ' iRowdard holds only the result of the last statement executed, so with reasons
+                ' bSaved holds only the result of the last statement executed, so with reasons
                 ' this message reflects the last reason insert.
-                If iRowdard = True Then
+                If bSaved = True Then
                     MsgBox("Update Success")
                 Else
                     MsgBox("Update Unsuccess")
@@ -152,9 +152,9 @@ Partial Public Class frmSHBE
                          & QuoteSql(cbAction.Text) & "','" & QuoteSql(cbOperator.Text) & "','" & QuoteSql(txOptBranch.Text) & "'," _
                          & sNoHb & ",'" _
                          & QuoteSql(txContainerNo.Text) & "','" & QuoteSql(txBLNo.Text) & "','" & "N" & "','" & QuoteSql(sLoginUser) & "',getdate(),'N')"
-                    iRowdard = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
+                    bSaved = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
 
-                    If iRowdard = True Then
+                    If bSaved = True Then
                         ''''''Sub DetailCon
                         If lsSubDet.Items.Count > 0 Then
                             Dim sValue As String
@@ -182,7 +182,7 @@ Partial Public Class frmSHBE
                                 sSql = "Insert INTO rmman_rea_det(reference_no,Item_no,seq_no,keyDdata,doctype,reatype,reacode,last_entry) "
                                 sSql &= "values('" & QuoteSql(txRefNo.Text) & "'," & iSeq.ToString() & "," & iDseqs.ToString() & ",'" & QuoteSql(sValue) & "','" _
                                         & QuoteSql(cbDoctype.Text) & "','" & QuoteSql(lsSubDet.Items(i).SubItems(5).Text) & "','" & QuoteSql(lsSubDet.Items(i).SubItems(6).Text) & "','" & "N" & "')"
-                                iRowdard = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
+                                bSaved = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
                             Next i
                         End If
                     End If
@@ -197,9 +197,9 @@ Partial Public Class frmSHBE
                     & QuoteSql(txOptBranch.Text) & "',NOHBL = " & sNoHb
                     sSql &= ",container_no = '" & QuoteSql(txContainerNo.Text) & "',bl_no = '" & QuoteSql(txBLNo.Text) & "',last_user = '" & QuoteSql(sLoginUser) & "',last_update = getdate() "
                     sSql &= " where reference_no = '" & QuoteSql(txRefNo.Text) & "' and seq_no = " & SqlNumber(txDseq.Text)
-                    iRowdard = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
+                    bSaved = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
 
-                    If iRowdard = True Then
+                    If bSaved = True Then
                         sSql = "Delete From rmman_rea_det where reference_no = '" & QuoteSql(txRefNo.Text) & "' and Item_no = " & SqlNumber(txDseq.Text)
                         Conn.Update_Insert_Delete_Data(sSql, SqlConn)
                         ''''''Sub DetailCon
@@ -224,13 +224,13 @@ Partial Public Class frmSHBE
                                 sSql = "Insert INTO rmman_rea_det(reference_no,Item_no,seq_no,keyDdata,doctype,reatype,reacode,last_entry) "
                                 sSql &= "values('" & QuoteSql(txRefNo.Text) & "'," & SqlNumber(txDseq.Text) & "," & (i + 1).ToString & ",'" & QuoteSql(sValue) & "','" _
                                         & QuoteSql(cbDoctype.Text) & "','" & QuoteSql(lsSubDet.Items(i).SubItems(5).Text) & "','" & QuoteSql(lsSubDet.Items(i).SubItems(6).Text) & "','" & "N" & "')"
-                                iRowdard = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
+                                bSaved = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
                             Next i
                         End If
                     End If
                 End If
             End If
-            ' This is shown whenever no exception occurs, whatever iRowdard holds.
+            ' This is shown whenever no exception occurs, whatever bSaved holds.
             MsgBox("Save Detail Completed")
             Conn.CloseConnection(SqlConn)
             Call Set_DataGrid(txRefNo.Text, "")
