@@ -25,12 +25,7 @@ Partial Public Class frmSHBE
         Dim sSql As String = ""
         Dim sRefno As String = ""
         Dim bSaved As Boolean = False
-        Dim sAction As String = ""
-        Dim sOperator As String = ""
-        Dim sBranch As String = ""
         Dim sNoHb As String = ""
-        Dim PrcType As String = ""
-        Dim vModeTrans As String = ""
         ' An empty count is written as an unquoted SQL null, so NOHBL is stored as NULL rather
         ' than 0. That is why sNoHb is never wrapped in quotes.
         If txNoHBL.Text = "" Then
@@ -44,7 +39,6 @@ Partial Public Class frmSHBE
             If txRefNo.Text = "" Then
 
                 Dim iSeq As Integer = 0
-                Dim iSeqc As Integer = 0
                 Dim sProcType = ""
                 Dim sModtran = ""
                 'Get Refno
