@@ -326,7 +326,6 @@ Partial Public Class frmSOAMAN
             dt = ds.Tables("vessel_edi")
             Conn.CloseConnection(SqlConn)
             For Each dr As Object In dt.Rows
-                Dim str_chk As String = ""
                 txCallsign.Text = dr("callsign").ToString
                 txProcess.Text = dr("processing_indicator").ToString
                 txShipCode.Text = dr("shipagent_code").ToString
