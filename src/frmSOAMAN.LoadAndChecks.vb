@@ -162,7 +162,6 @@ Partial Public Class frmSOAMAN
             sSQLrec = Conn.SelectDataset(sSql, "mman_edi", SqlConn)
             dt = sSQLrec.Tables("mman_edi")
             For Each dr In dt.Rows
-                Dim ssql_ As String = ""
                 txRefNo.Text = refNo
                 txRCVNo.Text = dr("received_ctrn_no").ToString
                 txCallsign.Text = dr("callsign").ToString
