@@ -347,10 +347,8 @@ Partial Public Class frmSOAMAN_ex
             Conn.CloseConnection(SqlConn)
 
             Dim Process As String
-            Dim sRef As String
 
             For Each dr As Object In dt.Rows
-                sRef = ""
                 txCallsign.Text = dr("callsign").ToString
                 Process = ""
 
