@@ -202,7 +202,6 @@ Partial Public Class frmSOAMAN_ex
             ' values, including the reference box.
             For Each dr In dt.Rows
 
-                Dim tt As String = ""
 
                 Me.txRefNo.Text = refNo
                 Me.txRCVNo.Text = dr("received_ctrn_no").ToString
