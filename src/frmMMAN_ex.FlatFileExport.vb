@@ -75,7 +75,7 @@ Partial Public Class frmMMAN_ex
 
             Dim iMMAN_cnt As Integer = 0
 
-            Dim aMRC1 As String(), aMRC2 As String()
+            Dim asMear As String(), asGwt As String()
             Dim aTFIAmt As String(), aBasicAmt As String(), aBAFAmt As String(), aCAFAmt As String(),
                 aTHCAmt As String(), aCYAmt As String(), aCFSAmt As String()
 
@@ -133,9 +133,9 @@ Partial Public Class frmMMAN_ex
                     strCFSAmtT As String = gen.FullSpace("", 2)
                 ' Each of the seven currency codes is 3 wide and is blank when there is no freight
                 ' row.
-                Dim strTFCurr As String = gen.FullSpace("", 3), strBSAF_Sign As String = gen.FullSpace("", 3),
-                    strFCF_Sign As String = gen.FullSpace("", 3), strUC_Sign As String = gen.FullSpace("", 3),
-                    strTF_Sign As String = gen.FullSpace("", 3), SDS_Sign As String = gen.FullSpace("", 3),
+                Dim strTFCurr As String = gen.FullSpace("", 3), strBasicCurr As String = gen.FullSpace("", 3),
+                    strBAFCurr As String = gen.FullSpace("", 3), strCAFCurr As String = gen.FullSpace("", 3),
+                    strTHCCurr As String = gen.FullSpace("", 3), strCYCurr As String = gen.FullSpace("", 3),
                     strCF_Sign As String = gen.FullSpace("", 3)
 
                 If lsMMAN.Items(ia).Checked Then
@@ -166,22 +166,22 @@ Partial Public Class frmMMAN_ex
                         ' goes right-aligned into 8 and the fraction zero-filled into 3. For
                         ' example "1250.75" gives "1250" and "75". Text with no point gets "000"
                         ' as the fraction.
-                        aMRC2 = Split(gen.FormatNumber(dr.Item("gwt").ToString, "2"), ".")
-                        If UBound(aMRC2) > 0 Then
-                            sGW = gen.FullSpaceFront(aMRC2(0), 8)
-                            sGWDec = gen.FullZero(aMRC2(1), 3)
+                        asGwt = Split(gen.FormatNumber(dr.Item("gwt").ToString, "2"), ".")
+                        If UBound(asGwt) > 0 Then
+                            sGW = gen.FullSpaceFront(asGwt(0), 8)
+                            sGWDec = gen.FullZero(asGwt(1), 3)
                         Else
-                            sGW = gen.FullSpaceFront(aMRC2(0), 8)
+                            sGW = gen.FullSpaceFront(asGwt(0), 8)
                             sGWDec = "000"
                         End If
                         ' Measurement is not required. It is split the same way as weight: integer
                         ' in 8, fraction in 3.
-                        aMRC1 = Split(gen.FormatNumber(dr.Item("measurement").ToString, "2"), ".")
-                        If UBound(aMRC1) > 0 Then
-                            sMeas = gen.FullSpaceFront(aMRC1(0), 8)
-                            sMeasDec = gen.FullZero(aMRC1(1), 3)
+                        asMear = Split(gen.FormatNumber(dr.Item("measurement").ToString, "2"), ".")
+                        If UBound(asMear) > 0 Then
+                            sMeas = gen.FullSpaceFront(asMear(0), 8)
+                            sMeasDec = gen.FullZero(asMear(1), 3)
                         Else
-                            sMeas = gen.FullSpaceFront(aMRC1(0), 8)
+                            sMeas = gen.FullSpaceFront(asMear(0), 8)
                             sMeasDec = "000"
                         End If
                         If Trim(dr.Item("no_of_pkg").ToString) = "" OrElse dr.Item("no_of_pkg").ToString = "0" Then
@@ -851,11 +851,11 @@ Partial Public Class frmMMAN_ex
                                 End If
 
                                 strTFCurr = gen.FullSpace(rowF("currency_total_freight").ToString, 3)
-                                strBSAF_Sign = gen.FullSpace(rowF("currency_basic_freight").ToString, 3)
-                                strFCF_Sign = gen.FullSpace(rowF("currency_baf").ToString, 3)
-                                strUC_Sign = gen.FullSpace(rowF("currency_caf").ToString, 3)
-                                strTF_Sign = gen.FullSpace(rowF("currency_thc").ToString, 3)
-                                SDS_Sign = gen.FullSpace(rowF("currency_cy").ToString, 3)
+                                strBasicCurr = gen.FullSpace(rowF("currency_basic_freight").ToString, 3)
+                                strBAFCurr = gen.FullSpace(rowF("currency_baf").ToString, 3)
+                                strCAFCurr = gen.FullSpace(rowF("currency_caf").ToString, 3)
+                                strTHCCurr = gen.FullSpace(rowF("currency_thc").ToString, 3)
+                                strCYCurr = gen.FullSpace(rowF("currency_cy").ToString, 3)
                                 strCF_Sign = gen.FullSpace(rowF("currency_cfs").ToString, 3)
                             Next
                         End If
@@ -970,9 +970,9 @@ Partial Public Class frmMMAN_ex
                         sBLData = sBLData + sAppli_All_Header + sAppliComRef + sAppliComBranch + Replace(sAppli_All_Address, "…", " ") + Replace(sAppli2, "…", " ") _
                             + sGW + sGWDec + sWtUnit + sCargoUnit + sPkgUnit
                         sBLData = sBLData + sMeas + sMeasDec + sMeasUnit + sMarkNo + sCargoMovement + sGoodsDesc + sCargoType + sUnNo + sImo
-                        sBLData = sBLData + strTFIAmtH + strTFIAmtT + strTFCurr + strBasicAmtH + strBasicAmtT + strBSAF_Sign + strBAFAmtH + strBAFAmtT + strFCF_Sign _
-                            + strCAFAmtH + strCAFAmtT + strUC_Sign
-                        sBLData = sBLData + strTHCAmtH + strTHCAmtT + strTF_Sign + strCYAmtH + strCYAmtT + SDS_Sign + strCFSAmtH + strCFSAmtT + strCF_Sign + strFlag
+                        sBLData = sBLData + strTFIAmtH + strTFIAmtT + strTFCurr + strBasicAmtH + strBasicAmtT + strBasicCurr + strBAFAmtH + strBAFAmtT + strBAFCurr _
+                            + strCAFAmtH + strCAFAmtT + strCAFCurr
+                        sBLData = sBLData + strTHCAmtH + strTHCAmtT + strTHCCurr + strCYAmtH + strCYAmtT + strCYCurr + strCFSAmtH + strCFSAmtT + strCF_Sign + strFlag
 
                         ' The header is already written, so every BL record is appended after it.
                         If System.IO.File.Exists(sXmlFile) Then
