@@ -136,7 +136,7 @@ Partial Public Class frmMMAN_ex
                 Dim strTFCurr As String = gen.FullSpace("", 3), strBasicCurr As String = gen.FullSpace("", 3),
                     strBAFCurr As String = gen.FullSpace("", 3), strCAFCurr As String = gen.FullSpace("", 3),
                     strTHCCurr As String = gen.FullSpace("", 3), strCYCurr As String = gen.FullSpace("", 3),
-                    strCF_Sign As String = gen.FullSpace("", 3)
+                    strCFSCurr As String = gen.FullSpace("", 3)
 
                 If lsMMAN.Items(ia).Checked Then
                     strBL = lsMMAN.Items(ia).SubItems(1).Text
@@ -856,7 +856,7 @@ Partial Public Class frmMMAN_ex
                                 strCAFCurr = gen.FullSpace(rowF("currency_caf").ToString, 3)
                                 strTHCCurr = gen.FullSpace(rowF("currency_thc").ToString, 3)
                                 strCYCurr = gen.FullSpace(rowF("currency_cy").ToString, 3)
-                                strCF_Sign = gen.FullSpace(rowF("currency_cfs").ToString, 3)
+                                strCFSCurr = gen.FullSpace(rowF("currency_cfs").ToString, 3)
                             Next
                         End If
                     Next
@@ -972,7 +972,7 @@ Partial Public Class frmMMAN_ex
                         sBLData = sBLData + sMeas + sMeasDec + sMeasUnit + sMarkNo + sCargoMovement + sGoodsDesc + sCargoType + sUnNo + sImo
                         sBLData = sBLData + strTFIAmtH + strTFIAmtT + strTFCurr + strBasicAmtH + strBasicAmtT + strBasicCurr + strBAFAmtH + strBAFAmtT + strBAFCurr _
                             + strCAFAmtH + strCAFAmtT + strCAFCurr
-                        sBLData = sBLData + strTHCAmtH + strTHCAmtT + strTHCCurr + strCYAmtH + strCYAmtT + strCYCurr + strCFSAmtH + strCFSAmtT + strCF_Sign + strFlag
+                        sBLData = sBLData + strTHCAmtH + strTHCAmtT + strTHCCurr + strCYAmtH + strCYAmtT + strCYCurr + strCFSAmtH + strCFSAmtT + strCFSCurr + strFlag
 
                         ' The header is already written, so every BL record is appended after it.
                         If System.IO.File.Exists(sXmlFile) Then
