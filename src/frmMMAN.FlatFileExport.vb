@@ -85,7 +85,7 @@ Partial Public Class frmMMAN
             '----------------- Check Total BL Select ---------------------
             Dim CntBL, CurBL As Integer : CntBL = 0
             ' The checked items are counted before the export loop so the loop can tell which BL
-            ' is the last one. Only that BL's line ends with "Y" in its final character (sFile).
+            ' is the last one. Only that BL's line ends with "Y" in its final character (strFlag).
             ' Every earlier BL line ends with "N".
             For i As Integer = 0 To lsMMAN.Items.Count - 1
                 If lsMMAN.Items(i).Checked = True Then
@@ -101,7 +101,7 @@ Partial Public Class frmMMAN
                 Dim sDataSet As DataSet
                 Dim dtCustomer As DataTable
 
-                Dim strSel, sFile, strBLNo, stBLNo, stPOD, stPOL, stPODO, stPkg, sData As String
+                Dim strSel, strFlag, strBLNo, stBLNo, stPOD, stPOL, stPODO, stPkg, sData As String
                 Dim strShipping_code, stShipperCountry, stShipperDetail, stShippingId, stCompanybranch, stShipperAddr, stShipperAddrDetail, stShipperAllRef As String
                 Dim stConsigneeId, stConsigneeCountry, stConsignDetail, stConsigneeTax, stCGNCompanybranch, stConsignAddr, stConsignAddrDetail, stConsignAllRef As String
                 Dim stNotifyId, stNotifyCountry, stNotifyDetail, stNotifyTax, stNotCompanybranch, stNotifyAddr, stNotifyAddrDetail, stNotifyAllRef As String
@@ -118,7 +118,7 @@ Partial Public Class frmMMAN
                 ' Without this, a BL with no BL row, no customer row or no freight row would carry
                 ' over the previous BL's values, or write a field of the wrong width.
                 strSel = ""
-                sFile = "N"
+                strFlag = "N"
                 strBLNo = ""
                 stBLNo = ""
                 stPOD = ""
@@ -907,10 +907,10 @@ Partial Public Class frmMMAN
                     Next
                     ' CurBL goes up once for each checked item that reaches this point, whether or
                     ' not hman_bl_edi had a row for it. When CurBL equals CntBL, this is the last
-                    ' checked BL, so sFile becomes "Y" for the line written below.
+                    ' checked BL, so strFlag becomes "Y" for the line written below.
                     CurBL = CurBL + 1
                     If CntBL = CurBL Then
-                        sFile = "Y"
+                        strFlag = "Y"
                     End If
                     '-------------------- Check required BL values ----------------
                     If Trim(stPOL) = "" Then
@@ -1009,13 +1009,13 @@ Partial Public Class frmMMAN
                     If Trim(stError) = "" Then
                         ' Each party block is name 70 + tax 17 + branch 6 + full reference 512 +
                         ' address 186 = 791 characters. The requested widths for the whole BL line
-                        ' add up to 4460 characters, the last one being the sFile flag.
+                        ' add up to 4460 characters, the last one being the strFlag flag.
                         strBLLine = stBLNo & stPOL & stPOD & stPODO & stShed & stShipperDetail & stShippingId & stCompanybranch & Replace(stShipperAllRef, "…", " ") & Replace(stShipperAddr, "…", " ") & stUCR
                         strBLLine = strBLLine & stConsignDetail & stConsigneeTax & stCGNCompanybranch & Replace(stConsignAllRef, "…", " ") & Replace(stConsignAddr, "…", " ") & stNotifyDetail & stNotifyTax & stNotCompanybranch & Replace(stNotifyAllRef, "…", " ") & Replace(stNotifyAddr, "…", " ")
                         strBLLine = strBLLine & stReceiptTranDetail & stTranTax & stTrancompanybranch & Replace(stReceiptAllRef, "…", " ") & Replace(stReceiptAddr, "…", " ") & stGwt2 & stGwt3 & stGwtUnit & stPkg & stPkgUnit
                         strBLLine = strBLLine & stMear2 & stMear3 & stMearUnit & stMarkno & stCargo & stGoodsDesc & stCtype & stUnno & stImo
                         strBLLine = strBLLine & total_freight & total_freight_dec & currency_total_freight & basic_freight & basic_freight_dec & currency_basic_freight & baf & baf_dec & currency_baf & caf & caf_dec & currency_caf
-                        strBLLine = strBLLine & thc_charge & thc_dec & currency_thc & cy_charge & cy_dec & currency_cy & cfs_charge & cfs_dec & currency_cfs & sFile
+                        strBLLine = strBLLine & thc_charge & thc_dec & currency_thc & cy_charge & cy_dec & currency_cy & cfs_charge & cfs_dec & currency_cfs & strFlag
 
                         If System.IO.File.Exists(strValue) Then
                             Wlog.AppendLog(strValue, strBLLine)
