@@ -70,19 +70,19 @@ Partial Public Class frmMMAN
                 MsgBox("กรุณาบันทึก Hearder ก่อนทำการบันทึกข้อมูล BL No.")
                 Exit Sub
             Else
-                Dim found_special_char_num As Integer
+                Dim count As Integer
                 Dim found_special_char_p As String
                 Dim found_special_char_str As String
-                found_special_char_num = 0
+                count = 0
                 found_special_char_p = ""
                 found_special_char_str = ""
 
                 If txBLNo_old.Text = "" Then
                     sRefNo = txRefno.Text
 
-                    found_special_char_num = Conn.SelectData("Select * From hman_bl_edi Where reference_no = '" & SqlStr(sRefNo) & "' and bl_no = '" & SqlStr(txBLNo.Text) & "' ", "cnt", SqlConn)
+                    count = Conn.SelectData("Select * From hman_bl_edi Where reference_no = '" & SqlStr(sRefNo) & "' and bl_no = '" & SqlStr(txBLNo.Text) & "' ", "cnt", SqlConn)
 
-                    If found_special_char_num > 0 Then
+                    If count > 0 Then
                         MessageBox.Show("BL No : " & txBLNo.Text & " Duplicate In Data Please Check !!!!", "Warning !!!")
                         txBLNo.Select()
                         Exit Sub
@@ -182,20 +182,20 @@ Partial Public Class frmMMAN
 
                                     Dim ItemNo As String = ""
                                     Dim Container_No As String = ""
-                                    Dim TypeSize As String = ""
-                                    Dim Ferri As String = ""
-                                    Dim ISOCode As String = ""
-                                    Dim Oversize As String = ""
-                                    Dim Rack_St As String = ""
+                                    Dim cont_stat As String = ""
+                                    Dim rck_ind As String = ""
+                                    Dim cargotype As String = ""
+                                    Dim imoclass As String = ""
+                                    Dim unno As String = ""
                                     Dim Active_St As String = ""
 
                                     With lsSubDet
                                         Container_No = .Items(sub_s).SubItems(4).Text
-                                        TypeSize = .Items(sub_s).SubItems(5).Text
-                                        Ferri = .Items(sub_s).SubItems(6).Text
-                                        ISOCode = .Items(sub_s).SubItems(7).Text
-                                        Oversize = .Items(sub_s).SubItems(8).Text
-                                        Rack_St = .Items(sub_s).SubItems(9).Text
+                                        cont_stat = .Items(sub_s).SubItems(5).Text
+                                        rck_ind = .Items(sub_s).SubItems(6).Text
+                                        cargotype = .Items(sub_s).SubItems(7).Text
+                                        imoclass = .Items(sub_s).SubItems(8).Text
+                                        unno = .Items(sub_s).SubItems(9).Text
                                         ItemNo = .Items(sub_s).SubItems(1).Text
                                     End With
 
@@ -208,7 +208,7 @@ Partial Public Class frmMMAN
                                     sSQLSub = "Insert INTO hman_cont_det( reference_no,shipagent_code, voyage, callsign, arrival_date, item_no, seq_no, priority_no, bl_no, "
                                     sSQLSub = sSQLSub & "container_no, container_status, rack_indicator, cargo_type,  imo_class, un_no, last_user, last_update, last_entry, active_status)values"
                                     sSQLSub = sSQLSub & "('" & SqlStr(sRefNo) & "','" & SqlStr(txShipCode.Text) & "','" & SqlStr(txVoy.Text) & "','" & SqlStr(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'," & ItemNo & "," & ItemNo & "," & ItemNo & ",'" & SqlStr(txBLNo.Text) & "','"
-                                    sSQLSub = sSQLSub & SqlStr(Container_No) & "','" & SqlStr(TypeSize) & "','" & SqlStr(Ferri) & "','" & SqlStr(ISOCode) & "','" & SqlStr(Oversize) & "','" & SqlStr(Rack_St) & "','"
+                                    sSQLSub = sSQLSub & SqlStr(Container_No) & "','" & SqlStr(cont_stat) & "','" & SqlStr(rck_ind) & "','" & SqlStr(cargotype) & "','" & SqlStr(imoclass) & "','" & SqlStr(unno) & "','"
                                     sSQLSub = sSQLSub & SqlStr(sLoginUser) & "',getdate(),'" & Active_St & "','Y')"
                                     SqlConn = Conn.OpenConnection("")
                                     added = Conn.Update_Insert_Delete_Data(sSQLSub, SqlConn)
@@ -315,20 +315,20 @@ Partial Public Class frmMMAN
 
                                 Dim ItemNo As String = ""
                                 Dim Container_No As String = ""
-                                Dim TypeSize As String = ""
-                                Dim Ferri As String = ""
-                                Dim ISOCode As String = ""
-                                Dim Oversize As String = ""
-                                Dim Rack_St As String = ""
+                                Dim cont_stat As String = ""
+                                Dim rck_ind As String = ""
+                                Dim cargotype As String = ""
+                                Dim imoclass As String = ""
+                                Dim unno As String = ""
                                 Dim Active_St As String = ""
 
                                 With lsSubDet
                                     Container_No = .Items(sub_s).SubItems(4).Text
-                                    TypeSize = .Items(sub_s).SubItems(5).Text
-                                    Ferri = .Items(sub_s).SubItems(6).Text
-                                    ISOCode = .Items(sub_s).SubItems(7).Text
-                                    Oversize = .Items(sub_s).SubItems(8).Text
-                                    Rack_St = .Items(sub_s).SubItems(9).Text
+                                    cont_stat = .Items(sub_s).SubItems(5).Text
+                                    rck_ind = .Items(sub_s).SubItems(6).Text
+                                    cargotype = .Items(sub_s).SubItems(7).Text
+                                    imoclass = .Items(sub_s).SubItems(8).Text
+                                    unno = .Items(sub_s).SubItems(9).Text
                                     ItemNo = .Items(sub_s).SubItems(1).Text
                                 End With
 
@@ -341,7 +341,7 @@ Partial Public Class frmMMAN
                                 sSQLSub = "Insert INTO hman_cont_det( reference_no,shipagent_code, voyage, callsign, arrival_date, item_no, seq_no, priority_no, bl_no, "
                                 sSQLSub = sSQLSub & "container_no, container_status, rack_indicator, cargo_type,  imo_class, un_no, last_user, last_update, last_entry, active_status)values"
                                 sSQLSub = sSQLSub & "('" & SqlStr(txRefno.Text) & "','" & SqlStr(txShipCode.Text) & "','" & SqlStr(txVoy.Text) & "','" & SqlStr(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'," & ItemNo & "," & ItemNo & "," & ItemNo & ",'" & SqlStr(txBLNo.Text) & "','"
-                                sSQLSub = sSQLSub & SqlStr(Container_No) & "','" & SqlStr(TypeSize) & "','" & SqlStr(Ferri) & "','" & SqlStr(ISOCode) & "','" & SqlStr(Oversize) & "','" & SqlStr(Rack_St) & "','"
+                                sSQLSub = sSQLSub & SqlStr(Container_No) & "','" & SqlStr(cont_stat) & "','" & SqlStr(rck_ind) & "','" & SqlStr(cargotype) & "','" & SqlStr(imoclass) & "','" & SqlStr(unno) & "','"
                                 sSQLSub = sSQLSub & SqlStr(sLoginUser) & "',getdate(),'" & Active_St & "','Y')"
                                 SqlConn = Conn.OpenConnection("")
                                 added = Conn.Update_Insert_Delete_Data(sSQLSub, SqlConn)
