@@ -20,17 +20,17 @@ Partial Public Class frmMMAN
     ''' </summary>
     Private Sub lsMMAN_ItemSelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.ListViewItemSelectionChangedEventArgs) Handles lsMMAN.ItemSelectionChanged
 
-        Dim itemlist, sql, temp As String
-        itemlist = ""
+        Dim sBL, sql, temp As String
+        sBL = ""
         sql = ""
         If e.IsSelected Then
 
             SqlConn = Conn.OpenConnection("")
-            itemlist = lsMMAN.Items(e.ItemIndex).SubItems(1).Text
+            sBL = lsMMAN.Items(e.ItemIndex).SubItems(1).Text
 
             ' The reference and bill number are spliced into the SQL text with single quotes
             ' doubled. Any new filter value needs the same treatment.
-            sql = "Select * from hman_bl_edi where reference_no = '" & Me.txRefno.Text.Replace("'", "''") & "' and bl_no = '" & itemlist.Replace("'", "''") & "'"
+            sql = "Select * from hman_bl_edi where reference_no = '" & Me.txRefno.Text.Replace("'", "''") & "' and bl_no = '" & sBL.Replace("'", "''") & "'"
             ds = Conn.SelectDataset(sql, "SelBL", SqlConn)
             dt = ds.Tables("SelBL")
 
@@ -57,8 +57,8 @@ Partial Public Class frmMMAN
                 Conn.CloseConnection(SqlConn)
 
                 Me.txResponse.Text = ""
-                For Each ctl As Object In dtTempRes.Rows
-                    Me.txResponse.Text = ctl("msg_desc").ToString
+                For Each objHead As Object In dtTempRes.Rows
+                    Me.txResponse.Text = objHead("msg_desc").ToString
                 Next
 
                 ' The colour is reset before the RedStatus test, so a red response from the
@@ -228,7 +228,7 @@ Partial Public Class frmMMAN
             ' header row was found.
             emptySDetail()
 
-            sql = "Select * from hman_cont_det where reference_no = '" & Me.txRefno.Text.Replace("'", "''") & "' and bl_no = '" & itemlist.Replace("'", "''") & "'"
+            sql = "Select * from hman_cont_det where reference_no = '" & Me.txRefno.Text.Replace("'", "''") & "' and bl_no = '" & sBL.Replace("'", "''") & "'"
             ds = Conn.SelectDataset(sql, "Selcont", SqlConn)
             dt = ds.Tables("Selcont")
             Me.lsSubDet.Items.Clear()
@@ -245,7 +245,7 @@ Partial Public Class frmMMAN
 
             emptyFgroup()
 
-            sql = "Select * from hman_freight_det where reference_no = '" & Me.txRefno.Text.Replace("'", "''") & "' and bl_no = '" & itemlist.Replace("'", "''") & "'"
+            sql = "Select * from hman_freight_det where reference_no = '" & Me.txRefno.Text.Replace("'", "''") & "' and bl_no = '" & sBL.Replace("'", "''") & "'"
             ds = Conn.SelectDataset(sql, "SelF", SqlConn)
             dt = ds.Tables("SelF")
 
