@@ -327,9 +327,9 @@ Partial Public Class frmMMAN
                 Me.txShipCode.Text = r("shipagent_code").ToString
                 Dim dtSets As New DataSet
                 Dim dttables As New DataTable
-                Dim vslcode1 As String = " Select * from shipagent where shipagent_code = '" & Replace(r("shipagent_code").ToString, "'", "''") & "'"
+                Dim sSQL As String = " Select * from shipagent where shipagent_code = '" & Replace(r("shipagent_code").ToString, "'", "''") & "'"
                 SqlConn = Conn.OpenConnection("")
-                dtSets = Conn.SelectDataset(vslcode1, "shipagent", SqlConn)
+                dtSets = Conn.SelectDataset(sSQL, "shipagent", SqlConn)
                 dttables = dtSets.Tables("shipagent")
                 ' The last matching agent name stays; with none, the previous name is kept.
                 For Each r1 In dttables.Rows
