@@ -14,10 +14,10 @@ Partial Public Class frmMMAN
         End If
         Dim sDetail As String = ""
         Dim sCarrier As String = ""
-        Dim sHeader As String = ""
+        Dim sOperator As String = ""
         Dim sVVD As String = ""
-        Dim sBlank As String = ""
-        Dim sKeyDest As String = ""
+        Dim sVesselCallSign As String = ""
+        Dim sTime As String = ""
         Dim sArrivalDate As String = ""
         Dim sProcessInd As String = ""
         Dim SpecialChar As String = ""
@@ -59,15 +59,15 @@ Partial Public Class frmMMAN
             dt = ds.Tables("agent")
             Conn.CloseConnection(SqlConn)
             ' The same single-row rule applies to the operator's tax id.
-            sHeader = gen.FullSpace(Mid(dt.Rows(0).Item("shipagent_code").ToString, 1, 13), 13)
+            sOperator = gen.FullSpace(Mid(dt.Rows(0).Item("shipagent_code").ToString, 1, 13), 13)
             sVVD = gen.FullSpace(Mid(txVoy.Text, 1, 10), 10)
-            sBlank = gen.FullSpace(Mid(txCallsign.Text, 1, 7), 7)
-            sKeyDest = gen.FullSpace("", 4)
+            sVesselCallSign = gen.FullSpace(Mid(txCallsign.Text, 1, 7), 7)
+            sTime = gen.FullSpace("", 4)
             sArrivalDate = gen.FullSpace(dtpArrival.Value.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture), 8)
             sProcessInd = gen.FullSpace(txProcess.Text, 2)
             ' Widths as passed: 3 + 13 + 10 + 13 + 7 + 4 + 8 + 2, which makes 60 characters for
             ' the HOU record.
-            sDetail = "HOU" & sCarrier & sVVD & sHeader & sBlank & sKeyDest & sArrivalDate & sProcessInd
+            sDetail = "HOU" & sCarrier & sVVD & sOperator & sVesselCallSign & sTime & sArrivalDate & sProcessInd
             ' The file was deleted above, so the first record goes through WriteLog and every
             ' later one through AppendLog.
             If IO.File.Exists(sFileName) Then
@@ -85,7 +85,7 @@ Partial Public Class frmMMAN
                 Dim sSQL As String = ""
                 Dim Cnt As Integer
                 Dim sBL As String = ""
-                Dim sBL127 As String = ""
+                Dim sBL35 As String = ""
                 Dim sDeliveryPlace As String = ""
                 Dim sPackageNo As String = ""
                 Dim sShipper As String = ""
@@ -107,10 +107,10 @@ Partial Public Class frmMMAN
                 Dim sWtUnit As String = ""
                 Dim sMeasureUnit As String = ""
                 Dim sPackageType As String = ""
-                Dim sBL1 As String = ""
-                Dim sBL2 As String = ""
-                Dim ssBL35 As String = ""
-                Dim sMeasurement As String = ""
+                Dim sCangw As String = ""
+                Dim sCangwDec As String = ""
+                Dim sCangm As String = ""
+                Dim sCangmDec As String = ""
                 Dim ArryGwt() As String
                 Dim ArryMeasurement() As String
                 Dim ArryTotalFr() As String
@@ -155,7 +155,7 @@ Partial Public Class frmMMAN
                     ' Each matching hman_bl_edi row writes a full H02 to H10 group. Duplicate rows
                     ' for one BL therefore repeat the whole group.
                     For Each Dr In dt.Rows
-                        sBL127 = gen.FullSpace(sBL, 35)
+                        sBL35 = gen.FullSpace(sBL, 35)
                         sDeliveryPlace = gen.FullSpace(Dr("delivery_place").ToString, 5)
                         ' The weight is formatted with 2 decimals and split on ".". If the text
                         ' has no ".", UBound is 0, and the decimal part is written as "000"
@@ -163,22 +163,22 @@ Partial Public Class frmMMAN
                         ArryGwt = Split(gen.FormatNumber(Dr("gwt").ToString, "2"), ".")
                         Cnt = UBound(ArryGwt)
                         If Cnt > 0 Then
-                            sBL1 = gen.FullSpaceFront(ArryGwt(0), 12)
-                            sBL2 = gen.FullZero(ArryGwt(1), 3)
+                            sCangw = gen.FullSpaceFront(ArryGwt(0), 12)
+                            sCangwDec = gen.FullZero(ArryGwt(1), 3)
                         Else
-                            sBL1 = gen.FullSpaceFront(ArryGwt(0), 12)
-                            sBL2 = "000"
+                            sCangw = gen.FullSpaceFront(ArryGwt(0), 12)
+                            sCangwDec = "000"
                         End If
                         ' This uses the same split rule as the weight, with 9 columns for the
                         ' integer part and 3 for the decimals.
                         ArryMeasurement = Split(gen.FormatNumber(Dr("measurement").ToString, "2"), ".")
                         Cnt = UBound(ArryMeasurement)
                         If Cnt > 0 Then
-                            ssBL35 = gen.FullSpaceFront(ArryMeasurement(0), 9)
-                            sMeasurement = gen.FullZero(ArryMeasurement(1), 3)
+                            sCangm = gen.FullSpaceFront(ArryMeasurement(0), 9)
+                            sCangmDec = gen.FullZero(ArryMeasurement(1), 3)
                         Else
-                            ssBL35 = gen.FullSpaceFront(ArryMeasurement(0), 9)
-                            sMeasurement = "000"
+                            sCangm = gen.FullSpaceFront(ArryMeasurement(0), 9)
+                            sCangmDec = "000"
                         End If
 
                         sCargoType = gen.FullSpace(Dr("cargo_type").ToString, 1)
@@ -187,7 +187,7 @@ Partial Public Class frmMMAN
                         sMeasureUnit = gen.FullSpace(Dr("measurement_unit").ToString, 3)
                         ' With every field at its passed width, H02 is 3 + 35 + 12 + 3 + 3 + 9 + 3
                         ' + 3 + 5 + 1 + 1 = 78 characters.
-                        sDetail = "H02" & sBL127 & sBL1 & sBL2 & sWtUnit & ssBL35 & sMeasurement & sMeasureUnit _
+                        sDetail = "H02" & sBL35 & sCangw & sCangwDec & sWtUnit & sCangm & sCangmDec & sMeasureUnit _
                         & sDeliveryPlace & sCargoType & sCargoMove
                         If IO.File.Exists(sFileName) Then
                             Wlog.AppendLog(sFileName, sDetail)
@@ -378,7 +378,7 @@ Partial Public Class frmMMAN
                         Else
                             ' The file is deleted before the loops exit, so a rejected field
                             ' leaves no partial file behind.
-                            MsgBox("Find Special Charecter in BL : " & Trim(sBL127) & " ,Field : " & Field & " ,Special Character is : ( " & SpecialChar & " )")
+                            MsgBox("Find Special Charecter in BL : " & Trim(sBL35) & " ,Field : " & Field & " ,Special Character is : ( " & SpecialChar & " )")
                             IO.File.Delete(sFileName)
                             ' Exit For leaves only the loop over BL rows. The check on SpecialChar
                             ' after that loop is what stops the outer loop over list items.
@@ -444,7 +444,7 @@ Partial Public Class frmMMAN
                         If Trim(SpecialChar) = "" Then
                             sDetail = "H05" & sConsigneeCountry & gen.FullSpace(Mid(sConsigneeDesc, 1, Math.Max(Len(Trim(sConsigneeDesc)) - 2, 0)), 175)
                         Else
-                            MsgBox("Find Special Charecter in BL : " & Trim(sBL127) & " ,Field : " & Field & " ,Special Character is : ( " & SpecialChar & " )")
+                            MsgBox("Find Special Charecter in BL : " & Trim(sBL35) & " ,Field : " & Field & " ,Special Character is : ( " & SpecialChar & " )")
                             IO.File.Delete(sFileName)
                             Exit For
                         End If
@@ -511,7 +511,7 @@ Partial Public Class frmMMAN
                             ' width.
                             sDetail = "H06" & sNotifyCountry & gen.FullSpace(Mid(sNotifyDesc, 1, Math.Max(Len(Trim(sNotifyDesc)) - 2, 0)), 175)
                         Else
-                            MsgBox("Find Special Charecter in BL : " & Trim(sBL127) & " ,Field : " & Field & " ,Special Character is : ( " & SpecialChar & " )")
+                            MsgBox("Find Special Charecter in BL : " & Trim(sBL35) & " ,Field : " & Field & " ,Special Character is : ( " & SpecialChar & " )")
                             IO.File.Delete(sFileName)
                             Exit For
                         End If
@@ -539,7 +539,7 @@ Partial Public Class frmMMAN
                         ' file is deleted even though earlier records for this BL were already
                         ' written, and no completion message is shown.
                         If Trim(Dr("goods_desc").ToString) = "" Then
-                            MsgBox("BL : " & sBL127 & " Goods Description ไม่บันทึกค่า กรุณาแก้ไข")
+                            MsgBox("BL : " & sBL35 & " Goods Description ไม่บันทึกค่า กรุณาแก้ไข")
                             Kill(sFileName)
                             Exit Sub
                         Else
@@ -559,7 +559,7 @@ Partial Public Class frmMMAN
                         If Trim(SpecialChar) = "" Then
                             GoodsDesc = GoodsDesc
                         Else
-                            MsgBox("Find Special Charecter in BL : " & Trim(sBL127) & " ,Field : " & Field & " ,Special Character is : ( " & SpecialChar & " )")
+                            MsgBox("Find Special Charecter in BL : " & Trim(sBL35) & " ,Field : " & Field & " ,Special Character is : ( " & SpecialChar & " )")
                             IO.File.Delete(sFileName)
                             Exit For
                         End If
@@ -624,7 +624,7 @@ Partial Public Class frmMMAN
                         ' This follows the same rule as goods: an empty mark ends the export and
                         ' deletes the file, which by now holds this BL's H02 to H09 records.
                         If Trim(Dr("marks_no").ToString) = "" Then
-                            MsgBox("BL : " & sBL127 & " Mark No. ไม่บันทึกค่า กรุณาแก้ไข")
+                            MsgBox("BL : " & sBL35 & " Mark No. ไม่บันทึกค่า กรุณาแก้ไข")
                             Kill(sFileName)
                             Exit Sub
                         Else
@@ -642,7 +642,7 @@ Partial Public Class frmMMAN
                         If Trim(SpecialChar) = "" Then
                             MarkNo = MarkNo
                         Else
-                            MsgBox("Find Special Charecter in BL : " & Trim(sBL127) & " ,Field : " & Field & " ,Special Character is : ( " & SpecialChar & " )")
+                            MsgBox("Find Special Charecter in BL : " & Trim(sBL35) & " ,Field : " & Field & " ,Special Character is : ( " & SpecialChar & " )")
                             IO.File.Delete(sFileName)
                             Exit For
                         End If
