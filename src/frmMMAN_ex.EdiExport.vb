@@ -22,9 +22,9 @@ Partial Public Class frmMMAN_ex
             Return
         End If
 
-        Dim HData, HVSL, HOPERATOR, HSTUFF, HCALLSIGN, HSPARE, HETA, HCARGOTYPE As String
+        Dim HData, HVSL, HOPERATOR, HSHIPID, HCALLSIGN, HSPARE, HETA, HPROCESS As String
         HData = ""
-        HVSL = "" : HOPERATOR = "" : HCALLSIGN = "" : HSPARE = "" : HETA = "" : HCARGOTYPE = "" : HSTUFF = ""
+        HVSL = "" : HOPERATOR = "" : HCALLSIGN = "" : HSPARE = "" : HETA = "" : HPROCESS = "" : HSHIPID = ""
         Try
             SqlConn = Conn.OpenConnection("")
             Dim SelProfile As String = "select * from Profile "
@@ -61,7 +61,7 @@ Partial Public Class frmMMAN_ex
             ds = Conn.SelectDataset("Select * from shipagent Where tax_id = '" & Replace(Trim(txShipId.Text), "'", "''") & "'", "ship", SqlConn)
             dt = ds.Tables("ship")
             Conn.CloseConnection(SqlConn)
-            HSTUFF = gen.FullSpace(Mid(dt.Rows(0)("shipagent_code").ToString, 1, 13), 13)
+            HSHIPID = gen.FullSpace(Mid(dt.Rows(0)("shipagent_code").ToString, 1, 13), 13)
             SqlConn = Conn.OpenConnection(StrConn)
             ds = Conn.SelectDataset("Select * from shipagent Where tax_id = '" & Replace(Trim(cbOperator.Text), "'", "''") & "'", "agent", SqlConn)
             dt = ds.Tables("agent")
@@ -72,17 +72,17 @@ Partial Public Class frmMMAN_ex
             HCALLSIGN = gen.FullSpace(Mid(txCallsign.Text, 1, 7), 7)
             HSPARE = gen.FullSpace("", 4)
             HETA = gen.FullSpace(dtpArrival.Value.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture), 8)
-            ' Only "EXPORT" and "IMPORT" set a cargo type; the comparison ignores case because
+            ' Only "EXPORT" and "IMPORT" set HPROCESS; the comparison ignores case because
             ' both sides are upper-cased.
             If UCase(txProcess.Text) = "EXPORT" Then
-                HCARGOTYPE = "22"
+                HPROCESS = "22"
             ElseIf UCase(txProcess.Text) = "IMPORT" Then
-                HCARGOTYPE = "23"
+                HPROCESS = "23"
             End If
 
             ' The header is 60 characters: 3+13+10+13+7+4+8+2. It is 2 shorter when the process is
-            ' neither export nor import, because HCARGOTYPE is then empty.
-            HData = "HOU" & HSTUFF & HVSL & HOPERATOR & HCALLSIGN & HSPARE & HETA & HCARGOTYPE
+            ' neither export nor import, because HPROCESS is then empty.
+            HData = "HOU" & HSHIPID & HVSL & HOPERATOR & HCALLSIGN & HSPARE & HETA & HPROCESS
 
             If File.Exists(mFile) = True Then
                 Wlog.AppendLog(mFile, HData)
@@ -93,7 +93,7 @@ Partial Public Class frmMMAN_ex
             Dim cnt As Integer = 0
 
             For i As Integer = 0 To (lsMMAN.Items.Count - 1)
-                Dim Qrys, chkHead, LineData, B02, B03, break, Pkgs_ As String
+                Dim Qrys, chkHead, LineData, B02, B03, sPlace, Pkgs_ As String
                 Dim shipper_code, shipper_country, shipper_address, shipper_alldesc As String
                 Dim consignee_code, consignee_country, consignee_address, consignee_alldesc As String
                 Dim Notification_code, Notification_country, Notification_address, Notification_alldesc As String
@@ -106,7 +106,7 @@ Partial Public Class frmMMAN_ex
                 Dim cur_sum_freight, cur_basic_freight, cur_baf, cur_caf, cur_thc, cur_cy, cur_cfs As String
                 '--------------------
 
-                Qrys = "" : chkHead = "N" : WHERE_BL = "" : B02 = "" : LineData = "" : B03 = "" : break = "" : Pkgs_ = ""
+                Qrys = "" : chkHead = "N" : WHERE_BL = "" : B02 = "" : LineData = "" : B03 = "" : sPlace = "" : Pkgs_ = ""
                 ' The parties start out as blank fixed-width fields. A record whose values are
                 ' never filled in below still keeps its width.
                 shipper_code = "" : shipper_country = "" : shipper_address = gen.FullSpace("", 70) : shipper_alldesc = gen.FullSpace("", 175)
@@ -155,7 +155,7 @@ Partial Public Class frmMMAN_ex
                     ' nothing for this bill.
                     For Each dr In dt.Rows
                         B02 = gen.FullSpace(WHERE_BL, 35)
-                        break = gen.FullSpace(dr("delivery_place").ToString, 5)
+                        sPlace = gen.FullSpace(dr("delivery_place").ToString, 5)
 
                         ' Formatting to 2 decimals and splitting on "." gives the integer and
                         ' fraction parts. For example, 1250.5 becomes "1250" and "50", and the
@@ -186,7 +186,7 @@ Partial Public Class frmMMAN_ex
 
                         ' H02 is 78 characters: 3+35+12+3+3+9+3+3+5+1+1. The weight gets 12
                         ' integer positions and the measurement 9.
-                        HData = "H02" & B02 & LN_GWT & LC_GWT & s_wt_unit & LN_MEAS & LC_MEAS & s_meas_unit & break & s_cargo_type & s_cargo_move
+                        HData = "H02" & B02 & LN_GWT & LC_GWT & s_wt_unit & LN_MEAS & LC_MEAS & s_meas_unit & sPlace & s_cargo_type & s_cargo_move
 
                         If File.Exists(mFile) = True Then
                             Wlog.AppendLog(mFile, HData)
@@ -318,18 +318,18 @@ Partial Public Class frmMMAN_ex
                         ' ---------- End of BL Detail -------------
 
                         ' -----------HEAD 04 Shipper ------------------
-                        Dim strCust, strSort As String
+                        Dim strCust, sShipAllDesc As String
                         strCust = ""
                         Dim ds3 As DataSet
                         Dim dt3 As DataTable
-                        ds3 = New DataSet : dt3 = New DataTable : strSort = ""
+                        ds3 = New DataSet : dt3 = New DataTable : sShipAllDesc = ""
 
                         ' Quotes are doubled here because the code is placed inside the customer
                         ' queries below.
                         shipper_code = Replace(dr("shipping_code").ToString, "'", "''")
                         shipper_country = Trim(dr("shipper_country").ToString)
                         shipper_address = gen.FullSpace(Mid(Trim(dr("shipper_detail").ToString), 1, 70), 70)
-                        strSort = gen.FullSpace(Mid(Trim(dr("shipper_all_desc").ToString), 1, 175), 175)
+                        sShipAllDesc = gen.FullSpace(Mid(Trim(dr("shipper_all_desc").ToString), 1, 175), 175)
 
 
                         ' With no country on the BL row, the country comes from the customer
@@ -375,7 +375,7 @@ Partial Public Class frmMMAN_ex
                         ' Keeps the trimmed shipper description minus its last two characters,
                         ' where the party picker puts the country. An empty or one-character
                         ' shipper_all_desc gives an empty text.
-                        HData = "H04" & shipper_country & Mid(strSort, 1, Math.Max(Len(Trim(strSort)) - 2, 0))
+                        HData = "H04" & shipper_country & Mid(sShipAllDesc, 1, Math.Max(Len(Trim(sShipAllDesc)) - 2, 0))
 
                         If File.Exists(mFile) = True Then
                             Wlog.AppendLog(mFile, HData)
