@@ -341,8 +341,8 @@ Partial Public Class frmMMAN_ex
                         Dim strSQL2 As String
                         Dim ds2 As DataSet
                         Dim tbl2 As DataTable
-                        Dim sShipDetail, sConsDetail, sNotiDetail As String
-                        Dim strConsDetailLast As String
+                        Dim sAdd1, sDist, sProv As String
+                        Dim sSubProv As String
                         strSQL2 = ""
                         ds2 = New DataSet()
                         tbl2 = New DataTable
@@ -367,11 +367,11 @@ Partial Public Class frmMMAN_ex
                                     ' With several customer rows for one code, the last row's
                                     ' values are kept.
                                     sShipCountry = gen.FullSpace(Trim(ar("cust_country").ToString()), 2)
-                                    sShipDetail = gen.FullSpace(Mid(Trim(ar("cust_address").ToString()), 1, 70), 70)
-                                    sConsDetail = gen.FullSpace(Mid(Trim(ar("district").ToString()), 1, 35), 35)
-                                    strConsDetailLast = gen.FullSpace(Mid(Trim(ar("sub_province").ToString()), 1, 35), 35)
-                                    sNotiDetail = gen.FullSpace(Mid(Trim(ar("province").ToString()), 1, 35), 35)
-                                    sShipperAddr = sShipDetail & sConsDetail & strConsDetailLast & sNotiDetail
+                                    sAdd1 = gen.FullSpace(Mid(Trim(ar("cust_address").ToString()), 1, 70), 70)
+                                    sDist = gen.FullSpace(Mid(Trim(ar("district").ToString()), 1, 35), 35)
+                                    sSubProv = gen.FullSpace(Mid(Trim(ar("sub_province").ToString()), 1, 35), 35)
+                                    sProv = gen.FullSpace(Mid(Trim(ar("province").ToString()), 1, 35), 35)
+                                    sShipperAddr = sAdd1 & sDist & sSubProv & sProv
                                 Next
                                 Conn.CloseConnection(SqlConn)
                             Else
@@ -384,11 +384,11 @@ Partial Public Class frmMMAN_ex
                                 ds2 = Conn.SelectDataset(strSQL2, "shipper", SqlConn)
                                 tbl2 = ds2.Tables("shipper")
                                 For Each ar In tbl2.Rows
-                                    sShipDetail = gen.FullSpace(Mid(Trim(ar("cust_address").ToString()), 1, 70), 70)
-                                    sConsDetail = gen.FullSpace(Mid(Trim(ar("district").ToString()), 1, 35), 35)
-                                    strConsDetailLast = gen.FullSpace(Mid(Trim(ar("sub_province").ToString()), 1, 35), 35)
-                                    sNotiDetail = gen.FullSpace(Mid(Trim(ar("province").ToString()), 1, 35), 35)
-                                    sShipperAddr = sShipDetail & sConsDetail & strConsDetailLast & sNotiDetail
+                                    sAdd1 = gen.FullSpace(Mid(Trim(ar("cust_address").ToString()), 1, 70), 70)
+                                    sDist = gen.FullSpace(Mid(Trim(ar("district").ToString()), 1, 35), 35)
+                                    sSubProv = gen.FullSpace(Mid(Trim(ar("sub_province").ToString()), 1, 35), 35)
+                                    sProv = gen.FullSpace(Mid(Trim(ar("province").ToString()), 1, 35), 35)
+                                    sShipperAddr = sAdd1 & sDist & sSubProv & sProv
                                 Next
                                 Conn.CloseConnection(SqlConn)
 
@@ -421,11 +421,11 @@ Partial Public Class frmMMAN_ex
                                     ' Padded to 2 only on this path. A country taken from the bill
                                     ' is used as it is.
                                     scneeCountry = gen.FullSpace(Trim(ar("cust_country").ToString()), 2)
-                                    sShipDetail = gen.FullSpace(Mid(Trim(ar("cust_address").ToString()), 1, 70), 70)
-                                    sConsDetail = gen.FullSpace(Mid(Trim(ar("district").ToString()), 1, 35), 35)
-                                    strConsDetailLast = gen.FullSpace(Mid(Trim(ar("sub_province").ToString()), 1, 35), 35)
-                                    sNotiDetail = gen.FullSpace(Mid(Trim(ar("province").ToString()), 1, 35), 35)
-                                    sCneeAddr = sShipDetail & sConsDetail & strConsDetailLast & sNotiDetail
+                                    sAdd1 = gen.FullSpace(Mid(Trim(ar("cust_address").ToString()), 1, 70), 70)
+                                    sDist = gen.FullSpace(Mid(Trim(ar("district").ToString()), 1, 35), 35)
+                                    sSubProv = gen.FullSpace(Mid(Trim(ar("sub_province").ToString()), 1, 35), 35)
+                                    sProv = gen.FullSpace(Mid(Trim(ar("province").ToString()), 1, 35), 35)
+                                    sCneeAddr = sAdd1 & sDist & sSubProv & sProv
                                 Next
                                 Conn.CloseConnection(SqlConn)
                             Else
@@ -438,11 +438,11 @@ Partial Public Class frmMMAN_ex
                                 ds2 = Conn.SelectDataset(strSQL2, "cnee", SqlConn)
                                 tbl2 = ds2.Tables("cnee")
                                 For Each ar In tbl2.Rows
-                                    sShipDetail = gen.FullSpace(Mid(Trim(ar("cust_address").ToString()), 1, 70), 70)
-                                    sConsDetail = gen.FullSpace(Mid(Trim(ar("district").ToString()), 1, 35), 35)
-                                    strConsDetailLast = gen.FullSpace(Mid(Trim(ar("sub_province").ToString()), 1, 35), 35)
-                                    sNotiDetail = gen.FullSpace(Mid(Trim(ar("province").ToString()), 1, 35), 35)
-                                    sCneeAddr = sShipDetail & sConsDetail & strConsDetailLast & sNotiDetail
+                                    sAdd1 = gen.FullSpace(Mid(Trim(ar("cust_address").ToString()), 1, 70), 70)
+                                    sDist = gen.FullSpace(Mid(Trim(ar("district").ToString()), 1, 35), 35)
+                                    sSubProv = gen.FullSpace(Mid(Trim(ar("sub_province").ToString()), 1, 35), 35)
+                                    sProv = gen.FullSpace(Mid(Trim(ar("province").ToString()), 1, 35), 35)
+                                    sCneeAddr = sAdd1 & sDist & sSubProv & sProv
                                 Next
                                 Conn.CloseConnection(SqlConn)
 
@@ -474,11 +474,11 @@ Partial Public Class frmMMAN_ex
                                 tbl2 = ds2.Tables("noti")
                                 For Each ar In tbl2.Rows
                                     snotifyCountry = gen.FullSpace(Trim(ar("cust_country").ToString()), 2)
-                                    sShipDetail = gen.FullSpace(Mid(Trim(ar("cust_address").ToString()), 1, 70), 70)
-                                    sConsDetail = gen.FullSpace(Mid(Trim(ar("district").ToString()), 1, 35), 35)
-                                    strConsDetailLast = gen.FullSpace(Mid(Trim(ar("sub_province").ToString()), 1, 35), 35)
-                                    sNotiDetail = gen.FullSpace(Mid(Trim(ar("province").ToString()), 1, 35), 35)
-                                    sNotifyAddr = sShipDetail & sConsDetail & strConsDetailLast & sNotiDetail
+                                    sAdd1 = gen.FullSpace(Mid(Trim(ar("cust_address").ToString()), 1, 70), 70)
+                                    sDist = gen.FullSpace(Mid(Trim(ar("district").ToString()), 1, 35), 35)
+                                    sSubProv = gen.FullSpace(Mid(Trim(ar("sub_province").ToString()), 1, 35), 35)
+                                    sProv = gen.FullSpace(Mid(Trim(ar("province").ToString()), 1, 35), 35)
+                                    sNotifyAddr = sAdd1 & sDist & sSubProv & sProv
                                 Next
                                 Conn.CloseConnection(SqlConn)
                             Else
@@ -491,11 +491,11 @@ Partial Public Class frmMMAN_ex
                                 ds2 = Conn.SelectDataset(strSQL2, "shipper", SqlConn)
                                 tbl2 = ds2.Tables("shipper")
                                 For Each ar In tbl2.Rows
-                                    sShipDetail = gen.FullSpace(Mid(Trim(ar("cust_address").ToString()), 1, 70), 70)
-                                    sConsDetail = gen.FullSpace(Mid(Trim(ar("district").ToString()), 1, 35), 35)
-                                    strConsDetailLast = gen.FullSpace(Mid(Trim(ar("sub_province").ToString()), 1, 35), 35)
-                                    sNotiDetail = gen.FullSpace(Mid(Trim(ar("province").ToString()), 1, 35), 35)
-                                    sNotifyAddr = sShipDetail & sConsDetail & strConsDetailLast & sNotiDetail
+                                    sAdd1 = gen.FullSpace(Mid(Trim(ar("cust_address").ToString()), 1, 70), 70)
+                                    sDist = gen.FullSpace(Mid(Trim(ar("district").ToString()), 1, 35), 35)
+                                    sSubProv = gen.FullSpace(Mid(Trim(ar("sub_province").ToString()), 1, 35), 35)
+                                    sProv = gen.FullSpace(Mid(Trim(ar("province").ToString()), 1, 35), 35)
+                                    sNotifyAddr = sAdd1 & sDist & sSubProv & sProv
                                 Next
                                 Conn.CloseConnection(SqlConn)
                             Else
