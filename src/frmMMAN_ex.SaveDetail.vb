@@ -25,14 +25,14 @@ Partial Public Class frmMMAN_ex
         Dim labStatus_all As String
 
         Dim strShipperName, strConsignName, strNotifyName, strApplicantName As String
-        Dim cargo_type, strContOpt As String
+        Dim cargo_type, strMovement As String
 
         sResult = False
         strRefNo = ""
         strInsert = ""
         strDetailSub = ""
         cargo_type = ""
-        strContOpt = ""
+        strMovement = ""
 
         ' The BL No. is captured before saving so goBLno can reselect this bill after the grid is
         ' reloaded.
@@ -63,12 +63,12 @@ Partial Public Class frmMMAN_ex
                 ' An empty combo text stores an empty code. Otherwise the selected value, not the
                 ' displayed text, is saved.
                 If cbMovement.Text = "" Then
-                    strContOpt = ""
+                    strMovement = ""
                 Else
                     If Convert.ToString(cbMovement.SelectedValue) = "" Then
-                        strContOpt = ""
+                        strMovement = ""
                     Else
-                        strContOpt = cbMovement.SelectedValue.ToString
+                        strMovement = cbMovement.SelectedValue.ToString
                     End If
                 End If
 
@@ -231,7 +231,7 @@ Partial Public Class frmMMAN_ex
                             strInsert = strInsert & Replace(txCallsign.Text, "'", "''") & "','" & Replace(txVoy.Text, "'", "''") & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',"
                             strInsert = strInsert & gen.FormatNumber(txGross.Text, "2") & ",'" & Replace(cbGUnit.Text, "'", "''") & "'," & gen.FormatNumber(txMeasure.Text, "2") & ",'" & Replace(cbMUnit.Text, "'", "''") & "',"
                             strInsert = strInsert & gen.FormatNumber(txPackage.Text, "2") & ",'" & Replace(cbPUnit.Text, "'", "''") & "','" & Replace(txUCR.Text, "'", "''") & "','"
-                            strInsert = strInsert & Replace(txPOD.Text, "'", "''") & "','" & Replace(cbShed.Text, "'", "''") & "','" & Replace(txPOL.Text, "'", "''") & "','" & Replace(txDel.Text, "'", "''") & "','" & Replace(cargo_type, "'", "''") & "','" & Replace(cbIMOClass.Text, "'", "''") & "','" & Replace(cbUNNo.Text, "'", "''") & "','" & Replace(strContOpt, "'", "''") & "','"
+                            strInsert = strInsert & Replace(txPOD.Text, "'", "''") & "','" & Replace(cbShed.Text, "'", "''") & "','" & Replace(txPOL.Text, "'", "''") & "','" & Replace(txDel.Text, "'", "''") & "','" & Replace(cargo_type, "'", "''") & "','" & Replace(cbIMOClass.Text, "'", "''") & "','" & Replace(cbUNNo.Text, "'", "''") & "','" & Replace(strMovement, "'", "''") & "','"
                             strInsert = strInsert & Replace(txGoods.Text, "'", "''") & "','" & Replace(txMarkNo.Text, "'", "''") & "','" & Replace(txShipperCode.Text, "'", "''") & "','" & Replace(txConsigneeCode.Text, "'", "''") & "','" & Replace(txNotifyCode.Text, "'", "''") & "','" & Replace(txApplicantCode.Text, "'", "''") & "','" & strShipperName & "','" & strConsignName & "','" & strNotifyName & "','" & strApplicantName & "','" & strShipperALL & "','" & strCneeALL & "','" & strNotifyALL & "','" & strApplicantALL & "','"
                             ' The fixed literals fill last_entry 'N', label_status 'N',
                             ' active_status 'Y' and the four branch label statuses 'N'. The last
@@ -420,7 +420,7 @@ Partial Public Class frmMMAN_ex
 
                         If Trim(strSpecial) = "" Then
                             strUpdate = "Update hman_bl_edi Set bl_no = '" & Replace(txBLNo.Text, "'", "''") & "',gwt = " & gen.FormatNumber(txGross.Text, "2") & ", wt_unit = '" & Replace(cbGUnit.Text, "'", "''") & "', measurement = " & gen.FormatNumber(txMeasure.Text, "2") & ", measurement_unit = '" & Replace(cbMUnit.Text, "'", "''") & "', no_of_pkg = " & gen.FormatNumber(txPackage.Text, "2") & ", pkg_unit = '" & Replace(cbPUnit.Text, "'", "''") & "', UCR = '" & Replace(txUCR.Text, "'", "''") & "', "
-                            strUpdate = strUpdate & "port_of_discharge = '" & Replace(txPOD.Text, "'", "''") & "', shed_no = '" & Replace(cbShed.Text, "'", "''") & "', pol = '" & Replace(txPOL.Text, "'", "''") & "', delivery_place = '" & Replace(txDel.Text, "'", "''") & "', cargo_type = '" & Replace(cargo_type, "'", "''") & "', imo_class = '" & Replace(cbIMOClass.Text, "'", "''") & "', un_number = '" & Replace(cbUNNo.Text, "'", "''") & "', cargo_movment = '" & Replace(strContOpt, "'", "''") & "',"
+                            strUpdate = strUpdate & "port_of_discharge = '" & Replace(txPOD.Text, "'", "''") & "', shed_no = '" & Replace(cbShed.Text, "'", "''") & "', pol = '" & Replace(txPOL.Text, "'", "''") & "', delivery_place = '" & Replace(txDel.Text, "'", "''") & "', cargo_type = '" & Replace(cargo_type, "'", "''") & "', imo_class = '" & Replace(cbIMOClass.Text, "'", "''") & "', un_number = '" & Replace(cbUNNo.Text, "'", "''") & "', cargo_movment = '" & Replace(strMovement, "'", "''") & "',"
                             strUpdate = strUpdate & "goods_desc = '" & Replace(txGoods.Text, "'", "''") & "', marks_no = '" & Replace(txMarkNo.Text, "'", "''") & "', shipping_code = '" & Replace(txShipperCode.Text, "'", "''") & "', consignee_code = '" & Replace(txConsigneeCode.Text, "'", "''") & "', notify_code = '" & Replace(txNotifyCode.Text, "'", "''") & "', applicant_code = '" & Replace(txApplicantCode.Text, "'", "''") & "',"
                             strUpdate = strUpdate & "shipper_detail = '" & strShipperName & "', cnee_detail = '" & strConsignName & "', notify_detail = '" & strNotifyName & "', applicant_detail = '" & strApplicantName & "',shipper_all_desc = '" & strShipperALL & "', consignee_all_desc = '" & strCneeALL & "', notify_all_desc = '" & strNotifyALL & "', applicant_all_desc = '" & strApplicantALL & "',shipper_country = '" & Replace(cbShpCn.Text, "'", "''") & "',cnee_country = '" & Replace(cbCneeCn.Text, "'", "''") & "',notify_country = '" & Replace(cbNotiCn.Text, "'", "''") & "',container_opt_branch = '" & Replace(cbAppCn.Text, "'", "''") & "',"
                             strUpdate = strUpdate & "last_user = '" & Replace(sLoginUser, "'", "''") & "', last_update = getdate()"
