@@ -249,12 +249,12 @@ Partial Public Class frmMMAN_ex
             Set_Dropdown(modGParam.strsql, "tblCountry", cbShpCn, "Show", "CountryCode")
         Else
             strsql = " Select country_code as Show,country_code from country"
-            Dim C_Seq As String = ""
+            Dim sText As String = ""
             ' When the box already has text, the list is rebuilt and the matching entry is
             ' reselected if FindStringExact finds it. Otherwise the typed text is left as it is.
-            C_Seq = SetCursorDDL(strsql, "tbl_Country", " Where country_code = '" & cbShpCn.Text.Replace("'", "''") & "'")
+            sText = SetCursorDDL(strsql, "tbl_Country", " Where country_code = '" & cbShpCn.Text.Replace("'", "''") & "'")
             Set_Dropdown(modGParam.strsql, "tblCountry", cbShpCn, "Show", "CountryCode")
-            Dim FindIdx As Integer = cbShpCn.FindStringExact(C_Seq, If(cbShpCn.Items.Count > 2, 1, -1))
+            Dim FindIdx As Integer = cbShpCn.FindStringExact(sText, If(cbShpCn.Items.Count > 2, 1, -1))
             If FindIdx > 0 Then
                 cbShpCn.SelectedIndex = FindIdx
             End If
@@ -273,10 +273,10 @@ Partial Public Class frmMMAN_ex
             Set_Dropdown(modGParam.strsql, "tblCountry", cbCneeCn, "Show", "CountryCode")
         Else
             strsql = " Select country_code as Show,country_code from country"
-            Dim C_Seq As String = ""
-            C_Seq = SetCursorDDL(strsql, "tbl_Country", " Where country_code = '" & cbCneeCn.Text.Replace("'", "''") & "'")
+            Dim sText As String = ""
+            sText = SetCursorDDL(strsql, "tbl_Country", " Where country_code = '" & cbCneeCn.Text.Replace("'", "''") & "'")
             Set_Dropdown(modGParam.strsql, "tblCountry", cbCneeCn, "Show", "CountryCode")
-            Dim FindIdx As Integer = cbCneeCn.FindStringExact(C_Seq, If(cbCneeCn.Items.Count > 2, 1, -1))
+            Dim FindIdx As Integer = cbCneeCn.FindStringExact(sText, If(cbCneeCn.Items.Count > 2, 1, -1))
             If FindIdx > 0 Then
                 cbCneeCn.SelectedIndex = FindIdx
             End If
@@ -293,10 +293,10 @@ Partial Public Class frmMMAN_ex
             Set_Dropdown(modGParam.strsql, "tblCountry", cbNotiCn, "Show", "CountryCode")
         Else
             strsql = " Select country_code as Show,country_code from country"
-            Dim C_Seq As String = ""
-            C_Seq = SetCursorDDL(strsql, "tbl_Country", " Where country_code = '" & cbNotiCn.Text.Replace("'", "''") & "'")
+            Dim sText As String = ""
+            sText = SetCursorDDL(strsql, "tbl_Country", " Where country_code = '" & cbNotiCn.Text.Replace("'", "''") & "'")
             Set_Dropdown(modGParam.strsql, "tblCountry", cbNotiCn, "Show", "CountryCode")
-            Dim FindIdx As Integer = cbNotiCn.FindStringExact(C_Seq, If(cbNotiCn.Items.Count > 2, 1, -1))
+            Dim FindIdx As Integer = cbNotiCn.FindStringExact(sText, If(cbNotiCn.Items.Count > 2, 1, -1))
             If FindIdx > 0 Then
                 cbNotiCn.SelectedIndex = FindIdx
             End If
@@ -313,10 +313,10 @@ Partial Public Class frmMMAN_ex
             Set_Dropdown(modGParam.strsql, "tblCountry", cbAppCn, "Show", "CountryCode")
         Else
             strsql = " Select country_code as Show,country_code from country"
-            Dim C_Seq As String = ""
-            C_Seq = SetCursorDDL(strsql, "tbl_Country", " Where country_code = '" & cbAppCn.Text.Replace("'", "''") & "'")
+            Dim sText As String = ""
+            sText = SetCursorDDL(strsql, "tbl_Country", " Where country_code = '" & cbAppCn.Text.Replace("'", "''") & "'")
             Set_Dropdown(modGParam.strsql, "tblCountry", cbAppCn, "Show", "CountryCode")
-            Dim FindIdx As Integer = cbAppCn.FindStringExact(C_Seq, If(cbAppCn.Items.Count > 2, 1, -1))
+            Dim FindIdx As Integer = cbAppCn.FindStringExact(sText, If(cbAppCn.Items.Count > 2, 1, -1))
             If FindIdx > 0 Then
                 cbAppCn.SelectedIndex = FindIdx
             End If
