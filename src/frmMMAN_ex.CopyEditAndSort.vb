@@ -147,7 +147,7 @@ Partial Public Class frmMMAN_ex
     ''' </summary>
     Private Sub btSaveH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btSaveH.Click
         Dim ObjectResult As Boolean = False
-        Dim catchBL As String = ""
+        Dim Cmd As String = ""
         Dim str As String
         '------------------------
         Dim OldRCVNo As String = ""
@@ -182,7 +182,7 @@ Partial Public Class frmMMAN_ex
                 ' reports the error, and nothing is logged or saved after that point.
                 OldArrival = CDate(dr.Item("arrival_date").ToString)
             Next
-            catchBL = ""
+            Cmd = ""
             ' A field is logged only when its stored value is not empty and differs from the
             ' screen. A value typed into an empty field is saved by the UPDATE below but is not
             ' logged.
@@ -192,36 +192,36 @@ Partial Public Class frmMMAN_ex
             ElseIf OldRCVNo = txRCVNo.Text Then
             Else
                 Field = "Receive Control No"
-                catchBL = "INSERT INTO tblLogEditField(DocType,RefNo,FieldNameEdit,OldData,NewData,LastUser,LastUpdate) "
-                catchBL = catchBL & "VALUES('MMAN','" & Replace(txRefno.Text, "'", "''") & "','" & Field & "','" & Replace(OldRCVNo, "'", "''") & "','" & Replace(txRCVNo.Text, "'", "''") & "','" & Replace(sLoginUser, "'", "''") & "',getdate())"
-                Conn.Update_Insert_Delete_Data(catchBL, SqlConn)
+                Cmd = "INSERT INTO tblLogEditField(DocType,RefNo,FieldNameEdit,OldData,NewData,LastUser,LastUpdate) "
+                Cmd = Cmd & "VALUES('MMAN','" & Replace(txRefno.Text, "'", "''") & "','" & Field & "','" & Replace(OldRCVNo, "'", "''") & "','" & Replace(txRCVNo.Text, "'", "''") & "','" & Replace(sLoginUser, "'", "''") & "',getdate())"
+                Conn.Update_Insert_Delete_Data(Cmd, SqlConn)
             End If
             'Callsign----------------------
             If OldCallsign = "" Then
             ElseIf OldCallsign = txCallsign.Text Then
             Else
                 Field = "Callsign"
-                catchBL = "INSERT INTO tblLogEditField(DocType,RefNo,FieldNameEdit,OldData,NewData,LastUser,LastUpdate) "
-                catchBL = catchBL & "VALUES('MMAN','" & Replace(txRefno.Text, "'", "''") & "','" & Field & "','" & Replace(OldCallsign, "'", "''") & "','" & Replace(txCallsign.Text, "'", "''") & "','" & Replace(sLoginUser, "'", "''") & "',getdate())"
-                Conn.Update_Insert_Delete_Data(catchBL, SqlConn)
+                Cmd = "INSERT INTO tblLogEditField(DocType,RefNo,FieldNameEdit,OldData,NewData,LastUser,LastUpdate) "
+                Cmd = Cmd & "VALUES('MMAN','" & Replace(txRefno.Text, "'", "''") & "','" & Field & "','" & Replace(OldCallsign, "'", "''") & "','" & Replace(txCallsign.Text, "'", "''") & "','" & Replace(sLoginUser, "'", "''") & "',getdate())"
+                Conn.Update_Insert_Delete_Data(Cmd, SqlConn)
             End If
             'Voyage----------------------
             If OldVoy = "" Then
             ElseIf OldVoy = txVoy.Text Then
             Else
                 Field = "Voyage"
-                catchBL = "INSERT INTO tblLogEditField(DocType,RefNo,FieldNameEdit,OldData,NewData,LastUser,LastUpdate) "
-                catchBL = catchBL & "VALUES('MMAN','" & Replace(txRefno.Text, "'", "''") & "','" & Field & "','" & Replace(OldVoy, "'", "''") & "','" & Replace(txVoy.Text, "'", "''") & "','" & Replace(sLoginUser, "'", "''") & "',getdate())"
-                Conn.Update_Insert_Delete_Data(catchBL, SqlConn)
+                Cmd = "INSERT INTO tblLogEditField(DocType,RefNo,FieldNameEdit,OldData,NewData,LastUser,LastUpdate) "
+                Cmd = Cmd & "VALUES('MMAN','" & Replace(txRefno.Text, "'", "''") & "','" & Field & "','" & Replace(OldVoy, "'", "''") & "','" & Replace(txVoy.Text, "'", "''") & "','" & Replace(sLoginUser, "'", "''") & "',getdate())"
+                Conn.Update_Insert_Delete_Data(Cmd, SqlConn)
             End If
             'XML User Login----------------------
             If OldXMLUser = "" Then
             ElseIf OldXMLUser = txUserId.Text Then
             Else
                 Field = "XML User Id"
-                catchBL = "INSERT INTO tblLogEditField(DocType,RefNo,FieldNameEdit,OldData,NewData,LastUser,LastUpdate) "
-                catchBL = catchBL & "VALUES('MMAN','" & Replace(txRefno.Text, "'", "''") & "','" & Field & "','" & Replace(OldXMLUser, "'", "''") & "','" & Replace(txUserId.Text, "'", "''") & "','" & Replace(sLoginUser, "'", "''") & "',getdate())"
-                Conn.Update_Insert_Delete_Data(catchBL, SqlConn)
+                Cmd = "INSERT INTO tblLogEditField(DocType,RefNo,FieldNameEdit,OldData,NewData,LastUser,LastUpdate) "
+                Cmd = Cmd & "VALUES('MMAN','" & Replace(txRefno.Text, "'", "''") & "','" & Field & "','" & Replace(OldXMLUser, "'", "''") & "','" & Replace(txUserId.Text, "'", "''") & "','" & Replace(sLoginUser, "'", "''") & "',getdate())"
+                Conn.Update_Insert_Delete_Data(Cmd, SqlConn)
             End If
             'Ship Agent(1)-----------------------------
             If OldAgentId = "" Then
@@ -229,9 +229,9 @@ Partial Public Class frmMMAN_ex
             Else
                 Field = "Ship Agent Tax ID"
                 'Set Log 
-                catchBL = "INSERT INTO tblLogEditField(DocType,RefNo,FieldNameEdit,OldData,NewData,LastUser,LastUpdate) "
-                catchBL = catchBL & "VALUES('MMAN','" & Replace(txRefno.Text, "'", "''") & "','" & Field & "','" & Replace(OldAgentId, "'", "''") & "','" & Replace(txShipId.Text, "'", "''") & "','" & Replace(sLoginUser, "'", "''") & "',getdate())"
-                Conn.Update_Insert_Delete_Data(catchBL, SqlConn)
+                Cmd = "INSERT INTO tblLogEditField(DocType,RefNo,FieldNameEdit,OldData,NewData,LastUser,LastUpdate) "
+                Cmd = Cmd & "VALUES('MMAN','" & Replace(txRefno.Text, "'", "''") & "','" & Field & "','" & Replace(OldAgentId, "'", "''") & "','" & Replace(txShipId.Text, "'", "''") & "','" & Replace(sLoginUser, "'", "''") & "',getdate())"
+                Conn.Update_Insert_Delete_Data(Cmd, SqlConn)
             End If
             'Ship Agent(2)-----------------------------
             If OldAgentBranch = "" Then
@@ -239,9 +239,9 @@ Partial Public Class frmMMAN_ex
             Else
                 Field = "Ship Agent Branch"
                 'Set Log 
-                catchBL = "INSERT INTO tblLogEditField(DocType,RefNo,FieldNameEdit,OldData,NewData,LastUser,LastUpdate) "
-                catchBL = catchBL & "VALUES('MMAN','" & Replace(txRefno.Text, "'", "''") & "','" & Field & "','" & Replace(OldAgentBranch, "'", "''") & "','" & Replace(txShipBranch.Text, "'", "''") & "','" & Replace(sLoginUser, "'", "''") & "',getdate())"
-                Conn.Update_Insert_Delete_Data(catchBL, SqlConn)
+                Cmd = "INSERT INTO tblLogEditField(DocType,RefNo,FieldNameEdit,OldData,NewData,LastUser,LastUpdate) "
+                Cmd = Cmd & "VALUES('MMAN','" & Replace(txRefno.Text, "'", "''") & "','" & Field & "','" & Replace(OldAgentBranch, "'", "''") & "','" & Replace(txShipBranch.Text, "'", "''") & "','" & Replace(sLoginUser, "'", "''") & "',getdate())"
+                Conn.Update_Insert_Delete_Data(Cmd, SqlConn)
             End If
             'Container operator----------------------
             If OldContainerOpt = "" Then
@@ -249,9 +249,9 @@ Partial Public Class frmMMAN_ex
             Else
                 Field = "Container Operator"
                 ' Set Log 
-                catchBL = "INSERT INTO tblLogEditField(DocType,RefNo,FieldNameEdit,OldData,NewData,LastUser,LastUpdate) "
-                catchBL = catchBL & "VALUES('MMAN','" & Replace(txRefno.Text, "'", "''") & "','" & Field & "','" & Replace(OldContainerOpt, "'", "''") & "','" & Replace(cbOperator.Text, "'", "''") & "','" & Replace(sLoginUser, "'", "''") & "',getdate())"
-                Conn.Update_Insert_Delete_Data(catchBL, SqlConn)
+                Cmd = "INSERT INTO tblLogEditField(DocType,RefNo,FieldNameEdit,OldData,NewData,LastUser,LastUpdate) "
+                Cmd = Cmd & "VALUES('MMAN','" & Replace(txRefno.Text, "'", "''") & "','" & Field & "','" & Replace(OldContainerOpt, "'", "''") & "','" & Replace(cbOperator.Text, "'", "''") & "','" & Replace(sLoginUser, "'", "''") & "',getdate())"
+                Conn.Update_Insert_Delete_Data(Cmd, SqlConn)
             End If
             'Container operator Branch----------------------
             If OldOperatorBranch = "" Then
@@ -259,9 +259,9 @@ Partial Public Class frmMMAN_ex
             Else
                 Field = "Container Operator Branch"
                 'Set Log 
-                catchBL = "INSERT INTO tblLogEditField(DocType,RefNo,FieldNameEdit,OldData,NewData,LastUser,LastUpdate) "
-                catchBL = catchBL & "VALUES('MMAN','" & Replace(txRefno.Text, "'", "''") & "','" & Field & "','" & Replace(OldOperatorBranch, "'", "''") & "','" & Replace(txOptBranch.Text, "'", "''") & "','" & Replace(sLoginUser, "'", "''") & "',getdate())"
-                Conn.Update_Insert_Delete_Data(catchBL, SqlConn)
+                Cmd = "INSERT INTO tblLogEditField(DocType,RefNo,FieldNameEdit,OldData,NewData,LastUser,LastUpdate) "
+                Cmd = Cmd & "VALUES('MMAN','" & Replace(txRefno.Text, "'", "''") & "','" & Field & "','" & Replace(OldOperatorBranch, "'", "''") & "','" & Replace(txOptBranch.Text, "'", "''") & "','" & Replace(sLoginUser, "'", "''") & "',getdate())"
+                Conn.Update_Insert_Delete_Data(Cmd, SqlConn)
             End If
 
             'arrival---------------------
@@ -269,12 +269,12 @@ Partial Public Class frmMMAN_ex
             Else
                 Field = "Berth Date"
                 'Set Log 
-                catchBL = "INSERT INTO tblLogEditField(DocType,RefNo,FieldNameEdit,OldData,NewData,LastUser,LastUpdate) "
+                Cmd = "INSERT INTO tblLogEditField(DocType,RefNo,FieldNameEdit,OldData,NewData,LastUser,LastUpdate) "
                 ' The old value is written in the client's default date format and the new one as
                 ' the picker displays it, so the two values in one log row need not share a
                 ' format.
-                catchBL = catchBL & "VALUES('MMAN','" & Replace(txRefno.Text, "'", "''") & "','" & Field & "','" & OldArrival.ToString() & "','" & dtpArrival.Text & "','" & Replace(sLoginUser, "'", "''") & "',getdate())"
-                Conn.Update_Insert_Delete_Data(catchBL, SqlConn)
+                Cmd = Cmd & "VALUES('MMAN','" & Replace(txRefno.Text, "'", "''") & "','" & Field & "','" & OldArrival.ToString() & "','" & dtpArrival.Text & "','" & Replace(sLoginUser, "'", "''") & "',getdate())"
+                Conn.Update_Insert_Delete_Data(Cmd, SqlConn)
             End If
 
             ' Log rows are inserted before this UPDATE runs and stay in place whatever its result.
