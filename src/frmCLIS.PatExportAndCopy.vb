@@ -18,20 +18,20 @@ Partial Public Class frmCLIS
             Exit Sub
         End If
         Dim StrON As String
-        Dim ship, callsign, voy, dltime, fmp, dportCode, wCode, mblNo As String
-        Dim sealno, sealCode, catCode, ptypeCode, podCode, slocCode, opRcode, wtomsr, unitCode, cmdtyCode, measur, dmgremark, sdate As String
-        Dim mstate, pmsg, DataLine, fmsg, ck_flg, g_weight, altPort As String
-        Dim h_PayMode, h_MS, h_ID, h_Remark, mtrlCode As String
-        Dim d_Port, d_Discharge, d_Wharf As String
-        Dim Volumn As String
+        Dim sshipagentCode, callsign, voy, sAeta_date, sShed_No, sPlaceDelivery, sGwtDec, supContainer_No As String
+        Dim sBl_No, sReserve, sTax_id, sType, podCode, sPortLoading, sDepartureToU, wtomsr, unitCode, sBreadth, sContType, sRemark, sdate As String
+        Dim sLeft_right, sAction, DataLine, sFiller, ck_flg, g_weight, sShipagent_code As String
+        Dim h_PayMode, h_MS, sProcessInd, sStatus, mtrlCode As String
+        Dim d_Port, sPortToU, sPlaceReceipt As String
+        Dim sOLength As String
         StrON = ""
-        ship = ""
+        sshipagentCode = ""
         voy = ""
-        dltime = ""
+        sAeta_date = ""
         callsign = ""
         h_PayMode = ""
         h_MS = ""
-        h_ID = ""
+        sProcessInd = ""
 
         SqlConn = Conn.OpenConnection("")
         Dim sSQL01 As String = "select * from Profile "
@@ -69,71 +69,71 @@ Partial Public Class frmCLIS
 
             ' If the tax id matches no shipagent, Rows(0) throws. The outer Catch then reports it
             ' and nothing is exported.
-            ship = gen.FullSpace(Mid(dt.Rows(0).Item("shipagent_code").ToString, 1, 13), 13)
+            sshipagentCode = gen.FullSpace(Mid(dt.Rows(0).Item("shipagent_code").ToString, 1, 13), 13)
             voy = gen.FullSpace(Mid(txVoy.Text, 1, 10), 10)
-            dltime = dtpArrival.Value.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture)
+            sAeta_date = dtpArrival.Value.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture)
             callsign = gen.FullSpace(Mid(txCallsign.Text, 1, 7), 7)
             h_PayMode = gen.FullSpace("", 5)
             h_MS = gen.FullSpace("", 5)
-            h_ID = gen.FullSpace(Trim(txProcessing.Text), 2)
+            sProcessInd = gen.FullSpace(Trim(txProcessing.Text), 2)
             ' Counts the checked rows first so the loop can tell when it has reached the last
             ' container it exports.
-            Dim iCopy = 0
+            Dim cnt = 0
             For z = 0 To lsCLIS.Items.Count - 1
                 If lsCLIS.Items(z).Checked = True Then
-                    iCopy = iCopy + 1
+                    cnt = cnt + 1
                 End If
             Next
             Dim i As Integer = 0
             For z = 0 To lsCLIS.Items.Count - 1
                 Dim sSQL As String = ""
                 ck_flg = "N"
-                sealno = ""
-                mblNo = ""
-                catCode = ""
+                sBl_No = ""
+                supContainer_No = ""
+                sTax_id = ""
                 sdate = ""
                 podCode = ""
-                slocCode = ""
-                opRcode = ""
-                dportCode = ""
-                fmp = ""
-                d_Discharge = ""
+                sPortLoading = ""
+                sDepartureToU = ""
+                sPlaceDelivery = ""
+                sShed_No = ""
+                sPortToU = ""
                 d_Port = ""
-                d_Wharf = ""
-                Dim A1 = ""
-                Dim del_old = ""
-                Dim vol_cbm = ""
-                ptypeCode = ""
-                pmsg = ""
-                h_Remark = ""
-                measur = ""
+                sPlaceReceipt = ""
+                Dim sStorage_Space = ""
+                Dim sSecondCallsign = ""
+                Dim sSecondVoyage = ""
+                sType = ""
+                sAction = ""
+                sStatus = ""
+                sContType = ""
                 mtrlCode = ""
-                Dim fn_measure = "'"
-                Dim ptype = ""
+                Dim sTemperature = "'"
+                Dim sOHeight = ""
                 Dim pck_type = ""
                 Dim imo_class = ""
-                Volumn = ""
-                Dim Ccode = ""
-                cmdtyCode = ""
+                sOLength = ""
+                Dim sOWidth = ""
+                sBreadth = ""
                 Dim shipTaxid = ""
                 Dim gw_last3 = ""
                 Dim fn_imo = ""
                 DataLine = ""
                 wtomsr = ""
-                wCode = ""
+                sGwtDec = ""
                 unitCode = ""
-                dmgremark = ""
-                Dim cnee_name = ""
-                altPort = ""
-                sealCode = ""
-                mstate = ""
+                sRemark = ""
+                Dim sShipagentName = ""
+                sShipagent_code = ""
+                sReserve = ""
+                sLeft_right = ""
                 If lsCLIS.Items(z).Checked = True Then
                     Try
                         ' The container number is cut to 12 characters before the lookup. A longer
                         ' value in the list is queried in its shortened form.
-                        mblNo = Mid(lsCLIS.Items(z).SubItems(1).Text, 1, 12)
+                        supContainer_No = Mid(lsCLIS.Items(z).SubItems(1).Text, 1, 12)
                         SqlConn = Conn.OpenConnection("")
-                        sSQL = "Select * from baplie_bl_edi where reference_no = '" & Replace(txRefNo.Text, "'", "''") & "' and container_no = '" & Replace(mblNo, "'", "''") & "'"
+                        sSQL = "Select * from baplie_bl_edi where reference_no = '" & Replace(txRefNo.Text, "'", "''") & "' and container_no = '" & Replace(supContainer_No, "'", "''") & "'"
                         ds = Conn.SelectDataset(sSQL, "SelBL", SqlConn)
                         dt = ds.Tables("SelBL")
                         Conn.CloseConnection(SqlConn)
@@ -141,12 +141,12 @@ Partial Public Class frmCLIS
                         For Each dr In dt.Rows
 
                             ' Pads the container number to its 12-character slot in the record.
-                            mblNo = gen.FullSpace(mblNo, 12)
+                            supContainer_No = gen.FullSpace(supContainer_No, 12)
                             ' Any missing mandatory field aborts the whole export. Deleting
                             ' DestFile discards the lines already appended for earlier containers,
                             ' so no partial file is left for submission.
                             If Trim(dr("gwt").ToString) = "" Or dr("gwt").ToString = "0" Then
-                                MsgBox("Container No. : " & mblNo & " Gross Weigth ไม่บันทึกค่า กรุณาแก้ไข")
+                                MsgBox("Container No. : " & supContainer_No & " Gross Weigth ไม่บันทึกค่า กรุณาแก้ไข")
                                 If File.Exists(DestFile) Then Kill(DestFile)
                                 Exit Sub
                             Else
@@ -159,15 +159,15 @@ Partial Public Class frmCLIS
                                 Dim num_len As Integer = UBound(arrstr)
                                 If num_len > 0 Then
                                     wtomsr = gen.FullSpaceFront(arrstr(0), 12)
-                                    wCode = gen.FullZero(Mid(arrstr(1), 1, 3), 3)
+                                    sGwtDec = gen.FullZero(Mid(arrstr(1), 1, 3), 3)
                                 Else
                                     wtomsr = gen.FullSpaceFront(arrstr(0), 12)
-                                    wCode = "000"
+                                    sGwtDec = "000"
                                 End If
                             End If
 
                             If Trim(dr("wt_unit").ToString) = "" Then
-                                MsgBox("Container No. : " & mblNo & " Weight Unit is Null กรุณาแก้ไข")
+                                MsgBox("Container No. : " & supContainer_No & " Weight Unit is Null กรุณาแก้ไข")
                                 If File.Exists(DestFile) Then Kill(DestFile)
                                 Exit Sub
                             Else
@@ -175,158 +175,158 @@ Partial Public Class frmCLIS
                             End If
 
                             If Trim(dr("container_sizetype").ToString) = "" Then
-                                MsgBox("Container No. : " & mblNo & " Container Size&&Type ไม่บันทึกค่า กรุณาแก้ไข")
+                                MsgBox("Container No. : " & supContainer_No & " Container Size&&Type ไม่บันทึกค่า กรุณาแก้ไข")
                                 If File.Exists(DestFile) Then Kill(DestFile)
                                 Exit Sub
                             Else
-                                ptypeCode = gen.FullSpace((dr("container_sizetype").ToString), 4)
+                                sType = gen.FullSpace((dr("container_sizetype").ToString), 4)
                             End If
 
-                            sealno = gen.FullSpace((dr("bl_no").ToString), 35)
+                            sBl_No = gen.FullSpace((dr("bl_no").ToString), 35)
 
-                            A1 = gen.FullSpace(Trim(dr("stowage_position").ToString), 7)
+                            sStorage_Space = gen.FullSpace(Trim(dr("stowage_position").ToString), 7)
 
                             If Trim(dr("pol").ToString) = "" Then
-                                MsgBox("Container No. : " & mblNo & " POL ไม่บันทึกค่า กรุณาแก้ไข")
+                                MsgBox("Container No. : " & supContainer_No & " POL ไม่บันทึกค่า กรุณาแก้ไข")
                                 If File.Exists(DestFile) Then Kill(DestFile)
                                 Exit Sub
                             Else
-                                slocCode = gen.FullSpace((dr("pol").ToString), 5)
+                                sPortLoading = gen.FullSpace((dr("pol").ToString), 5)
                             End If
 
                             If Trim(dr("original_pol").ToString) = "" Then
-                                MsgBox("Container No. : " & mblNo & " Origin ไม่บันทึกค่า กรุณาแก้ไข")
+                                MsgBox("Container No. : " & supContainer_No & " Origin ไม่บันทึกค่า กรุณาแก้ไข")
                                 If File.Exists(DestFile) Then Kill(DestFile)
                                 Exit Sub
                             Else
-                                opRcode = gen.FullSpace((dr("original_pol").ToString), 5)
+                                sDepartureToU = gen.FullSpace((dr("original_pol").ToString), 5)
                             End If
 
                             If Trim(dr("pod").ToString) = "" Then
-                                MsgBox("Container No. : " & mblNo & " POD ไม่บันทึกค่า กรุณาแก้ไข")
+                                MsgBox("Container No. : " & supContainer_No & " POD ไม่บันทึกค่า กรุณาแก้ไข")
                                 If File.Exists(DestFile) Then Kill(DestFile)
                                 Exit Sub
                             Else
                                 podCode = gen.FullSpace((dr("pod").ToString), 5)
                             End If
 
-                            d_Discharge = gen.FullSpace(dr("transit_pod").ToString, 5)
+                            sPortToU = gen.FullSpace(dr("transit_pod").ToString, 5)
 
                             d_Port = gen.FullSpace(dr("final_port").ToString, 5)
-                            d_Wharf = gen.FullSpace(dr("receipt_place").ToString, 5)
+                            sPlaceReceipt = gen.FullSpace(dr("receipt_place").ToString, 5)
 
-                            dportCode = gen.FullSpace(dr("delivery_place").ToString, 5)
+                            sPlaceDelivery = gen.FullSpace(dr("delivery_place").ToString, 5)
 
                             If Trim(dr("container_opt_tax_id").ToString) = "" Then
-                                MsgBox("Container No. : " & mblNo & " Container Operator ไม่บันทึกค่า กรุณาแก้ไข")
+                                MsgBox("Container No. : " & supContainer_No & " Container Operator ไม่บันทึกค่า กรุณาแก้ไข")
                                 If File.Exists(DestFile) Then Kill(DestFile)
                                 Exit Sub
                             Else
-                                catCode = gen.FullSpace((dr("container_opt_tax_id").ToString), 13)
+                                sTax_id = gen.FullSpace((dr("container_opt_tax_id").ToString), 13)
                             End If
 
                             mtrlCode = gen.FullSpace(dr("container_material").ToString, 1)
 
                             If Trim(dr("status").ToString) = "" Then
-                                MsgBox("Container No. : " & mblNo & " Container Status Code ไม่บันทึกค่า กรุณาแก้ไข")
+                                MsgBox("Container No. : " & supContainer_No & " Container Status Code ไม่บันทึกค่า กรุณาแก้ไข")
                                 If File.Exists(DestFile) Then Kill(DestFile)
                                 Exit Sub
                             Else
-                                h_Remark = gen.FullSpace(dr("status").ToString, 1)
+                                sStatus = gen.FullSpace(dr("status").ToString, 1)
                             End If
 
                             ' Reefer temperature is right-aligned in 3 characters, followed by the
                             ' 1-character message status, giving a 4-character field.
-                            fn_measure = gen.FullSpaceFront(dr("reefer_temperature").ToString, 3) + gen.FullSpace(dr("msg_status").ToString, 1)
+                            sTemperature = gen.FullSpaceFront(dr("reefer_temperature").ToString, 3) + gen.FullSpace(dr("msg_status").ToString, 1)
                             fn_imo = gen.FullSpace(Mid(dr("imo_class").ToString, 1, 3), 3)
-                            ptype = gen.FullSpace(dr("overheight").ToString, 3)
-                            Volumn = gen.FullSpace(dr("overlength").ToString, 3)
-                            Ccode = gen.FullSpace(dr("overwidth_right").ToString, 3)
-                            cmdtyCode = gen.FullSpace(dr("overwidth_left").ToString, 3)
-                            mstate = gen.FullSpace("", 1)
-                            del_old = gen.FullSpace(Mid(dr("second_vessel_callsign").ToString, 1, 7), 7)
-                            vol_cbm = gen.FullSpace(Mid(dr("second_voyage_no").ToString, 1, 10), 10)
+                            sOHeight = gen.FullSpace(dr("overheight").ToString, 3)
+                            sOLength = gen.FullSpace(dr("overlength").ToString, 3)
+                            sOWidth = gen.FullSpace(dr("overwidth_right").ToString, 3)
+                            sBreadth = gen.FullSpace(dr("overwidth_left").ToString, 3)
+                            sLeft_right = gen.FullSpace("", 1)
+                            sSecondCallsign = gen.FullSpace(Mid(dr("second_vessel_callsign").ToString, 1, 7), 7)
+                            sSecondVoyage = gen.FullSpace(Mid(dr("second_voyage_no").ToString, 1, 10), 10)
 
                             SqlConn = Conn.OpenConnection(StrConn)
                             ' Looks up the operator by its tax id. Trim removes the padding
-                            ' FullSpace added to catCode. If no shipagent matches, Rows(0) throws.
+                            ' FullSpace added to sTax_id. If no shipagent matches, Rows(0) throws.
                             ' The inner Catch then shows only the container number, removes the
                             ' file and stops the export.
-                            ds = Conn.SelectDataset("Select * from shipagent Where tax_id = '" & Replace(Trim(catCode), "'", "''") & "'", "shipcnee", SqlConn)
+                            ds = Conn.SelectDataset("Select * from shipagent Where tax_id = '" & Replace(Trim(sTax_id), "'", "''") & "'", "shipcnee", SqlConn)
                             dt = ds.Tables("shipcnee")
                             Conn.CloseConnection(SqlConn)
 
-                            altPort = gen.FullSpace(Mid(dt.Rows(0).Item("shipagent_code").ToString, 1, 13), 13)
-                            cnee_name = gen.FullSpace(Mid(dt.Rows(0).Item("shipagent_name").ToString, 1, 50), 50)
+                            sShipagent_code = gen.FullSpace(Mid(dt.Rows(0).Item("shipagent_code").ToString, 1, 13), 13)
+                            sShipagentName = gen.FullSpace(Mid(dt.Rows(0).Item("shipagent_name").ToString, 1, 50), 50)
 
-                            measur = gen.FullSpace(dr("container_type").ToString, 2)
-                            pmsg = gen.FullSpace(Mid(dr("container_action").ToString, 1, 1), 1)
-                            sealCode = gen.FullSpace("", 3)
+                            sContType = gen.FullSpace(dr("container_type").ToString, 2)
+                            sAction = gen.FullSpace(Mid(dr("container_action").ToString, 1, 1), 1)
+                            sReserve = gen.FullSpace("", 3)
                             ' Carriage returns and line feeds are removed so the remark cannot
                             ' split one record across two lines of the file. The result is then
                             ' cut to 21 characters.
-                            dmgremark = Replace(Trim(dr("freetext_remark").ToString), vbCrLf, "")
-                            dmgremark = Replace(dmgremark, vbCr, "")
-                            dmgremark = Replace(dmgremark, vbLf, "")
-                            dmgremark = gen.FullSpace(Mid(dmgremark, 1, 21), 21)
+                            sRemark = Replace(Trim(dr("freetext_remark").ToString), vbCrLf, "")
+                            sRemark = Replace(sRemark, vbCr, "")
+                            sRemark = Replace(sRemark, vbLf, "")
+                            sRemark = gen.FullSpace(Mid(sRemark, 1, 21), 21)
                             If Trim(dr("shed_number").ToString) = "" Then
-                                MsgBox("Container No. : " & mblNo & " Shed No. ไม่บันทึกค่า กรุณาแก้ไข")
+                                MsgBox("Container No. : " & supContainer_No & " Shed No. ไม่บันทึกค่า กรุณาแก้ไข")
                                 If File.Exists(DestFile) Then Kill(DestFile)
                                 Exit Sub
                             Else
-                                fmp = gen.FullSpace(dr("shed_number").ToString, 4)
+                                sShed_No = gen.FullSpace(dr("shed_number").ToString, 4)
                             End If
 
                         Next
                         ' A 23-character blank filler ends every record.
-                        fmsg = gen.FullSpace("", 23)
+                        sFiller = gen.FullSpace("", 23)
                         i = i + 1
-                        If iCopy = i Then
+                        If cnt = i Then
                             ck_flg = "Y"
                         End If
 
                         ' If no baplie_bl_edi row matched, the loop above never ran and every
                         ' field is still empty, so this check stops the export. If several rows
                         ' matched, the last row's values are the ones checked and written.
-                        If catCode = "" Then
-                            MsgBox("Container No : " & mblNo & " กรุณาใส่ค่า Container Operator ก่อน Export Data ")
+                        If sTax_id = "" Then
+                            MsgBox("Container No : " & supContainer_No & " กรุณาใส่ค่า Container Operator ก่อน Export Data ")
                             If File.Exists(DestFile) Then Kill(DestFile)
                             Exit Sub
-                        ElseIf slocCode = "" Then
-                            MsgBox("Container No : " & mblNo & " กรุณาใส่ค่า POL ก่อน Export Data ")
+                        ElseIf sPortLoading = "" Then
+                            MsgBox("Container No : " & supContainer_No & " กรุณาใส่ค่า POL ก่อน Export Data ")
                             If File.Exists(DestFile) Then Kill(DestFile)
                             Exit Sub
-                        ElseIf opRcode = "" Then
-                            MsgBox("Container No : " & mblNo & " กรุณาใส่ค่า Place Origin ก่อน Export Data ")
+                        ElseIf sDepartureToU = "" Then
+                            MsgBox("Container No : " & supContainer_No & " กรุณาใส่ค่า Place Origin ก่อน Export Data ")
                             If File.Exists(DestFile) Then Kill(DestFile)
                             Exit Sub
                         ElseIf podCode = "" Then
-                            MsgBox("Container No : " & mblNo & " กรุณาใส่ค่า POD ก่อน Export Data ")
+                            MsgBox("Container No : " & supContainer_No & " กรุณาใส่ค่า POD ก่อน Export Data ")
                             If File.Exists(DestFile) Then Kill(DestFile)
                             Exit Sub
-                        ElseIf fmp = "" Then
-                            MsgBox("Container No : " & mblNo & " กรุณาใส่ค่า Shed No. ก่อน Export Data ")
+                        ElseIf sShed_No = "" Then
+                            MsgBox("Container No : " & supContainer_No & " กรุณาใส่ค่า Shed No. ก่อน Export Data ")
                             If File.Exists(DestFile) Then Kill(DestFile)
                             Exit Sub
-                        ElseIf ptypeCode = "" Then
-                            MsgBox("Container No : " & mblNo & " กรุณาใส่ค่า Container Size Type  ก่อน Export Data ")
+                        ElseIf sType = "" Then
+                            MsgBox("Container No : " & supContainer_No & " กรุณาใส่ค่า Container Size Type  ก่อน Export Data ")
                             If File.Exists(DestFile) Then Kill(DestFile)
                             Exit Sub
-                        ElseIf h_Remark = "" Then
-                            MsgBox("Container No : " & mblNo & " กรุณาใส่ค่า Container Status Code ก่อน Export Data ")
+                        ElseIf sStatus = "" Then
+                            MsgBox("Container No : " & supContainer_No & " กรุณาใส่ค่า Container Status Code ก่อน Export Data ")
                             If File.Exists(DestFile) Then Kill(DestFile)
                             Exit Sub
                         ElseIf wtomsr = "" Then
-                            MsgBox("Container No : " & mblNo & " กรุณาใส่ค่า Gross Weight ก่อน Export Data ")
+                            MsgBox("Container No : " & supContainer_No & " กรุณาใส่ค่า Gross Weight ก่อน Export Data ")
                             If File.Exists(DestFile) Then Kill(DestFile)
                             Exit Sub
                         ElseIf unitCode = "" Then
-                            MsgBox("Container No : " & mblNo & " กรุณาใส่ค่า Gross Weight Unit ก่อน Export Data ")
+                            MsgBox("Container No : " & supContainer_No & " กรุณาใส่ค่า Gross Weight Unit ก่อน Export Data ")
                             If File.Exists(DestFile) Then Kill(DestFile)
                             Exit Sub
                         ElseIf txProcessing.Text = "23" Then
-                            If Trim(A1) = "" Then
-                                MsgBox("Container No : " & mblNo & " Processing Indicator เป็น Import กรุณาใส่ค่า Stowage Position ก่อน Export Data ")
+                            If Trim(sStorage_Space) = "" Then
+                                MsgBox("Container No : " & supContainer_No & " Processing Indicator เป็น Import กรุณาใส่ค่า Stowage Position ก่อน Export Data ")
                                 If File.Exists(DestFile) Then Kill(DestFile)
                                 Exit Sub
                             End If
@@ -336,10 +336,10 @@ Partial Public Class frmCLIS
                         ' reorder them. The arrival date is written twice on purpose. If every
                         ' padded value fits its width, the widths add up to 325 characters: 125
                         ' here, 57 on the next line, then 87 and 56.
-                        StrON = ship & voy & dltime & dltime & mblNo & wtomsr & wCode & unitCode & ptypeCode & callsign & h_MS & h_PayMode & sealno
-                        StrON = StrON & A1 & slocCode & opRcode & podCode & d_Discharge & d_Port & d_Wharf & dportCode & altPort & mtrlCode & h_Remark
-                        StrON = StrON & fn_measure & fn_imo & ptype & Volumn & Ccode & cmdtyCode & mstate & del_old & vol_cbm & cnee_name
-                        StrON = StrON & measur & pmsg & sealCode & dmgremark & h_ID & fmp & fmsg
+                        StrON = sshipagentCode & voy & sAeta_date & sAeta_date & supContainer_No & wtomsr & sGwtDec & unitCode & sType & callsign & h_MS & h_PayMode & sBl_No
+                        StrON = StrON & sStorage_Space & sPortLoading & sDepartureToU & podCode & sPortToU & d_Port & sPlaceReceipt & sPlaceDelivery & sShipagent_code & mtrlCode & sStatus
+                        StrON = StrON & sTemperature & fn_imo & sOHeight & sOLength & sOWidth & sBreadth & sLeft_right & sSecondCallsign & sSecondVoyage & sShipagentName
+                        StrON = StrON & sContType & sAction & sReserve & sRemark & sProcessInd & sShed_No & sFiller
 
                         ' The first record creates the file and every later record is appended to
                         ' it, one container per line.
@@ -349,7 +349,7 @@ Partial Public Class frmCLIS
                             Wlog.WriteLog(DestFile, StrON)
                         End If
                     Catch ex As Exception
-                        MsgBox(mblNo)
+                        MsgBox(supContainer_No)
                         If File.Exists(DestFile) Then Kill(DestFile)
                         Exit Sub
 
