@@ -13,7 +13,7 @@ Partial Public Class frmCLIS
             Exit Sub
         End If
 
-        Dim i As String = ""
+        Dim StrON As String = ""
         Dim sshipagentCode As String = ""
         Dim sVoyage As String = ""
         Dim sAeta_date As String = ""
@@ -89,7 +89,7 @@ Partial Public Class frmCLIS
             For i2 As Integer = 0 To lsCLIS.Items.Count - 1
                 Dim sSqlBL As String = ""
                 Dim sMessage_id As String = "N"
-                Dim supReference_No As String = ""
+                Dim sBl_No As String = ""
                 Dim supContainer_No As String = ""
                 Dim sTax_id As String = ""
                 Dim sPort As String = ""
@@ -99,14 +99,14 @@ Partial Public Class frmCLIS
                 Dim sShed_No As String = ""
                 Dim sPortToU As String = ""
                 Dim sDestination As String = ""
-                Dim sDestinationToU As String = ""
+                Dim sPlaceReceipt As String = ""
                 Dim sStorage_Space As String = ""
-                Dim sCallSign As String = ""
-                Dim sVoy As String = ""
+                Dim sSecondCallsign As String = ""
+                Dim sSecondVoyage As String = ""
                 Dim sType As String = ""
                 Dim sAction As String = ""
                 Dim sStatus As String = ""
-                Dim sSize As String = ""
+                Dim sContType As String = ""
                 Dim sSOC As String = ""
                 Dim sTemperature As String = "'"
                 Dim sOHeight As String = ""
@@ -115,7 +115,7 @@ Partial Public Class frmCLIS
                 Dim sBreadth As String = ""
                 Dim sImo As String = ""
                 Dim szeroGwt As String = ""
-                Dim sRi As String = ""
+                Dim sGwtDec As String = ""
                 Dim sWeightu2 As String = ""
                 Dim str As String = ""
                 Dim sShipagentName As String = ""
@@ -163,10 +163,10 @@ Partial Public Class frmCLIS
 
                                 If i3 > 0 Then
                                     szeroGwt = gen.FullSpaceFront(sString(0), 12)
-                                    sRi = gen.FullZero(Mid(sString(1), 1, 3), 3)
+                                    sGwtDec = gen.FullZero(Mid(sString(1), 1, 3), 3)
                                 Else
                                     szeroGwt = gen.FullSpaceFront(sString(0), 12)
-                                    sRi = "000"
+                                    sGwtDec = "000"
                                 End If
                             End If
 
@@ -186,7 +186,7 @@ Partial Public Class frmCLIS
                                 sType = gen.FullSpace(dr("container_sizetype").ToString, 4)
                             End If
 
-                            supReference_No = gen.FullSpace(dr("bl_no").ToString, 35)
+                            sBl_No = gen.FullSpace(dr("bl_no").ToString, 35)
 
                             sStorage_Space = gen.FullSpace(Trim(dr("stowage_position").ToString), 7)
 
@@ -216,7 +216,7 @@ Partial Public Class frmCLIS
 
                             sPortToU = gen.FullSpace(dr("transit_pod").ToString, 5)
                             sDestination = gen.FullSpace(dr("final_port").ToString, 5)
-                            sDestinationToU = gen.FullSpace(dr("receipt_place").ToString, 5)
+                            sPlaceReceipt = gen.FullSpace(dr("receipt_place").ToString, 5)
                             sPlaceDelivery = gen.FullSpace(dr("delivery_place").ToString, 5)
 
                             If Trim(dr("container_opt_tax_id").ToString) = "" Then
@@ -247,8 +247,8 @@ Partial Public Class frmCLIS
                             sBreadth = gen.FullSpace(dr("overwidth_left").ToString, 3)
                             sLeft_right = gen.FullSpace("", 1)
 
-                            sCallSign = gen.FullSpace(Mid(dr("second_vessel_callsign").ToString, 1, 7), 7)
-                            sVoy = gen.FullSpace(Mid(dr("second_voyage_no").ToString, 1, 10), 10)
+                            sSecondCallsign = gen.FullSpace(Mid(dr("second_vessel_callsign").ToString, 1, 7), 7)
+                            sSecondVoyage = gen.FullSpace(Mid(dr("second_voyage_no").ToString, 1, 10), 10)
 
                             SqlConn = Conn.OpenConnection(StrConn)
 
@@ -263,7 +263,7 @@ Partial Public Class frmCLIS
                             sShipagent_code = gen.FullSpace(Mid(dt.Rows(0).Item("shipagent_code").ToString, 1, 13), 13)
                             sShipagentName = gen.FullSpace(Mid(dt.Rows(0).Item("shipagent_name").ToString, 1, 50), 50)
 
-                            sSize = gen.FullSpace(dr("container_type").ToString, 2)
+                            sContType = gen.FullSpace(dr("container_type").ToString, 2)
                             sAction = gen.FullSpace(Mid(dr("container_action").ToString, 1, 1), 1)
                             sReserve = gen.FullSpace("", 3)
 
@@ -344,18 +344,18 @@ Partial Public Class frmCLIS
 
                         ' The order of concatenation is the fixed-width layout of one record.
                         ' Reordering or changing any width shifts every field after it.
-                        i = sshipagentCode & sVoyage & sAeta_date & sAeta_date & supContainer_No & szeroGwt & sRi & sWeightu2 & sType & sVSSCallSign & sPlace & sNationality & supReference_No
-                        i = i & sStorage_Space & sPortLoading & sDepartureToU & sPort & sPortToU & sDestination & sDestinationToU & sPlaceDelivery & sShipagent_code & sSOC & sStatus
-                        i = i & sTemperature & sImo & sOHeight & sOLength & sOWidth & sBreadth & sLeft_right & sCallSign & sVoy & sShipagentName
-                        i = i & sSize & sAction & sReserve & str & sProcessing & sShed_No
+                        StrON = sshipagentCode & sVoyage & sAeta_date & sAeta_date & supContainer_No & szeroGwt & sGwtDec & sWeightu2 & sType & sVSSCallSign & sPlace & sNationality & sBl_No
+                        StrON = StrON & sStorage_Space & sPortLoading & sDepartureToU & sPort & sPortToU & sDestination & sPlaceReceipt & sPlaceDelivery & sShipagent_code & sSOC & sStatus
+                        StrON = StrON & sTemperature & sImo & sOHeight & sOLength & sOWidth & sBreadth & sLeft_right & sSecondCallsign & sSecondVoyage & sShipagentName
+                        StrON = StrON & sContType & sAction & sReserve & str & sProcessing & sShed_No
 
                         ' +++++++++++++++ check existing file ++++++++++++++++++ 
                         If IO.File.Exists(filename) Then
                             ' Only the first record of a run creates the file. Every later record
                             ' is appended to it.
-                            Call Wlog.AppendLog(filename, i)
+                            Call Wlog.AppendLog(filename, StrON)
                         Else
-                            Call Wlog.WriteLog(filename, i)
+                            Call Wlog.WriteLog(filename, StrON)
                         End If
                     Catch ex1 As Exception
                         ' Any error for one container shows only its container number, removes
