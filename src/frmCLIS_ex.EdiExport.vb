@@ -110,12 +110,12 @@ Partial Public Class frmCLIS_ex
                 Dim POL As String = ""
                 Dim POD As String = ""
                 Dim TrsfP As String = ""
-                Dim NxtP As String = ""
-                Dim ReceiptP As String = ""
                 Dim DelvP As String = ""
+                Dim ReceiptP As String = ""
+                Dim FinalP As String = ""
                 Dim CntrSzT As String = ""
                 Dim CntrStsCod As String = ""
-                Dim TempC As String = ""
+                Dim CntrMat As String = ""
                 Dim msgS As String = "'"
                 Dim IMO As String = ""
                 Dim OHt As String = ""
@@ -123,7 +123,6 @@ Partial Public Class frmCLIS_ex
                 Dim OWd As String = ""
                 Dim OWd2 As String = ""
                 Dim FProcess As String = ""
-                Dim Dest As String = ""
                 Dim SCall As String = ""
                 Dim SVoy As String = ""
                 Dim SCode As String = ""
@@ -216,11 +215,11 @@ Partial Public Class frmCLIS_ex
                             '-------------TRANSIT PORT---------------------------
                             TrsfP = gen.FullSpace(dr.Item("transit_pod").ToString, 5)
                             '------------Final Port----------------------------
-                            DelvP = gen.FullSpace(dr.Item("final_port").ToString, 5)
+                            FinalP = gen.FullSpace(dr.Item("final_port").ToString, 5)
                             '------------Receiping Place----------------------------
                             ReceiptP = gen.FullSpace(dr.Item("receipt_place").ToString, 5)
                             '------------Delivery Place----------------------------
-                            NxtP = gen.FullSpace(dr.Item("delivery_place").ToString, 5)
+                            DelvP = gen.FullSpace(dr.Item("delivery_place").ToString, 5)
                             '------------Container Opt----------------------------
                             If Trim(dr.Item("container_opt_tax_id").ToString) = "" Then
                                 MsgBox("Container No. : " & CntrNo & " Container Operator ไม่บันทึกค่า กรุณาแก้ไข")
@@ -229,7 +228,7 @@ Partial Public Class frmCLIS_ex
                             End If
                             CntrOPR = gen.FullSpace(dr.Item("container_opt_tax_id").ToString, 13)
                             '------------Container Material----------------------------
-                            TempC = gen.FullSpace(dr.Item("container_material").ToString, 1)
+                            CntrMat = gen.FullSpace(dr.Item("container_material").ToString, 1)
                             '------------Container Status----------------------------
                             If Trim(dr.Item("status").ToString) = "" Then
                                 MsgBox("Container No. : " & CntrNo & " Container Status Code ไม่บันทึกค่า กรุณาแก้ไข")
@@ -247,7 +246,7 @@ Partial Public Class frmCLIS_ex
                             OWd = gen.FullSpace(dr.Item("overwidth_right").ToString, 3)
                             OWd2 = gen.FullSpace(dr.Item("overwidth_left").ToString, 3)
                             FProcess = gen.FullSpace("", 1)
-                            Dest = gen.FullSpace(Mid(dr.Item("second_vessel_callsign").ToString, 1, 7), 7)
+                            SCall = gen.FullSpace(Mid(dr.Item("second_vessel_callsign").ToString, 1, 7), 7)
                             SVoy = gen.FullSpace(Mid(dr.Item("second_voyage_no").ToString, 1, 10), 10)
                             '--------------Container Operator Agent-----------------------------
                             SqlConn = Conn.OpenConnection(StrConn)
@@ -360,10 +359,10 @@ Partial Public Class frmCLIS_ex
                         Str = ShipCode & Voy & DateArr & DateArr & CntrNo & GWtInt & GWtDec & WtUnit _
                         & CntrSzT & CallSign & Code & WH & BLNo
 
-                        Str = Str & StwPos & POL & OrgPol & POD & TrsfP & DelvP & ReceiptP _
-                             & NxtP & SCode & TempC & CntrStsCod
+                        Str = Str & StwPos & POL & OrgPol & POD & TrsfP & FinalP & ReceiptP _
+                             & DelvP & SCode & CntrMat & CntrStsCod
 
-                        Str = Str & msgS & IMO & OHt & OLH & OWd & OWd2 & FProcess & Dest _
+                        Str = Str & msgS & IMO & OHt & OLH & OWd & OWd2 & FProcess & SCall _
                         & SVoy & SName
 
 
