@@ -9,15 +9,15 @@ Partial Public Class frmCLIS_ex
         If lsCLIS.CheckedItems.Count <= 0 Then
             MsgBox("กรุณาเลือก Detail ในการ Export ข้อมูลด้วย")
         Else
-            Dim strSelect, strBk, strFileheader, strcontainer, strSelBL As String
+            Dim strSelect, sPath, strRecord, strcontainer, strSelBL As String
             Dim srtagentCode, sttVoy, sttDate, sttCallsign As String
             Dim sttProcess, sttCneeCode, sttRCNNo As String
-            Dim sttBl, sttUn, sttGross, sttLstAgent, sttImpExp, sttStPos, sttPol, sttOPol, sttPod As String
-            Dim sttTransit, sttFinalP, sttStatus, sttStAgent, sttTrand, sttReplace, sttOVHeight, sttOVLength As String
-            Dim sttOVWidth, sttFtext, sttGweigt, sttUnit, sttReceive, sttDelivery, sttMat, sttCont_Size As String
-            Dim sttCont_Type, sttAct, sttShedNo, sttLable, sttYN, sttSpaceHT, sttDengerous, strFreetext As String
-            Dim strCneecode, strCneename, sttTemp, strSpaceTemp, sttType, sttContainerType, sttEnd As String
-            strFileheader = ""
+            Dim sttBl, sttUn, Last, Remark, ShedNo, sttStPos, sttPol, sttOPol, sttPod As String
+            Dim sttTransit, sttFinalP, sttStatus, sttStAgent, CntrSzT, OWd2, sttOVHeight, sttOVLength As String
+            Dim sttOVWidth, sttFtext, sttGweigt, GWtDec, sttReceive, sttDelivery, WtUnit, CntAct As String
+            Dim sttCont_Type, msgS, sttSecondCall, sttLable, sttSecondVoy, sttSpaceHT, sttDengerous, strFreetext As String
+            Dim strAgentCode, strAgentName, CntrMat, strSpaceTemp, sttType, sttContainerType, sttEnd As String
+            strRecord = ""
             srtagentCode = ""
             sttVoy = ""
             sttDate = ""
@@ -44,11 +44,11 @@ Partial Public Class frmCLIS_ex
 
                 ' The file name is appended with no separator, so pathEDIFile must end with a path
                 ' separator. The last non-empty pathEDIFile row in Profile wins.
-                strBk = sPathEDI & "BAPLIE.txt"
+                sPath = sPathEDI & "BAPLIE.txt"
                 ' Any earlier BAPLIE.txt is removed, so the export holds only the containers
                 ' checked now. Later lines are appended to it.
-                If (System.IO.File.Exists(strBk)) = True Then
-                    Kill(strBk)
+                If (System.IO.File.Exists(sPath)) = True Then
+                    Kill(sPath)
                 End If
                 SqlConn = Conn.OpenConnection(StrConn)
                 ' A shipagent row must match the tax id. Otherwise Rows(0) throws and the outer
@@ -88,7 +88,7 @@ Partial Public Class frmCLIS_ex
                 ' previous container's values.
                 For i = 0 To lsCLIS.Items.Count - 1
                     strSelBL = ""
-                    sttGross = "N"
+                    Last = "N"
                     sttBl = ""
                     strcontainer = ""
                     sttStAgent = ""
@@ -97,35 +97,35 @@ Partial Public Class frmCLIS_ex
                     sttPol = ""
                     sttOPol = ""
                     sttDelivery = ""
-                    sttImpExp = ""
+                    ShedNo = ""
                     sttTransit = ""
                     sttFinalP = ""
                     sttReceive = ""
                     sttStPos = ""
-                    sttShedNo = ""
-                    sttYN = ""
-                    sttTrand = ""
-                    sttCont_Size = ""
+                    sttSecondCall = ""
+                    sttSecondVoy = ""
+                    CntrSzT = ""
+                    CntAct = ""
                     sttStatus = ""
                     sttCont_Type = ""
-                    sttTemp = ""
-                    sttAct = "'"
+                    CntrMat = ""
+                    msgS = "'"
                     sttOVHeight = ""
                     sttFtext = ""
                     strFreetext = ""
                     sttOVLength = ""
                     sttOVWidth = ""
-                    sttReplace = ""
+                    OWd2 = ""
                     strSpaceTemp = ""
                     sttType = ""
                     sttDengerous = ""
                     sttContainerType = ""
                     sttGweigt = ""
-                    sttUnit = ""
-                    sttMat = ""
-                    sttLstAgent = ""
-                    strCneename = ""
-                    strCneecode = ""
+                    GWtDec = ""
+                    WtUnit = ""
+                    Remark = ""
+                    strAgentName = ""
+                    strAgentCode = ""
                     sttLable = ""
                     sttSpaceHT = ""
                     If lsCLIS.Items(i).Checked = True Then
@@ -149,7 +149,7 @@ Partial Public Class frmCLIS_ex
                                     MsgBox("Container No. : " & strcontainer & " Gross Weigth ไม่บันทึกค่า กรุณาแก้ไข")
                                     ' Deleting the file discards lines already written for earlier
                                     ' containers, so a failed export leaves no partial file.
-                                    If System.IO.File.Exists(strBk) Then Kill(strBk)
+                                    If System.IO.File.Exists(sPath) Then Kill(sPath)
                                     Exit Sub
                                 Else
                                     Dim strFormat As String
@@ -167,42 +167,42 @@ Partial Public Class frmCLIS_ex
 
                                     If myupbound > 0 Then
                                         sttGweigt = gen.FullSpaceFront(Myarray(0), 12)
-                                        sttUnit = gen.FullZero(Mid(Myarray(1), 1, 3), 3)
+                                        GWtDec = gen.FullZero(Mid(Myarray(1), 1, 3), 3)
                                     Else
                                         sttGweigt = gen.FullSpaceFront(Myarray(0), 12)
-                                        sttUnit = "000"
+                                        GWtDec = "000"
                                     End If
                                 End If
                                 If Trim(dr("wt_unit").ToString) = "" Then
                                     MsgBox("Container No. : " & strcontainer & " Weight Unit is Null กรุณาแก้ไข")
-                                    If System.IO.File.Exists(strBk) Then Kill(strBk)
+                                    If System.IO.File.Exists(sPath) Then Kill(sPath)
                                     Exit Sub
                                 Else
-                                    sttMat = gen.FullSpace(dr("wt_unit").ToString, 3)
+                                    WtUnit = gen.FullSpace(dr("wt_unit").ToString, 3)
                                 End If
                                 If Trim(dr("container_sizetype").ToString) = "" Then
                                     MsgBox("Container No. : " & strcontainer & " Container Size&&Type ไม่บันทึกค่า กรุณาแก้ไข")
-                                    If System.IO.File.Exists(strBk) Then Kill(strBk)
+                                    If System.IO.File.Exists(sPath) Then Kill(sPath)
                                     Exit Sub
                                 End If
-                                sttTrand = gen.FullSpace(dr("container_sizetype").ToString, 4)
+                                CntrSzT = gen.FullSpace(dr("container_sizetype").ToString, 4)
                                 sttBl = gen.FullSpace(dr("bl_no").ToString, 35)
                                 sttStPos = gen.FullSpace(Trim(dr("stowage_position").ToString), 7)
                                 If Trim(dr("pol").ToString) = "" Then
                                     MsgBox("Container No. : " & strcontainer & " POL ไม่บันทึกค่า กรุณาแก้ไข")
-                                    If System.IO.File.Exists(strBk) Then Kill(strBk)
+                                    If System.IO.File.Exists(sPath) Then Kill(sPath)
                                     Exit Sub
                                 End If
                                 sttPol = gen.FullSpace(dr("pol").ToString, 5)
                                 If Trim(dr("original_pol").ToString) = "" Then
                                     MsgBox("Container No. : " & strcontainer & " Origin ไม่บันทึกค่า กรุณาแก้ไข")
-                                    If System.IO.File.Exists(strBk) Then Kill(strBk)
+                                    If System.IO.File.Exists(sPath) Then Kill(sPath)
                                     Exit Sub
                                 End If
                                 sttOPol = gen.FullSpace(dr("original_pol").ToString, 5)
                                 If Trim(dr("pod").ToString) = "" Then
                                     MsgBox("Container No. : " & strcontainer & " POD ไม่บันทึกค่า กรุณาแก้ไข")
-                                    If System.IO.File.Exists(strBk) Then Kill(strBk)
+                                    If System.IO.File.Exists(sPath) Then Kill(sPath)
                                     Exit Sub
                                 End If
                                 sttPod = gen.FullSpace(dr("pod").ToString, 5)
@@ -212,14 +212,14 @@ Partial Public Class frmCLIS_ex
                                 sttDelivery = gen.FullSpace(dr("delivery_place").ToString, 5)
                                 If Trim(dr("container_opt_tax_id").ToString) = "" Then
                                     MsgBox("Container No. : " & strcontainer & " Container Operator ไม่บันทึกค่า กรุณาแก้ไข")
-                                    If System.IO.File.Exists(strBk) Then Kill(strBk)
+                                    If System.IO.File.Exists(sPath) Then Kill(sPath)
                                     Exit Sub
                                 End If
                                 sttStAgent = gen.FullSpace(dr("container_opt_tax_id").ToString, 13)
-                                sttTemp = gen.FullSpace(dr("container_material").ToString, 1)
+                                CntrMat = gen.FullSpace(dr("container_material").ToString, 1)
                                 If Trim(dr("status").ToString) = "" Then
                                     MsgBox("Container No. : " & strcontainer & " Container Status Code ไม่บันทึกค่า กรุณาแก้ไข")
-                                    If System.IO.File.Exists(strBk) Then Kill(strBk)
+                                    If System.IO.File.Exists(sPath) Then Kill(sPath)
                                     Exit Sub
                                 End If
                                 sttStatus = gen.FullSpace(dr("status").ToString, 1)
@@ -227,15 +227,15 @@ Partial Public Class frmCLIS_ex
                                 ' This is a 4-character field: the reefer temperature
                                 ' right-aligned in 3 characters, followed by a 1-character message
                                 ' status.
-                                sttAct = gen.FullSpaceFront(dr("reefer_temperature").ToString, 3) & gen.FullSpace(dr("msg_status").ToString, 1)
+                                msgS = gen.FullSpaceFront(dr("reefer_temperature").ToString, 3) & gen.FullSpace(dr("msg_status").ToString, 1)
                                 sttDengerous = gen.FullSpace(Mid(dr("imo_class").ToString, 1, 3), 3)
                                 sttOVHeight = gen.FullSpace(dr("overheight").ToString, 3)
                                 sttOVLength = gen.FullSpace(dr("overlength").ToString, 3)
                                 sttOVWidth = gen.FullSpace(dr("overwidth_right").ToString, 3)
-                                sttReplace = gen.FullSpace(dr("overwidth_left").ToString, 3)
+                                OWd2 = gen.FullSpace(dr("overwidth_left").ToString, 3)
                                 sttSpaceHT = gen.FullSpace("", 1)
-                                sttShedNo = gen.FullSpace(Mid(dr("second_vessel_callsign").ToString, 1, 7), 7)
-                                sttYN = gen.FullSpace(Mid(dr("second_voyage_no").ToString, 1, 10), 10)
+                                sttSecondCall = gen.FullSpace(Mid(dr("second_vessel_callsign").ToString, 1, 7), 7)
+                                sttSecondVoy = gen.FullSpace(Mid(dr("second_voyage_no").ToString, 1, 10), 10)
 
                                 SqlConn = Conn.OpenConnection(StrConn)
                                 ' The consignee code and name come from the shipagent row whose
@@ -246,75 +246,75 @@ Partial Public Class frmCLIS_ex
                                 ' enumerating the BL rows it started with.
                                 dt = ds.Tables("shipcnee")
                                 Conn.CloseConnection(SqlConn)
-                                strCneecode = gen.FullSpace(Mid(dt.Rows(0).Item("shipagent_code").ToString, 1, 13), 13)
-                                strCneename = gen.FullSpace(Mid(dt.Rows(0).Item("shipagent_name").ToString, 1, 50), 50)
+                                strAgentCode = gen.FullSpace(Mid(dt.Rows(0).Item("shipagent_code").ToString, 1, 13), 13)
+                                strAgentName = gen.FullSpace(Mid(dt.Rows(0).Item("shipagent_name").ToString, 1, 50), 50)
 
                                 sttCont_Type = gen.FullSpace(dr("container_type").ToString, 2)
-                                sttCont_Size = gen.FullSpace(Mid(dr("container_action").ToString, 1, 1), 1)
+                                CntAct = gen.FullSpace(Mid(dr("container_action").ToString, 1, 1), 1)
                                 sttLable = gen.FullSpace("", 3)
                                 ' Line breaks are stripped so the remark cannot split one record
                                 ' across lines. It is then cut to 21 characters.
-                                sttLstAgent = Replace(Trim(dr("freetext_remark").ToString), vbCrLf, "")
-                                sttLstAgent = Replace(sttLstAgent, vbCr, "")
-                                sttLstAgent = Replace(sttLstAgent, vbLf, "")
-                                sttLstAgent = gen.FullSpace(Mid(sttLstAgent, 1, 21), 21)
+                                Remark = Replace(Trim(dr("freetext_remark").ToString), vbCrLf, "")
+                                Remark = Replace(Remark, vbCr, "")
+                                Remark = Replace(Remark, vbLf, "")
+                                Remark = gen.FullSpace(Mid(Remark, 1, 21), 21)
                                 If Trim(dr("shed_number").ToString) = "" Then
                                     MsgBox("Container No. : " & strcontainer & " Shed No. ไม่บันทึกค่า กรุณาแก้ไข")
-                                    If System.IO.File.Exists(strBk) Then Kill(strBk)
+                                    If System.IO.File.Exists(sPath) Then Kill(sPath)
                                     Exit Sub
                                 End If
-                                sttImpExp = gen.FullSpace(dr("shed_number").ToString, 4)
+                                ShedNo = gen.FullSpace(dr("shed_number").ToString, 4)
                             Next
                             sttEnd = gen.FullSpace("", 23)
                             Cnt = Cnt + 1
-                            ' sttGross becomes "Y" only for the last checked container.
-                            If icount = Cnt Then sttGross = "Y"
+                            ' Last becomes "Y" only for the last checked container.
+                            If icount = Cnt Then Last = "Y"
 
                             ' These checks matter mainly when no BL row was found. A found row's
                             ' values are already padded and so are never empty here.
                             If sttStAgent = "" Then
                                 MsgBox("Container No : " & strcontainer & " กรุณาใส่ค่า Container Operator ก่อน Export Data ")
-                                If System.IO.File.Exists(strBk) Then Kill(strBk)
+                                If System.IO.File.Exists(sPath) Then Kill(sPath)
                                 Exit Sub
                             End If
                             If sttPol = "" Then
                                 MsgBox("Container No : " & strcontainer & " กรุณาใส่ค่า POL ก่อน Export Data ")
-                                If System.IO.File.Exists(strBk) Then Kill(strBk)
+                                If System.IO.File.Exists(sPath) Then Kill(sPath)
                                 Exit Sub
                             End If
                             If sttOPol = "" Then
                                 MsgBox("Container No : " & strcontainer & " กรุณาใส่ค่า Place Origin ก่อน Export Data ")
-                                If System.IO.File.Exists(strBk) Then Kill(strBk)
+                                If System.IO.File.Exists(sPath) Then Kill(sPath)
                                 Exit Sub
                             End If
                             If sttPod = "" Then
                                 MsgBox("Container No : " & strcontainer & " กรุณาใส่ค่า POD ก่อน Export Data ")
-                                If System.IO.File.Exists(strBk) Then Kill(strBk)
+                                If System.IO.File.Exists(sPath) Then Kill(sPath)
                                 Exit Sub
                             End If
-                            If sttImpExp = "" Then
+                            If ShedNo = "" Then
                                 MsgBox("Container No : " & strcontainer & " กรุณาใส่ค่า Shed No. ก่อน Export Data ")
-                                If System.IO.File.Exists(strBk) Then Kill(strBk)
+                                If System.IO.File.Exists(sPath) Then Kill(sPath)
                                 Exit Sub
                             End If
-                            If sttTrand = "" Then
+                            If CntrSzT = "" Then
                                 MsgBox("Container No : " & strcontainer & " กรุณาใส่ค่า Container Size Type  ก่อน Export Data ")
-                                If System.IO.File.Exists(strBk) Then Kill(strBk)
+                                If System.IO.File.Exists(sPath) Then Kill(sPath)
                                 Exit Sub
                             End If
                             If sttStatus = "" Then
                                 MsgBox("Container No : " & strcontainer & " กรุณาใส่ค่า Container Status Code ก่อน Export Data ")
-                                If System.IO.File.Exists(strBk) Then Kill(strBk)
+                                If System.IO.File.Exists(sPath) Then Kill(sPath)
                                 Exit Sub
                             End If
                             If sttGweigt = "" Then
                                 MsgBox("Container No : " & strcontainer & " กรุณาใส่ค่า Gross Weight ก่อน Export Data ")
-                                If System.IO.File.Exists(strBk) Then Kill(strBk)
+                                If System.IO.File.Exists(sPath) Then Kill(sPath)
                                 Exit Sub
                             End If
-                            If sttMat = "" Then
+                            If WtUnit = "" Then
                                 MsgBox("Container No : " & strcontainer & " กรุณาใส่ค่า Gross Weight Unit ก่อน Export Data ")
-                                If System.IO.File.Exists(strBk) Then Kill(strBk)
+                                If System.IO.File.Exists(sPath) Then Kill(sPath)
                                 Exit Sub
                             End If
                             ' This compares the processing code set from the EXPORT/IMPORT words
@@ -322,7 +322,7 @@ Partial Public Class frmCLIS_ex
                             If sttProcess = "23" Then
                                 If Trim(sttStPos) = "" Then
                                     MsgBox("Container No : " & strcontainer & " Processing Indicator เป็น Import กรุณาใส่ค่า Stowage Position ก่อน Export Data ")
-                                    If System.IO.File.Exists(strBk) Then Kill(strBk)
+                                    If System.IO.File.Exists(sPath) Then Kill(sPath)
                                     Exit Sub
                                 End If
                             End If
@@ -330,21 +330,21 @@ Partial Public Class frmCLIS_ex
                             ' The concatenation order and each field width make up the fixed-width
                             ' record layout. Reordering or resizing any field shifts every field
                             ' after it. The arrival date is written twice.
-                            strFileheader = srtagentCode & sttVoy & sttDate & sttDate & strcontainer & sttGweigt & sttUnit & sttMat & sttTrand & sttCallsign & sttCneeCode & sttRCNNo & sttBl
-                            strFileheader = strFileheader & sttStPos & sttPol & sttOPol & sttPod & sttTransit & sttFinalP & sttReceive & sttDelivery & strCneecode & sttTemp & sttStatus
-                            strFileheader = strFileheader & sttAct & sttDengerous & sttOVHeight & sttOVLength & sttOVWidth & sttReplace & sttSpaceHT & sttShedNo & sttYN & strCneename
-                            strFileheader = strFileheader & sttCont_Type & sttCont_Size & sttLable & sttLstAgent & sttProcess & sttImpExp & sttEnd
+                            strRecord = srtagentCode & sttVoy & sttDate & sttDate & strcontainer & sttGweigt & GWtDec & WtUnit & CntrSzT & sttCallsign & sttCneeCode & sttRCNNo & sttBl
+                            strRecord = strRecord & sttStPos & sttPol & sttOPol & sttPod & sttTransit & sttFinalP & sttReceive & sttDelivery & strAgentCode & CntrMat & sttStatus
+                            strRecord = strRecord & msgS & sttDengerous & sttOVHeight & sttOVLength & sttOVWidth & OWd2 & sttSpaceHT & sttSecondCall & sttSecondVoy & strAgentName
+                            strRecord = strRecord & sttCont_Type & CntAct & sttLable & Remark & sttProcess & ShedNo & sttEnd
                             'Write log
-                            If (System.IO.File.Exists(strBk)) = True Then
-                                Wlog.AppendLog(strBk, strFileheader)
+                            If (System.IO.File.Exists(sPath)) = True Then
+                                Wlog.AppendLog(sPath, strRecord)
                             Else
-                                Wlog.WriteLog(strBk, strFileheader)
+                                Wlog.WriteLog(sPath, strRecord)
                             End If
                         Catch ex As Exception
                             ' An exception for one container shows its number and the error, and
                             ' the export stops with no partial file.
                             MsgBox(strcontainer & " " & ex.Message)
-                            If System.IO.File.Exists(strBk) Then Kill(strBk)
+                            If System.IO.File.Exists(sPath) Then Kill(sPath)
                             Exit Sub
                         End Try
                     End If
@@ -353,7 +353,7 @@ Partial Public Class frmCLIS_ex
                 ' When sXML is set, the completion messages are not shown.
                 If sXML = False Then
                     MsgBox("Export File Complete : " & Cnt.ToString & "  Container(s)")
-                    MsgBox("Export File To : " & strBk & " Already")
+                    MsgBox("Export File To : " & sPath & " Already")
                 End If
             Catch ex As Exception
                 MsgBox(ex.ToString)
