@@ -361,16 +361,16 @@ Partial Public Class frmCLIS_ex
         End If
     End Sub
     Private Sub btCopyRef_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btCopyRef.Click
-        Dim strBl, strSelect, strdelete, strdeleteBL, strdeleteRack, strRef, sttNewRef As String
-        Dim iCount, iRes, iFound As Integer
-        strBl = ""
+        Dim sqlst, strSelect, strdelete, strdeleteBL, strdeleteRack, strRef, sttNewRef As String
+        Dim i, iRes, iFound As Integer
+        sqlst = ""
         strRef = ""
-        Dim chkBl As Boolean = False
+        Dim IsOK As Boolean = False
         sttNewRef = ""
         iRes = 0
         ' The new header's seq_no is one past the current sequence for baplie_edi.
-        iCount = gen.getSeqNo("baplie_edi")
-        iCount = iCount + 1
+        i = gen.getSeqNo("baplie_edi")
+        i = i + 1
         ' The generated reference may already exist if another user took it. The check below stops
         ' the copy in that case. The reference counter is advanced only after a successful copy.
         sttNewRef = gen.GenerateRefno("CLIS", "")
@@ -386,13 +386,13 @@ Partial Public Class frmCLIS_ex
             End If
             ' The header is copied with INSERT ... SELECT under the new reference. Only last_user
             ' and last_update are changed, to the current user and time.
-            strBl = "Insert INTO baplie_edi( seq_no, reference_no,received_ctrn_no, shipagent_code, voyage, arrival_date, callsign, processing_indicator,"
-            strBl = strBl & "shipagent_tax_id, shipagent_branch,  edi_user_id,   last_user,  last_update, active_status) "
-            strBl = strBl & "select '" & iCount.ToString & "','" & sttNewRef & "',received_ctrn_no, shipagent_code, voyage, arrival_date, callsign, processing_indicator,  "
-            strBl = strBl & "shipagent_tax_id, shipagent_branch,  edi_user_id, '" & Replace(sLoginUser, "'", "''") & "', getdate(), active_status "
-            strBl = strBl & " from baplie_edi Where reference_no = '" & Replace(txRefNo.Text, "'", "''") & "'"
-            chkBl = Conn.Update_Insert_Delete_Data(strBl, SqlConn)
-            If chkBl = True Then
+            sqlst = "Insert INTO baplie_edi( seq_no, reference_no,received_ctrn_no, shipagent_code, voyage, arrival_date, callsign, processing_indicator,"
+            sqlst = sqlst & "shipagent_tax_id, shipagent_branch,  edi_user_id,   last_user,  last_update, active_status) "
+            sqlst = sqlst & "select '" & i.ToString & "','" & sttNewRef & "',received_ctrn_no, shipagent_code, voyage, arrival_date, callsign, processing_indicator,  "
+            sqlst = sqlst & "shipagent_tax_id, shipagent_branch,  edi_user_id, '" & Replace(sLoginUser, "'", "''") & "', getdate(), active_status "
+            sqlst = sqlst & " from baplie_edi Where reference_no = '" & Replace(txRefNo.Text, "'", "''") & "'"
+            IsOK = Conn.Update_Insert_Delete_Data(sqlst, SqlConn)
+            If IsOK = True Then
                 Dim Qwb, Qrf As String
                 Qwb = ""
                 SqlConn = Conn.OpenConnection("")
@@ -407,15 +407,15 @@ Partial Public Class frmCLIS_ex
                 Qwb = Qwb & "container_material, reefer_temperature, msg_status, overheight, overlength_fore, overlength_after, overwidth_right, overwidth_left, seal_no, un_number, imo_class, commodity_name, "
                 Qwb = Qwb & "gwt, wt_unit, freetext_remark,'" & Replace(sLoginUser, "'", "''") & "',getdate(),'N','N',active_status,container_length,container_height,container_weight,container_size,'N','N','N','N',container_status_seq,cnee_name "
                 Qwb = Qwb & "from baplie_bl_edi Where reference_no = '" & Replace(txRefNo.Text, "'", "''") & "'"
-                chkBl = Conn.Update_Insert_Delete_Data(Qwb, SqlConn)
+                IsOK = Conn.Update_Insert_Delete_Data(Qwb, SqlConn)
 
                 Qrf = ""
-                If chkBl = True Then
+                If IsOK = True Then
                     ' Rack details are copied only when the BL insert reported success.
                     Qrf = "Insert INTO baplie_rack_det(reference_no,seq_no, bl_no, container_no, rack_no, rack_description, container_wt, last_entry) "
                     Qrf = Qrf & " Select '" & sttNewRef & "',seq_no, bl_no, container_no, rack_no, rack_description, container_wt, last_entry "
                     Qrf = Qrf & "from baplie_rack_det Where reference_no = '" & Replace(txRefNo.Text, "'", "''") & "'"
-                    chkBl = Conn.Update_Insert_Delete_Data(Qrf, SqlConn)
+                    IsOK = Conn.Update_Insert_Delete_Data(Qrf, SqlConn)
                 End If
                 ' This message is shown even when the rack copy returns False. It is not shown
                 ' when the header insert returns False.
