@@ -100,7 +100,7 @@ Partial Public Class frmCLIS
                     Dim IMOClass As String = ""
                     Dim CommodityName As String = ""
                     Dim GrossWeight As String = ""
-                    Dim MetricKilogram As String = ""
+                    Dim GrossWeightDec As String = ""
                     Dim WeightUnit As String = ""
                     Dim ContainerRemark As String = ""
                     If lsCLIS.Items(x).Checked = True Then
@@ -213,10 +213,10 @@ Partial Public Class frmCLIS
                                 cValue = UBound(Values)
                                 If cValue > 0 Then
                                     GrossWeight = gen.FullSpaceFront(Values(0), 10)
-                                    MetricKilogram = gen.FullZeroback(Values(1), 6)
+                                    GrossWeightDec = gen.FullZeroback(Values(1), 6)
                                 Else
                                     GrossWeight = gen.FullSpaceFront(Values(0), 10)
-                                    MetricKilogram = "000000"
+                                    GrossWeightDec = "000000"
                                 End If
 
                                 If Trim(dr("wt_unit").ToString) = "" Then
@@ -311,7 +311,7 @@ Partial Public Class frmCLIS
                             ' order or any width shifts every field after it.
                             sline = ContainerNo & OperatorId & OperatorBranch & LoadingPortLoc & PlaceOriginLoc & PODportLoc & DeliveryPortLoc & ShedNo & TransitPOD & FinalPortLoc & StowagePosition & SecondCallSign & SecondVoyageNo
                             sline = sline & ContainerSizeType & ContainerAction & ContainerStatus & ContainerType & ContainerMeterial & ReeferTemperature & Overheight & OverlengthFore & OverlengthAfter & OverwidthRight & OverwidthLeft
-                            sline = sline & SealNo & UNNo & IMOClass & CommodityName & GrossWeight & MetricKilogram & WeightUnit & ContainerRemark & Comfirm
+                            sline = sline & SealNo & UNNo & IMOClass & CommodityName & GrossWeight & GrossWeightDec & WeightUnit & ContainerRemark & Comfirm
 
                             If File.Exists(FileName) = True Then
                                 Wlog.AppendLog(FileName, sline)
@@ -319,25 +319,25 @@ Partial Public Class frmCLIS
                                 Wlog.WriteLog(FileName, sline)
                             End If
 
-                            Dim SelectContainerBL As New System.Data.DataSet
-                            Dim TblContainerBL As New System.Data.DataTable
+                            Dim dsRack As New System.Data.DataSet
+                            Dim dtRack As New System.Data.DataTable
                             ' ContainerNo was padded to width 17 inside the row loop, so it is
                             ' trimmed again before it is compared with container_no.
                             SqlStrBL = "Select * from baplie_rack_det where reference_no = '" & Replace(txRefNo.Text, "'", "''") & "' and container_no = '" & Replace(Trim(ContainerNo), "'", "''") & "'"
-                            SelectContainerBL = Conn.SelectDataset(SqlStrBL, "Selcont", SqlConn)
-                            TblContainerBL = SelectContainerBL.Tables("Selcont")
+                            dsRack = Conn.SelectDataset(SqlStrBL, "Selcont", SqlConn)
+                            dtRack = dsRack.Tables("Selcont")
                             Dim RackNo As String = ""
                             Dim RackDesc As String = ""
                             Dim GrsWeight As String = ""
-                            Dim CommentRackDesc As String = ""
+                            Dim LastRackFlag As String = ""
                             Dim countRack As Integer = 0
                             Dim countRackTotal As Integer = 0
 
-                            countRackTotal = TblContainerBL.Rows.Count
+                            countRackTotal = dtRack.Rows.Count
                             ' Rack detail lines go straight after their container record, so the
                             ' file reads as a container record followed by its racks, then the
                             ' next container.
-                            For Each dr1 In TblContainerBL.Rows
+                            For Each dr1 In dtRack.Rows
                                 RackNo = dr1("rack_no").ToString
                                 RackDesc = dr1("rack_description").ToString
                                 countRack += 1
@@ -345,9 +345,9 @@ Partial Public Class frmCLIS
                                 ' one-character flag and every earlier rack line carries "N". With
                                 ' 3 rack rows the flags are N, N, Y.
                                 If countRackTotal = countRack Then
-                                    CommentRackDesc = "Y"
+                                    LastRackFlag = "Y"
                                 Else
-                                    CommentRackDesc = "N"
+                                    LastRackFlag = "N"
                                 End If
                                 Dim Values() As String = Split(gen.FormatNumber(dr1("container_wt").ToString, "2"), ".")
                                 Dim cValue As Integer
@@ -356,12 +356,12 @@ Partial Public Class frmCLIS
                                 ' in the container record.
                                 If cValue > 0 Then
                                     GrossWeight = gen.FullSpaceFront(Values(0), 8)
-                                    MetricKilogram = gen.FullZero(Values(1), 3)
+                                    GrossWeightDec = gen.FullZero(Values(1), 3)
                                 Else
                                     GrossWeight = gen.FullSpaceFront(Values(0), 8)
-                                    MetricKilogram = "000"
+                                    GrossWeightDec = "000"
                                 End If
-                                dline = gen.FullSpace(RackNo, 6) & gen.FullSpace(RackDesc, 256) & GrossWeight & MetricKilogram & gen.FullSpace(CommentRackDesc, 1)
+                                dline = gen.FullSpace(RackNo, 6) & gen.FullSpace(RackDesc, 256) & GrossWeight & GrossWeightDec & gen.FullSpace(LastRackFlag, 1)
                                 If File.Exists(FileName) = True Then
                                     Wlog.AppendLog(FileName, dline)
                                 Else
