@@ -12,15 +12,15 @@ Partial Public Class frmCLIS_ex
             Exit Sub
         End If
         Dim sSql As String = "", sFile As String = "", sRecord As String = "", sCont As String = "", sRackRecord As String = ""
-        Dim dsUser As New DataSet, dtUser As New DataTable
+        Dim dsProfile As New DataSet, dtProfile As New DataTable
         Try
             sSql = " Select * from profile "
             SqlConn = Conn.OpenConnection("")
-            dsUser = Conn.SelectDataset(sSql, "Type", SqlConn)
-            dtUser = dsUser.Tables("Type")
-            For Each drUser In dtUser.Rows
+            dsProfile = Conn.SelectDataset(sSql, "Type", SqlConn)
+            dtProfile = dsProfile.Tables("Type")
+            For Each drProfile In dtProfile.Rows
                 ' When profile holds several rows, the path from the last row is used.
-                sFile = drUser("baplie_xml_file").ToString()
+                sFile = drProfile("baplie_xml_file").ToString()
             Next
             Conn.CloseConnection(SqlConn)
             ' Removes the previous export so this run starts a new file instead of appending to
@@ -72,12 +72,12 @@ Partial Public Class frmCLIS_ex
             'List View Container
             Dim nQty As Integer = 0
             For I As Integer = 0 To lsCLIS.Items.Count - 1
-                Dim sRemark As String = "N", sCont_No As String = ""
+                Dim sConfirm As String = "N", sCont_No As String = ""
                 Dim sCont_ope As String = "", sCont_ope_br As String = ""
                 Dim sPod As String = "", sPol As String = "", sOrg As String = "", sDel As String = "", sShed As String = ""
-                Dim sFinal As String = "", sFinal_det As String = "", sPos As String = ""
-                Dim sCont_size_det As String = "", sCont_act_det As String = "", sCont_size As String = "", sCont_act As String = ""
-                Dim sCont_status As String = "", sCont_status_det As String = "", sCONT_mat As String = ""
+                Dim sTransit As String = "", sFinal_det As String = "", sPos As String = ""
+                Dim sSecondCallSign As String = "", sSecondVoyageNo As String = "", sCont_size As String = "", sCont_act As String = ""
+                Dim sCont_status As String = "", sCont_type As String = "", sCONT_mat As String = ""
                 Dim sRept As String = "'", sOvh As String = "", sOvl_Fo As String = "", sOvl_Af As String = ""
                 Dim sOvw_r As String = "", sOvw_l As String = "", sSeal As String = ""
                 Dim sUn As String = "", sImo As String = "", sCome As String = "", sGwNo As String = "", sGwDec As String = ""
@@ -135,7 +135,7 @@ Partial Public Class frmCLIS_ex
                             Else
                                 sShed = gen.FullSpace(dr("shed_number").ToString(), 4)
                             End If
-                            sFinal = gen.FullSpace(dr("transit_pod").ToString(), 5)
+                            sTransit = gen.FullSpace(dr("transit_pod").ToString(), 5)
                             sFinal_det = gen.FullSpace(dr("final_port").ToString(), 5)
 
                             ' Both branches treat stowage the same way. A blank position becomes
@@ -155,8 +155,8 @@ Partial Public Class frmCLIS_ex
                             End If
                             ' These 35- and 17-character fields carry the second vessel call sign
                             ' and voyage, whatever the variable names say.
-                            sCont_size_det = gen.FullSpace(dr("second_vessel_callsign").ToString(), 35)
-                            sCont_act_det = gen.FullSpace(dr("second_voyage_no").ToString(), 17)
+                            sSecondCallSign = gen.FullSpace(dr("second_vessel_callsign").ToString(), 35)
+                            sSecondVoyageNo = gen.FullSpace(dr("second_voyage_no").ToString(), 17)
                             If Trim(dr("container_sizetype").ToString()) = "" Then
                                 MsgBox("Container No. : " & sCont_No & " Container Size&&Type ไม่บันทึกค่า กรุณาแก้ไข")
                                 Kill(sFile)
@@ -173,7 +173,7 @@ Partial Public Class frmCLIS_ex
                             Else
                                 sCont_status = gen.FullSpace(dr("status").ToString(), 3)
                             End If
-                            sCont_status_det = gen.FullSpace(dr("container_type").ToString(), 2)
+                            sCont_type = gen.FullSpace(dr("container_type").ToString(), 2)
                             sCONT_mat = gen.FullSpace(dr("container_material").ToString(), 1)
                             sRept = gen.FullSpaceFront(dr("reefer_temperature").ToString(), 5)
                             sOvh = gen.FullSpace(dr("overheight").ToString(), 3)
@@ -227,7 +227,7 @@ Partial Public Class frmCLIS_ex
                         nQty = nQty + 1
                         ' Only the last checked container gets Y. All others keep the default N.
                         If nFlag = nQty Then
-                            sRemark = "Y"
+                            sConfirm = "Y"
                         End If
 
                         ' These checks catch a container whose query returned no rows. Its fields
@@ -291,10 +291,10 @@ Partial Public Class frmCLIS_ex
                         ' Widths add to 775 characters: 133 through the second voyage, 17 for size
                         ' to reefer, 15 for the over-dimension fields, 35 for the seal and 575 for
                         ' the rest.
-                        sCont = sCont_No & sCont_ope & sCont_ope_br & sPol & sOrg & sPod & sDel & sShed & sFinal & sFinal_det & sPos & sCont_size_det & sCont_act_det
-                        sCont = sCont & sCont_size & sCont_act & sCont_status & sCont_status_det & sCONT_mat & sRept
+                        sCont = sCont_No & sCont_ope & sCont_ope_br & sPol & sOrg & sPod & sDel & sShed & sTransit & sFinal_det & sPos & sSecondCallSign & sSecondVoyageNo
+                        sCont = sCont & sCont_size & sCont_act & sCont_status & sCont_type & sCONT_mat & sRept
                         sCont = sCont & sOvh & sOvl_Fo & sOvl_Af & sOvw_r & sOvw_l & sSeal
-                        sCont = sCont & sUn & sImo & sCome & sGwNo & sGwDec & sWtUnit & sRemarkLine & sRemark
+                        sCont = sCont & sUn & sImo & sCome & sGwNo & sGwDec & sWtUnit & sRemarkLine & sConfirm
 
                         ' The file already exists after the header, so this normally appends.
                         ' WriteLog only covers a file removed in between.
