@@ -3,7 +3,7 @@ Partial Public Class frmCLIS_ex
 
     Private Sub lsCLIS_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lsCLIS.Click
         Dim SelStr As String = ""
-        Dim SelVoy As String = ""
+        Dim doc_no As String = ""
         Dim ds_resp As DataSet
         Dim dt_resp As DataTable
         Dim StrSelect As String
@@ -18,10 +18,10 @@ Partial Public Class frmCLIS_ex
         If lsCLIS.SelectedItems.Count > 0 Then
             SqlConn = Conn.OpenConnection("")
             ' Subitem 1 of the load list holds the container number, despite the variable name.
-            SelVoy = lsCLIS.SelectedItems(0).SubItems(1).Text
+            doc_no = lsCLIS.SelectedItems(0).SubItems(1).Text
             ' Single quotes are doubled in every value placed in a SQL literal, so names
             ' containing ' keep the query valid.
-            SelStr = "Select * from baplie_bl_edi where reference_no = '" & Replace(txRefNo.Text, "'", "''") & "' and container_no = '" & Replace(SelVoy, "'", "''") & "'"
+            SelStr = "Select * from baplie_bl_edi where reference_no = '" & Replace(txRefNo.Text, "'", "''") & "' and container_no = '" & Replace(doc_no, "'", "''") & "'"
             ds = Conn.SelectDataset(SelStr, "SelBL", SqlConn)
             dt = ds.Tables("SelBL")
             ' Clear the detail fields first so nothing from the previous container stays when the
@@ -191,7 +191,7 @@ Partial Public Class frmCLIS_ex
             Next
             ' The rack breakdown is keyed by the same reference and container number as the header
             ' row.
-            SelStr = "Select * from baplie_rack_det where reference_no = '" & Replace(txRefNo.Text, "'", "''") & "' and container_no = '" & Replace(SelVoy, "'", "''") & "'"
+            SelStr = "Select * from baplie_rack_det where reference_no = '" & Replace(txRefNo.Text, "'", "''") & "' and container_no = '" & Replace(doc_no, "'", "''") & "'"
             ds = Conn.SelectDataset(SelStr, "Selcont", SqlConn)
             dt = ds.Tables("Selcont")
             Conn.CloseConnection(SqlConn)
@@ -269,34 +269,34 @@ Partial Public Class frmCLIS_ex
         ' Rebuild only when all three parts are chosen, so a partial entry keeps the existing
         ' code.
         If cbISOType.Text <> "" And cbHigh.Text <> "" And cbLen.Text <> "" Then
-            Dim iso As String = ""
+            Dim LenCode As String = ""
             Dim Code1 As String = ""
             Dim Code2 As String = ""
             ' These labels must match the text that conLenToCode puts into cbLen, or the length
             ' character is left empty.
             Select Case cbLen.Text
                 Case "10'"
-                    iso = "1"
+                    LenCode = "1"
                 Case "20'"
-                    iso = "2"
+                    LenCode = "2"
                 Case "30'"
-                    iso = "3"
+                    LenCode = "3"
                 Case "40'"
-                    iso = "4"
+                    LenCode = "4"
                 Case "24'"
-                    iso = "B"
+                    LenCode = "B"
                 Case "24'6''"
-                    iso = "C"
+                    LenCode = "C"
                 Case "41'"
-                    iso = "G"
+                    LenCode = "G"
                 Case "43'"
-                    iso = "H"
+                    LenCode = "H"
                 Case "45'"
-                    iso = "L"
+                    LenCode = "L"
                 Case "48'"
-                    iso = "M"
+                    LenCode = "M"
                 Case "49'"
-                    iso = "N"
+                    LenCode = "N"
             End Select
             ' These labels must match the text that conHighToCode puts into cbHigh.
             Select Case cbHigh.Text
@@ -346,7 +346,7 @@ Partial Public Class frmCLIS_ex
             ' the ISO type. For example 40', 9'6'', width "8" and ISO type "G1" give "45G1". An
             ' unlisted length, or a height with no code for the current width, adds nothing, so
             ' the result is then shorter than four characters.
-            cbContSizeType.Text = iso + Code1 + cbISOType.Text
+            cbContSizeType.Text = LenCode + Code1 + cbISOType.Text
         End If
     End Sub
 
@@ -358,10 +358,10 @@ Partial Public Class frmCLIS_ex
         ' On leaving the length box, the length character follows the same table as the ISO type
         ' handler when an ISO type is set.
         If cbISOType.Text <> "" And cbHigh.Text <> "" And cbLen.Text <> "" Then
-            Dim iso As String = ""
+            Dim LenCode As String = ""
             Dim Code1 As String = ""
             Dim Code2 As String = ""
-            iso = conLenToCode(cbLen.Text, 1)
+            LenCode = conLenToCode(cbLen.Text, 1)
             Select Case cbHigh.Text
                 Case "8'"
                     If txW.Text = "8" Then
@@ -400,18 +400,18 @@ Partial Public Class frmCLIS_ex
                         Code1 = "8"
                     End If
             End Select
-            cbContSizeType.Text = iso + Code1 + cbISOType.Text
+            cbContSizeType.Text = LenCode + Code1 + cbISOType.Text
         ElseIf cbISOType.Text = "" And cbHigh.Text <> "" And cbLen.Text <> "" Then
-            Dim iso As String = ""
+            Dim LenCode As String = ""
             Dim Code1 As String = ""
             Dim Code2 As String = ""
             Select Case cbLen.Text
                 Case "20'"
-                    iso = "2"
+                    LenCode = "2"
                 Case "40'"
-                    iso = "4"
+                    LenCode = "4"
                 Case "45'"
-                    iso = "L"
+                    LenCode = "L"
             End Select
             Select Case cbHigh.Text
                 Case "8'"
@@ -451,7 +451,7 @@ Partial Public Class frmCLIS_ex
                         Code1 = "8"
                     End If
             End Select
-            cbContSizeType.Text = iso + Code1 + "00"
+            cbContSizeType.Text = LenCode + Code1 + "00"
         End If
     End Sub
 
