@@ -135,7 +135,7 @@ Partial Public Class frmCLIS_ex
             Dim pol As String = ""
             Dim shed As String = ""
             Dim place As String = ""
-            Dim txseq As String = ""
+            Dim ctOpt As String = ""
             Dim status As String = ""
             Dim Ses_no As String = ""
             Dim cntstatus As String = ""
@@ -165,7 +165,7 @@ Partial Public Class frmCLIS_ex
 
                 seqno = dr("seq_no").ToString
                 cntNo = dr("container_no").ToString
-                txseq = dr("container_opt_tax_id").ToString
+                ctOpt = dr("container_opt_tax_id").ToString
                 pod = dr("pod").ToString
                 pol = dr("pol").ToString
                 shed = dr("shed_number").ToString
@@ -289,7 +289,7 @@ Partial Public Class frmCLIS_ex
                 End If
 
                 ' The order of these values must match the column order of lsCLIS.
-                AnyData = New String() {seqno, cntNo, txseq, pod, pol, shed, place, cntstatus, CntSizeType, labelstatus, labelstatusbkk, labelstatuslcb, labelstatusmd, labelstatusb2b}
+                AnyData = New String() {seqno, cntNo, ctOpt, pod, pol, shed, place, cntstatus, CntSizeType, labelstatus, labelstatusbkk, labelstatuslcb, labelstatusmd, labelstatusb2b}
                 wItem = New ListViewItem(AnyData)
                 lsCLIS.Items.Add(wItem)
             Next
