@@ -52,11 +52,11 @@ Partial Public Class frmCLIS
             Else
                 Dim vSize As String
                 Dim vCType As String
-                Dim vLen As String
+                Dim vMaterial As String
                 Dim vAction As String
                 Dim vCstatus As String
-                Dim vTemper As String
-                Dim vdecode As String
+                Dim vUNNo As String
+                Dim vUNText As String
                 Dim vIMOclass As String
 
                 SqlConn = Conn.OpenConnection("")
@@ -84,14 +84,14 @@ Partial Public Class frmCLIS
                         vSeq = 1
                     End If
 
-                    vSize = "" : vAction = "" : vCstatus = "" : vCType = "" : vLen = "" : vTemper = "" : vIMOclass = ""
+                    vSize = "" : vAction = "" : vCstatus = "" : vCType = "" : vMaterial = "" : vUNNo = "" : vIMOclass = ""
 
                     If cbContSizeType.Text <> "" Then vSize = cbContSizeType.Text
                     If cbContAction.Text <> "" Then vAction = cbContAction.SelectedValue.ToString
                     If txCon_status.Text <> "" Then vCstatus = txCon_status.Text
                     If cbContType.Text <> "" Then vCType = cbContType.SelectedValue.ToString
-                    If cbContMeter.Text <> "" Then vLen = cbContMeter.SelectedValue.ToString
-                    If Trim(cbUNNo.Text) <> "" Then vTemper = cbUNNo.SelectedValue.ToString
+                    If cbContMeter.Text <> "" Then vMaterial = cbContMeter.SelectedValue.ToString
+                    If Trim(cbUNNo.Text) <> "" Then vUNNo = cbUNNo.SelectedValue.ToString
                     If Trim(cbIMOClass.Text) <> "" Then vIMOclass = cbIMOClass.SelectedValue.ToString
 
                     vInputValue = "Insert INTO baplie_bl_edi(seq_no, priority_no, reference_no, voyage, callsign, arrival_date, " _
@@ -104,8 +104,8 @@ Partial Public Class frmCLIS
                                         & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','1','" _
                                         & txContainerNo.Text & "','" & cbOperator.Text & "','" & txOptBranch.Text & "','" & txPOL.Text & "','" & txOrigin.Text & "','" & txPOD.Text & "','" & txDel.Text & "','" _
                                         & cbShed.Text & "','" & txTransit.Text & "','" & txFinal.Text & "','" & txStowage.Text & "','" & tx2Vessel.Text & "','" & tx2Voy.Text & "','" & vSize & "','" & vAction & "','" _
-                                        & vCstatus & "','" & vCType & "','" & vLen & "','" & txTemperature.Text & "','" & cbTemper.Text & "','" & txOverHeight.Text & "','" & txOverFore.Text & "','" & txOverAfter.Text & "','" _
-                                        & txOverRight.Text & "','" & txOverLeft.Text & "','" & txEseal.Text & "','" & vTemper & "','" & vIMOclass & "','" & txCommodity.Text & "'," _
+                                        & vCstatus & "','" & vCType & "','" & vMaterial & "','" & txTemperature.Text & "','" & cbTemper.Text & "','" & txOverHeight.Text & "','" & txOverFore.Text & "','" & txOverAfter.Text & "','" _
+                                        & txOverRight.Text & "','" & txOverLeft.Text & "','" & txEseal.Text & "','" & vUNNo & "','" & vIMOclass & "','" & txCommodity.Text & "'," _
                                         & gen.FormatNumber(txGross.Text, "2") & ",'" & cbGUnit.Text & "','" & txRemark.Text & "','" & sLoginUser & "',getdate(),'N','N','Y','" _
                                         & conLenToCode(cbLen.Text, 1) & "','" & conHighToCode(cbHigh.Text, txW.Text, 1) & "','" & txW.Text & "','" & cbISOType.Text & "','N','N','N','N','" & txStatus_seq.Text & "','" & txCnee.Text & "')"
 
@@ -167,14 +167,14 @@ Partial Public Class frmCLIS
 
                     vContainerNo = txContainerNo.Text
 
-                    vSize = "" : vAction = "" : vCstatus = "" : vCType = "" : vLen = "" : vdecode = "" : vIMOclass = ""
+                    vSize = "" : vAction = "" : vCstatus = "" : vCType = "" : vMaterial = "" : vUNText = "" : vIMOclass = ""
 
                     If cbContSizeType.Text <> "" Then vSize = cbContSizeType.Text
                     If cbContAction.Text <> "" Then vAction = cbContAction.SelectedValue.ToString
                     If txCon_status.Text <> "" Then vCstatus = txCon_status.Text
                     If cbContType.Text <> "" Then vCType = cbContType.SelectedValue.ToString
-                    If cbContMeter.Text <> "" Then vLen = cbContMeter.SelectedValue.ToString
-                    If cbUNNo.Text <> "" Then vdecode = cbUNNo.Text
+                    If cbContMeter.Text <> "" Then vMaterial = cbContMeter.SelectedValue.ToString
+                    If cbUNNo.Text <> "" Then vUNText = cbUNNo.Text
                     If cbIMOClass.Text <> "" Then vIMOclass = cbIMOClass.Text
 
                     vInputValue = "Update baplie_bl_edi Set container_no = '" & txContainerNo.Text & "',container_opt_tax_id = '" & cbOperator.Text & "', conrtainer_opt_branch = '" & txOptBranch.Text _
@@ -188,11 +188,11 @@ Partial Public Class frmCLIS
                                         & "', status = '" & vCstatus & "', container_type = '" & vCType & "',"
 
                     vInputValue = vInputValue _
-                                        & "container_material = '" & vLen & "', reefer_temperature = '" & txTemperature.Text _
+                                        & "container_material = '" & vMaterial & "', reefer_temperature = '" & txTemperature.Text _
                                         & "',msg_status = '" & cbTemper.Text & "', overheight = '" & txOverHeight.Text _
                                         & "', overlength_fore = '" & txOverFore.Text & "', overlength_after = '" & txOverAfter.Text _
                                         & "', overwidth_right = '" & txOverRight.Text & "', overwidth_left = '" & txOverLeft.Text _
-                                        & "', seal_no = '" & txEseal.Text & "', un_number = '" & vdecode & "', imo_class = '" & vIMOclass _
+                                        & "', seal_no = '" & txEseal.Text & "', un_number = '" & vUNText & "', imo_class = '" & vIMOclass _
                                         & "', commodity_name = '" & txCommodity.Text & "', "
 
                     vInputValue = vInputValue _
@@ -274,13 +274,13 @@ Partial Public Class frmCLIS
     End Sub
 
     Private Sub btHSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btHSave.Click
-        Dim vQuery, checkRef As String
+        Dim vQuery, vHeadInsert As String
         Dim vSeq As Integer
         Dim vRefNo As String
         Dim vInterim As Boolean
         Dim vQueryValue, vQueryValue1 As String
 
-        vQuery = "" : checkRef = ""
+        vQuery = "" : vHeadInsert = ""
         vInterim = False
         vRefNo = ""
 
@@ -310,24 +310,24 @@ Partial Public Class frmCLIS
                     End If
 
 
-                    checkRef = "Insert INTO baplie_edi( seq_no, reference_no,received_ctrn_no, shipagent_code, voyage, arrival_date, callsign, processing_indicator," _
+                    vHeadInsert = "Insert INTO baplie_edi( seq_no, reference_no,received_ctrn_no, shipagent_code, voyage, arrival_date, callsign, processing_indicator," _
                                            & "shipagent_tax_id, shipagent_branch,  edi_user_id,   last_user,  last_update, active_status,berth_no)values" _
                                            & "(" & vSeq.ToString & ",'" & vRefNo & "','" & txRCNNo.Text & "','" & txShipCode.Text & "','" & txVoy.Text & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','" & txCallsign.Text & "','" & txProcessing.Text & "','" & txShipagentId.Text & "','" & txShipBranch.Text & "','" & txUserId.Text & "','" & Trim(sLoginUser) & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','Y','" & txBerthNo.Text & "')"
 
                     SqlConn = Conn.OpenConnection("")
-                    vInterim = Conn.Update_Insert_Delete_Data(checkRef, SqlConn)
+                    vInterim = Conn.Update_Insert_Delete_Data(vHeadInsert, SqlConn)
                     Conn.CloseConnection(SqlConn)
 
                     If vInterim = True Then
                         txRefNo.Text = vRefNo
                         gen.Updaterefno("CLIS")
-                        Dim vUptest As String
-                        vUptest = ""
+                        Dim vUpVessel As String
+                        vUpVessel = ""
 
                         SqlConn = Conn.OpenConnection("")
-                        vUptest = "Update vessel_edi Set baplie_tran = 'Y' where voyage = '" & txVoy.Text & "' and callsign = '" & txCallsign.Text & "' and arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "' and processing_indicator = '" & txProcessing.Text & "'"
+                        vUpVessel = "Update vessel_edi Set baplie_tran = 'Y' where voyage = '" & txVoy.Text & "' and callsign = '" & txCallsign.Text & "' and arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "' and processing_indicator = '" & txProcessing.Text & "'"
 
-                        vInterim = Conn.Update_Insert_Delete_Data(vUptest, SqlConn)
+                        vInterim = Conn.Update_Insert_Delete_Data(vUpVessel, SqlConn)
 
                         Conn.CloseConnection(SqlConn)
 
