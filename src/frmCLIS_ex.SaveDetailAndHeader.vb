@@ -13,7 +13,7 @@ Partial Public Class frmCLIS_ex
         Dim RackSaved As Boolean = False
         Dim RefNo As String = ""
         Dim BlNo As String = ""
-        Dim conTypeId As String = ""
+        Dim conSizeType As String = ""
         Try
 
             ' A container number is required because the duplicate check, the update filter and
@@ -74,27 +74,27 @@ Partial Public Class frmCLIS_ex
                 End If
 
                 Dim strsql As String = ""
-                Dim conLen As String = ""
-                Dim conTemp As String = ""
-                Dim conTypeTemp As String = ""
+                Dim conType As String = ""
+                Dim conAction As String = ""
+                Dim conStatus As String = ""
                 Dim conIMO As String = ""
                 Dim conUN As String = ""
-                Dim conLn_Ht As String = ""
+                Dim conMaterial As String = ""
 
                 If cbContSizeType.Text <> "" Then
-                    conTypeId = cbContSizeType.Text
+                    conSizeType = cbContSizeType.Text
                 End If
                 If cbContAction.Text <> "" Then
-                    conTemp = cbContAction.SelectedValue.ToString
+                    conAction = cbContAction.SelectedValue.ToString
                 End If
                 If txCon_status.Text <> "" Then
-                    conTypeTemp = txCon_status.Text
+                    conStatus = txCon_status.Text
                 End If
                 If cbContType.Text <> "" Then
-                    conLen = cbContType.SelectedValue.ToString
+                    conType = cbContType.SelectedValue.ToString
                 End If
                 If cbContMeter.Text <> "" Then
-                    conLn_Ht = cbContMeter.SelectedValue.ToString
+                    conMaterial = cbContMeter.SelectedValue.ToString
                 End If
 
                 If cbUNNo.Text <> "" Then
@@ -115,8 +115,8 @@ Partial Public Class frmCLIS_ex
                 ' the vessel_edi update use the same format, and that update matches on this text.
                 strRDet = strRDet & SqlStr(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','1','"
                 strRDet = strRDet & SqlStr(txContainerNo.Text) & "','" & SqlStr(cbOperator.Text) & "','" & SqlStr(txOptBranch.Text) & "','" & SqlStr(txPOL.Text) & "','" & SqlStr(txOrigin.Text) & "','" & SqlStr(txPOD.Text) & "','" & SqlStr(txDel.Text) & "','"
-                strRDet = strRDet & SqlStr(cbShed.Text) & "','" & SqlStr(txTransit.Text) & "','" & SqlStr(txFinal.Text) & "','" & SqlStr(txStowage.Text) & "','" & SqlStr(tx2Vessel.Text) & "','" & SqlStr(tx2Voy.Text) & "','" & SqlStr(conTypeId) & "','" & SqlStr(conTemp) & "','"
-                strRDet = strRDet & SqlStr(conTypeTemp) & "','" & SqlStr(conLen) & "','" & SqlStr(conLn_Ht) & "','" & SqlStr(txTemperature.Text) & "','" & SqlStr(cbTemper.Text) & "','" & SqlStr(txOverHeight.Text) & "','" & SqlStr(txOverFore.Text) & "','" & SqlStr(txOverAfter.Text) & "','"
+                strRDet = strRDet & SqlStr(cbShed.Text) & "','" & SqlStr(txTransit.Text) & "','" & SqlStr(txFinal.Text) & "','" & SqlStr(txStowage.Text) & "','" & SqlStr(tx2Vessel.Text) & "','" & SqlStr(tx2Voy.Text) & "','" & SqlStr(conSizeType) & "','" & SqlStr(conAction) & "','"
+                strRDet = strRDet & SqlStr(conStatus) & "','" & SqlStr(conType) & "','" & SqlStr(conMaterial) & "','" & SqlStr(txTemperature.Text) & "','" & SqlStr(cbTemper.Text) & "','" & SqlStr(txOverHeight.Text) & "','" & SqlStr(txOverFore.Text) & "','" & SqlStr(txOverAfter.Text) & "','"
                 strRDet = strRDet & SqlStr(txOverRight.Text) & "','" & SqlStr(txOverLeft.Text) & "','" & SqlStr(txEseal.Text) & "','" & SqlStr(conUN) & "','" & SqlStr(conIMO) & "','" & SqlStr(txCommodity.Text) & "',"
                 ' gwt is the only unquoted value, so the text returned by gen.FormatNumber has to
                 ' be a numeric literal the database accepts. The fixed flags written here are
@@ -180,27 +180,27 @@ Partial Public Class frmCLIS_ex
             Else
                 cntNo = txContainerNo.Text
                 Dim strsql As String = ""
-                Dim conLen As String = ""
-                Dim conTemp As String = ""
-                Dim conTypeTemp As String = ""
+                Dim conType As String = ""
+                Dim conAction As String = ""
+                Dim conStatus As String = ""
                 Dim conIMO As String = ""
                 Dim conUN As String = ""
-                Dim conLn_Ht As String = ""
+                Dim conMaterial As String = ""
 
                 If cbContSizeType.Text <> "" Then
-                    conTypeId = cbContSizeType.Text
+                    conSizeType = cbContSizeType.Text
                 End If
                 If cbContAction.Text <> "" Then
-                    conTemp = cbContAction.SelectedValue.ToString
+                    conAction = cbContAction.SelectedValue.ToString
                 End If
                 If txCon_status.Text <> "" Then
-                    conTypeTemp = txCon_status.Text
+                    conStatus = txCon_status.Text
                 End If
                 If cbContType.Text <> "" Then
-                    conLen = cbContType.SelectedValue.ToString
+                    conType = cbContType.SelectedValue.ToString
                 End If
                 If cbContMeter.Text <> "" Then
-                    conLn_Ht = cbContMeter.SelectedValue.ToString
+                    conMaterial = cbContMeter.SelectedValue.ToString
                 End If
 
                 If cbUNNo.Text <> "" Then
@@ -212,8 +212,8 @@ Partial Public Class frmCLIS_ex
 
                 strRDet = "Update baplie_bl_edi Set container_no = '" & SqlStr(txContainerNo.Text) & "',container_opt_tax_id = '" & SqlStr(cbOperator.Text) & "', conrtainer_opt_branch = '" & SqlStr(txOptBranch.Text) & "' "
                 strRDet = strRDet & ",pol = '" & SqlStr(txPOL.Text) & "' ,original_pol = '" & SqlStr(txOrigin.Text) & "' , pod = '" & SqlStr(txPOD.Text) & "', delivery_place = '" & SqlStr(txDel.Text) & "',container_status_seq = '" & SqlStr(txStatus_seq.Text) & "',"
-                strRDet = strRDet & "shed_number = '" & SqlStr(cbShed.Text) & "', transit_pod = '" & SqlStr(txTransit.Text) & "', final_port = '" & SqlStr(txFinal.Text) & "', stowage_position = '" & SqlStr(txStowage.Text) & "', second_vessel_callsign = '" & SqlStr(tx2Vessel.Text) & "', second_voyage_no = '" & SqlStr(tx2Voy.Text) & "', container_sizetype = '" & SqlStr(conTypeId) & "', container_action = '" & SqlStr(conTemp) & "', status = '" & SqlStr(conTypeTemp) & "', container_type = '" & SqlStr(conLen) & "',"
-                strRDet = strRDet & "container_material = '" & SqlStr(conLn_Ht) & "', reefer_temperature = '" & SqlStr(txTemperature.Text) & "',msg_status = '" & SqlStr(cbTemper.Text) & "', overheight = '" & SqlStr(txOverHeight.Text) & "', overlength_fore = '" & SqlStr(txOverFore.Text) & "', overlength_after = '" & SqlStr(txOverAfter.Text) & "', overwidth_right = '" & SqlStr(txOverRight.Text) & "', overwidth_left = '" & SqlStr(txOverLeft.Text) & "', seal_no = '" & SqlStr(txEseal.Text) & "', un_number = '" & SqlStr(conUN) & "', imo_class = '" & SqlStr(conIMO) & "', commodity_name = '" & SqlStr(txCommodity.Text) & "', "
+                strRDet = strRDet & "shed_number = '" & SqlStr(cbShed.Text) & "', transit_pod = '" & SqlStr(txTransit.Text) & "', final_port = '" & SqlStr(txFinal.Text) & "', stowage_position = '" & SqlStr(txStowage.Text) & "', second_vessel_callsign = '" & SqlStr(tx2Vessel.Text) & "', second_voyage_no = '" & SqlStr(tx2Voy.Text) & "', container_sizetype = '" & SqlStr(conSizeType) & "', container_action = '" & SqlStr(conAction) & "', status = '" & SqlStr(conStatus) & "', container_type = '" & SqlStr(conType) & "',"
+                strRDet = strRDet & "container_material = '" & SqlStr(conMaterial) & "', reefer_temperature = '" & SqlStr(txTemperature.Text) & "',msg_status = '" & SqlStr(cbTemper.Text) & "', overheight = '" & SqlStr(txOverHeight.Text) & "', overlength_fore = '" & SqlStr(txOverFore.Text) & "', overlength_after = '" & SqlStr(txOverAfter.Text) & "', overwidth_right = '" & SqlStr(txOverRight.Text) & "', overwidth_left = '" & SqlStr(txOverLeft.Text) & "', seal_no = '" & SqlStr(txEseal.Text) & "', un_number = '" & SqlStr(conUN) & "', imo_class = '" & SqlStr(conIMO) & "', commodity_name = '" & SqlStr(txCommodity.Text) & "', "
                 strRDet = strRDet & "gwt = " & gen.FormatNumber(txGross.Text, "2") & ", wt_unit = '" & SqlStr(cbGUnit.Text) & "', freetext_remark = '" & SqlStr(txRemark.Text) & "', last_user = '" & SqlStr(sLoginUser) & "', last_update = getdate(), container_length = '" & SqlStr(conLenToCode(cbLen.Text, 1)) & "', container_height = '" & SqlStr(conHighToCode(cbHigh.Text, txW.Text, 1)) & "', container_weight = '" & SqlStr(txW.Text) & "', container_size = '" & SqlStr(cbISOType.Text) & "',cnee_name = '" & SqlStr(txCnee.Text) & "'"
                 ' The row is located by the old container number, while container_no is set to the
                 ' new one. This is what lets a rename update the existing row.
@@ -288,16 +288,16 @@ Partial Public Class frmCLIS_ex
         Dim strthead2 As String = ""
         Dim IsSaved As Boolean = False
         Dim RefNo As String = ""
-        Dim strsql As String = ""
+        Dim strProcess As String = ""
         ' EXPORT is stored as processing indicator 22 and IMPORT as 23, whatever the letter case.
         ' Any other text is stored as typed. The same value is used to match the vessel_edi row
         ' below.
         If UCase(txProcessing.Text) = "EXPORT" Then
-            strsql = "22"
+            strProcess = "22"
         ElseIf UCase(txProcessing.Text) = "IMPORT" Then
-            strsql = "23"
+            strProcess = "23"
         Else
-            strsql = txProcessing.Text
+            strProcess = txProcessing.Text
         End If
 
         Try
@@ -328,7 +328,7 @@ Partial Public Class frmCLIS_ex
                     strthead = "Insert INTO baplie_edi( seq_no, reference_no,received_ctrn_no, shipagent_code, voyage, arrival_date, callsign, processing_indicator,"
                     strthead = strthead & "shipagent_tax_id, shipagent_branch,  edi_user_id,   last_user,  last_update, active_status,berth_no)values"
                     strthead = strthead & "(" & seq_no.ToString & ",'" & SqlStr(RefNo) & "','" & SqlStr(txRCNNo.Text) & "','" & SqlStr(txShipCode.Text) & "','" & SqlStr(txVoy.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
-                    strthead = strthead & SqlStr(txCallsign.Text) & "','" & SqlStr(strsql) & "','" & SqlStr(txShipagentId.Text) & "','"
+                    strthead = strthead & SqlStr(txCallsign.Text) & "','" & SqlStr(strProcess) & "','" & SqlStr(txShipagentId.Text) & "','"
                     ' last_update is taken from the client clock here. The detail rows use
                     ' getdate() from the server.
                     strthead = strthead & SqlStr(txShipBranch.Text) & "','" & SqlStr(txUserId.Text) & "','" & SqlStr(Trim(sLoginUser)) & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','Y','" & SqlStr(txBerthNo.Text) & "')"
@@ -349,7 +349,7 @@ Partial Public Class frmCLIS_ex
                         ' The vessel_edi row is flagged baplie_tran = 'Y' by voyage, callsign,
                         ' arrival date text and processing indicator. IsSaved then holds this
                         ' update's result, so the header message reports on the flag update.
-                        strvessel = "Update vessel_edi Set baplie_tran = 'Y' where voyage = '" & SqlStr(txVoy.Text) & "' and callsign = '" & SqlStr(txCallsign.Text) & "' and arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "' and processing_indicator = '" & SqlStr(strsql) & "'"
+                        strvessel = "Update vessel_edi Set baplie_tran = 'Y' where voyage = '" & SqlStr(txVoy.Text) & "' and callsign = '" & SqlStr(txCallsign.Text) & "' and arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "' and processing_indicator = '" & SqlStr(strProcess) & "'"
                         IsSaved = Conn.Update_Insert_Delete_Data(strvessel, SqlConn)
                         Conn.CloseConnection(SqlConn)
                     End If
