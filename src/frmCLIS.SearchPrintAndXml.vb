@@ -88,12 +88,12 @@ Partial Public Class frmCLIS
         Return Replace(value, "'", "''")
     End Function
 
-    Private Sub getDataBlno(ByVal bl As String)
+    Private Sub getDataBlno(ByVal Cont As String)
         Dim sql As String
         Dim sContNo As String
         Dim sFlag, strg As String
         Dim sr As Object
-        sContNo = bl
+        sContNo = Cont
         sql = ""
         ' Nothing loads unless a row in lsCLIS is selected, because the status boxes below read
         ' from that row.
@@ -270,16 +270,16 @@ Partial Public Class frmCLIS
             Call btExport_Click(sender, e)
             Dim xcmdc As DataSet
             Dim xtblST As DataTable
-            Dim xadd, xdoc, xinvo, xbool, xpath, xssql As String
+            Dim xTCD, xPAT, xLCB, xMD, xpath, xssql As String
             Dim xr As DataRow
             Dim Creater As eman.XML_Converter
             xcmdc = New DataSet
             xtblST = New DataTable
 
-            xadd = ""
-            xdoc = ""
-            xinvo = ""
-            xbool = ""
+            xTCD = ""
+            xPAT = ""
+            xLCB = ""
+            xMD = ""
             xpath = ""
             Try
                 SqlConn = Conn.OpenConnection("")
@@ -299,7 +299,7 @@ Partial Public Class frmCLIS
                 Conn.CloseConnection(SqlConn)
                 Creater = New eman.XML_Converter
 
-                Creater.GenFlateToXML("CLIS", in_path, xpath, xadd, xdoc, xinvo, xbool, "", "")
+                Creater.GenFlateToXML("CLIS", in_path, xpath, xTCD, xPAT, xLCB, xMD, "", "")
                 ' The flat file is deleted only after GenFlateToXML returns. If the conversion
                 ' throws, Kill is skipped, the file stays and the error message is shown.
                 Kill(in_path)
