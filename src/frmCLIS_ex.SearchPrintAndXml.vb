@@ -88,9 +88,9 @@ Partial Public Class frmCLIS_ex
         End Try
     End Sub
 
-    Private Sub getDataBlno(ByVal bl As String)
+    Private Sub getDataBlno(ByVal Cont As String)
 
-        Dim bl_no As String = bl
+        Dim sContNo As String = Cont
         Dim sSQL As String = ""
 
         Dim sWHERE As String
@@ -102,7 +102,7 @@ Partial Public Class frmCLIS_ex
             SqlConn = Conn.OpenConnection("")
 
             ' Single quotes are doubled so the values stay inside the SQL string literal.
-            sSQL = "Select * from baplie_bl_edi where reference_no = '" & Replace(txRefNo.Text, "'", "''") & "' and container_no = '" & Replace(bl_no, "'", "''") & "'"
+            sSQL = "Select * from baplie_bl_edi where reference_no = '" & Replace(txRefNo.Text, "'", "''") & "' and container_no = '" & Replace(sContNo, "'", "''") & "'"
             ds = Conn.SelectDataset(sSQL, "SelBL", SqlConn)
             dt = ds.Tables("SelBL")
             Conn.CloseConnection(SqlConn)
@@ -234,7 +234,7 @@ Partial Public Class frmCLIS_ex
                 Next
                 Conn.CloseConnection(SqlConn)
             Next
-            sSQL = "Select * from baplie_rack_det where reference_no = '" & Replace(txRefNo.Text, "'", "''") & "' and container_no = '" & Replace(bl_no, "'", "''") & "'"
+            sSQL = "Select * from baplie_rack_det where reference_no = '" & Replace(txRefNo.Text, "'", "''") & "' and container_no = '" & Replace(sContNo, "'", "''") & "'"
             SqlConn = Conn.OpenConnection("")
             ds = Conn.SelectDataset(sSQL, "Selcont", SqlConn)
             dt = ds.Tables("Selcont")
@@ -271,10 +271,10 @@ Partial Public Class frmCLIS_ex
         Dim dr As DataRow
         Dim ds As New DataSet
         Dim dt As New DataTable
-        Dim sTXT As String = ""
-        Dim sTXML As String = ""
-        Dim sPath As String = ""
-        Dim dts As String = ""
+        Dim sTCD As String = ""
+        Dim sPAT As String = ""
+        Dim sLCB As String = ""
+        Dim sMD As String = ""
         Dim sPath1 As String = ""
         Dim strSQL As String
 
@@ -296,7 +296,7 @@ Partial Public Class frmCLIS_ex
             Conn.CloseConnection(SqlConn)
 
             Dim cXML As New eman.XML_Converter
-            cXML.GenFlateToXML("CLIS", in_path, sPath1, sTXT, sTXML, sPath, dts, "", "")
+            cXML.GenFlateToXML("CLIS", in_path, sPath1, sTCD, sPAT, sLCB, sMD, "", "")
             ' The intermediate file at in_path is deleted once the converter has written the XML.
             Kill(in_path)
             MsgBox("Export XML File To : " & sPath1 & " Already")
