@@ -3,7 +3,7 @@ Partial Public Class frmCLIS
     Inherits System.Windows.Forms.Form
 
     Private Sub lsCLIS_ItemSelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.ListViewItemSelectionChangedEventArgs) Handles lsCLIS.ItemSelectionChanged
-        Dim PosID As String = ""
+        Dim Container_No As String = ""
         Dim StrSql As String = ""
         ' ItemSelectionChanged also fires when an item is deselected, so the details load only
         ' while an item is still selected.
@@ -12,10 +12,10 @@ Partial Public Class frmCLIS
             Try
             ' Sub-item 1 of the list row is the container number, and it is the key for both the
             ' detail row and the rack lines below.
-            PosID = Me.lsCLIS.Items(e.ItemIndex).SubItems(1).Text
+            Container_No = Me.lsCLIS.Items(e.ItemIndex).SubItems(1).Text
             ' Single quotes are doubled so that a reference or container number containing an
             ' apostrophe stays inside the SQL string literal.
-            StrSql = "Select * from baplie_bl_edi where reference_no = '" & Me.txRefNo.Text.Replace("'", "''") & "' and container_no = '" & PosID.Replace("'", "''") & "'"
+            StrSql = "Select * from baplie_bl_edi where reference_no = '" & Me.txRefNo.Text.Replace("'", "''") & "' and container_no = '" & Container_No.Replace("'", "''") & "'"
             ds = Conn.SelectDataset(StrSql, "SelBL", SqlConn)
             dt = ds.Tables("SelBL")
             EmptyField()
@@ -200,7 +200,7 @@ Partial Public Class frmCLIS
             Next
             ' Rack lines are loaded by the selected container number even when no detail row was
             ' found.
-            StrSql = "Select * from baplie_rack_det where reference_no = '" & Me.txRefNo.Text.Replace("'", "''") & "' and container_no = '" & PosID.Replace("'", "''") & "'"
+            StrSql = "Select * from baplie_rack_det where reference_no = '" & Me.txRefNo.Text.Replace("'", "''") & "' and container_no = '" & Container_No.Replace("'", "''") & "'"
             ds = Conn.SelectDataset(StrSql, "Selcont", SqlConn)
             dt = ds.Tables("Selcont")
             Me.lsSubDet.Items.Clear()
