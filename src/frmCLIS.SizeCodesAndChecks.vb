@@ -14,9 +14,9 @@ Partial Public Class frmCLIS
     ''' </summary>
     Private Sub cbHigh_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbHigh.LostFocus
         Dim ConSizeType As String, getLen As String
-        Dim getW As String
+        Dim getH As String
         If cbISOType.Text <> "" And cbHigh.Text <> "" And cbLen.Text <> "" Then
-            getLen = "" : getW = "" : ConSizeType = ""
+            getLen = "" : getH = "" : ConSizeType = ""
             Select Case cbLen.Text
                 Case "10'"
                     getLen = "1"
@@ -41,93 +41,93 @@ Partial Public Class frmCLIS
                 Case "49'"
                     getLen = "N"
             End Select
-            ' For 8', 4'3'' and <=4' there is no code unless the width is "8". getW then stays
+            ' For 8', 4'3'' and <=4' there is no code unless the width is "8". getH then stays
             ' empty and the result is one character short.
             Select Case cbHigh.Text
                 Case "8'"
                     If txW.Text = "8" Then
-                        getW = "0"
+                        getH = "0"
                     End If
                 Case "8'6''"
                     If txW.Text = "8" Then
-                        getW = "2"
+                        getH = "2"
                     Else
-                        getW = "C"
+                        getH = "C"
                     End If
                 Case "9'"
                     If txW.Text = "8" Then
-                        getW = "4"
+                        getH = "4"
                     Else
-                        getW = "D"
+                        getH = "D"
                     End If
                 Case "9'6''"
                     If txW.Text = "8" Then
-                        getW = "5"
+                        getH = "5"
                     Else
-                        getW = "E"
+                        getH = "E"
                     End If
                 Case ">9'6''"
                     If txW.Text = "8" Then
-                        getW = "6"
+                        getH = "6"
                     Else
-                        getW = "F"
+                        getH = "F"
                     End If
                 Case "4'3''"
                     If txW.Text = "8" Then
-                        getW = "8"
+                        getH = "8"
                     End If
                 Case "<=4'"
                     If txW.Text = "8" Then
-                        getW = "9"
+                        getH = "9"
                     End If
             End Select
             ' An unmatched length also leaves getLen empty, so the code can come out shorter than
             ' the four characters cbContSizeType_LostFocus demands.
-            cbContSizeType.Text = getLen & getW & cbISOType.Text
+            cbContSizeType.Text = getLen & getH & cbISOType.Text
         ElseIf cbISOType.Text = "" And cbHigh.Text <> "" And cbLen.Text <> "" Then
-            getLen = "" : getW = "" : ConSizeType = ""
+            getLen = "" : getH = "" : ConSizeType = ""
             ' Without an ISO type the same length codes are used. A length outside the list gives an
             ' empty first character, e.g. "45" in cbLen yields "E00" for 9'6'' with a wide width.
             getLen = conLenToCode(cbLen.Text, 1)
             Select Case cbHigh.Text
                 Case "8'"
                     If txW.Text = "8" Then
-                        getW = "0"
+                        getH = "0"
                     End If
                 Case "8'6''"
                     If txW.Text = "8" Then
-                        getW = "2"
+                        getH = "2"
                     Else
-                        getW = "C"
+                        getH = "C"
                     End If
                 Case "9'"
                     If txW.Text = "8" Then
-                        getW = "4"
+                        getH = "4"
                     Else
-                        getW = "D"
+                        getH = "D"
                     End If
                 Case "9'6''"
                     If txW.Text = "8" Then
-                        getW = "5"
+                        getH = "5"
                     Else
-                        getW = "E"
+                        getH = "E"
                     End If
                 Case ">9'6''"
                     If txW.Text = "8" Then
-                        getW = "6"
+                        getH = "6"
                     Else
-                        getW = "F"
+                        getH = "F"
                     End If
                 Case "4'3''"
                     If txW.Text = "8" Then
-                        getW = "8"
+                        getH = "8"
                     End If
                 Case "<=4'"
                     If txW.Text = "8" Then
-                        getW = "9"
+                        getH = "9"
                     End If
             End Select
-            cbContSizeType.Text = getLen & getW & "00"
+            cbContSizeType.Text = getLen & getH & "00"
         End If
 
     End Sub
