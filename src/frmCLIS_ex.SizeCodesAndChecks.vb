@@ -319,7 +319,7 @@ Partial Public Class frmCLIS_ex
     ''' set are kept even if they differ from the code.
     ''' </summary>
     Private Sub cbContSizeType_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbContSizeType.LostFocus
-        Dim scode As String
+        Dim sqlstr As String
 
         ' A non-empty code shorter than four characters is rejected. An empty code skips this
         ' check, and a longer code is not rejected.
@@ -334,9 +334,9 @@ Partial Public Class frmCLIS_ex
         If cbISOType.Text = "" Then
             cbISOType.Text = Mid(cbContSizeType.Text, 3, 2)
         End If
-        scode = " Select ISOType_Code,ISOType_Desc from ISOType where ISOType_Code = '" & Replace(cbISOType.Text, "'", "''") & "'"
+        sqlstr = " Select ISOType_Code,ISOType_Desc from ISOType where ISOType_Code = '" & Replace(cbISOType.Text, "'", "''") & "'"
         ' Reloads the ISO type list, filtered to the current ISO type text.
-        Set_Dropdown(scode, "ISOType", cbISOType, "ISOType_Code", "ISOType_Code")
+        Set_Dropdown(sqlstr, "ISOType", cbISOType, "ISOType_Code", "ISOType_Code")
 
         If cbLen.Text = "" Then
             ' The 2 selects the code-to-length direction.
@@ -344,11 +344,11 @@ Partial Public Class frmCLIS_ex
         End If
 
         If cbHigh.Text = "" Then
-            Dim sW As String
-            sW = Mid(cbContSizeType.Text, 2, 1)
+            Dim sH As String
+            sH = Mid(cbContSizeType.Text, 2, 1)
             ' A height char of C to F means a width other than 8, so txW is cleared; any other
             ' char means width "8". txW must be set first, because conHighToCode reads it.
-            Select Case sW
+            Select Case sH
                 Case "C", "D", "E", "F"
                     txW.Text = ""
                 Case Else
