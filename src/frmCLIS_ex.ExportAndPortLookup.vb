@@ -154,7 +154,7 @@ Partial Public Class frmCLIS_ex
                                 End If
                             End If
                             ' These 35- and 17-character fields carry the second vessel call sign
-                            ' and voyage, whatever the variable names say.
+                            ' and voyage.
                             sSecondCallSign = gen.FullSpace(dr("second_vessel_callsign").ToString(), 35)
                             sSecondVoyageNo = gen.FullSpace(dr("second_voyage_no").ToString(), 17)
                             If Trim(dr("container_sizetype").ToString()) = "" Then
