@@ -19,70 +19,70 @@ Partial Public Class frmCusrep_ex
     ''' </summary>
     Private Sub btEDI_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btEDI.Click
         Dim Data As String
-        Dim COLHO As String
-        Dim Carrier_Code As String
+        Dim P_RECORD_TYPE As String
+        Dim P_SHIPAGENT_CODE As String
         Dim CP_VESSEL As String
         Dim CP_VOY As String
         Dim mm As Integer
         Dim tempMM() As String
         Dim temp As String
         Dim CallHHMM As String
-        Dim Lineno As String
+        Dim P_EXT_VOYAGE As String
 
         Dim CP_MASTER_NAME As String
-        Dim ArrivalDDMMYY As String
-        Dim BerthDDMMYY As String
-        Dim COLDA As String
-        Dim COLF As String
-        Dim PortArrival As String
-        Dim portfromcode As String
-        Dim COLG As String
+        Dim SH_Date As String
+        Dim ST_Date As String
+        Dim P_BTR_AGENT_CODE As String
+        Dim P_PIER_CODE As String
+        Dim P_RECORD_FORMAT As String
+        Dim P_PLATFORM As String
+        Dim P_PORT_LAST_CALL As String
         Dim portToCode As String
-        Dim COLY As String
-        Dim PrevCovoy As String
-        Dim COLH As String
-        Dim stremp As String
-        Dim CNI As String
-        Dim COLDH As String
-        Dim COLDJ As String
+        Dim P_AGENT_REF As String
+        Dim Callsign As String
+        Dim P_GATE As String
+        Dim P_FLAG As String
+        Dim P_NETWGT As String
+        Dim P_GROSS_WGT As String
+        Dim P_INT_BLNO As String
         Dim CNTNO As String
-        Dim GWEIGHT As String
-        Dim GWEIGHTs As String
-        Dim GWEIGHTi As String
+        Dim P_DEADWGT As String
+        Dim FullTon As String
+        Dim nDead As String
         Dim Unit As String
-        Dim Weight_NW As String
-        Dim NW_GW_CODE As String
+        Dim P_RECORD_TYPE_CODE As String
+        Dim P_CBM As String
 
         Data = ""
-        COLHO = ""
-        Carrier_Code = ""
+        P_RECORD_TYPE = ""
+        P_SHIPAGENT_CODE = ""
         CP_VOY = ""
-        Lineno = gen.FullSpace("", 10)
-        COLY = gen.FullSpace("", 8)
-        ArrivalDDMMYY = ""
+        P_EXT_VOYAGE = gen.FullSpace("", 10)
+        P_AGENT_REF = gen.FullSpace("", 8)
+        SH_Date = ""
         CallHHMM = ""
-        BerthDDMMYY = ""
-        PrevCovoy = ""
+        ST_Date = ""
+        Callsign = ""
         CP_VESSEL = ""
         CP_MASTER_NAME = ""
-        COLF = ""
+        P_PIER_CODE = ""
         portToCode = ""
-        portfromcode = ""
-        COLG = ""
-        COLH = ""
-        stremp = ""
-        CNI = ""
-        COLDH = ""
-        GWEIGHT = ""
-        COLDJ = ""
+        P_PLATFORM = ""
+        P_PORT_LAST_CALL = ""
+        P_GATE = ""
+        P_FLAG = ""
+        P_NETWGT = ""
+        P_GROSS_WGT = ""
+        P_DEADWGT = ""
+        P_INT_BLNO = ""
         CNTNO = ""
-        NW_GW_CODE = ""
+        P_CBM = ""
         Unit = ""
-        COLDA = ""
-        Weight_NW = ""
-        PortArrival = ""
-        GWEIGHTs = ""
-        GWEIGHTi = ""
+        P_BTR_AGENT_CODE = ""
+        P_RECORD_TYPE_CODE = ""
+        P_RECORD_FORMAT = ""
+        FullTon = ""
+        nDead = ""
 
         modGParam.SqlConn = Conn.OpenConnection("")
 
@@ -134,41 +134,40 @@ Partial Public Class frmCusrep_ex
                     Conn.CloseConnection(modGParam.SqlConn)
                 End Try
 
-                COLHO = gen.FullSpace("4", 1)
+                P_RECORD_TYPE = gen.FullSpace("4", 1)
                 ' Only the first matching agent is used. If no agent has this tax id, Rows(0)
                 ' throws and the Catch below shows the exception, so no file is written.
-                Carrier_Code = gen.FullSpace(Mid(dt.Rows(0)("shipagent_code").ToString, 1, 13), 13)
+                P_SHIPAGENT_CODE = gen.FullSpace(Mid(dt.Rows(0)("shipagent_code").ToString, 1, 13), 13)
                 CP_VOY = gen.FullSpace(Mid(txVoy.Text, 1, 10), 10)
-                PrevCovoy = gen.FullSpace(Mid(cbCallsign.Text, 1, 7), 7)
-                Lineno = gen.FullSpace("", 10)
-                COLY = gen.FullSpace("", 8)
+                Callsign = gen.FullSpace(Mid(cbCallsign.Text, 1, 7), 7)
+                P_EXT_VOYAGE = gen.FullSpace("", 10)
+                P_AGENT_REF = gen.FullSpace("", 8)
                 CP_VESSEL = gen.FullSpace(Trim(txVessel.Text), 35)
                 CP_MASTER_NAME = gen.FullSpace(Trim(txMaster.Text), 35)
-                ' Both dates are written year first as eight digits, whatever the variable names
-                ' suggest.
-                BerthDDMMYY = dtpBerth.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture)
-                ArrivalDDMMYY = dtpArrival.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture)
+                ' Both dates are written year first as eight digits.
+                ST_Date = dtpBerth.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture)
+                SH_Date = dtpArrival.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture)
                 ' The arrival time uses the 24-hour clock, four digits with no separator.
                 CallHHMM = dtpArrival.Value.ToString("HHmm")
                 ' Both port codes are taken from the same port of discharge box.
                 portToCode = gen.FullSpace(txPOD.Text, 5)
-                portfromcode = gen.FullSpace(txPOD.Text, 5)
-                ' COLG takes the first two characters of the last port, and COLH takes the full
+                P_PLATFORM = gen.FullSpace(txPOD.Text, 5)
+                ' P_PORT_LAST_CALL takes the first two characters of the last port, and P_GATE takes the full
                 ' code.
-                COLG = gen.FullSpace(Mid(txLastport.Text, 1, 2), 2)
-                COLH = gen.FullSpace(txLastport.Text, 5)
+                P_PORT_LAST_CALL = gen.FullSpace(Mid(txLastport.Text, 1, 2), 2)
+                P_GATE = gen.FullSpace(txLastport.Text, 5)
 
-                stremp = gen.FullSpace(txNational.Text, 2)
+                P_FLAG = gen.FullSpace(txNational.Text, 2)
                 ' Net and gross tonnage keep only the part before the dot; the decimals are
                 ' dropped, not rounded. For example, "5321.75" becomes "5321" before padding to 7.
                 temp = gen.FormatNumber(txNet.Text, "2")
                 tempMM = Split(temp, ".")
                 mm = UBound(tempMM)
-                CNI = gen.FullSpaceFront(tempMM(0), 7)
+                P_NETWGT = gen.FullSpaceFront(tempMM(0), 7)
                 temp = gen.FormatNumber(txGross.Text, "2")
                 tempMM = Split(temp, ".")
                 mm = UBound(tempMM)
-                COLDH = gen.FullSpaceFront(tempMM(0), 7)
+                P_GROSS_WGT = gen.FullSpaceFront(tempMM(0), 7)
 
                 temp = gen.FormatNumber(txDead.Text, "2")
                 tempMM = Split(temp, ".")
@@ -177,43 +176,43 @@ Partial Public Class frmCusrep_ex
                 ' most three digits. Without a dot, "000" is used, so the field stays 15
                 ' characters either way.
                 If mm > 0 Then
-                    GWEIGHTs = gen.FullSpaceFront(tempMM(0), 12)
-                    GWEIGHTi = gen.FullZero(Mid(tempMM(1), 1, 3), 3)
+                    FullTon = gen.FullSpaceFront(tempMM(0), 12)
+                    nDead = gen.FullZero(Mid(tempMM(1), 1, 3), 3)
                 Else
-                    GWEIGHTs = gen.FullSpaceFront(tempMM(0), 12)
-                    GWEIGHTi = "000"
+                    FullTon = gen.FullSpaceFront(tempMM(0), 12)
+                    nDead = "000"
                 End If
-                GWEIGHT = GWEIGHTs & GWEIGHTi
+                P_DEADWGT = FullTon & nDead
 
-                COLDJ = gen.FullSpace(gen.FormatNumber(txMBLNo.Text, "2"), 4)
+                P_INT_BLNO = gen.FullSpace(gen.FormatNumber(txMBLNo.Text, "2"), 4)
                 CNTNO = gen.FullSpace(gen.FormatNumber(txContNo.Text, "2"), 5)
 
                 temp = gen.FormatNumber(txGWeight.Text, "2")
                 tempMM = Split(temp, ".")
                 mm = UBound(tempMM)
                 If mm > 0 Then
-                    GWEIGHTs = gen.FullSpaceFront(tempMM(0), 12)
-                    GWEIGHTi = gen.FullZero(Mid(tempMM(1), 1, 3), 3)
+                    FullTon = gen.FullSpaceFront(tempMM(0), 12)
+                    nDead = gen.FullZero(Mid(tempMM(1), 1, 3), 3)
                 Else
-                    GWEIGHTs = gen.FullSpaceFront(tempMM(0), 12)
-                    GWEIGHTi = "000"
+                    FullTon = gen.FullSpaceFront(tempMM(0), 12)
+                    nDead = "000"
                 End If
-                NW_GW_CODE = GWEIGHTs & GWEIGHTi
+                P_CBM = FullTon & nDead
 
                 Unit = gen.FullSpace(cbUnit.Text, 3)
-                COLDA = gen.FullZero("", 7)
+                P_BTR_AGENT_CODE = gen.FullZero("", 7)
                 ' These are constant values written into every record.
-                Weight_NW = gen.FullSpace("C62", 3)
-                COLF = gen.FullSpace(Trim("22"), 2)
-                PortArrival = gen.FullSpace("", 4)
+                P_RECORD_TYPE_CODE = gen.FullSpace("C62", 3)
+                P_PIER_CODE = gen.FullSpace(Trim("22"), 2)
+                P_RECORD_FORMAT = gen.FullSpace("", 4)
 
                 ' The concatenation order is the column layout. With the widths passed here, the
                 ' line is 1+13+10+7+10+8+35+35+8+8+4 = 139 characters, plus 75 on the next line
                 ' and 39 on the last, for 253 in all. Changing any width shifts every later
                 ' column.
-                Data = COLHO & Carrier_Code & CP_VOY & PrevCovoy & Lineno & COLY & CP_VESSEL & CP_MASTER_NAME & BerthDDMMYY & ArrivalDDMMYY & CallHHMM
-                Data = Data & portToCode & portfromcode & COLG & COLH & stremp & CNI & COLDH & GWEIGHT & COLDJ & CNTNO & NW_GW_CODE & Unit
-                Data = Data & COLDA & Weight_NW & COLF & PortArrival & gen.FullSpace("", 23)
+                Data = P_RECORD_TYPE & P_SHIPAGENT_CODE & CP_VOY & Callsign & P_EXT_VOYAGE & P_AGENT_REF & CP_VESSEL & CP_MASTER_NAME & ST_Date & SH_Date & CallHHMM
+                Data = Data & portToCode & P_PLATFORM & P_PORT_LAST_CALL & P_GATE & P_FLAG & P_NETWGT & P_GROSS_WGT & P_DEADWGT & P_INT_BLNO & CNTNO & P_CBM & Unit
+                Data = Data & P_BTR_AGENT_CODE & P_RECORD_TYPE_CODE & P_PIER_CODE & P_RECORD_FORMAT & gen.FullSpace("", 23)
 
                 ' The file was deleted above, so this normally takes the WriteLog branch and
                 ' starts a fresh file.
@@ -241,70 +240,70 @@ Partial Public Class frmCusrep_ex
     ''' </summary>
     Private Sub btPAT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btPAT.Click
         Dim Data As String
-        Dim COLHO As String
-        Dim Carrier_Code As String
+        Dim P_RECORD_TYPE As String
+        Dim P_SHIPAGENT_CODE As String
         Dim CP_VESSEL As String
         Dim CP_VOY As String
         Dim mm As Integer
         Dim tempMM() As String
         Dim temp As String
         Dim CallHHMM As String
-        Dim Lineno As String
+        Dim P_EXT_VOYAGE As String
 
         Dim CP_MASTER_NAME As String
-        Dim ArrivalDDMMYY As String
-        Dim BerthDDMMYY As String
-        Dim COLDA As String
-        Dim COLF As String
-        Dim PortArrival As String
-        Dim portfromcode As String
-        Dim COLG As String
+        Dim SH_Date As String
+        Dim ST_Date As String
+        Dim P_BTR_AGENT_CODE As String
+        Dim P_PIER_CODE As String
+        Dim P_RECORD_FORMAT As String
+        Dim P_PLATFORM As String
+        Dim P_PORT_LAST_CALL As String
         Dim portToCode As String
-        Dim COLY As String
-        Dim PrevCovoy As String
-        Dim COLH As String
-        Dim stremp As String
-        Dim CNI As String
-        Dim COLDH As String
-        Dim COLDJ As String
+        Dim P_AGENT_REF As String
+        Dim Callsign As String
+        Dim P_GATE As String
+        Dim P_FLAG As String
+        Dim P_NETWGT As String
+        Dim P_GROSS_WGT As String
+        Dim P_INT_BLNO As String
         Dim CNTNO As String
-        Dim GWEIGHT As String
-        Dim GWEIGHTs As String
-        Dim GWEIGHTi As String
+        Dim P_DEADWGT As String
+        Dim FullTon As String
+        Dim nDead As String
         Dim Unit As String
-        Dim Weight_NW As String
-        Dim NW_GW_CODE As String
+        Dim P_RECORD_TYPE_CODE As String
+        Dim P_CBM As String
 
         Data = ""
-        COLHO = ""
-        Carrier_Code = ""
+        P_RECORD_TYPE = ""
+        P_SHIPAGENT_CODE = ""
         CP_VOY = ""
-        Lineno = gen.FullSpace("", 10)
-        COLY = gen.FullSpace("", 8)
-        ArrivalDDMMYY = ""
+        P_EXT_VOYAGE = gen.FullSpace("", 10)
+        P_AGENT_REF = gen.FullSpace("", 8)
+        SH_Date = ""
         CallHHMM = ""
-        BerthDDMMYY = ""
-        PrevCovoy = ""
+        ST_Date = ""
+        Callsign = ""
         CP_VESSEL = ""
         CP_MASTER_NAME = ""
-        COLF = ""
+        P_PIER_CODE = ""
         portToCode = ""
-        portfromcode = ""
-        COLG = ""
-        COLH = ""
-        stremp = ""
-        CNI = ""
-        COLDH = ""
-        GWEIGHT = ""
-        COLDJ = ""
+        P_PLATFORM = ""
+        P_PORT_LAST_CALL = ""
+        P_GATE = ""
+        P_FLAG = ""
+        P_NETWGT = ""
+        P_GROSS_WGT = ""
+        P_DEADWGT = ""
+        P_INT_BLNO = ""
         CNTNO = ""
-        NW_GW_CODE = ""
+        P_CBM = ""
         Unit = ""
-        COLDA = ""
-        Weight_NW = ""
-        PortArrival = ""
-        GWEIGHTs = ""
-        GWEIGHTi = ""
+        P_BTR_AGENT_CODE = ""
+        P_RECORD_TYPE_CODE = ""
+        P_RECORD_FORMAT = ""
+        FullTon = ""
+        nDead = ""
 
         modGParam.SqlConn = Conn.OpenConnection("")
 
@@ -344,69 +343,69 @@ Partial Public Class frmCusrep_ex
                     Conn.CloseConnection(modGParam.SqlConn)
                 End Try
 
-                COLHO = gen.FullSpace("4", 1)
-                Carrier_Code = gen.FullSpace(Mid(dt.Rows(0)("shipagent_code").ToString, 1, 13), 13)
+                P_RECORD_TYPE = gen.FullSpace("4", 1)
+                P_SHIPAGENT_CODE = gen.FullSpace(Mid(dt.Rows(0)("shipagent_code").ToString, 1, 13), 13)
                 CP_VOY = gen.FullSpace(Mid(txVoy.Text, 1, 10), 10)
-                PrevCovoy = gen.FullSpace(Mid(cbCallsign.Text, 1, 7), 7)
-                Lineno = gen.FullSpace("", 10)
-                COLY = gen.FullSpace("", 8)
+                Callsign = gen.FullSpace(Mid(cbCallsign.Text, 1, 7), 7)
+                P_EXT_VOYAGE = gen.FullSpace("", 10)
+                P_AGENT_REF = gen.FullSpace("", 8)
                 CP_VESSEL = gen.FullSpace(Trim(txVessel.Text), 35)
                 CP_MASTER_NAME = gen.FullSpace(Trim(txMaster.Text), 35)
-                BerthDDMMYY = dtpBerth.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture)
-                ArrivalDDMMYY = dtpArrival.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture)
+                ST_Date = dtpBerth.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture)
+                SH_Date = dtpArrival.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture)
                 CallHHMM = dtpArrival.Value.ToString("HHmm")
                 portToCode = gen.FullSpace(txPOD.Text, 5)
-                portfromcode = gen.FullSpace(txPOD.Text, 5)
-                COLG = gen.FullSpace(Mid(txLastport.Text, 1, 2), 2)
-                COLH = gen.FullSpace(txLastport.Text, 5)
+                P_PLATFORM = gen.FullSpace(txPOD.Text, 5)
+                P_PORT_LAST_CALL = gen.FullSpace(Mid(txLastport.Text, 1, 2), 2)
+                P_GATE = gen.FullSpace(txLastport.Text, 5)
 
-                stremp = gen.FullSpace(txNational.Text, 2)
+                P_FLAG = gen.FullSpace(txNational.Text, 2)
                 temp = gen.FormatNumber(txNet.Text, "2")
                 tempMM = Split(temp, ".")
                 mm = UBound(tempMM)
-                CNI = gen.FullSpaceFront(tempMM(0), 7)
+                P_NETWGT = gen.FullSpaceFront(tempMM(0), 7)
                 temp = gen.FormatNumber(txGross.Text, "2")
                 tempMM = Split(temp, ".")
                 mm = UBound(tempMM)
-                COLDH = gen.FullSpaceFront(tempMM(0), 7)
+                P_GROSS_WGT = gen.FullSpaceFront(tempMM(0), 7)
 
                 temp = gen.FormatNumber(txDead.Text, "2")
                 tempMM = Split(temp, ".")
                 mm = UBound(tempMM)
                 If mm > 0 Then
-                    GWEIGHTs = gen.FullSpaceFront(tempMM(0), 12)
-                    GWEIGHTi = gen.FullZero(Mid(tempMM(1), 1, 3), 3)
+                    FullTon = gen.FullSpaceFront(tempMM(0), 12)
+                    nDead = gen.FullZero(Mid(tempMM(1), 1, 3), 3)
                 Else
-                    GWEIGHTs = gen.FullSpaceFront(tempMM(0), 12)
-                    GWEIGHTi = "000"
+                    FullTon = gen.FullSpaceFront(tempMM(0), 12)
+                    nDead = "000"
                 End If
-                GWEIGHT = GWEIGHTs & GWEIGHTi
+                P_DEADWGT = FullTon & nDead
 
-                COLDJ = gen.FullSpace(gen.FormatNumber(txMBLNo.Text, "2"), 4)
+                P_INT_BLNO = gen.FullSpace(gen.FormatNumber(txMBLNo.Text, "2"), 4)
                 CNTNO = gen.FullSpace(gen.FormatNumber(txContNo.Text, "2"), 5)
 
                 temp = gen.FormatNumber(txGWeight.Text, "2")
                 tempMM = Split(temp, ".")
                 mm = UBound(tempMM)
                 If mm > 0 Then
-                    GWEIGHTs = gen.FullSpaceFront(tempMM(0), 12)
-                    GWEIGHTi = gen.FullZero(Mid(tempMM(1), 1, 3), 3)
+                    FullTon = gen.FullSpaceFront(tempMM(0), 12)
+                    nDead = gen.FullZero(Mid(tempMM(1), 1, 3), 3)
                 Else
-                    GWEIGHTs = gen.FullSpaceFront(tempMM(0), 12)
-                    GWEIGHTi = "000"
+                    FullTon = gen.FullSpaceFront(tempMM(0), 12)
+                    nDead = "000"
                 End If
-                NW_GW_CODE = GWEIGHTs & GWEIGHTi
+                P_CBM = FullTon & nDead
 
                 Unit = gen.FullSpace(cbUnit.Text, 3)
-                COLDA = gen.FullZero("", 7)
-                Weight_NW = gen.FullSpace("C62", 3)
-                COLF = gen.FullSpace(Trim("22"), 2)
-                PortArrival = gen.FullSpace("", 4)
+                P_BTR_AGENT_CODE = gen.FullZero("", 7)
+                P_RECORD_TYPE_CODE = gen.FullSpace("C62", 3)
+                P_PIER_CODE = gen.FullSpace(Trim("22"), 2)
+                P_RECORD_FORMAT = gen.FullSpace("", 4)
                 Dim Filler As String = gen.FullSpace("", 23)
 
-                Data = COLHO & Carrier_Code & CP_VOY & PrevCovoy & Lineno & COLY & CP_VESSEL & CP_MASTER_NAME & BerthDDMMYY & ArrivalDDMMYY & CallHHMM
-                Data = Data & portToCode & portfromcode & COLG & COLH & stremp & CNI & COLDH & GWEIGHT & COLDJ & CNTNO & NW_GW_CODE & Unit
-                Data = Data & COLDA & Weight_NW & COLF & PortArrival & Filler
+                Data = P_RECORD_TYPE & P_SHIPAGENT_CODE & CP_VOY & Callsign & P_EXT_VOYAGE & P_AGENT_REF & CP_VESSEL & CP_MASTER_NAME & ST_Date & SH_Date & CallHHMM
+                Data = Data & portToCode & P_PLATFORM & P_PORT_LAST_CALL & P_GATE & P_FLAG & P_NETWGT & P_GROSS_WGT & P_DEADWGT & P_INT_BLNO & CNTNO & P_CBM & Unit
+                Data = Data & P_BTR_AGENT_CODE & P_RECORD_TYPE_CODE & P_PIER_CODE & P_RECORD_FORMAT & Filler
 
                 If (System.IO.File.Exists(sFileName) = True) Then
                     Wlog.AppendLog(sFileName, Data)
