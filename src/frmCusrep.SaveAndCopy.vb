@@ -25,9 +25,9 @@ Partial Public Class frmCusrep
                 Dim maxseq As Integer
                 Dim strchk As String
                 Dim chk As Integer
-                Dim strccsign As String
-                Dim strhman As String
-                Dim struser As String
+                Dim cSelect As String
+                Dim cMan_tran As String
+                Dim cHman_tran As String
                 Dim strbapa As String
                 Dim strmsg As String
 
@@ -184,10 +184,10 @@ Partial Public Class frmCusrep
 
                     If Success = True Then
                         Dim dSet As New DataSet
-                        Dim dtStaffs As New DataTable
-                        strccsign = ""
-                        strhman = ""
-                        struser = ""
+                        Dim tmpDt As New DataTable
+                        cSelect = ""
+                        cMan_tran = ""
+                        cHman_tran = ""
                         strbapa = ""
                         strmsg = ""
 
@@ -200,14 +200,14 @@ Partial Public Class frmCusrep
                         modGParam.strsql &= " and processing_indicator = '" & .cbProcess.SelectedValue.ToString.Replace("'", "''") & "' and port_of_discharge = '" & .txPOD.Text.Replace("'", "''") & "' and ( year(arrival_date) = " & .dtpArrival.Value.ToString("yyyy", System.Globalization.CultureInfo.InvariantCulture) & " and month(arrival_date) = " & .dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & .dtpArrival.Value.ToString("dd") & " )"
 
                         dSet = Conn.SelectDataset(modGParam.strsql, "vessel_edi1", SqlConn)
-                        dtStaffs = dSet.Tables("vessel_edi1")
-                        If dtStaffs.Rows.Count > 0 Then
-                            strccsign = dtStaffs.Rows(0).Item("c_select").ToString
-                            strhman = dtStaffs.Rows(0).Item("mman_tran").ToString
-                            struser = dtStaffs.Rows(0).Item("hman_tran").ToString
-                            strbapa = dtStaffs.Rows(0).Item("baplie_tran").ToString
+                        tmpDt = dSet.Tables("vessel_edi1")
+                        If tmpDt.Rows.Count > 0 Then
+                            cSelect = tmpDt.Rows(0).Item("c_select").ToString
+                            cMan_tran = tmpDt.Rows(0).Item("mman_tran").ToString
+                            cHman_tran = tmpDt.Rows(0).Item("hman_tran").ToString
+                            strbapa = tmpDt.Rows(0).Item("baplie_tran").ToString
                             strmsg = ""
-                            If UCase(Trim(strhman)) = "Y" Then
+                            If UCase(Trim(cMan_tran)) = "Y" Then
                                 strSQL = "Update mman_edi set berth_no = '" & .txBerthNo.Text.Replace("'", "''") & "'"
                                 strSQL &= " where callsign = '" & .cbCallsign.Text.Replace("'", "''") & "' and voyage = '" & .txVoy.Text.Replace("'", "''") & "'"
                                 strSQL &= " and port_of_discharge = '" & .txPOD.Text.Replace("'", "''") & "' "
@@ -215,7 +215,7 @@ Partial Public Class frmCusrep
                                 complete = Conn.Update_Insert_Delete_Data(strSQL, SqlConn)
                             End If
                             strmsg = ""
-                            If UCase(Trim(struser)) = "Y" Then
+                            If UCase(Trim(cHman_tran)) = "Y" Then
                                 strSQL = "Update hman_edi set berth_no = '" & .txBerthNo.Text.Replace("'", "''") & "'"
                                 strSQL &= " where callsign = '" & .cbCallsign.Text.Replace("'", "''") & "' and voyage = '" & .txVoy.Text.Replace("'", "''") & "'"
                                 strSQL &= " and ( year(arrival_date) = " & .dtpArrival.Value.ToString("yyyy", System.Globalization.CultureInfo.InvariantCulture) & " and month(arrival_date) = " & .dtpArrival.Value.ToString("MM") & " and day(arrival_date) = " & .dtpArrival.Value.ToString("dd") & " )"
