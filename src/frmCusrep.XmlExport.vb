@@ -13,24 +13,24 @@ Partial Public Class frmCusrep
     ''' afterwards.
     ''' </summary>
     Private Sub btnExport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnExport.Click
-        Dim str_filename As String = ""
+        Dim sSql As String = ""
         Dim str_filename_temp As String = ""
         Dim str1 As String = ""
         Dim str As String = ""
-        Dim import1 As String
-        Dim import2 As String
-        Dim export1 As String
-        Dim export2 As String
+        Dim sNetWhole As String
+        Dim sNetFraction As String
+        Dim sWeightWhole As String
+        Dim sWeightFraction As String
         Dim ds As New DataSet
         Dim dt As New DataTable
 
 
         Try
-            str_filename = " Select * from profile "
+            sSql = " Select * from profile "
 
             'Open Connection
             SqlConn = Conn.OpenConnection("")
-            ds = Conn.SelectDataset(str_filename, "Type", SqlConn)
+            ds = Conn.SelectDataset(sSql, "Type", SqlConn)
             dt = ds.Tables("Type")
 
             ' Only the last profile row's path is kept.
@@ -148,28 +148,28 @@ Partial Public Class frmCusrep
             Dim Netwei As Array = Split(txNet.Text, ".")
 
             If UBound(Netwei) > 0 Then
-                import1 = Netwei(0)
-                import2 = gen.FullZero(Mid(Netwei(1), 1, 3), 3)
+                sNetWhole = Netwei(0)
+                sNetFraction = gen.FullZero(Mid(Netwei(1), 1, 3), 3)
             Else
                 If UBound(Netwei) = 0 Then
-                    import1 = Netwei(0)
-                    import2 = "000"
+                    sNetWhole = Netwei(0)
+                    sNetFraction = "000"
                 End If
             End If
 
 
-            ' Gross tonnage goes into the export1/export2 pair, and net tonnage into
-            ' import1/import2.
+            ' Gross tonnage goes into the sWeightWhole/sWeightFraction pair, and net tonnage into
+            ' sNetWhole/sNetFraction.
             txGross.Text = gen.FormatNumber(txGross.Text, "2")
             Dim Grossw As Array = Split(txGross.Text, ".")
 
             If UBound(Grossw) > 0 Then
-                export1 = Grossw(0)
-                export2 = gen.FullZero(Mid(Grossw(1), 1, 3), 3)
+                sWeightWhole = Grossw(0)
+                sWeightFraction = gen.FullZero(Mid(Grossw(1), 1, 3), 3)
             Else
                 If UBound(Grossw) = 0 Then
-                    export1 = Grossw(0)
-                    export2 = "000"
+                    sWeightWhole = Grossw(0)
+                    sWeightFraction = "000"
                 End If
             End If
 
@@ -184,7 +184,7 @@ Partial Public Class frmCusrep
 
             ' The 17- and 8-wide blank fields keep the later columns at their fixed offsets.
             str1 = str1 & gen.FullSpace(txMaster.Text, 70) & gen.FullSpace(txNational.Text, 2) & gen.FullSpace("", 17) _
-                   & gen.FullSpace("", 8) & gen.FullSpaceFront(import1, 11) & gen.FullSpace(import2, 3) & gen.FullSpaceFront(export1, 11) & gen.FullSpace(export2, 3)
+                   & gen.FullSpace("", 8) & gen.FullSpaceFront(sNetWhole, 11) & gen.FullSpace(sNetFraction, 3) & gen.FullSpaceFront(sWeightWhole, 11) & gen.FullSpace(sWeightFraction, 3)
 
             str1 = str1 & gen.FullSpaceFront(txDead.Text, 18) & gen.FullSpace(txShipIMO.Text, 10) & gen.FullSpace(txUserid.Text, 35)
 
@@ -199,12 +199,12 @@ Partial Public Class frmCusrep
             Grossw = Split(txGWeight.Text, ".")
 
             If UBound(Grossw) > 0 Then
-                export1 = Grossw(0)
-                export2 = gen.FullZero(Mid(Grossw(1), 1, 3), 3)
+                sWeightWhole = Grossw(0)
+                sWeightFraction = gen.FullZero(Mid(Grossw(1), 1, 3), 3)
             Else
                 If UBound(Grossw) = 0 Then
-                    export1 = Grossw(0)
-                    export2 = "000"
+                    sWeightWhole = Grossw(0)
+                    sWeightFraction = "000"
                 End If
             End If
 
@@ -216,7 +216,7 @@ Partial Public Class frmCusrep
                 & gen.FullSpace(txBerthNo.Text, 5) & gen.FullSpace(txLastport.Text, 5)
 
             str = str & gen.FullSpace(txNextport.Text, 5) & gen.FullSpace(gen.FormatNumber(txMBLNo.Text, "2"), 5) & gen.FullSpace(gen.FormatNumber(txHBLNo.Text, "2"), 5) _
-                & gen.FullSpace(gen.FormatNumber(txContNo.Text, "2"), 6) & gen.FullSpaceFront(export1, 8) & gen.FullSpace(export2, 3) _
+                & gen.FullSpace(gen.FormatNumber(txContNo.Text, "2"), 6) & gen.FullSpaceFront(sWeightWhole, 8) & gen.FullSpace(sWeightFraction, 3) _
                 & gen.FullSpace(cbUnit.Text, 3)
 
 
