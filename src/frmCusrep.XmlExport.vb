@@ -310,7 +310,7 @@ Partial Public Class frmCusrep
         Dim ds As New DataSet
         Dim dt As New DataTable
         Dim Xmlcon As XML_Converter
-        Dim Profile As String
+        Dim sql As String
         Dim OutPath As String = ""
         Dim sName As String = ""
         Dim sDateFrom As String = ""
@@ -328,8 +328,8 @@ Partial Public Class frmCusrep
             'Open Connection
             SqlConn = Conn.OpenConnection("")
 
-            Profile = "select * from Profile "
-            ds = Conn.SelectDataset(Profile, "Profile", SqlConn)
+            sql = "select * from Profile "
+            ds = Conn.SelectDataset(sql, "Profile", SqlConn)
             dt = ds.Tables("Profile")
             ' The last profile row wins. A blank pathXMLFile falls back to sPathXML.
             For Each dr In dt.Rows
