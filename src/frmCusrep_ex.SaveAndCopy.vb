@@ -9,7 +9,7 @@ Partial Public Class frmCusrep_ex
     ''' new report is inserted; otherwise the existing reference is updated.
     ''' </summary>
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-        Dim sINT_sSQL As String = ""
+        Dim strdetSQL As String = ""
 
         Dim sHead_sSQL As String = ""
         Dim sHead_Reference As String = ""
@@ -161,22 +161,22 @@ Partial Public Class frmCusrep_ex
 
                 SqlConn = Conn.OpenConnection("")
 
-                sINT_sSQL = ""
+                strdetSQL = ""
                 ' iNum starts at 0, so a new report always gets a single detail row with seq_no 1.
                 iNum = iNum + 1
 
-                sINT_sSQL = "Insert INTO cusrep_det_edi(seq_no,reference_no,port_of_discharge, last_port, no_mbl, no_hbl, no_container, gwt, unit_of_wt, "
-                sINT_sSQL = sINT_sSQL & "message_function, voyage, arrival_date, ad_date, ad_no, next_port,"
-                sINT_sSQL = sINT_sSQL & "update_by, update_date, flag_accept, last_entry, active_status, flag_accept_bkk, flag_accept_lcb, flag_accept_md, flag_accept_b2b)values"
-                sINT_sSQL = sINT_sSQL & "(" & iNum.ToString & ",'" & sHead_Reference & "','" & txPOD.Text.Replace("'", "''") & "','" & txLastport.Text.Replace("'", "''") & "','"
-                sINT_sSQL = sINT_sSQL & gen.FormatNumber(txMBLNo.Text, "2").Replace("'", "''") & "','" & gen.FormatNumber(txHBLNo.Text, "2").Replace("'", "''") & "','" & gen.FormatNumber(txContNo.Text, "2").Replace("'", "''") & "','"
-                sINT_sSQL = sINT_sSQL & gen.FormatNumber(txGWeight.Text, "2").Replace("'", "''") & "','" & cbUnit.Text.Replace("'", "''") & "','" & cbMessage.SelectedValue.ToString.Replace("'", "''") & "','" & txVoy.Text.Replace("'", "''") & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
+                strdetSQL = "Insert INTO cusrep_det_edi(seq_no,reference_no,port_of_discharge, last_port, no_mbl, no_hbl, no_container, gwt, unit_of_wt, "
+                strdetSQL = strdetSQL & "message_function, voyage, arrival_date, ad_date, ad_no, next_port,"
+                strdetSQL = strdetSQL & "update_by, update_date, flag_accept, last_entry, active_status, flag_accept_bkk, flag_accept_lcb, flag_accept_md, flag_accept_b2b)values"
+                strdetSQL = strdetSQL & "(" & iNum.ToString & ",'" & sHead_Reference & "','" & txPOD.Text.Replace("'", "''") & "','" & txLastport.Text.Replace("'", "''") & "','"
+                strdetSQL = strdetSQL & gen.FormatNumber(txMBLNo.Text, "2").Replace("'", "''") & "','" & gen.FormatNumber(txHBLNo.Text, "2").Replace("'", "''") & "','" & gen.FormatNumber(txContNo.Text, "2").Replace("'", "''") & "','"
+                strdetSQL = strdetSQL & gen.FormatNumber(txGWeight.Text, "2").Replace("'", "''") & "','" & cbUnit.Text.Replace("'", "''") & "','" & cbMessage.SelectedValue.ToString.Replace("'", "''") & "','" & txVoy.Text.Replace("'", "''") & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
                 ' A new detail row starts with flag_accept and all four site accept flags 'N', and
                 ' last_entry and active_status 'Y'. The status boxes are set to "New" below to
                 ' match.
-                sINT_sSQL = sINT_sSQL & dtpBerth.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','" & txBerthNo.Text.Replace("'", "''") & "','" & txNextport.Text.Replace("'", "''") & "','" & sLoginUser.Replace("'", "''") & "',getdate(),'N','Y','Y','N','N','N','N')"
+                strdetSQL = strdetSQL & dtpBerth.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','" & txBerthNo.Text.Replace("'", "''") & "','" & txNextport.Text.Replace("'", "''") & "','" & sLoginUser.Replace("'", "''") & "',getdate(),'N','Y','Y','N','N','N','N')"
 
-                bSSQL = Conn.Update_Insert_Delete_Data(sINT_sSQL, SqlConn)
+                bSSQL = Conn.Update_Insert_Delete_Data(strdetSQL, SqlConn)
 
                 ' Only the detail insert result decides whether the form takes the new reference.
                 ' The header insert result has already been overwritten in bSSQL by this point.
@@ -219,13 +219,13 @@ Partial Public Class frmCusrep_ex
 
                 '*** Update Detail TB ***
 
-                sINT_sSQL = "Update cusrep_det_edi Set voyage = '" & txVoy.Text.Replace("'", "''") & "',arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',next_port = '" & txNextport.Text.Replace("'", "''") & "'"
-                sINT_sSQL = sINT_sSQL & ",ad_date = '" & dtpBerth.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',last_port = '" & txLastport.Text.Replace("'", "''") & "',no_mbl = '" & gen.FormatNumber(txMBLNo.Text, "2").Replace("'", "''") & "',no_hbl = '" & gen.FormatNumber(txHBLNo.Text, "2").Replace("'", "''") & "',no_container = '" & gen.FormatNumber(txContNo.Text, "2").Replace("'", "''") & "'"
-                sINT_sSQL = sINT_sSQL & ",gwt = '" & gen.FormatNumber(txGWeight.Text, "2").Replace("'", "''") & "', unit_of_wt = '" & cbUnit.Text.Replace("'", "''") & "',message_function = '" & cbMessage.SelectedValue.ToString().Replace("'", "''") & "',ad_no = '" & txBerthNo.Text.Replace("'", "''") & "'"
-                sINT_sSQL = sINT_sSQL & ",update_by = '" & Trim(sLoginUser).Replace("'", "''") & "'"
-                sINT_sSQL = sINT_sSQL & ",update_date = getdate() "
-                sINT_sSQL = sINT_sSQL & " Where reference_no = '" & txRefno.Text.Replace("'", "''") & "'"
-                bSSQL = Conn.Update_Insert_Delete_Data(sINT_sSQL, SqlConn)
+                strdetSQL = "Update cusrep_det_edi Set voyage = '" & txVoy.Text.Replace("'", "''") & "',arrival_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',next_port = '" & txNextport.Text.Replace("'", "''") & "'"
+                strdetSQL = strdetSQL & ",ad_date = '" & dtpBerth.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',last_port = '" & txLastport.Text.Replace("'", "''") & "',no_mbl = '" & gen.FormatNumber(txMBLNo.Text, "2").Replace("'", "''") & "',no_hbl = '" & gen.FormatNumber(txHBLNo.Text, "2").Replace("'", "''") & "',no_container = '" & gen.FormatNumber(txContNo.Text, "2").Replace("'", "''") & "'"
+                strdetSQL = strdetSQL & ",gwt = '" & gen.FormatNumber(txGWeight.Text, "2").Replace("'", "''") & "', unit_of_wt = '" & cbUnit.Text.Replace("'", "''") & "',message_function = '" & cbMessage.SelectedValue.ToString().Replace("'", "''") & "',ad_no = '" & txBerthNo.Text.Replace("'", "''") & "'"
+                strdetSQL = strdetSQL & ",update_by = '" & Trim(sLoginUser).Replace("'", "''") & "'"
+                strdetSQL = strdetSQL & ",update_date = getdate() "
+                strdetSQL = strdetSQL & " Where reference_no = '" & txRefno.Text.Replace("'", "''") & "'"
+                bSSQL = Conn.Update_Insert_Delete_Data(strdetSQL, SqlConn)
 
 
                 ' The berth number is copied to the related records only after the detail update
