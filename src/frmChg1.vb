@@ -64,7 +64,7 @@ Public Class frmChg1
     Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         If lsUpdate.CheckedItems.Count > 0 Then
             Dim i As Integer
-            Dim r_str As Integer
+            Dim ichk As Integer
             Dim nQuery, sContNo, Qstr As String
             Dim flag As Boolean
             Dim Qstr2 As String
@@ -87,16 +87,16 @@ Public Class frmChg1
                     ref = ""
                     SqlConn = Conn.OpenConnection("")
 
-                    r_str = 0
+                    ichk = 0
 
                     ref = lsUpdate.Items(i).SubItems(1).Text
                     sContNo = lsUpdate.Items(i).SubItems(2).Text
 
                     ' A container already in the target manifest is skipped, so repeated imports
                     ' never duplicate it and never overwrite the existing row.
-                    r_str = Conn.SelectData("Select * From baplie_bl_edi Where reference_no = '" & Replace(sReferenceNo, "'", "''") & "' and container_no = '" & Replace(sContNo, "'", "''") & "' ", "cnt", SqlConn)
+                    ichk = Conn.SelectData("Select * From baplie_bl_edi Where reference_no = '" & Replace(sReferenceNo, "'", "''") & "' and container_no = '" & Replace(sContNo, "'", "''") & "' ", "cnt", SqlConn)
 
-                    If r_str > 0 Then
+                    If ichk > 0 Then
                         Conn.CloseConnection(SqlConn)
                     Else
 
@@ -169,62 +169,62 @@ Public Class frmChg1
     ''' nothing, but the date range and the container action filter are always applied.
     ''' </summary>
     Private Sub btList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btList.Click
-        Dim sCallsign As String = ""
+        Dim sWhere As String = ""
         Dim sQStr As String = ""
         If cbRefno.Text <> "" Then
             If sCaseSelect = "VSED" Then
-                sCallsign = sCallsign & " and cusrep_edi.reference_no = '" & Replace(cbRefno.Text, "'", "''") & "'"
+                sWhere = sWhere & " and cusrep_edi.reference_no = '" & Replace(cbRefno.Text, "'", "''") & "'"
             Else
-                If sCallsign = "" Then
-                    sCallsign = sCallsign & " and baplie_edi.reference_no = '" & Replace(cbRefno.Text, "'", "''") & "'"
+                If sWhere = "" Then
+                    sWhere = sWhere & " and baplie_edi.reference_no = '" & Replace(cbRefno.Text, "'", "''") & "'"
                 Else
-                    sCallsign = sCallsign & " and baplie_edi.reference_no = '" & Replace(cbRefno.Text, "'", "''") & "'"
+                    sWhere = sWhere & " and baplie_edi.reference_no = '" & Replace(cbRefno.Text, "'", "''") & "'"
                 End If
             End If
         End If
 
         If cbCallsign.Text <> "" Then
-            If sCallsign = "" Then
-                sCallsign = sCallsign & " and baplie_bl_edi.second_vessel_callsign = '" & Replace(Convert.ToString(cbCallsign.SelectedValue), "'", "''") & "'"
+            If sWhere = "" Then
+                sWhere = sWhere & " and baplie_bl_edi.second_vessel_callsign = '" & Replace(Convert.ToString(cbCallsign.SelectedValue), "'", "''") & "'"
             Else
                 ' The filter uses SelectedValue, the bare callsign, and not the displayed
                 ' "callsign | vessel" text.
-                sCallsign = sCallsign & " and baplie_bl_edi.second_vessel_callsign = '" & Replace(Convert.ToString(cbCallsign.SelectedValue), "'", "''") & "'"
+                sWhere = sWhere & " and baplie_bl_edi.second_vessel_callsign = '" & Replace(Convert.ToString(cbCallsign.SelectedValue), "'", "''") & "'"
 
             End If
         End If
         If txVoy.Text <> "" Then
-            If sCallsign = "" Then
-                sCallsign = " and baplie_bl_edi.second_voyage_no = '" & Replace(txVoy.Text, "'", "''") & "'"
+            If sWhere = "" Then
+                sWhere = " and baplie_bl_edi.second_voyage_no = '" & Replace(txVoy.Text, "'", "''") & "'"
             Else
-                sCallsign = sCallsign & " and baplie_bl_edi.second_voyage_no = '" & Replace(txVoy.Text, "'", "''") & "'"
+                sWhere = sWhere & " and baplie_bl_edi.second_voyage_no = '" & Replace(txVoy.Text, "'", "''") & "'"
             End If
         End If
 
         If sCaseSelect = "VSED" Then
-            sCallsign = sCallsign & " and (cusrep_det_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "' and cusrep_det_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
+            sWhere = sWhere & " and (cusrep_det_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "' and cusrep_det_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
         Else
-            If sCallsign = "" Then
+            If sWhere = "" Then
                 ' The range runs from the first second of the From day to the last second of the
                 ' To day.
-                sCallsign = " and (baplie_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "' and baplie_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
+                sWhere = " and (baplie_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "' and baplie_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
 
             Else
-                sCallsign = sCallsign & " and (baplie_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "' and baplie_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
+                sWhere = sWhere & " and (baplie_edi.arrival_date >= '" & dtpArrival.Value.ToString("yyyy-MM-dd 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "' and baplie_edi.arrival_date <= '" & dtpTo.Value.ToString("yyyy-MM-dd 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "')"
             End If
         End If
 
-        If sCallsign = "" Then
+        If sWhere = "" Then
             ' This is the same container_action filter as in SetGrid, so every listed manifest has
             ' containers to offer.
-            sCallsign = " and baplie_bl_edi.container_action in ('6','7') "
+            sWhere = " and baplie_bl_edi.container_action in ('6','7') "
 
         Else
-            sCallsign = sCallsign & " and baplie_bl_edi.container_action in ('6','7') "
+            sWhere = sWhere & " and baplie_bl_edi.container_action in ('6','7') "
 
         End If
 
-        sQStr = sStr & sCallsign
+        sQStr = sStr & sWhere
 
         SqlConn = Conn.OpenConnection("")
         sSQLrec = Conn.SelectDataset(sQStr, sCaseSelect, SqlConn)
@@ -370,9 +370,9 @@ Public Class frmChg1
     Private Sub cbCallsign_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbCallsign.Leave
         Dim S As String = ""
 
-        Dim Port As String()
-        Port = Split(cbCallsign.Text, "|")
-        S = " Select callsign as Show,callsign  from callsign Where callsign = '" & Replace(Port(0), "'", "''") & "'"
+        Dim Ary As String()
+        Ary = Split(cbCallsign.Text, "|")
+        S = " Select callsign as Show,callsign  from callsign Where callsign = '" & Replace(Ary(0), "'", "''") & "'"
 
         Set_Dropdown(S, "callsign", cbCallsign, "callsign", "callsign")
 
@@ -385,9 +385,9 @@ Public Class frmChg1
     Private Sub cbCallsign_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbCallsign.LostFocus
         Dim S As String = ""
 
-        Dim Port As String()
-        Port = Split(cbCallsign.Text, "|")
-        S = " Select callsign as Show,callsign  from callsign Where callsign = '" & Replace(Port(0), "'", "''") & "'"
+        Dim Ary As String()
+        Ary = Split(cbCallsign.Text, "|")
+        S = " Select callsign as Show,callsign  from callsign Where callsign = '" & Replace(Ary(0), "'", "''") & "'"
         Set_Dropdown(S, "callsign", cbCallsign, "callsign", "callsign")
 
     End Sub
