@@ -100,10 +100,10 @@ Public Class frmChg2
                         Conn.CloseConnection(SqlConn)
                     Else
                         sSqlchk = "Select max(seq_no) as maxs From hman_bl_edi Where reference_no = '" & SqlText(sReferenceNo) & "' "
-                        Dim asp As New DataSet
+                        Dim Data As New DataSet
                         Dim ds As New DataTable
-                        asp = Conn.SelectDataset(sSqlchk, "max", SqlConn)
-                        ds = asp.Tables("max")
+                        Data = Conn.SelectDataset(sSqlchk, "max", SqlConn)
+                        ds = Data.Tables("max")
                         ' The new bill goes after the highest seq_no in the open manifest, e.g.
                         ' max 7 gives 8. With no bills, max returns NULL, CInt of the empty text
                         ' throws and the sequence starts at 1.
@@ -169,16 +169,16 @@ Public Class frmChg2
     ''' </summary>
     Private Sub btList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btList.Click
         Dim sWhere As String = ""
-        Dim sSql, sSeq, sRefno, svoyage, sVesle, sDepdate, sPod, sAgent, sCallsign As String
+        Dim sSql, sSeq, sRefno, svoyage, sVesle, sArrDate, sProcessIndicator, sAgent, sPortOfDischarge As String
         sSql = ""
         sSeq = ""
         sRefno = ""
         svoyage = ""
         sVesle = ""
-        sDepdate = ""
-        sPod = ""
+        sArrDate = ""
+        sProcessIndicator = ""
         sAgent = ""
-        sCallsign = ""
+        sPortOfDischarge = ""
         If cbRefno.Text <> "" Then
             ' The VSED base query already ends in a WHERE join, so its filters start with "and".
             ' Other sources start with "Where" on the first filter.
@@ -245,29 +245,29 @@ Public Class frmChg2
             sSeq = dr("seq_no").ToString
             sRefno = dr("reference_no").ToString
             svoyage = dr("voyage").ToString
-            Dim asp As New DataSet
+            Dim Data As New DataSet
             Dim ds As New DataTable
             Dim sSqlc As String
             sSqlc = " Select * from callsign where callsign = '" & SqlText(dr("callsign").ToString) & "'"
-            asp = Conn.SelectDataset(sSqlc, "Callsign", SqlConn)
-            ds = asp.Tables("Callsign")
+            Data = Conn.SelectDataset(sSqlc, "Callsign", SqlConn)
+            ds = Data.Tables("Callsign")
             sVesle = ""
             For Each myrow In ds.Rows
                 sVesle = myrow("vessel").ToString
             Next
-            sDepdate = CDate(dr("arrival_date").ToString).ToString("dd/MM/yyyy HH:mm:ss")
-            sPod = dr("processing_indicator").ToString
-            If sPod = "22" Then
-                sPod = "Export"
-            ElseIf sPod = "23" Then
-                sPod = "Import"
-            ElseIf sPod = "24" Then
-                sPod = "Transit"
-            ElseIf sPod = "28" Then
-                sPod = "Transhiment"
+            sArrDate = CDate(dr("arrival_date").ToString).ToString("dd/MM/yyyy HH:mm:ss")
+            sProcessIndicator = dr("processing_indicator").ToString
+            If sProcessIndicator = "22" Then
+                sProcessIndicator = "Export"
+            ElseIf sProcessIndicator = "23" Then
+                sProcessIndicator = "Import"
+            ElseIf sProcessIndicator = "24" Then
+                sProcessIndicator = "Transit"
+            ElseIf sProcessIndicator = "28" Then
+                sProcessIndicator = "Transhiment"
             End If
-            ' Despite its name, sCallsign carries port_of_discharge for the POD column.
-            sCallsign = dr("port_of_discharge").ToString
+            ' sPortOfDischarge carries port_of_discharge for the POD column.
+            sPortOfDischarge = dr("port_of_discharge").ToString
             If sCaseSelect = "MMAN" Then
                 sAgent = dr("company_tax_no").ToString
             Else
@@ -275,8 +275,8 @@ Public Class frmChg2
             End If
             Dim sSqly As String
             sSqly = " Select * from shipagent where tax_id = '" & SqlText(dr("company_tax_no").ToString) & "'"
-            asp = Conn.SelectDataset(sSqly, "shipagent", SqlConn)
-            ds = asp.Tables("shipagent")
+            Data = Conn.SelectDataset(sSqly, "shipagent", SqlConn)
+            ds = Data.Tables("shipagent")
             ' When a shipagent row matches, its name replaces the tax number shown.
             For Each myrow In ds.Rows
                 sAgent = myrow("shipagent_name").ToString
@@ -284,7 +284,7 @@ Public Class frmChg2
             ' Order must match the lsSelect columns. Seq, processing indicator and POD sit in
             ' zero-width columns, and the reference number must stay at index 1 for
             ' lsSelect_Click.
-            AnyData = New String() {sSeq, sRefno, svoyage, sVesle, sPod, sDepdate, sCallsign, sAgent}
+            AnyData = New String() {sSeq, sRefno, svoyage, sVesle, sProcessIndicator, sArrDate, sPortOfDischarge, sAgent}
             wItem = New ListViewItem(AnyData)
             lsSelect.Items.Add(wItem)
         Next
@@ -360,7 +360,7 @@ Public Class frmChg2
         End If
     End Sub
     Private Sub SetGrid(ByVal ReferenceNo As String)
-        Dim sSql, sCalls, sch, sBLno, sPol, sRemark As String
+        Dim sSql, sCneeCountry, sContNo, sBLno, sPol, sConsignee As String
         sSql = ""
         ' Only bills with cargo_movment 3, 7 or L and label_status 'A' are offered. The CAST sorts
         ' seq_no numerically, so 2 comes before 10.
@@ -372,13 +372,13 @@ Public Class frmChg2
         For Each dr In dt.Rows
             sBLno = ""
             sPol = ""
-            sRemark = ""
-            sCalls = ""
-            sch = ""
+            sConsignee = ""
+            sCneeCountry = ""
+            sContNo = ""
             sBLno = dr("bl_no").ToString
             sPol = dr("pol").ToString
-            sRemark = dr("cnee_detail").ToString
-            sCalls = dr("cnee_country").ToString
+            sConsignee = dr("cnee_detail").ToString
+            sCneeCountry = dr("cnee_country").ToString
             Dim Data As New DataSet
             Dim ds As New DataTable
             Dim sSqlc As String = ""
@@ -387,15 +387,15 @@ Public Class frmChg2
             ds = Data.Tables("Callsign")
             For Each myrow In ds.Rows
                 ' All container numbers of one bill are joined with commas into a single cell.
-                If sch = "" Then
-                    sch = myrow("container_no").ToString
+                If sContNo = "" Then
+                    sContNo = myrow("container_no").ToString
                 Else
-                    sch += "," & myrow("container_no").ToString
+                    sContNo += "," & myrow("container_no").ToString
                 End If
             Next
             ' The first cell is blank under the checkbox column. The reference goes to hidden
             ' column 1 and the BL number to column 2, which Button1_Click_1 reads back.
-            AnyData = New String() {"", ReferenceNo, sBLno, sPol, sRemark, sCalls, sch}
+            AnyData = New String() {"", ReferenceNo, sBLno, sPol, sConsignee, sCneeCountry, sContNo}
             wItem = New ListViewItem(AnyData)
             lsUpdate.Items.Add(wItem)
         Next
