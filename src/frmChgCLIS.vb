@@ -90,8 +90,8 @@ Public Class frmChgCLIS
                 Dim arrival_date As String = ""
                 Dim shipagent_tax_id As String = ""
                 Dim shipagent_branch As String = ""
-                Dim pod As String = ""
-                Dim sha_tarikh As String = ""
+                Dim pod_pol As String = ""
+                Dim mod_of_transport As String = ""
                 Dim refer_referenceno As String = ""
 
                 ' SubItems(1) of a checked container is the manifest it was listed from, which
@@ -158,14 +158,14 @@ Public Class frmChgCLIS
                         ' the pol column, for 23 the pod column. Any other indicator leaves it
                         ' empty.
                         If processing_indicator = "22" Then
-                            pod = rowTax2("pol").ToString
+                            pod_pol = rowTax2("pol").ToString
                         ElseIf processing_indicator = "23" Then
-                            pod = rowTax2("pod").ToString
+                            pod_pol = rowTax2("pod").ToString
                         End If
                     Next
 
                     ' This value is written into the mod_of_transport column.
-                    sha_tarikh = "1"
+                    mod_of_transport = "1"
                 Next
 
                 ' Updaterefno is called only when the header insert reports success.
@@ -181,7 +181,7 @@ Public Class frmChgCLIS
                 ' dd/MM/yyyy format used on screen. If no baplie_edi row matched, arrival_date is
                 ' still empty and CDate throws.
                 sSQL = sSQL + SqlText(shipagent_tax_id) & "','" & SqlText(shipagent_branch) & "','" & SqlText(callsign) & "','" & SqlText(vessel) & "','" & SqlText(voyage) & "','" & CDate(arrival_date).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
-                sSQL = sSQL + SqlText(pod) & "','" & SqlText(processing_indicator) & "','" & sha_tarikh & "','" & SqlText(xml_user_id) & "','N','" & SqlText(sLoginUser) & "',getdate(),'" & SqlText(refer_referenceno) & "')"
+                sSQL = sSQL + SqlText(pod_pol) & "','" & SqlText(processing_indicator) & "','" & mod_of_transport & "','" & SqlText(xml_user_id) & "','N','" & SqlText(sLoginUser) & "',getdate(),'" & SqlText(refer_referenceno) & "')"
                 bComplete = Conn.Update_Insert_Delete_Data(sSQL, SqlConn)
 
                 If bComplete = True Then
@@ -197,7 +197,7 @@ Public Class frmChgCLIS
 
             For x As Integer = 0 To lsUpdate.Items.Count - 1
                 If lsUpdate.Items(x).Checked Then
-                    Dim dr_det As String = ""
+                    Dim sSQLdet As String = ""
                     Dim sConRefecode As String = ""
                     Dim sConOper As String = ""
                     Dim sConOperB As String = ""
@@ -253,9 +253,9 @@ Public Class frmChgCLIS
 
                         Conn.CloseConnection(SqlConn)
                         SqlConn = Conn.OpenConnection("")
-                        dr_det = "Insert INTO rmman_edi_det(reference_no,seq_no,doctype,operator_tax_no,operator_branch,container_no,last_entry,last_user,last_update,label_status)values"
-                        dr_det = dr_det + "('" & SqlText(sReferenceNo) & "'," & iSeq.ToString & ",'" & sDoc & "','" & SqlText(sConOper) & "','" & SqlText(sConOperB) & "','" & SqlText(sConNo) & "','N','" & SqlText(sLoginUser) & "',getdate(),'N')"
-                        bComplete = Conn.Update_Insert_Delete_Data(dr_det, SqlConn)
+                        sSQLdet = "Insert INTO rmman_edi_det(reference_no,seq_no,doctype,operator_tax_no,operator_branch,container_no,last_entry,last_user,last_update,label_status)values"
+                        sSQLdet = sSQLdet + "('" & SqlText(sReferenceNo) & "'," & iSeq.ToString & ",'" & sDoc & "','" & SqlText(sConOper) & "','" & SqlText(sConOperB) & "','" & SqlText(sConNo) & "','N','" & SqlText(sLoginUser) & "',getdate(),'N')"
+                        bComplete = Conn.Update_Insert_Delete_Data(sSQLdet, SqlConn)
                     End If
                     Conn.CloseConnection(SqlConn)
 
@@ -335,8 +335,8 @@ Public Class frmChgCLIS
         Dim vessel As String = ""
         Dim proc As String = ""
         Dim ata As String = ""
-        Dim por As String = ""
-        Dim con_code As String = ""
+        Dim pod As String = ""
+        Dim agent As String = ""
 
         lsSelect.Items.Clear()
         For Each dr In dt.Rows
@@ -373,14 +373,14 @@ Public Class frmChgCLIS
                 proc = "Transhiment"
             End If
 
-            por = dr("port_of_discharge").ToString
+            pod = dr("port_of_discharge").ToString
 
             ' This default is replaced by the ship agent's name whenever a shipagent row matches
             ' the tax id.
             If sCaseSelect = "MMAN" Then
-                con_code = dr("company_tax_no").ToString
+                agent = dr("company_tax_no").ToString
             Else
-                con_code = dr("shipagent_tax_id").ToString
+                agent = dr("shipagent_tax_id").ToString
             End If
 
             Dim sSQLrecVessel2 As String
@@ -390,12 +390,12 @@ Public Class frmChgCLIS
             dtVessel = dsVessel.Tables("shipagent")
 
             For Each rowvessel In dtVessel.Rows
-                con_code = rowvessel("shipagent_name").ToString
+                agent = rowvessel("shipagent_name").ToString
             Next
 
             ' The order must match the lsSelect columns. seq_no, processing indicator and POD sit
             ' in zero-width columns, and Button1 reads column 1 as the reference.
-            AnyData = New String() {seq_no, refno, voyage, vessel, proc, ata, por, con_code}
+            AnyData = New String() {seq_no, refno, voyage, vessel, proc, ata, pod, agent}
             wItem = New ListViewItem(AnyData)
             lsSelect.Items.Add(wItem)
 
