@@ -258,7 +258,7 @@ Public Class frmChgSAOPER
         Dim sRefno As String = ""
         Dim sVessel As String = ""
         Dim sVoyage As String = ""
-        Dim sMessage As String = ""
+        Dim sProcessIndicator As String = ""
         Dim sETA As String = ""
         Dim spod As String = ""
         Dim sShipAgent As String = ""
@@ -320,7 +320,7 @@ Public Class frmChgSAOPER
         ' line.
         sSQLrec = Conn.SelectDataset(sQuery, sCaseSelect, SqlConn)
         dt = sSQLrec.Tables(sCaseSelect)
-        sSeq = "" : sRefno = "" : sVessel = "" : sVoyage = "" : sMessage = "" : sETA = "" : sShipAgent = "" : sRcvNo = "" : spod = ""
+        sSeq = "" : sRefno = "" : sVessel = "" : sVoyage = "" : sProcessIndicator = "" : sETA = "" : sShipAgent = "" : sRcvNo = "" : spod = ""
         lsSelect.Items.Clear()
         For Each dr In dt.Rows
             ' Array order must match the lsSelect columns: hidden seq, reference, voyage, vessel,
@@ -336,16 +336,16 @@ Public Class frmChgSAOPER
             Next
             ' arrival_date must parse as a date or the listing stops here.
             sETA = CDate(dr("arrival_date").ToString).ToString("dd/MM/yyyy HH:mm:ss")
-            sMessage = dr("processing_indicator").ToString
+            sProcessIndicator = dr("processing_indicator").ToString
             ' Only these four codes get a label; any other code is shown as stored.
-            If sMessage = "22" Then
-                sMessage = "Export"
-            ElseIf sMessage = "23" Then
-                sMessage = "Import"
-            ElseIf sMessage = "24" Then
-                sMessage = "Transit"
-            ElseIf sMessage = "28" Then
-                sMessage = "Transhiment"
+            If sProcessIndicator = "22" Then
+                sProcessIndicator = "Export"
+            ElseIf sProcessIndicator = "23" Then
+                sProcessIndicator = "Import"
+            ElseIf sProcessIndicator = "24" Then
+                sProcessIndicator = "Transit"
+            ElseIf sProcessIndicator = "28" Then
+                sProcessIndicator = "Transhiment"
             End If
             spod = dr("port_of_discharge").ToString
             ' The tax number is the fallback text. It is replaced by the agent name whenever a
@@ -361,7 +361,7 @@ Public Class frmChgSAOPER
             For Each r In cdt.Rows
                 sShipAgent = r("shipagent_name").ToString
             Next
-            AnyData = New String() {sSeq, sRefno, sVoyage, sVessel, sMessage, sETA, spod, sShipAgent, sRcvNo}
+            AnyData = New String() {sSeq, sRefno, sVoyage, sVessel, sProcessIndicator, sETA, spod, sShipAgent, sRcvNo}
             wItem = New ListViewItem(AnyData)
             lsSelect.Items.Add(wItem)
         Next
