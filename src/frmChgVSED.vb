@@ -88,7 +88,7 @@ Public Class frmChgVSED
             Dim ReferRef As String
 
             Dim Refno2 As String
-            Dim DoctypeEx2 As String
+            Dim XmlUserEx As String
 
             ' A new change manifest is built only while sReferenceNo is blank. Otherwise the click
             ' inserts nothing and just closes the form.
@@ -99,7 +99,7 @@ Public Class frmChgVSED
                 TransMode = ""
                 ComTaxnoEx = ""
                 ComBranchEx = ""
-                DoctypeEx2 = ""
+                XmlUserEx = ""
                 ShipTaxnoEx = ""
                 ShipBranchEx = ""
                 PODEx = ""
@@ -150,7 +150,7 @@ Public Class frmChgVSED
                                 ComBranchEx = "000000"
                             End If
                         Next
-                        DoctypeEx2 = dr4("xml_user_id").ToString
+                        XmlUserEx = dr4("xml_user_id").ToString
                     Next
 
                     ProcessInd = dr("processing_indicator").ToString
@@ -187,7 +187,7 @@ Public Class frmChgVSED
                 ' Arrival date is re-rendered as yyyy-MM-dd HH:mm:ss, e.g. 05/03/2024 14:30:00
                 ' becomes 2024-03-05 14:30:00.
                 sSql += "('" & SqlText(Refno2) & "','" & DoctypeEx & "','" & SqlText(CTRNrefno) & "','" & SqlText(ComTaxnoEx) & "','" & SqlText(ComBranchEx) & "','" & SqlText(ShipTaxnoEx) & "','" & SqlText(ShipBranchEx) & "','" & SqlText(CallsignEx) & "','" & SqlText(VesselEx) & "','" & SqlText(VoyEx) & "','" & CDate(ArrivalEx).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
-                sSql += SqlText(PODEx) & "','" & SqlText(ProcessInd) & "','" & SqlText(TransMode) & "','" & SqlText(DoctypeEx2) & "','N','" & SqlText(sLoginUser) & "',getdate(),'" & SqlText(ReferRef) & "')"
+                sSql += SqlText(PODEx) & "','" & SqlText(ProcessInd) & "','" & SqlText(TransMode) & "','" & SqlText(XmlUserEx) & "','N','" & SqlText(sLoginUser) & "',getdate(),'" & SqlText(ReferRef) & "')"
 
                 bExValue = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
                 If bExValue Then
@@ -260,7 +260,7 @@ Public Class frmChgVSED
         Dim RefnoEx As String = ""
         Dim VoyEx As String = ""
         Dim Vessel As String = ""
-        Dim ModEx As String = ""
+        Dim ProcessInd As String = ""
         Dim ArrivalEx As String = ""
         Dim PODEx As String = ""
         Dim STaxnoEx As String = ""
@@ -287,17 +287,17 @@ Public Class frmChgVSED
             Next
 
             ArrivalEx = CDate(dr("arrival_date").ToString).ToString("dd/MM/yyyy HH:mm:ss")
-            ModEx = dr("processing_indicator").ToString
+            ProcessInd = dr("processing_indicator").ToString
             ' Known processing indicator codes are shown as words. Any other code is shown as
             ' stored.
-            If ModEx = "22" Then
-                ModEx = "Export"
-            ElseIf ModEx = "23" Then
-                ModEx = "Import"
-            ElseIf ModEx = "24" Then
-                ModEx = "Transit"
-            ElseIf ModEx = "28" Then
-                ModEx = "Transhiment"
+            If ProcessInd = "22" Then
+                ProcessInd = "Export"
+            ElseIf ProcessInd = "23" Then
+                ProcessInd = "Import"
+            ElseIf ProcessInd = "24" Then
+                ProcessInd = "Transit"
+            ElseIf ProcessInd = "28" Then
+                ProcessInd = "Transhiment"
             End If
             PODEx = dr("port_of_discharge").ToString
             If sCaseSelect = "MMAN" Then
@@ -317,7 +317,7 @@ Public Class frmChgVSED
             ' The order must match the column order set in the designer: hidden seq, reference,
             ' vessel, voyage, hidden indicator, POD, arrival, agent. The import button reads the
             ' reference from SubItems(1).
-            AnyData = New String() {SeqnoEx, RefnoEx, Vessel, VoyEx, ModEx, PODEx, ArrivalEx, STaxnoEx}
+            AnyData = New String() {SeqnoEx, RefnoEx, Vessel, VoyEx, ProcessInd, PODEx, ArrivalEx, STaxnoEx}
             wItem = New ListViewItem(AnyData)
             lsSelect.Items.Add(wItem)
         Next
