@@ -165,7 +165,7 @@ Public Class frmCancel
     ''' tax, 5 BL, 6 container, 7 operator branch. Save and Export read the items by these indexes.
     ''' </summary>
     Private Sub Set_DataGrid(ByVal strD As String)
-        Dim BLNo, BoyCtrNo As String
+        Dim BLNo, ContNo As String
         Try
             Dim cnt As Integer
             SqlConn = Conn.OpenConnection("")
@@ -177,7 +177,7 @@ Public Class frmCancel
 
             cnt = 0
             BLNo = ""
-            BoyCtrNo = ""
+            ContNo = ""
             sSQLrec = Conn.SelectDataset(strD, "cancel_bl_edi", SqlConn)
             dt = sSQLrec.Tables("cancel_bl_edi")
             lsCancel.Items.Clear()
@@ -201,7 +201,7 @@ Public Class frmCancel
                     End If
                 End If
                 BLNo = dr("bl_no").ToString
-                BoyCtrNo = dr("container_no").ToString
+                ContNo = dr("container_no").ToString
 
                 ' For MMAN and CLIS the shown port depends on sProcessing: "22" uses pol, "23"
                 ' uses port_of_discharge, and any other value keeps the header POD. The header
@@ -225,7 +225,7 @@ Public Class frmCancel
                         txOptBranch.Text = "000000"
                     End If
                 End If
-                AnyData = {"", txRefNum, txRCtrnNo, txPODValue, txContainerOpt, BLNo, BoyCtrNo, txContainerOptbranch}
+                AnyData = {"", txRefNum, txRCtrnNo, txPODValue, txContainerOpt, BLNo, ContNo, txContainerOptbranch}
                 wItem = New ListViewItem(AnyData)
                 Me.lsCancel.Items.Add(wItem)
             Next
@@ -295,11 +295,11 @@ Public Class frmCancel
         Try
             If txRefNo.Text = "" Then
                 Dim ContOpt As String = ""
-                Dim ContNo As String = ""
+                Dim BLNo As String = ""
                 Dim ContBranch As String = ""
                 Dim cntRow As Integer = 0
                 Dim cntTran As Integer = 0
-                Dim uPOD As String = ""
+                Dim ContNo As String = ""
                 Dim SQLStr As String = ""
                 Dim Wstatus As Boolean = False
                 Dim txRefCancel As String = ""
@@ -344,8 +344,8 @@ Public Class frmCancel
                         For cntRow = 0 To lsCancel.Items.Count - 1
                             ContOpt = ""
                             ContBranch = ""
+                            BLNo = ""
                             ContNo = ""
-                            uPOD = ""
 
 
                             If lsCancel.Items(cntRow).Checked = True Then
@@ -355,9 +355,9 @@ Public Class frmCancel
                                 ' SubItems(5) holds the BL number and goes into mbl_no;
                                 ' SubItems(6) holds the container number and goes into
                                 ' container_no.
-                                ContNo = lsCancel.Items(cntRow).SubItems(5).Text
+                                BLNo = lsCancel.Items(cntRow).SubItems(5).Text
 
-                                uPOD = lsCancel.Items(cntRow).SubItems(6).Text
+                                ContNo = lsCancel.Items(cntRow).SubItems(6).Text
 
 
                                 SQLStr = "Insert INTO cancel_edi(seq_no,  reference_no, callsign, voyage, arrival_date, document_type,"
@@ -367,7 +367,7 @@ Public Class frmCancel
                                     "values"
                                 SQLStr += "(" & cntTran.ToString & ",'" & SqlText(txRefCancel) & "','" & SqlText(txCallsign.Text) & "','" & SqlText(txVoy.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
                                 SQLStr += SqlText(cbDoctype.Text) & "','" & SqlText(txRCNNo.Text) & "','" & SqlText(txPOD.Text) & "','" & SqlText(txComTaxNo.Text) & "','" & SqlText(txComBranch.Text) & "','"
-                                SQLStr += SqlText(txShipagentId.Text) & "','" & SqlText(txShipBranch.Text) & "','" & SqlText(ContOpt) & "','" & SqlText(ContBranch) & "','" & SqlText(ContNo) & "','" & SqlText(uPOD) & "','" & SqlText(txRefNoDoc.Text) & "','" & SqlText(txUserId.Text) & "','"
+                                SQLStr += SqlText(txShipagentId.Text) & "','" & SqlText(txShipBranch.Text) & "','" & SqlText(ContOpt) & "','" & SqlText(ContBranch) & "','" & SqlText(BLNo) & "','" & SqlText(ContNo) & "','" & SqlText(txRefNoDoc.Text) & "','" & SqlText(txUserId.Text) & "','"
                                 SQLStr += Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','N','" & SqlText(txBerthNo.Text) & "')" '=== new ===
 
                                 Wstatus = Conn.Update_Insert_Delete_Data(SQLStr, SqlConn)
@@ -424,8 +424,8 @@ Public Class frmCancel
         Dim Pod As String
         Dim TPEDI As String
         Dim UserEDI As String
+        Dim BLNo As String
         Dim ContNo As String
-        Dim ContPod As String
         Dim ContOpeBranch As String
         Dim strExport As String = ""
         Dim sSQL As String = ""
@@ -466,8 +466,8 @@ Public Class frmCancel
         TPEDI = ""
         ContOpe = ""
         ContOpeBranch = ""
+        BLNo = ""
         ContNo = ""
-        ContPod = ""
         UserEDI = ""
         Try
             If Trim(txComTaxNo.Text) = "" Then
@@ -526,10 +526,10 @@ Public Class frmCancel
                     If lsCancel.Items(cnt).Checked = True Then
                         ContOpe = gen.FullSpace(lsCancel.Items(cnt).SubItems(4).Text, 17)
                         ContOpeBranch = gen.FullSpace(lsCancel.Items(cnt).SubItems(7).Text, 6)
-                        ContNo = gen.FullSpace(lsCancel.Items(cnt).SubItems(5).Text, 35)
-                        ContPod = gen.FullSpace(lsCancel.Items(cnt).SubItems(6).Text, 17)
+                        BLNo = gen.FullSpace(lsCancel.Items(cnt).SubItems(5).Text, 35)
+                        ContNo = gen.FullSpace(lsCancel.Items(cnt).SubItems(6).Text, 17)
                         strExport = RefMa & TPEDI & ComTax & ComBra & RcnNo & Pod & ShipAgent & ShipBra
-                        strExport = strExport & ContOpe & ContOpeBranch & ContPod & ContNo & UserEDI
+                        strExport = strExport & ContOpe & ContOpeBranch & ContNo & BLNo & UserEDI
                         If IO.File.Exists(XmlPath) Then
                             Wlog.AppendLog(XmlPath, strExport)
                         Else
