@@ -214,7 +214,7 @@ Public Class frmCancelTranship
     End Sub
 
     Private Sub btSave_Click(sender As System.Object, e As System.EventArgs) Handles btSave.Click
-        Dim sError As String = ""
+        Dim sSql As String = ""
         Dim sErrorRefno As String = ""
 
         Dim sNoaccept As String = ""
@@ -251,29 +251,29 @@ Public Class frmCancelTranship
                 ' the insert succeeds, so a failed insert does not use up a number.
                 sRefNo = gen.GenerateRefnoApp("CANCEL", cbDoctype.Text)
                 SqlConn = Conn.OpenConnection("")
-                Dim Cancel As String = ""
+                Dim Doctype As String = ""
                 ' The stored document type is the four-letter code. SetData maps "TSHP" back to
                 ' "TSHIP" when it reopens the record.
                 If Trim(cbDoctype.Text) = "TSHIP" Then
-                    Cancel = "TSHP"
+                    Doctype = "TSHP"
                 Else
-                    Cancel = "TGDS"
+                    Doctype = "TGDS"
                 End If
 
-                sError = "Insert INTO cancel_edi( seq_no,  reference_no, callsign, voyage, arrival_date, document_type,"
-                sError = sError & "received_ctrn_no, port_of_discharge,  company_tax_no, company_branch, " & " shipagent_tax_id, shipagent_branch,"
+                sSql = "Insert INTO cancel_edi( seq_no,  reference_no, callsign, voyage, arrival_date, document_type,"
+                sSql = sSql & "received_ctrn_no, port_of_discharge,  company_tax_no, company_branch, " & " shipagent_tax_id, shipagent_branch,"
 
                 ' The container operator, master B/L and container fields do not apply to this
                 ' cancel and are stored as empty strings.
-                sError = sError & "container_opt_tax_id,container_opt_branch, " & " mbl_no,container_no,  reference_m, user_id, transmitted_date, status_send,Berth_no)values"
-                sError = sError & "(1,'" & SqlText(sRefNo) & "','" & SqlText(txCallsign.Text) & "','" & SqlText(txVoy.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
-                sError = sError & Cancel & "','" & SqlText(txRCNNo.Text) & "','" & SqlText(txPOD.Text) & "','" & SqlText(txComTaxNo.Text) & "','" & SqlText(txComBranch.Text) & "','"
+                sSql = sSql & "container_opt_tax_id,container_opt_branch, " & " mbl_no,container_no,  reference_m, user_id, transmitted_date, status_send,Berth_no)values"
+                sSql = sSql & "(1,'" & SqlText(sRefNo) & "','" & SqlText(txCallsign.Text) & "','" & SqlText(txVoy.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
+                sSql = sSql & Doctype & "','" & SqlText(txRCNNo.Text) & "','" & SqlText(txPOD.Text) & "','" & SqlText(txComTaxNo.Text) & "','" & SqlText(txComBranch.Text) & "','"
 
-                sError = sError & SqlText(txShipagentId.Text) & "','" & SqlText(txShipBranch.Text) & "','','','','','" & SqlText(txRefNoDoc.Text) & "','" & SqlText(txUserId.Text) & "','"
+                sSql = sSql & SqlText(txShipagentId.Text) & "','" & SqlText(txShipBranch.Text) & "','','','','','" & SqlText(txRefNoDoc.Text) & "','" & SqlText(txUserId.Text) & "','"
                 ' status_send starts as 'N'. SetData shows 'N', 'S' and 'E' as "Cancel No Accept"
                 ' and 'A' as "Cancel Accept".
-                sError = sError + Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','N','')"
-                bStatus = Conn.Update_Insert_Delete_Data(sError, SqlConn)
+                sSql = sSql + Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','N','')"
+                bStatus = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
                 If bStatus = True Then
                     txRefNo.Text = sRefNo
                     gen.UpdaterefnoApp("CANCEL")
@@ -316,7 +316,7 @@ Public Class frmCancelTranship
         Dim POD As String = ""
         Dim Doctype As String = ""
         Dim refnom As String = ""
-        Dim sReject As String = ""
+        Dim strExport As String = ""
         Dim UserId As String = ""
 
         sPath = " Select * from profile_applicant "
@@ -347,7 +347,7 @@ Public Class frmCancelTranship
             Exit Sub
         End Try
         refnom = "" : RCNNo = "" : ComTaxNo = "" : ComBranch = "" : ShipagentId = "" : ShipBranch = "" : POD = ""
-        refno = "" : Doctype = "" : sReject = "" : UserId = ""
+        refno = "" : Doctype = "" : strExport = "" : UserId = ""
 
 
 
@@ -402,15 +402,15 @@ Public Class frmCancelTranship
             Doctype = gen.FullSpace(Doctype, 10)
             UserId = gen.FullSpace(txUserId.Text, 35)
 
-            sReject = refnom & Doctype & ComTaxNo & ComBranch & RCNNo & POD & ShipagentId & ShipBranch
+            strExport = refnom & Doctype & ComTaxNo & ComBranch & RCNNo & POD & ShipagentId & ShipBranch
             ' These blank fields take the place of the container operator tax ID, branch, master
             ' B/L and container number, in the same order as the cancel_edi columns.
-            sReject = sReject & gen.FullSpace("", 17) & gen.FullSpace("", 6) & gen.FullSpace("", 17) & gen.FullSpace("", 35) & UserId
+            strExport = strExport & gen.FullSpace("", 17) & gen.FullSpace("", 6) & gen.FullSpace("", 17) & gen.FullSpace("", 35) & UserId
 
             If System.IO.File.Exists(sPathXmlFile) = True Then
-                Wlog.AppendLog(sPathXmlFile, sReject)
+                Wlog.AppendLog(sPathXmlFile, strExport)
             Else
-                Wlog.WriteLog(sPathXmlFile, sReject)
+                Wlog.WriteLog(sPathXmlFile, strExport)
             End If
             MsgBox("Export File Complete")
             MsgBox("Export File To : " & sPathXmlFile & " Already")
