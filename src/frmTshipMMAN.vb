@@ -113,25 +113,25 @@ Public Class frmTshipMMAN
     ''' </summary>
     Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btImTranship.Click
 
-        Dim mySql As String
+        Dim myDocType As String
         Dim myUpdate, myCall As Boolean
         If lsTranship.CheckedItems.Count > 0 Then
 
-            mySql = "MMAN"
+            myDocType = "MMAN"
             Dim InsertRefno As String = ""
             myUpdate = False
 
             If Trim(sReferenceNo) = "" Then
 
-                Dim Processing_Indicator, reference_code, applicant_taxno, applicant_branch As String
+                Dim myCallsign, reference_code, applicant_taxno, applicant_branch As String
                 Dim applicant_code, applicant_address, applicant_district, applicant_subprovince As String
                 Dim applicant_province, applicant_postcode, applicant_country As String
                 Dim applicant_name_en, applicant_name_th, applicant_brokerTaxno, applicant_brokerBranch As String
                 Dim sender_id, brokerTaxno, brokerBranch, ship_taxno, ship_branch As String
-                Dim myUnitID, sPortShip, myPol As String
+                Dim myUnitID, myGoodsDesc, myPol As String
 
                 reference_code = ""
-                Processing_Indicator = ""
+                myCallsign = ""
                 applicant_branch = ""
                 applicant_address = ""
                 applicant_code = ""
@@ -150,7 +150,7 @@ Public Class frmTshipMMAN
                 ship_taxno = ""
                 ship_branch = ""
                 myUnitID = ""
-                sPortShip = ""
+                myGoodsDesc = ""
                 myPol = ""
 
                 sender_id = ""
@@ -192,11 +192,11 @@ Public Class frmTshipMMAN
                     Next
                     reference_code = "28"
 
-                    ' Processing_Indicator holds the callsign here. The header's
+                    ' myCallsign holds the callsign here. The header's
                     ' ProcessingIndicator comes from reference_code.
-                    Processing_Indicator = dr("callsign").ToString
+                    myCallsign = dr("callsign").ToString
 
-                    cmdstr = " Select * from callsign where callsign = '" & SqlText(Processing_Indicator) & "'"
+                    cmdstr = " Select * from callsign where callsign = '" & SqlText(myCallsign) & "'"
                     brokerage = Conn.SelectDataset(cmdstr, "callsign", SqlConn)
                     bTable = brokerage.Tables("callsign")
                     ' No callsign row leaves myVessel empty; several leave the last vessel.
@@ -225,7 +225,7 @@ Public Class frmTshipMMAN
                         myPol = drow("pol").ToString
                         myPortOfDischarge = drow("port_of_discharge").ToString
 
-                        sPortShip = drow("goods_desc").ToString
+                        myGoodsDesc = drow("goods_desc").ToString
 
                         cmdstr = " Select * from profile_applicant"
 
@@ -325,7 +325,7 @@ Public Class frmTshipMMAN
                     ' The first goods item is always ItemNo 1 with tariff code '0', tariff
                     ' sequence '00000' and statistical code '0'. Its English description is the
                     ' goods_desc of the first cargo_movment '3' bill.
-                    cmdString = cmdString & "('" & SqlText(refno) & "','1','0','00000','0','" & SqlText(sPortShip) & "',''"
+                    cmdString = cmdString & "('" & SqlText(refno) & "','1','0','00000','0','" & SqlText(myGoodsDesc) & "',''"
                     cmdString = cmdString & ",'N','N','" & SqlText(sLoginUser) & "',getdate(),'1')"
                     myCall = Conn.Update_Insert_Delete_Data(cmdString, SqlConn)
                 End If
@@ -499,20 +499,20 @@ Public Class frmTshipMMAN
             Else
                 ' Adds one goods item to the existing declaration sReferenceNo; the header is not
                 ' touched.
-                Dim reference_code, Processing_Indicator, unit_code, manifest_no, sendId As String
+                Dim reference_code, myCallsign, unit_code, manifest_no, myVoyage As String
 
-                Processing_Indicator = ""
+                myCallsign = ""
                 reference_code = ""
                 unit_code = ""
                 Dim myDate As String = ""
                 manifest_no = ""
-                sendId = ""
+                myVoyage = ""
 
                 Dim Cusrep As String
-                Dim Cus_Code, sendert_id, cmdstr, refno As String
+                Dim Cus_Code, myVessel, cmdstr, refno As String
                 Dim loy As Integer
                 Cus_Code = ""
-                sendert_id = ""
+                myVessel = ""
                 cmdstr = ""
                 Cusrep = "Select * from hman_edi Where reference_no = '" & SqlText(lsTranship.CheckedItems(0).SubItems(2).Text) & "'"
                 SqlConn = Conn.OpenConnection("")
@@ -526,19 +526,19 @@ Public Class frmTshipMMAN
 
                     reference_code = "28"
 
-                    Processing_Indicator = dr("callsign").ToString
-                    Dim rs2 As String = " Select * from callsign where callsign = '" & SqlText(Processing_Indicator) & "'"
+                    myCallsign = dr("callsign").ToString
+                    Dim rs2 As String = " Select * from callsign where callsign = '" & SqlText(myCallsign) & "'"
 
                     callsig = Conn.SelectDataset(rs2, "callsign", SqlConn)
                     cTable = callsig.Tables("callsign")
                     For Each dcs In cTable.Rows
 
 
-                        ' sendert_id holds the vessel name and is written to VesselName below.
-                        sendert_id = dcs("vessel").ToString
+                        ' myVessel holds the vessel name and is written to VesselName below.
+                        myVessel = dcs("vessel").ToString
                     Next
 
-                    sendId = dr("voyage").ToString
+                    myVoyage = dr("voyage").ToString
                     myDate = dr("arrival_date").ToString
 
 
@@ -729,7 +729,7 @@ Public Class frmTshipMMAN
                             ' This branch leaves OriginCountry and ConsigmentCountry out of the
                             ' insert.
                             cmdBL = cmdBL & ", ShippingMarks, Package, PackageUnit, GrossWeight, GrossWeightUnit, POL, ShedNo, LastEntry,bl_no_ex,Seq)values"
-                            cmdBL = cmdBL & "('" & SqlText(sReferenceNo) & "','" & ikNo.ToString & "','" & SqlText(bl_no) & "','1','" & SqlText(sendert_id) & "','" & SqlText(pod) & "','" & CDate(myDate).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
+                            cmdBL = cmdBL & "('" & SqlText(sReferenceNo) & "','" & ikNo.ToString & "','" & SqlText(bl_no) & "','1','" & SqlText(myVessel) & "','" & SqlText(pod) & "','" & CDate(myDate).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
                             cmdBL = cmdBL & ",'" & SqlText(consignee_code) & "','" & SqlText(consignee_name) & "','" & SqlText(consignee_addr2) & "','" & SqlText(district) & "','" & SqlText(subprovince) & "','" & SqlText(province) & "','" & SqlText(postcode) & "','','" & SqlText(country) & "'"
                             cmdBL = cmdBL & ",'" & SqlText(shipping_code) & "','" & SqlText(snd_name) & "','" & SqlText(snd_addr2) & "','" & SqlText(snd_district) & "','" & SqlText(snd_subprovince) & "','" & SqlText(snd_province) & "','" & SqlText(snd_postcode) & "','','" & SqlText(snd_country) & "'"
                             cmdBL = cmdBL & ",'" & SqlText(mark_no) & "'," & IIf(no_of_pkg = "", "NULL", no_of_pkg) & ",'" & SqlText(pkg_unit) & "'," & IIf(gwt = "", "NULL", gwt) & ",'" & SqlText(wt_unit) & "','" & SqlText(pol) & "','" & SqlText(shedno) & "','N','dummy'," & mseq & ")"
@@ -808,12 +808,12 @@ Public Class frmTshipMMAN
             reference_no = dr("reference_no").ToString
             voyage = dr("voyage").ToString
 
-            Dim sSql As New DataSet
+            Dim dsSql As New DataSet
             Dim dSql As New DataTable
 
             Dim sqlStr As String = " Select * from callsign where callsign = '" & SqlText(dr("callsign").ToString) & "'"
-            sSql = Conn.SelectDataset(sqlStr, "Callsign", SqlConn)
-            dSql = sSql.Tables("Callsign")
+            dsSql = Conn.SelectDataset(sqlStr, "Callsign", SqlConn)
+            dSql = dsSql.Tables("Callsign")
 
             vessel_name = ""
             For Each dp In dSql.Rows
@@ -838,8 +838,8 @@ Public Class frmTshipMMAN
 
             sqlStr = " Select * from shipagent where tax_id = '" & SqlText(dr("company_tax_no").ToString) & "'"
 
-            sSql = Conn.SelectDataset(sqlStr, "shipagent", SqlConn)
-            dSql = sSql.Tables("shipagent")
+            dsSql = Conn.SelectDataset(sqlStr, "shipagent", SqlConn)
+            dSql = dsSql.Tables("shipagent")
 
             For Each dq In dSql.Rows
                 ship_agent_name = dq("shipagent_name").ToString
@@ -933,12 +933,12 @@ Public Class frmTshipMMAN
 
     Private Sub lsSelect_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lsSelect.Click
         If Me.lsSelect.SelectedItems.Count > 0 Then
-            Dim sJobNo As String = ""
+            Dim ReferenceNo As String = ""
 
             ' SubItems(1) is the reference number.
-            sJobNo = lsSelect.SelectedItems(0).SubItems(1).Text
+            ReferenceNo = lsSelect.SelectedItems(0).SubItems(1).Text
 
-            SetGrid(sJobNo)
+            SetGrid(ReferenceNo)
 
         End If
     End Sub
@@ -948,15 +948,15 @@ Public Class frmTshipMMAN
     ''' to transshipment and '7' or 'L' to transit; other codes are not shown.
     ''' </summary>
     Private Sub SetGrid(ByVal ReferenceNo As String)
-        Dim sModel As String
+        Dim sSql As String
         Dim sItemNo, sBlNo, sPOD, sPOL, sApplicantDetail, sConsigneeDetail, sConsigneeCountry, sCargoMovment As String
 
-        sModel = ""
+        sSql = ""
 
-        sModel = "Select * from hman_bl_edi where reference_no = '" & SqlText(ReferenceNo) & "' "
+        sSql = "Select * from hman_bl_edi where reference_no = '" & SqlText(ReferenceNo) & "' "
 
         SqlConn = Conn.OpenConnection("")
-        sSQLrec = Conn.SelectDataset(sModel, "t", SqlConn)
+        sSQLrec = Conn.SelectDataset(sSql, "t", SqlConn)
         dt = sSQLrec.Tables("t")
         Conn.CloseConnection(SqlConn)
 
@@ -1046,25 +1046,25 @@ Public Class frmTshipMMAN
     ''' </summary>
     Private Sub btImTransit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btImTransit.Click
 
-        Dim mySql As String
+        Dim myDocType As String
         Dim myUpdate, myCall As Boolean
 
         If lsTransit.CheckedItems.Count > 0 Then
-            mySql = "MMAN"
+            myDocType = "MMAN"
             Dim InsertRefno As String = ""
             myUpdate = False
 
             If Trim(sReferenceNo) = "" Then
 
-                Dim Processing_Indicator, reference_code, applicant_taxno, applicant_branch As String
+                Dim myCallsign, reference_code, applicant_taxno, applicant_branch As String
                 Dim applicant_code, applicant_address, applicant_district, applicant_subprovince As String
                 Dim applicant_province, applicant_postcode, applicant_country As String
                 Dim applicant_name_en, applicant_name_th, applicant_brokerTaxno, applicant_brokerBranch As String
                 Dim sender_id, brokerTaxno, brokerBranch, ship_taxno, ship_branch As String
-                Dim myUnitID, sPortShip, myPol As String
+                Dim myUnitID, myGoodsDesc, myPol As String
 
                 reference_code = ""
-                Processing_Indicator = ""
+                myCallsign = ""
                 applicant_branch = ""
                 applicant_address = ""
                 applicant_code = ""
@@ -1083,7 +1083,7 @@ Public Class frmTshipMMAN
                 ship_taxno = ""
                 ship_branch = ""
                 myUnitID = ""
-                sPortShip = ""
+                myGoodsDesc = ""
                 myPol = ""
 
                 sender_id = ""
@@ -1121,9 +1121,9 @@ Public Class frmTshipMMAN
                     Next
                     reference_code = "24"
 
-                    Processing_Indicator = dr("callsign").ToString
+                    myCallsign = dr("callsign").ToString
 
-                    cmdstr = " Select * from callsign where callsign = '" & SqlText(Processing_Indicator) & "'"
+                    cmdstr = " Select * from callsign where callsign = '" & SqlText(myCallsign) & "'"
                     brokerage = Conn.SelectDataset(cmdstr, "callsign", SqlConn)
                     bTable = brokerage.Tables("callsign")
                     For Each drow In bTable.Rows
@@ -1151,7 +1151,7 @@ Public Class frmTshipMMAN
                         myPol = drow("pol").ToString
                         myPortOfDischarge = drow("port_of_discharge").ToString
 
-                        sPortShip = drow("goods_desc").ToString
+                        myGoodsDesc = drow("goods_desc").ToString
 
                         cmdstr = " Select * from profile_applicant"
 
@@ -1240,7 +1240,7 @@ Public Class frmTshipMMAN
                     cmdString = cmdString & ",LastEntry,label_status,last_user,last_update,active_status)values"
                     ' Transit goods items get empty tariff code, tariff sequence and statistical
                     ' code, unlike the '0', '00000', '0' of transshipment.
-                    cmdString = cmdString & "('" & SqlText(refno) & "','1','','','','" & SqlText(sPortShip) & "',''"
+                    cmdString = cmdString & "('" & SqlText(refno) & "','1','','','','" & SqlText(myGoodsDesc) & "',''"
                     cmdString = cmdString & ",'N','N','" & SqlText(sLoginUser) & "',getdate(),'1')"
                     myCall = Conn.Update_Insert_Delete_Data(cmdString, SqlConn)
                 End If
@@ -1394,20 +1394,20 @@ Public Class frmTshipMMAN
                 Next
                 Conn.CloseConnection(SqlConn)
             Else
-                Dim reference_code, Processing_Indicator, unit_code, manifest_no, sendId As String
+                Dim reference_code, myCallsign, unit_code, manifest_no, myVoyage As String
 
-                Processing_Indicator = ""
+                myCallsign = ""
                 reference_code = ""
                 unit_code = ""
                 Dim myDate As String = ""
                 manifest_no = ""
-                sendId = ""
+                myVoyage = ""
 
                 Dim Cusrep As String
-                Dim Cus_Code, sendert_id, cmdstr, refno As String
+                Dim Cus_Code, myVessel, cmdstr, refno As String
                 Dim loy As Integer
                 Cus_Code = ""
-                sendert_id = ""
+                myVessel = ""
                 cmdstr = ""
                 Cusrep = "Select * from hman_edi Where reference_no = '" & SqlText(lsTransit.CheckedItems(0).SubItems(2).Text) & "'"
                 SqlConn = Conn.OpenConnection("")
@@ -1421,18 +1421,18 @@ Public Class frmTshipMMAN
 
                     reference_code = "24"
 
-                    Processing_Indicator = dr("callsign").ToString
-                    Dim rs2 As String = " Select * from callsign where callsign = '" & SqlText(Processing_Indicator) & "'"
+                    myCallsign = dr("callsign").ToString
+                    Dim rs2 As String = " Select * from callsign where callsign = '" & SqlText(myCallsign) & "'"
 
                     callsig = Conn.SelectDataset(rs2, "callsign", SqlConn)
                     cTable = callsig.Tables("callsign")
                     For Each dcs In cTable.Rows
 
 
-                        sendert_id = dcs("vessel").ToString
+                        myVessel = dcs("vessel").ToString
                     Next
 
-                    sendId = dr("voyage").ToString
+                    myVoyage = dr("voyage").ToString
                     myDate = dr("arrival_date").ToString
 
 
@@ -1618,7 +1618,7 @@ Public Class frmTshipMMAN
                             cmdBL = cmdBL & ", ConsigneeCode, ConsineeName, ConsineeAddress, ConsineeDistrict, ConsineeSubprovince, ConsineeProvince, ConsineePostcode, ConsineeTel, ConsineeCountry"
                             cmdBL = cmdBL & ", ShipperCode, ShipperName, ShipperAddress, ShipperDistrict, ShipperSubprovince, ShipperProvince, ShipperPostcode, ShipperTel, ShipperCountry"
                             cmdBL = cmdBL & ", ShippingMarks, Package, PackageUnit, GrossWeight, GrossWeightUnit, POL, ShedNo, LastEntry,bl_no_ex,Seq)values"
-                            cmdBL = cmdBL & "('" & SqlText(sReferenceNo) & "','" & ikNo.ToString & "','" & SqlText(bl_no) & "','1','" & SqlText(sendert_id) & "','" & SqlText(pod) & "','" & CDate(myDate).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
+                            cmdBL = cmdBL & "('" & SqlText(sReferenceNo) & "','" & ikNo.ToString & "','" & SqlText(bl_no) & "','1','" & SqlText(myVessel) & "','" & SqlText(pod) & "','" & CDate(myDate).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
                             cmdBL = cmdBL & ",'" & SqlText(consignee_code) & "','" & SqlText(consignee_name) & "','" & SqlText(consignee_addr2) & "','" & SqlText(district) & "','" & SqlText(subprovince) & "','" & SqlText(province) & "','" & SqlText(postcode) & "','','" & SqlText(country) & "'"
                             cmdBL = cmdBL & ",'" & SqlText(shipping_code) & "','" & SqlText(snd_name) & "','" & SqlText(snd_addr2) & "','" & SqlText(snd_district) & "','" & SqlText(snd_subprovince) & "','" & SqlText(snd_province) & "','" & SqlText(snd_postcode) & "','','" & SqlText(snd_country) & "'"
                             cmdBL = cmdBL & ",'" & SqlText(mark_no) & "'," & IIf(no_of_pkg = "", "NULL", no_of_pkg) & ",'" & SqlText(pkg_unit) & "'," & IIf(gwt = "", "NULL", gwt) & ",'" & SqlText(wt_unit) & "','" & SqlText(pol) & "','" & SqlText(shedno) & "','N','dummy'," & mseq & ")"
