@@ -17,7 +17,7 @@ Partial Public Class frmTSHIP
         Dim sSQLexp As String
 
         Dim sRef As String = ""
-        Dim bl As Boolean = False
+        Dim ck As Boolean = False
         Dim sNewRefno As String = ""
         Dim iLoop As Integer = 0
 
@@ -34,12 +34,12 @@ Partial Public Class frmTSHIP
             End If
 
 
-            Dim srep As String = ""
+            Dim cuspermission As String = ""
             Dim sSqlstr As String = " Select * from profile_applicant"
             sSQLrec = Conn.SelectDataset(sSqlstr, "profile_applicant", SqlConn)
             dt = sSQLrec.Tables("profile_applicant")
             For Each dr In dt.Rows
-                srep = dr("xml_user_id_appli").ToString
+                cuspermission = dr("xml_user_id_appli").ToString
 
             Next
 
@@ -49,11 +49,11 @@ Partial Public Class frmTSHIP
 
             sSQLCopyApp = sSQLCopyApp & "select '" & sNewRefno & "',ProcessingIndicator, TranshipmentType, ApplicantCode, ApplicantTaxno, ApplicantBranch, ApplicantNameEN, ApplicantNameTH, ApplicantAddress, ApplicantDistrict, ApplicantSubprovince, "
             sSQLCopyApp = sSQLCopyApp & "ApplicantProvince, ApplicantPostcode, ApplicantCountry, BrokerTaxno, BrokerBranch, GuaranteeMethod, GuaranteeType, GuaranteeBankCode, GuaranteeBankBranch, GuaranteeBankAccount, TotalDepositAmt, TaxIncentivesID, "
-            sSQLCopyApp = sSQLCopyApp & "BondedPort, '" & Replace(srep, "'", "''") & "','1','" & Replace(sLoginUser, "'", "''") & "', getdate(), JOBNO "
+            sSQLCopyApp = sSQLCopyApp & "BondedPort, '" & Replace(cuspermission, "'", "''") & "','1','" & Replace(sLoginUser, "'", "''") & "', getdate(), JOBNO "
             sSQLCopyApp = sSQLCopyApp & " from tship_edi Where ReferenceNo = '" & Replace(Me.txRefno.Text, "'", "''") & "'"
 
-            bl = Conn.Update_Insert_Delete_Data(sSQLCopyApp, SqlConn)
-            If bl = True Then
+            ck = Conn.Update_Insert_Delete_Data(sSQLCopyApp, SqlConn)
+            If ck = True Then
                 sSQLbl = ""
                 SqlConn = Conn.OpenConnection("")
                 sSQLbl = "Insert INTO tship_bl_edi(ReferenceNo, ItemNo, TariffCode, TariffSequence, StatisticalCode, GoodsDescEN, GoodsDescTH, InvoiceValueForeign, InvoiceCurrencyCode, "
@@ -61,10 +61,10 @@ Partial Public Class frmTSHIP
                 sSQLbl = sSQLbl & " Select '" & sNewRefno & "', ItemNo, TariffCode, TariffSequence, StatisticalCode, GoodsDescEN, GoodsDescTH, InvoiceValueForeign, InvoiceCurrencyCode, "
                 sSQLbl = sSQLbl & "Remark, LastEntry, 'N', '" & Replace(sLoginUser, "'", "''") & "', getdate(), '1', arrivalDate "
                 sSQLbl = sSQLbl & "from tship_bl_edi Where ReferenceNo = '" & Replace(Me.txRefno.Text, "'", "''") & "'"
-                bl = Conn.Update_Insert_Delete_Data(sSQLbl, SqlConn)
+                ck = Conn.Update_Insert_Delete_Data(sSQLbl, SqlConn)
 
                 sSQLimp = ""
-                If bl = True Then
+                If ck = True Then
                     sSQLimp = "Insert INTO tship_imp_edi(ReferenceNo, ItemNo, Seq, bl_no, mbl_no, ModeofTransport, VesselName, POD, ArrivalDate, ConsigneeCode, ConsineeName, ConsineeAddress, ConsineeDistrict, ConsineeSubprovince, ConsineeProvince, "
                     sSQLimp = sSQLimp & " ConsineePostcode, ConsineeTel, ConsineeCountry, ShippingMarks, Package, PackageUnit, NetWeight, NetWeightUnit, GrossWeight, GrossWeightUnit, Quantity, QuantityUnit, OriginCountry, ConsigmentCountry, POL, ShedNo, "
                     sSQLimp = sSQLimp & " LastEntry, ShipperCode, ShipperName, ShipperAddress, ShipperDistrict, ShipperSubprovince, ShipperProvince, ShipperPostcode, ShipperTel, ShipperCountry, bl_no_ex) "
@@ -73,15 +73,15 @@ Partial Public Class frmTSHIP
                     sSQLimp = sSQLimp & " ConsineePostcode, ConsineeTel, ConsineeCountry, ShippingMarks, Package, PackageUnit, NetWeight, NetWeightUnit, GrossWeight, GrossWeightUnit, Quantity, QuantityUnit, OriginCountry, ConsigmentCountry, POL, ShedNo, "
                     sSQLimp = sSQLimp & " LastEntry, ShipperCode, ShipperName, ShipperAddress, ShipperDistrict, ShipperSubprovince, ShipperProvince, ShipperPostcode, ShipperTel, ShipperCountry, bl_no_ex "
                     sSQLimp = sSQLimp & " from tship_imp_edi Where ReferenceNo = '" & Replace(Me.txRefno.Text, "'", "''") & "'"
-                    bl = Conn.Update_Insert_Delete_Data(sSQLimp, SqlConn)
+                    ck = Conn.Update_Insert_Delete_Data(sSQLimp, SqlConn)
                     sSQLexp = ""
-                    If bl = True Then
+                    If ck = True Then
                         sSQLexp = "Insert INTO tship_exp_edi(ReferenceNo, ItemNo, Seq, bl_no, mbl_no, ModeofTransport, VesselName, Voyage, POL, DepartureDate, ShipperCode, ShipperName, ShipperAddress, ShipperDistrict, ShipperSubprovince, ShipperProvince, "
                         sSQLexp = sSQLexp & "ShipperPostcode, ShipperTel, ShipperCountry, Package, PackageUnit, NetWeight, NetWeightUnit, GrossWeight, GrossWeightUnit, Quantity, QuantityUnit, PurchaseCountry, DestinationCountry, ShedNo, LastEntry,bl_no_im) "
                         sSQLexp = sSQLexp & " Select '" & sNewRefno & "',ItemNo, Seq, bl_no, mbl_no, ModeofTransport, VesselName, Voyage, POL, DepartureDate, ShipperCode, ShipperName, ShipperAddress, ShipperDistrict, ShipperSubprovince, ShipperProvince, "
                         sSQLexp = sSQLexp & " ShipperPostcode, ShipperTel, ShipperCountry, Package, PackageUnit, NetWeight, NetWeightUnit, GrossWeight, GrossWeightUnit, Quantity, QuantityUnit, PurchaseCountry, DestinationCountry, ShedNo, LastEntry,bl_no_im "
                         sSQLexp = sSQLexp & " from tship_exp_edi Where referenceno = '" & Replace(Me.txRefno.Text, "'", "''") & "'"
-                        bl = Conn.Update_Insert_Delete_Data(sSQLexp, SqlConn)
+                        ck = Conn.Update_Insert_Delete_Data(sSQLexp, SqlConn)
 
                     End If
 
