@@ -76,7 +76,7 @@ Public Class frmImportTSHIP
                 Dim Constr As String
                 Dim tship_dec_no As String
                 Dim refno As String
-                Dim terminal As String
+                Dim processing_indicator As String
                 Dim trans_ty As String
                 Dim app_ctc As String
                 Dim app_taxno As String
@@ -110,7 +110,7 @@ Public Class frmImportTSHIP
                 Dim arrDate As String
 
                 tship_dec_no = ""
-                terminal = ""
+                processing_indicator = ""
                 trans_ty = ""
                 app_ctc = ""
                 app_taxno = ""
@@ -157,23 +157,23 @@ Public Class frmImportTSHIP
                     refno = dr("Referenceno").ToString
                     Dim Prepare_dt As New DataSet
                     Dim row_dt As New DataTable
-                    Dim Creadit_dt As New DataSet
-                    Dim No_dt As New DataTable
-                    Dim id_dt As New DataSet
-                    Dim vat_dt As New DataTable
-                    terminal = Trim(dr("ProcessingIndicator").ToString)
+                    Dim dt_detail As New DataSet
+                    Dim row_detail As New DataTable
+                    Dim applicant_detail As New DataSet
+                    Dim adTable As New DataTable
+                    processing_indicator = Trim(dr("ProcessingIndicator").ToString)
                     trans_ty = Trim(dr("TranshipmentType").ToString)
                     tax_incen_id = Trim(dr("TaxIncentivesID").ToString)
                     bon_port = Trim(dr("BondedPort").ToString)
                     Constr = " Select * from profile_applicant"
                     Dim bRole As String = ""
-                    id_dt = Conn.SelectDataset(Constr, "profile_applicant", SqlConn)
-                    vat_dt = id_dt.Tables("profile_applicant")
+                    applicant_detail = Conn.SelectDataset(Constr, "profile_applicant", SqlConn)
+                    adTable = applicant_detail.Tables("profile_applicant")
                     ' Every profile_applicant row is read, and the last one wins. With brokerFlag
                     ' "1", the profile supplies the broker tax number and branch, and
                     ' tblBroker_Applicant supplies the applicant. Otherwise the profile is the
                     ' applicant and the broker fields are cleared.
-                    For Each row In vat_dt.Rows
+                    For Each row In adTable.Rows
                         bRole = row.Item("brokerFlag").ToString
                         If bRole = "1" Then
                             ' An empty BrokerTaxno keeps the broker values already held, which are
@@ -183,11 +183,11 @@ Public Class frmImportTSHIP
                                 app_branch_S = row.Item("BrokerBranch").ToString
                             End If
                             Constr = " Select top 1 * from tblBroker_Applicant Where BrokerTaxno = '" & SqlText(app_taxno_S) & "' and BrokerBranch = '" & SqlText(app_branch_S) & "' "
-                            ' Reassigning vat_dt does not change the outer For Each, which keeps
+                            ' Reassigning adTable does not change the outer For Each, which keeps
                             ' enumerating the rows it started with.
-                            id_dt = Conn.SelectDataset(Constr, "tblBroker_Applicant", SqlConn)
-                            vat_dt = id_dt.Tables("tblBroker_Applicant")
-                            For Each row3 In vat_dt.Rows
+                            applicant_detail = Conn.SelectDataset(Constr, "tblBroker_Applicant", SqlConn)
+                            adTable = applicant_detail.Tables("tblBroker_Applicant")
+                            For Each row3 In adTable.Rows
                                 app_ctc = ""
                                 app_taxno = row3.Item("ApplicantTaxno").ToString
                                 app_branch = row3.Item("ApplicantBranch").ToString
@@ -223,9 +223,9 @@ Public Class frmImportTSHIP
                     ' BL.
                     Constr = " Select im.ModeofTransport as Movement,im.ShedNo as shed_im,im.POD as POD,ex.ShedNo as shed_ex,ex.POL as POL,ex.VesselName as VesselName,ex.Voyage as Voyage "
                     Constr = Constr & "from tship_imp_edi im,tship_exp_edi ex Where im.Referenceno = ex.Referenceno and im.bl_no = ex.bl_no_im and im.Referenceno = '" & SqlText(lsSelect.SelectedItems(0).SubItems(1).Text) & "' and im.bl_no = '" & SqlText(bl_tship) & "'"
-                    Creadit_dt = Conn.SelectDataset(Constr, "detail", SqlConn)
-                    No_dt = Creadit_dt.Tables("detail")
-                    For Each row4 In No_dt.Rows
+                    dt_detail = Conn.SelectDataset(Constr, "detail", SqlConn)
+                    row_detail = dt_detail.Tables("detail")
+                    For Each row4 In row_detail.Rows
                         pol_im = ""
                         sheno_im = row4.Item("shed_im").ToString
                         sheno_ex = row4.Item("shed_ex").ToString
@@ -242,7 +242,7 @@ Public Class frmImportTSHIP
                 Constr = "Insert INTO tgds_edi(ReferenceNo, ProcessingIndicator, TranshipmentType, ApplicantTaxno, ApplicantBranch, ApplicantNameEN, ApplicantNameTH "
                 Constr = Constr & ",TaxIncentivesID, BondedPort,  VesselName, Voyage, ShedNoImp, ShedNoExp,BrokerTaxno,BrokerBranch"
                 Constr = Constr & ",SenderRegistrationID,active_status,last_user,last_update)values"
-                Constr = Constr & "('" & SqlText(approval_code) & "','" & SqlText(terminal) & "','" & SqlText(trans_ty) & "','" & SqlText(app_taxno) & "','" & SqlText(app_branch) & "','" & SqlText(app_nameen) & "','" & SqlText(app_nameth) & "'"
+                Constr = Constr & "('" & SqlText(approval_code) & "','" & SqlText(processing_indicator) & "','" & SqlText(trans_ty) & "','" & SqlText(app_taxno) & "','" & SqlText(app_branch) & "','" & SqlText(app_nameen) & "','" & SqlText(app_nameth) & "'"
                 Constr = Constr & ",'" & SqlText(tax_incen_id) & "','" & SqlText(bon_port) & "','" & SqlText(vesselname) & "','" & SqlText(voyage) & "','" & SqlText(sheno_im) & "','" & SqlText(sheno_ex) & "','" & SqlText(app_taxno_S) & "','" & SqlText(app_branch_S) & "'"
                 ' The profile's xml_user_id_appli is stored as SenderRegistrationID.
                 Constr = Constr & ",'" & SqlText(xml_user_id_appli) & "','1','" & SqlText(sLoginUser) & "',getdate())"
@@ -428,7 +428,7 @@ Public Class frmImportTSHIP
                 Conn.CloseConnection(SqlConn)
             Else
                 Dim tship_dec_no As String = ""
-                Dim terminal As String = ""
+                Dim processing_indicator As String = ""
                 Dim trans_ty As String = ""
                 Dim app_ctc As String = ""
                 Dim app_taxno As String = ""
@@ -743,7 +743,7 @@ Public Class frmImportTSHIP
             Dim goodsdesc_th As String = ""
             Dim extotalcif As String = ""
             Dim invoicecurrecn As String = ""
-            Dim condition As String = ""
+            Dim exchange_rate As String = ""
             Dim BranchtoBase As String = ""
             Dim Seq As String = ""
             ItemNo = dr("ItemNo").ToString
@@ -766,13 +766,13 @@ Public Class frmImportTSHIP
             row_bl_im1 = Conn.SelectDataset(StrSQL_bl_im, "tblExchangeRateIM", SqlConn)
             row_bl_im2 = row_bl_im1.Tables("tblExchangeRateIM")
             For Each row In row_bl_im2.Rows
-                condition = row.Item("BathCurrency").ToString
+                exchange_rate = row.Item("BathCurrency").ToString
                 BranchtoBase = row.Item("BaseCurrency").ToString
             Next
             ' btImTransit_Click reads these indexes back: 1 ItemNo, 2 reference, 3 bl_no_im, 4
             ' bl_no, 9 GoodsDescEN, 14 Seq. The DisplayIndex set on some headers moves columns on
             ' screen only, not these indexes.
-            AnyData = New String() {"", ItemNo, ReferenceNo, bl_noim, bl_noex, goodsdesc_th, POL_im, shipname_ex, shipctry_ex, goodsdesc, extotalcif, invoicecurrecn, condition, BranchtoBase, Seq}
+            AnyData = New String() {"", ItemNo, ReferenceNo, bl_noim, bl_noex, goodsdesc_th, POL_im, shipname_ex, shipctry_ex, goodsdesc, extotalcif, invoicecurrecn, exchange_rate, BranchtoBase, Seq}
             wItem = New ListViewItem(AnyData)
             lsTransit.Items.Add(wItem)
         Next
