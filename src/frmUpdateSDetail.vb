@@ -225,7 +225,7 @@ Public Class frmUpdateSDetail
         Dim sStr As String = ""
         Dim sST As String = ""
         Dim sSC As String = ""
-        Dim wHERE As String = ""
+        Dim sWhere As String = ""
         Dim bUpdated As Boolean = False
 
         If lsUpdate.Items.Count > 0 Then
@@ -236,7 +236,7 @@ Public Class frmUpdateSDetail
 
                 ' The filter is rebuilt for every row so that one row's container number does not
                 ' carry over to the next.
-                wHERE = " where reference_no = '" & Replace(sReferenceNo, "'", "''") & "' and bl_no = '" & Replace(sblno, "'", "''") & "'"
+                sWhere = " where reference_no = '" & Replace(sReferenceNo, "'", "''") & "' and bl_no = '" & Replace(sblno, "'", "''") & "'"
 
                 'ถ้ามี controller ติ๊ก ถึงจะเข้าฟังก์ชั่น
                 If lsUpdate.Items(x).Checked = True Then
@@ -257,7 +257,7 @@ Public Class frmUpdateSDetail
                     ' Row filter: the key is the container number in column 2 of the grid (column
                     ' 0 is the tick box). If SetGrid changes column order, this index must change
                     ' too.
-                    wHERE = wHERE & " and container_no = '" & Replace(lsUpdate.Items(x).SubItems(2).Text, "'", "''") & "'"
+                    sWhere = sWhere & " and container_no = '" & Replace(lsUpdate.Items(x).SubItems(2).Text, "'", "''") & "'"
 
                     If chkCargo.Checked = True AndAlso cbSCargoType.SelectedValue IsNot Nothing Then
                         If sSC = "" Then
@@ -278,9 +278,9 @@ Public Class frmUpdateSDetail
                         End If
                     End If
 
-                    wHERE = wHERE & " and container_no = '" & Replace(lsUpdate.Items(x).SubItems(2).Text, "'", "''") & "'"
+                    sWhere = sWhere & " and container_no = '" & Replace(lsUpdate.Items(x).SubItems(2).Text, "'", "''") & "'"
 
-                    sStr = sST & sSC & wHERE
+                    sStr = sST & sSC & sWhere
 
                     If sSC <> "" Then
                         Conn.Update_Insert_Delete_Data(sStr, SqlConn)
