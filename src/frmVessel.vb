@@ -32,13 +32,13 @@ Public Class frmVessel
     ''' An empty berth counts as valid. A failed query counts as invalid. The result of SelectData
     ''' is treated as a row count.
     ''' </summary>
-    Private Function ValidateBerth(ByVal Port As String) As Boolean
+    Private Function ValidateBerth(ByVal Berth As String) As Boolean
         Try
             SqlConn = Conn.OpenConnection("")
-            If Port = "" Then
+            If Berth = "" Then
                 ValidateBerth = True
             Else
-                Dim sSQL As String = "Select * From BerthNumber Where BerthNo = '" & SqlEsc(Port) & "'"
+                Dim sSQL As String = "Select * From BerthNumber Where BerthNo = '" & SqlEsc(Berth) & "'"
                 Dim iCnt As Integer = Conn.SelectData(sSQL, "cnt", SqlConn)
                 If iCnt > 0 Then
                     ValidateBerth = True
