@@ -26,12 +26,12 @@ Public Class tracking
             Dim vReference_No As String = ""
             Dim vTraNo As String = ""
             Dim vDate As String = ""
-            Dim infor As String = ""
+            Dim vCallsign As String = ""
             Dim Applicant As String = ""
             Dim Processing As String = ""
             Dim Dec_No As String = ""
-            Dim PDYear As String = ""
-            Dim Reference As String = ""
+            Dim vVoyage As String = ""
+            Dim vTranshipType As String = ""
             Dim ConNo As String = ""
             Dim PDate As String = ""
             sSQLrec = Conn.SelectDataset(StrSqlControl, "tblControl", SqlConn)
@@ -48,7 +48,7 @@ Public Class tracking
                     vReference_No = dr("reference_no").ToString
                     Dec_No = dr("tship_dec_no").ToString
                     Processing = dr("ProcessingIndicator").ToString
-                    Reference = dr("TranshipmentType").ToString
+                    vTranshipType = dr("TranshipmentType").ToString
                     Applicant = dr("ApplicantNameEN").ToString
 
                     ' Only codes 24 and 28 are translated. Any other ProcessingIndicator is shown
@@ -61,16 +61,16 @@ Public Class tracking
 
                     ' TranshipmentType 1 to 3 are replaced with Thai descriptions. Other values
                     ' are shown as stored.
-                    If Reference = "1" Then
-                        Reference = "การถ่ายลำในด่านศุลกากรเดียวกัน"
-                    ElseIf Reference = "2" Then
-                        Reference = "การผ่านแดนต่างเขตศุลกากร"
-                    ElseIf Reference = "3" Then
-                        Reference = "การผ่านแดนต่างรูปแบบการขนส่ง"
+                    If vTranshipType = "1" Then
+                        vTranshipType = "การถ่ายลำในด่านศุลกากรเดียวกัน"
+                    ElseIf vTranshipType = "2" Then
+                        vTranshipType = "การผ่านแดนต่างเขตศุลกากร"
+                    ElseIf vTranshipType = "3" Then
+                        vTranshipType = "การผ่านแดนต่างรูปแบบการขนส่ง"
                     End If
                     ' The first entry fills the zero-width column 0. The click handlers read the
                     ' reference number from SubItems(1), so the column order here must match.
-                    AnyData = {"", vReference_No, Dec_No, Processing, Reference, Applicant}
+                    AnyData = {"", vReference_No, Dec_No, Processing, vTranshipType, Applicant}
                     wItem = New ListViewItem(AnyData)
                     lst_headerT.Items.Add(wItem)
                 Next
@@ -86,9 +86,9 @@ Public Class tracking
                     ' CDate throws on an empty or unparsable arrival_date. The Catch then stops
                     ' the loop, leaving the rows added so far and showing the error message.
                     vDate = CDate(dr("arrival_date").ToString).ToString("dd/MM/yyyy HH:mm:ss")
-                    PDYear = dr("voyage").ToString
-                    infor = dr("callsign").ToString
-                    AnyData = {"", vReference_No, vTraNo, PDYear, infor, vDate}
+                    vVoyage = dr("voyage").ToString
+                    vCallsign = dr("callsign").ToString
+                    AnyData = {"", vReference_No, vTraNo, vVoyage, vCallsign, vDate}
                     wItem = New ListViewItem(AnyData)
                     lst_header.Items.Add(wItem)
                 Next
