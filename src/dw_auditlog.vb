@@ -17,7 +17,7 @@ Public Class dw_auditlog
         Try
             Dim i As Integer = 0
             Dim ActionAudilog As String = ""
-            Dim ReferenceAudilog As String = ""
+            Dim TimeAudilog As String = ""
             Dim StatusAudilog As String = ""
             Dim prefixDoc As String = ""
             Dim prefixMailbox As String = ""
@@ -67,7 +67,7 @@ Public Class dw_auditlog
                             ' description moves part of it into the status field.
                             strArr = Split(str, ":")
                             If UBound(strArr) < 4 Then Continue While
-                            ReferenceAudilog = strArr(0) & ":" & strArr(1) & ":" & strArr(2)
+                            TimeAudilog = strArr(0) & ":" & strArr(1) & ":" & strArr(2)
                             StatusAudilog = strArr(4)
                             dataTrans = strArr(3)
                             Refno_pos = InStr(1, dataTrans, prefixDoc)
@@ -139,7 +139,7 @@ Public Class dw_auditlog
                                 ' blank hidden first column (width 0), then Action, Reference No.,
                                 ' Transaction Time, Status and Description, because Status was
                                 ' added before Description.
-                                AnyData = New String() {"", ActionAudilog, Ref_No, ReferenceAudilog, StatusAudilog, dataTrans}
+                                AnyData = New String() {"", ActionAudilog, Ref_No, TimeAudilog, StatusAudilog, dataTrans}
                                 wItem = New ListViewItem(AnyData)
                                 Me.ls_transaction.Items.Add(wItem)
                                 ' Quotes are doubled only after the item is added, so the list
@@ -325,7 +325,7 @@ Public Class dw_auditlog
                     For Each wr In wtAudilog.Rows
                         ' ActionDate fills the Transaction Time column. The Refno and Action
                         ' columns are used as stored, with no prefix search.
-                        ReferenceAudilog = wr("ActionDate").ToString()
+                        TimeAudilog = wr("ActionDate").ToString()
                         StatusAudilog = wr("Status").ToString
                         dataTrans = wr("FileName").ToString
                         Ref_No = wr("Refno").ToString
@@ -347,7 +347,7 @@ Public Class dw_auditlog
                             Fname = "TSHIP"
                         End If
                         If Ref_No <> "" Then
-                            AnyData = New String() {"", ActionAudilog, Ref_No, ReferenceAudilog, StatusAudilog, dataTrans}
+                            AnyData = New String() {"", ActionAudilog, Ref_No, TimeAudilog, StatusAudilog, dataTrans}
 
                             wItem = New ListViewItem(AnyData)
                             Me.ls_transaction.Items.Add(wItem)
