@@ -39,7 +39,7 @@ Public Class FrmUpdateVersion
         Dim fileLog As String
         Dim message As String
 
-        Dim docCode_vsl As String
+        Dim pre_vsl As String
 
         Dim run_vsl As String
         Dim run_com As String
@@ -354,7 +354,7 @@ Public Class FrmUpdateVersion
                         End If
                     ElseIf iLoop = 13 Then
                         Dim cn_CLIS As Integer = 0
-                        Dim csDATA As Integer = 0
+                        Dim cn_SAOPER As Integer = 0
                         ' SelectData's result is used as the number of rows found. Zero means no
                         ' active CLIS row, so one is inserted. This keeps the step from
                         ' duplicating the row on a rerun.
@@ -368,8 +368,8 @@ Public Class FrmUpdateVersion
                         End If
                         ' The same guard as for CLIS. SAOPER is copied from the active COMAN row,
                         ' so it starts with COMAN's prefix and running.
-                        csDATA = Conn.SelectData("select * from reference_no where doc_code = 'SAOPER' and active_status = 'Y'", "cn_clis", SqlConn)
-                        If csDATA = 0 Then
+                        cn_SAOPER = Conn.SelectData("select * from reference_no where doc_code = 'SAOPER' and active_status = 'Y'", "cn_clis", SqlConn)
+                        If cn_SAOPER = 0 Then
                             strsql = "Insert INTO reference_no(seq_no, doc_code, prefix, running, active_status, doc_name, doc_type) "
                             strsql += " Select seq_no, 'SAOPER', prefix, running, active_status, 'Ship Agent Operator List (SAOPER)', 'CTL' From reference_no Where doc_code = 'COMAN' and active_status = 'Y'"
                             FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
@@ -1124,7 +1124,7 @@ Public Class FrmUpdateVersion
                         ' value kept is mailbox rather than prefix.
                         ds = Conn.SelectDataset("Select * from running_nb where active_status = 'Y' ", "NB", SqlConn)
                         dt = ds.Tables("NB")
-                        Dim Nb_prefix(4) As String
+                        Dim mailbox(4) As String
                         Dim docCode(4) As String
                         Dim run(4) As String
                         ' Here any single active row triggers the rebuild, unlike the threshold of
@@ -1133,23 +1133,23 @@ Public Class FrmUpdateVersion
                         If dt.Rows.Count > 0 Then
                             For Each dr In dt.Rows
                                 If Trim(dr("doc_code").ToString) = "CUSREP" Then
-                                    Nb_prefix(0) = dr("mailbox").ToString.Replace("'", "''")
+                                    mailbox(0) = dr("mailbox").ToString.Replace("'", "''")
                                     docCode(0) = dr("doc_code").ToString
                                     run(0) = dr("running").ToString
                                 ElseIf Trim(dr("doc_code").ToString) = "COMAN" Or Trim(dr("doc_code").ToString) = "SAOPER" Then
-                                    Nb_prefix(1) = dr("mailbox").ToString.Replace("'", "''")
+                                    mailbox(1) = dr("mailbox").ToString.Replace("'", "''")
                                     docCode(1) = "COMAN"
                                     run(1) = dr("running").ToString
                                 ElseIf Trim(dr("doc_code").ToString) = "MMAN" Then
-                                    Nb_prefix(2) = dr("mailbox").ToString.Replace("'", "''")
+                                    mailbox(2) = dr("mailbox").ToString.Replace("'", "''")
                                     docCode(2) = dr("doc_code").ToString
                                     run(2) = dr("running").ToString
                                 ElseIf Trim(dr("doc_code").ToString) = "BAPLIE" Or Trim(dr("doc_code").ToString) = "CLIS" Then
-                                    Nb_prefix(3) = dr("mailbox").ToString.Replace("'", "''")
+                                    mailbox(3) = dr("mailbox").ToString.Replace("'", "''")
                                     docCode(3) = "BAPLIE"
                                     run(3) = dr("running").ToString
                                 ElseIf Trim(dr("doc_code").ToString) = "CANCEL" Then
-                                    Nb_prefix(4) = dr("mailbox").ToString.Replace("'", "''")
+                                    mailbox(4) = dr("mailbox").ToString.Replace("'", "''")
                                     docCode(4) = dr("doc_code").ToString
                                     run(4) = dr("running").ToString
                                 End If
@@ -1157,19 +1157,19 @@ Public Class FrmUpdateVersion
                             ' As in step 32, this delete is not undone if a later insert throws.
                             strsql = "Delete From running_nb "
                             FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
-                            strsql = "Insert Into running_nb(seq_no,doc_code,mailbox,running,doc_name,doc_type,active_status)values(1,'" & docCode(0) & "','" & Nb_prefix(0) & "'," & run(0) & ",'Vessel/Flight Schedule (CUSREP)','VSL','Y')"
+                            strsql = "Insert Into running_nb(seq_no,doc_code,mailbox,running,doc_name,doc_type,active_status)values(1,'" & docCode(0) & "','" & mailbox(0) & "'," & run(0) & ",'Vessel/Flight Schedule (CUSREP)','VSL','Y')"
                             FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
-                            strsql = "Insert Into running_nb(seq_no,doc_code,mailbox,running,doc_name,doc_type,active_status)values(1,'" & docCode(1) & "','" & Nb_prefix(1) & "'," & run(1) & ",'Container Operator List (COMAN)(EDI=MMAN)','CTL','Y')"
+                            strsql = "Insert Into running_nb(seq_no,doc_code,mailbox,running,doc_name,doc_type,active_status)values(1,'" & docCode(1) & "','" & mailbox(1) & "'," & run(1) & ",'Container Operator List (COMAN)(EDI=MMAN)','CTL','Y')"
                             FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
-                            strsql = "Insert Into running_nb(seq_no,doc_code,mailbox,running,doc_name,doc_type,active_status)values(1,'SAOPER','" & Nb_prefix(1) & "'," & run(1) & ",'Ship Agent Operator List (SAOPER)','CTL','Y')"
+                            strsql = "Insert Into running_nb(seq_no,doc_code,mailbox,running,doc_name,doc_type,active_status)values(1,'SAOPER','" & mailbox(1) & "'," & run(1) & ",'Ship Agent Operator List (SAOPER)','CTL','Y')"
                             FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
-                            strsql = "Insert Into running_nb(seq_no,doc_code,mailbox,running,doc_name,doc_type,active_status)values(1,'" & docCode(2) & "','" & Nb_prefix(2) & "'," & run(2) & ",'Master Sea Cargo Manifest (MMAN)','MBL','Y')"
+                            strsql = "Insert Into running_nb(seq_no,doc_code,mailbox,running,doc_name,doc_type,active_status)values(1,'" & docCode(2) & "','" & mailbox(2) & "'," & run(2) & ",'Master Sea Cargo Manifest (MMAN)','MBL','Y')"
                             FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
-                            strsql = "Insert Into running_nb(seq_no,doc_code,mailbox,running,doc_name,doc_type,active_status)values(1,'" & docCode(3) & "','" & Nb_prefix(3) & "'," & run(3) & ",'Container List (BAPLIE)','CLS','Y')"
+                            strsql = "Insert Into running_nb(seq_no,doc_code,mailbox,running,doc_name,doc_type,active_status)values(1,'" & docCode(3) & "','" & mailbox(3) & "'," & run(3) & ",'Container List (BAPLIE)','CLS','Y')"
                             FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
-                            strsql = "Insert Into running_nb(seq_no,doc_code,mailbox,running,doc_name,doc_type,active_status)values(1,'CLIS','" & Nb_prefix(3) & "'," & run(3) & ",'Container List (CLIS)','CLS','Y')"
+                            strsql = "Insert Into running_nb(seq_no,doc_code,mailbox,running,doc_name,doc_type,active_status)values(1,'CLIS','" & mailbox(3) & "'," & run(3) & ",'Container List (CLIS)','CLS','Y')"
                             FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
-                            strsql = "Insert Into running_nb(seq_no,doc_code,mailbox,running,doc_name,doc_type,active_status)values(1,'" & docCode(4) & "','" & Nb_prefix(4) & "'," & run(4) & ",'Cancel Manifest (CANMAN)','CCL','Y')"
+                            strsql = "Insert Into running_nb(seq_no,doc_code,mailbox,running,doc_name,doc_type,active_status)values(1,'" & docCode(4) & "','" & mailbox(4) & "'," & run(4) & ",'Cancel Manifest (CANMAN)','CCL','Y')"
                             FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
                         Else
                             ' There is no delete on this path. If step 28 removed the inactive
@@ -1296,7 +1296,7 @@ Public Class FrmUpdateVersion
                         For Each dr In dt.Rows
                             If Trim(dr("doc_code").ToString) = "CUSREP" Then
                                 run_vsl = dr("running").ToString
-                                docCode_vsl = dr("prefix").ToString.Replace("'", "''")
+                                pre_vsl = dr("prefix").ToString.Replace("'", "''")
                             ElseIf Trim(dr("doc_code").ToString) = "COMAN" Or Trim(dr("doc_code").ToString) = "SAOPER" Then
                                 run_com = dr("running").ToString
                                 pre_com = dr("prefix").ToString.Replace("'", "''")
@@ -1318,7 +1318,7 @@ Public Class FrmUpdateVersion
                                 ' running_cat stores the value in prefix. running_nb and
                                 ' running_ts store it in mailbox. The running values are spliced
                                 ' in unquoted as numbers.
-                                strsql = "Update running_cat Set running = " & run_vsl & ",prefix = '" & docCode_vsl & "' Where doc_code = 'CUSREP' and active_status = 'Y'"
+                                strsql = "Update running_cat Set running = " & run_vsl & ",prefix = '" & pre_vsl & "' Where doc_code = 'CUSREP' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
                                 strsql = "Update running_cat Set running = " & run_com & ",prefix = '" & pre_com & "' Where doc_code = 'COMAN' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
@@ -1334,7 +1334,7 @@ Public Class FrmUpdateVersion
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
 
                             Case "NB"
-                                strsql = "Update running_nb Set running = " & run_vsl & ",mailbox = '" & docCode_vsl & "' Where doc_code = 'CUSREP' and active_status = 'Y'"
+                                strsql = "Update running_nb Set running = " & run_vsl & ",mailbox = '" & pre_vsl & "' Where doc_code = 'CUSREP' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
                                 strsql = "Update running_nb Set running = " & run_com & ",mailbox = '" & pre_com & "' Where doc_code = 'COMAN' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
@@ -1350,7 +1350,7 @@ Public Class FrmUpdateVersion
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
 
                             Case "TS"
-                                strsql = "Update running_ts Set running = " & run_vsl & ",mailbox = '" & docCode_vsl & "' Where doc_code = 'CUSREP' and active_status = 'Y'"
+                                strsql = "Update running_ts Set running = " & run_vsl & ",mailbox = '" & pre_vsl & "' Where doc_code = 'CUSREP' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
                                 strsql = "Update running_ts Set running = " & run_com & ",mailbox = '" & pre_com & "' Where doc_code = 'COMAN' and active_status = 'Y'"
                                 FlagUpadte = Conn.Update_Insert_Delete_Data(strsql, SqlConn)
