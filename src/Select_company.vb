@@ -115,7 +115,7 @@ Public Class Select_company
         Else
 
             'Test Port version
-            Dim as_pwd As String = "Select * from users where user_id = '" & Replace(txUser.Text, "'", "''") & "' and password = '" & Replace(CStr(encrypt(txPassword.Text)), "'", "''") & "'"
+            Dim sSQL As String = "Select * from users where user_id = '" & Replace(txUser.Text, "'", "''") & "' and password = '" & Replace(CStr(encrypt(txPassword.Text)), "'", "''") & "'"
 
             'Open connect database
             If SqlConn.State <> ConnectionState.Open Then
@@ -141,7 +141,7 @@ Public Class Select_company
 
             Else
                 'Login like normal user
-                Ds = Conn.SelectDataset(as_pwd, "user", SqlConn)
+                Ds = Conn.SelectDataset(sSQL, "user", SqlConn)
                 Dt = Ds.Tables("user")
 
                 'check user
@@ -183,7 +183,7 @@ Public Class Select_company
     Private Function encrypt(ByVal as_pwd As String)
         Dim ESC(10), i, li_asc As Integer
         Dim li_len As Double
-        Dim j As String
+        Dim ls_pwd As String
         ESC(1) = 7
         ESC(2) = 3
         ESC(3) = 9
@@ -228,9 +228,9 @@ Public Class Select_company
                     li_asc = 59 + i
                 End If
             End If
-            j = j & Chr(li_asc)
+            ls_pwd = ls_pwd & Chr(li_asc)
         Next
-        Return j
+        Return ls_pwd
     End Function
 
     Private Sub txPassword_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txPassword.KeyDown
