@@ -64,17 +64,17 @@ Public Class frmSelectVessel
 
     Private Sub btList_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btList.Click
         Dim sWhere As String = ""
-        Dim s_code As String = ""
+        Dim sSeq_No As String = ""
         Dim sVoyage As String = ""
         Dim sCallsign As String = ""
-        Dim sStatus As String = ""
+        Dim sProindi As String = ""
         Dim sDate As String = ""
         Dim sportD As String = ""
        
         Dim sl_SqlTaxid As String = ""
        
-        Dim Sh_Taxid As String = ""
-        Dim Sd_Data As String = ""
+        Dim sSQL As String = ""
+        Dim sTaxid As String = ""
 
         ' Each filter is appended as " and ...", so sStr must already contain a Where clause.
         ' Every branch in Load provides one. Quotes are doubled because values are inlined into
@@ -101,38 +101,38 @@ Public Class frmSelectVessel
 
         ' sStr and sCaseSelect are set in Load. sCaseSelect is also the DataSet table name, so the
         ' fetch and the Tables lookup must use the same key.
-        Sh_Taxid = sStr & sWhere
+        sSQL = sStr & sWhere
         modGParam.SqlConn = Conn.OpenConnection("")
         Try
         ' The connection stays open because the per-row shipagent lookups below reuse
         ' modGParam.SqlConn.
-        sSQLrec = Conn.SelectDataset(Sh_Taxid, sCaseSelect, modGParam.SqlConn)
+        sSQLrec = Conn.SelectDataset(sSQL, sCaseSelect, modGParam.SqlConn)
         dt = sSQLrec.Tables(sCaseSelect)
-        s_code = ""
+        sSeq_No = ""
         sVoyage = ""
         sCallsign = ""
-        sStatus = ""
+        sProindi = ""
         sDate = ""
         sportD = ""
-        Sd_Data = ""
+        sTaxid = ""
         lsVessel.Items.Clear()
         For Each dr In dt.Rows
 
-            s_code = dr("seq_no").ToString
+            sSeq_No = dr("seq_no").ToString
             sVoyage = dr("voyage").ToString
             sCallsign = dr("callsign").ToString
             sDate = CDate(dr("arrival_date").ToString).ToString("dd/MM/yyyy HH:mm:ss")
-            sStatus = dr("processing_indicator").ToString
+            sProindi = dr("processing_indicator").ToString
             ' Only codes 22, 23, 24 and 28 get a label. Any other code is shown as stored.
-            Select Case sStatus
+            Select Case sProindi
                 Case "22"
-                    sStatus = "Export"
+                    sProindi = "Export"
                 Case "23"
-                    sStatus = "Import"
+                    sProindi = "Import"
                 Case "24"
-                    sStatus = "Transit"
+                    sProindi = "Transit"
                 Case "28"
-                    sStatus = "Transhiment"
+                    sProindi = "Transhiment"
             End Select
             sportD = dr("port_of_discharge").ToString
 
@@ -141,14 +141,14 @@ Public Class frmSelectVessel
             sl_SqlTaxid = " Select * from shipagent where shipagent_code = '" & dr("shipagent_code").ToString.Replace("'", "''") & "'"
             _ds = Conn.SelectDataset(sl_SqlTaxid, "shipagent", modGParam.SqlConn)
             _dt = _ds.Tables("shipagent")
-            Sd_Data = ""
+            sTaxid = ""
             ' If several shipagent rows match, the last row's tax_id is the one shown.
             For Each sl_RowTaxid In _dt.Rows
-                Sd_Data = sl_RowTaxid("tax_id").ToString
+                sTaxid = sl_RowTaxid("tax_id").ToString
             Next
             ' Order must match the ListView columns. seq_no sits in the zero-width first column
             ' and is read back by btOk.
-            AnyData = New String() {s_code, sVoyage, sCallsign, sStatus, sDate, sportD, Sd_Data}
+            AnyData = New String() {sSeq_No, sVoyage, sCallsign, sProindi, sDate, sportD, sTaxid}
 
             wItem = New ListViewItem(AnyData)
             Me.lsVessel.Items.Add(wItem)
@@ -178,7 +178,7 @@ Public Class frmSelectVessel
         FocusOnDropDown(Me)
         lsVessel.Items.Clear()
         sCaseSelect = modGParam.sCaseSelectVSL
-        Dim s_code As String = ""
+        Dim str_sql As String = ""
         Dim sProcLiteral As String = ""
         If sProcessing IsNot Nothing Then
             sProcLiteral = sProcessing.ToString.Replace("'", "''")
@@ -186,28 +186,28 @@ Public Class frmSelectVessel
         
             If sCaseSelect = "VSL" Then
                 sStr = "Select vessel_edi.* From vessel_edi,callsign Where c_select is null and vessel_edi.callsign = callsign.callsign and vessel_edi.processing_indicator = '" & sProcLiteral & "'"
-                s_code = " Select processing_desc,processing_indicator  from processing_indicator Where processing_indicator = '" & sProcLiteral & "'"
-                Set_Dropdown(s_code, "tblprocessing_indicator", cbProcess, "processing_desc", "processing_indicator")
+                str_sql = " Select processing_desc,processing_indicator  from processing_indicator Where processing_indicator = '" & sProcLiteral & "'"
+                Set_Dropdown(str_sql, "tblprocessing_indicator", cbProcess, "processing_desc", "processing_indicator")
                 cbProcess.Enabled = False
             ElseIf sCaseSelect = "SAOPER" Then
                 sStr = "Select vessel_edi.* From vessel_edi,callsign where mman_tran is null and vessel_edi.callsign = callsign.callsign and vessel_edi.processing_indicator = '" & sProcLiteral & "'"
-                s_code = " Select processing_desc,processing_indicator  from processing_indicator Where processing_indicator = '" & sProcLiteral & "'"
-                Set_Dropdown(s_code, "tblprocessing_indicator", cbProcess, "processing_desc", "processing_indicator")
+                str_sql = " Select processing_desc,processing_indicator  from processing_indicator Where processing_indicator = '" & sProcLiteral & "'"
+                Set_Dropdown(str_sql, "tblprocessing_indicator", cbProcess, "processing_desc", "processing_indicator")
                 cbProcess.Enabled = False
             ElseIf sCaseSelect = "MMAN" Then
                 sStr = "Select vessel_edi.* From vessel_edi,callsign where hman_tran is null and vessel_edi.callsign = callsign.callsign and vessel_edi.processing_indicator = '" & sProcLiteral & "'"
-                s_code = " Select processing_desc,processing_indicator  from processing_indicator Where processing_indicator = '" & sProcLiteral & "'"
-                Set_Dropdown(s_code, "tblprocessing_indicator", cbProcess, "processing_desc", "processing_indicator")
+                str_sql = " Select processing_desc,processing_indicator  from processing_indicator Where processing_indicator = '" & sProcLiteral & "'"
+                Set_Dropdown(str_sql, "tblprocessing_indicator", cbProcess, "processing_desc", "processing_indicator")
                 cbProcess.Enabled = False
             ElseIf sCaseSelect = "CLIS" Then
                 sStr = "Select vessel_edi.* From vessel_edi,callsign where baplie_tran is null and vessel_edi.callsign = callsign.callsign and vessel_edi.processing_indicator = '" & sProcLiteral & "'"
-                s_code = " Select processing_desc,processing_indicator  from processing_indicator Where processing_indicator = '" & sProcLiteral & "'"
-                Set_Dropdown(s_code, "tblprocessing_indicator", cbProcess, "processing_desc", "processing_indicator")
+                str_sql = " Select processing_desc,processing_indicator  from processing_indicator Where processing_indicator = '" & sProcLiteral & "'"
+                Set_Dropdown(str_sql, "tblprocessing_indicator", cbProcess, "processing_desc", "processing_indicator")
                 cbProcess.Enabled = False
             Else
                 sStr = "Select vessel_edi.* From vessel_edi,callsign where vessel_edi.callsign = callsign.callsign "
-                s_code = " Select processing_desc,processing_indicator  from processing_indicator "
-                Set_Dropdown(s_code, "tblprocessing_indicator", cbProcess, "processing_desc", "processing_indicator")
+                str_sql = " Select processing_desc,processing_indicator  from processing_indicator "
+                Set_Dropdown(str_sql, "tblprocessing_indicator", cbProcess, "processing_desc", "processing_indicator")
                 cbProcess.Enabled = True
             End If
 
