@@ -295,18 +295,18 @@ Public Class FrmBrokerApplicant
     End Sub
 
     Private Sub lsBroker_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lsBroker.Click
-        Dim Sql As String = ""
+        Dim sTaxno As String = ""
         If lsBroker.SelectedItems.Count = 0 Then Exit Sub
-        Sql = lsBroker.SelectedItems(0).SubItems(1).Text()
-        Set_DataList(Sql)
+        sTaxno = lsBroker.SelectedItems(0).SubItems(1).Text()
+        Set_DataList(sTaxno)
     End Sub
 
     Private Sub lsBroker_ItemSelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.ListViewItemSelectionChangedEventArgs) Handles lsBroker.ItemSelectionChanged
-        Dim Sql As String = ""
+        Dim sTaxno As String = ""
         ' ItemSelectionChanged fires for deselection as well as selection, so the form is reloaded
         ' from whichever item changed.
-        Sql = lsBroker.Items(e.ItemIndex).SubItems(1).Text
-        Set_DataList(Sql)
+        sTaxno = lsBroker.Items(e.ItemIndex).SubItems(1).Text
+        Set_DataList(sTaxno)
     End Sub
 
     Private Sub btClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btClose.Click
