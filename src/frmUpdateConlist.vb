@@ -143,7 +143,7 @@ Public Class frmUpdateConlist
             For i As Integer = 0 To lsUpdate.Items.Count - 1
                 ' strSet starts empty for every row, so each checked container gets its own UPDATE
                 ' statement.
-                Dim vFields As String = "" : Dim strUpdate As String = "" : Dim strSet As String = "" : Dim strWhere As String
+                Dim vSql As String = "" : Dim strUpdate As String = "" : Dim strSet As String = "" : Dim strWhere As String
                 Dim vContSizeType As String
                 ' strWhere is rebuilt per row because the container number is appended to it
                 ' further down. Every value spliced into SQL has its single quotes doubled so it
@@ -221,8 +221,8 @@ Public Class frmUpdateConlist
                         MsgBox("ยังไม่ได้เลือก Field ที่ต้องการ Update กรุณาเลือกก่อน", MsgBoxStyle.OkOnly)
                     Else
                         strWhere = strWhere & " and container_no = '" & lsUpdate.Items.Item(i).SubItems.Item(1).Text.Replace("'", "''") & "'"
-                        vFields = strUpdate & strSet & strWhere
-                        SqlConn = Conn.OpenConnection("") : Conn.Update_Insert_Delete_Data(vFields, SqlConn) : Conn.CloseConnection(SqlConn)
+                        vSql = strUpdate & strSet & strWhere
+                        SqlConn = Conn.OpenConnection("") : Conn.Update_Insert_Delete_Data(vSql, SqlConn) : Conn.CloseConnection(SqlConn)
                         bUpdated = True
                     End If
                 End If
