@@ -259,7 +259,7 @@ Public Class Frm_TGDSReport
                 If tgds_ediR.tgds_dec_no = "" Then
                 Else
                     Dim BarcodeLinear As New TarCode.Barcode.Control.Linear
-                    BarcodeLinear.BarcodeType = CType(7, TarCode.Barcode.Control.LinearBarcode)
+                    BarcodeLinear.BarcodeType = TarCode.Barcode.Control.LinearBarcode.Code39
                     BarcodeLinear.Valid_Data = tgds_ediR.tgds_dec_no
                     Dim imgBytes As Byte() = BarcodeLinear.drawToBytes()
                     tgds_ediR.barcode = imgBytes
