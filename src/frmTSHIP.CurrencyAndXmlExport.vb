@@ -22,7 +22,6 @@ Partial Public Class frmTSHIP
     ''' </summary>
     Private Function FindSpecialChars(ByVal text As String) As String
 
-        Dim i As Integer
         Dim ii As Integer
         Dim text_length As Integer
 
@@ -163,7 +162,6 @@ Partial Public Class frmTSHIP
                 ' Only the text before the first "|" is used as the currency code. Split always
                 ' returns at least one element for non-empty text.
                 resultarray = Split(cbCurr_Inv.Text, "|")
-                Dim ub As Integer = UBound(resultarray)
 
 
                 If resultarray.Length > 0 Then
@@ -236,7 +234,6 @@ Partial Public Class frmTSHIP
         If cbCurr_Inv.Text <> "" Then
             Dim resultarray As String()
             resultarray = Split(cbCurr_Inv.Text, "|")
-            Dim ub As Integer = UBound(resultarray)
 
 
             If resultarray.Length > 0 Then
@@ -295,7 +292,6 @@ Partial Public Class frmTSHIP
 
             Dim resultarray As String()
             resultarray = Split(cbCurr_Inv.Text, "|")
-            Dim ub As Integer = UBound(resultarray)
 
 
             If resultarray.Length > 0 Then
@@ -354,7 +350,6 @@ Partial Public Class frmTSHIP
 
             Dim resultarray As String()
             resultarray = Split(cbCurr_Inv.Text, "|")
-            Dim ub As Integer = UBound(resultarray)
 
 
             If resultarray.Length > 0 Then
@@ -593,8 +588,6 @@ Partial Public Class frmTSHIP
     End Sub
 
     Private Sub txGMethod_Leave(sender As Object, e As System.EventArgs) Handles txGMethod.Leave
-        Dim sql As String = ""
-        Dim i As Integer
 
         If txGMethod.Text = "" Then
 
@@ -610,8 +603,6 @@ Partial Public Class frmTSHIP
     End Sub
 
     Private Sub txGMethod_LostFocus(sender As Object, e As System.EventArgs) Handles txGMethod.LostFocus
-        Dim sql As String = ""
-        Dim i As Integer
         If txGMethod.Text = "" Then
 
         Else
