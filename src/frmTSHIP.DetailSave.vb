@@ -14,11 +14,6 @@ Partial Public Class frmTSHIP
         Dim strg_sql2, sNo As String
         sNo = ""
         Dim _ok As Boolean = False
-        Dim strg_Value As String = ""
-        Dim str_ref_inv As String = ""
-        Dim str_cur_inv As String = ""
-        Dim str_New_Item As String = ""
-        Dim _msg As String = ""
         Dim int_item As Integer = 0
         Dim dts As DataSet
         Dim dta As DataTable
