@@ -12,14 +12,8 @@ Partial Public Class frmTSHIP
     Private Sub btHSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btHSave.Click
 
         Dim sSQLins As String = ""
-        Dim temp_UserId As String = ""
         Dim reftemp As String = ""
         Dim Val_status As Boolean = False
-        Dim temp_app_code As String = ""
-        Dim _reg As String = ""
-        Dim _status As String = ""
-        Dim temp_branch As String = ""
-        Dim cntRec As Integer = 0
 
         Try
 
@@ -268,9 +262,6 @@ Partial Public Class frmTSHIP
             ' than the previous item.
             emptyDetail()
             For Each dr In dt.Rows
-                Dim dsSelCus As New DataSet
-                Dim dtSelCus As New DataTable
-                Dim ssqlCus As String = ""
                 ' These locals shadow the form-level ds and dt. The rate lookup below therefore
                 ' does not replace the table the outer For Each is walking.
                 Dim ds As New DataSet
