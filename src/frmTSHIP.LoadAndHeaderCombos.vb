@@ -22,7 +22,6 @@ Partial Public Class frmTSHIP
             ' If several header rows share the reference, the last row's values remain. If no row
             ' matches, the header fields keep what they showed before.
             For Each dr In dt.Rows
-                Dim sDate As String = ""
 
                 txRefno.Text = refNo
                 txDECNo.Text = dr("tship_dec_no").ToString
@@ -406,7 +405,6 @@ Partial Public Class frmTSHIP
     End Sub
 
     Private Sub cbIndicator_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbIndicator.Leave
-        Dim Str As String = ""
         Dim strArr() As String
         If cbIndicator.Text <> "" Then
             ' Keeps only the code part of a "code | description" selection.
@@ -447,7 +445,6 @@ Partial Public Class frmTSHIP
     End Sub
 
     Private Sub cbIndicator_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbIndicator.LostFocus
-        Dim Str As String = ""
         Dim strArr() As String
         If cbIndicator.Text <> "" Then
             strArr = Split(cbIndicator.Text, "|")
@@ -488,7 +485,6 @@ Partial Public Class frmTSHIP
     End Sub
 
     Private Sub cbTranshipType_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbTranshipType.Leave
-        Dim Str As String = ""
         Dim strArr() As String
         If cbTranshipType.Text <> "" Then
             strArr = Split(cbTranshipType.Text, "|")
@@ -536,7 +532,6 @@ Partial Public Class frmTSHIP
     End Sub
 
     Private Sub cbTranshipType_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbTranshipType.LostFocus
-        Dim Str As String = ""
         Dim strArr() As String
         If cbTranshipType.Text <> "" Then
             strArr = Split(cbTranshipType.Text, "|")
