@@ -262,8 +262,6 @@ Partial Public Class frmTSHIP
             ' detail empty.
             Call emptyDetail()
             For Each dr In dt.Rows
-                Dim dsx As New DataSet
-                Dim dtx As New DataTable
                 Dim qr As String = ""
                 Dim dsx2 As New DataSet
                 Dim dtx2 As New DataTable
