@@ -92,8 +92,6 @@ Partial Public Class frmTranContBLDetail
                         cbDestination_ex.Select()
                     Else
                         Try
-                            Dim ds As New DataSet()
-                            Dim dt As New DataTable
                             Dim sql_im, sql_ex As String
                             Dim chk As Boolean
                             Dim blNo, ModeTran, Vessel, Pkg, PUnit, GrWt, GrUnit, shed, NWt, NUnit As String
