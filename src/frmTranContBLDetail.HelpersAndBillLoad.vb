@@ -224,7 +224,6 @@ Partial Public Class frmTranContBLDetail
             dt = sSQLrec.Tables("tgds_imp_edi")
             ' If several rows share the same Seq, the last row's values stay on screen.
             For Each dr In dt.Rows
-                Dim FrontTotal_In As String = ""
 
                 txBLNo_im.Text = dr("bl_no").ToString
                 txBLNo_im_old.Text = dr("bl_no").ToString
@@ -326,8 +325,6 @@ Partial Public Class frmTranContBLDetail
             dt = sSQLrec.Tables("tgds_imp_edi")
             lsDetail.Items.Clear()
 
-            Dim blFound As Boolean = False
-            Dim blseq As Integer = 0
             ' The For Each reads dt.Rows once at loop start, so reassigning dt to the export table
             ' inside the loop does not change which import rows are walked.
             For Each dr In dt.Rows
@@ -562,7 +559,6 @@ Partial Public Class frmTranContBLDetail
         ' Entries picked from the list read "code | desc". The first part before the bar is taken
         ' as the value to look up.
         SS = Split(cbModTran_ex.Text, "|")
-        Dim C As Integer = UBound(SS)
         If Trim(cbModTran_ex.Text) <> "" Then
             If UBound(SS) >= 0 Then
                 Try
@@ -583,7 +579,6 @@ Partial Public Class frmTranContBLDetail
         Dim strSql As String = ""
         Dim SS() As String
         SS = Split(cbModTran_im.Text, "|")
-        Dim C As Integer = UBound(SS)
         If Trim(cbModTran_im.Text) <> "" Then
             If UBound(SS) >= 0 Then
                 Try
