@@ -119,7 +119,7 @@ Partial Public Class frmTranContBLDetail
         With cbo
             ' Key codes below 32, such as Tab, Enter, Backspace and Escape, close the list. Any
             ' other key opens it so typing shows the choices.
-            If e.KeyCode < 32 Then
+            If e.KeyCode < Keys.Space Then
                 DropList(cbo, False)
             Else
                 If .DroppedDown = False Then
