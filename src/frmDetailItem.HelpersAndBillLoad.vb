@@ -51,7 +51,7 @@ Partial Public Class frmDetailItem
         With cbo
             ' Keys below 32 close the list instead of opening it. Every other key opens it, so
             ' typing shows the choices.
-            If e.KeyCode < 32 Then 'This handles any key lower than 32, include Backspace and Delete.
+            If e.KeyCode < Keys.Space Then 'This handles any key lower than 32, include Backspace and Delete.
                 DropList(cbo, False) 'Closes the dropdown.
                 Exit Function
             End If
