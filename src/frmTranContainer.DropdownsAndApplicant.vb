@@ -38,7 +38,7 @@ Partial Public Class frmTranContainer
     ''' </summary>
     Private Function DDLshowlist(ByVal cbo As ComboBox, ByVal e As System.Windows.Forms.KeyEventArgs) '''' DDL for AutoComplete List
         With cbo
-            If e.KeyCode < 32 Then
+            If e.KeyCode < Keys.Space Then
                 DropList(cbo, False)
             Else
                 If Not .DroppedDown Then DropList(cbo, True)
