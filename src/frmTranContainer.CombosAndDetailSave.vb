@@ -20,7 +20,6 @@ Partial Public Class frmTranContainer
     ''' </summary>
     Private Sub cbTranshipType_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbTranshipType.LostFocus
         Dim s As String() ' for Split Text process
-        Dim sShowAdd As String = ""
 
         If cbTranshipType.Text <> "" Then
             s = Split(cbTranshipType.Text, "|")
@@ -48,7 +47,6 @@ Partial Public Class frmTranContainer
     ''' </summary>
     Private Sub txMovement_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txMovement.Leave
         Dim s As String() ' for Split Text process
-        Dim sShowAdd As String = ""
 
         If txMovement.Text <> "" Then
             s = Split(txMovement.Text, "|")
@@ -57,7 +55,6 @@ Partial Public Class frmTranContainer
     End Sub
     Private Sub txMovement_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txMovement.LostFocus
         Dim s As String() ' for Split Text process
-        Dim sShowAdd As String = ""
 
         If txMovement.Text <> "" Then
             s = Split(txMovement.Text, "|")
@@ -547,7 +544,6 @@ Partial Public Class frmTranContainer
     ''' </summary>
     Private Sub btSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btSave.Click
 
-        Dim InsUpd As Integer = 0
         Dim Chk_RunNo As Boolean = False
 
         If Trim(txRefno.Text) = "" Then
@@ -642,7 +638,6 @@ Partial Public Class frmTranContainer
 
 
             For Each dr In dt.Rows
-                Dim sTrans As String = ""
 
                 ' These locals shadow the form-level ds and dt. The queries below therefore do not
                 ' replace the form-level table that holds the tgds_bl_edi rows.
