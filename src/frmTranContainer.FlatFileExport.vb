@@ -19,7 +19,6 @@ Partial Public Class frmTranContainer
 
         Dim sSql As String = ""
         Dim TGDS_Filename As String = ""
-        Dim TGDS_FW As String = ""
         Dim TGDS_Header As String = ""
         Dim TGDS_Detail As String = ""
         Dim dsData As New DataSet
@@ -72,10 +71,6 @@ Partial Public Class frmTranContainer
             Dim ApplicantNameTH As String = ""
             Dim ApplicantNameEN As String = ""
             Dim tmpvalue As String
-            Dim BrokerTaxno As String = ""
-            Dim BrokerBranch As String = ""
-            Dim LicenseProvince2 As String = ""
-            Dim LicenseCountry2 As String = ""
 
             ' Single quotes are doubled so the reference can sit inside a SQL string literal.
             sSql = "Select * from tgds_edi where ReferenceNo = '" & Replace(txRefno.Text, "'", "''") & "'"
