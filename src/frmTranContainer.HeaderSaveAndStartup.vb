@@ -14,13 +14,9 @@ Partial Public Class frmTranContainer
     ''' </summary>
     Private Sub btHSave_Click(sender As Object, e As EventArgs) Handles btHSave.Click
         Dim sSQL As String = ""
-        Dim rSQL As String = ""
         Dim bResult As Boolean = False
         Dim newRefNo As String = ""
-        Dim applicantTaxno As String = ""
-        Dim applicantBranch As String = ""
         Dim ContStatusSelected As String = ""
-        Dim intcont As Integer = 0
         Try
 
 
@@ -369,7 +365,6 @@ Partial Public Class frmTranContainer
         End If
     End Sub
     Private Sub cbIndicator_Leave(sender As Object, e As EventArgs) Handles cbIndicator.Leave
-        Dim wh_Stras As String = ""
         If cbIndicator.Text <> "" Then
             Dim record() As String = Split(cbIndicator.Text, "|")
             ' The code before the bar replaces the display text and keeps any space before the
@@ -378,14 +373,12 @@ Partial Public Class frmTranContainer
         End If
     End Sub
     Private Sub cbIndicator_LostFocus(sender As Object, e As EventArgs) Handles cbIndicator.LostFocus
-        Dim wh_Stras As String = ""
         If cbIndicator.Text <> "" Then
             Dim record() As String = Split(cbIndicator.Text, "|")
             cbIndicator.Text = record(0)
         End If
     End Sub
     Private Sub cbTranshipType_Leave(sender As Object, e As EventArgs) Handles cbTranshipType.Leave
-        Dim wh_Stras As String = ""
         If cbTranshipType.Text <> "" Then
             Dim record() As String = Split(cbTranshipType.Text, "|")
             cbTranshipType.Text = record(0)
