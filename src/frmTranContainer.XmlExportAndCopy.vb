@@ -127,7 +127,6 @@ Partial Public Class frmTranContainer
 
         Dim XmlDoc As Xml.XmlDocument
         Dim FileName As String
-        Dim sStatus As String = ""
 
         chk_type = ""
 
@@ -302,13 +301,11 @@ Partial Public Class frmTranContainer
         End If
 
         Dim sSQL As String = ""
-        Dim sSQLcus As String = ""
         Dim sSQLdetail As String
         Dim sSQLdetaili As String
         Dim sSQLdetailii As String
         Dim refno As String = ""
 
-        Dim ck_dup As Integer = 0
 
         ' A new reference is taken here, but the counter is advanced only by UpdaterefnoApp after
         ' a successful header copy. The duplicate check below covers the case where another user
