@@ -30,12 +30,8 @@ Partial Public Class frmTshipXML
             ' A file with no DocumentControl is rejected before any shipment or customer row is
             ' touched.
             If xmllist.Count > 0 Then
-                Dim suppdel As DataRow
                 Dim xmlsuppdel As XmlNode
                 Dim shDate As String
-                Dim ln As DataRow
-                Dim Part6 As DataGridViewCell
-                Dim rowdescrip As DataGridViewRow
                 Dim detailels As XmlNodeList
                 Dim cy, MasterBL As String
                 Dim lno, ctn As Integer
