@@ -24,7 +24,6 @@ Partial Public Class frmTshipXML
         checkFileT(txPathSource.Text)
         If UCase(format_import) = "XML" Then
             Dim doc As New Xml.XmlDocument
-            Dim node As Xml.XmlNode
             Dim nodelist As Xml.XmlNodeList
             'Load Data
             doc.Load(txPathSource.Text)
@@ -51,7 +50,6 @@ Partial Public Class frmTshipXML
     ''' It checks the extension and root again, so it can also be called directly with a path.
     ''' </summary>
     Private Sub ImportMMAN_xml(ByVal path As String)
-        Dim drow As DataRow
         checkFileT(path)
         Dim format_import As String
         Dim file_import As String
