@@ -30,17 +30,12 @@ Partial Public Class frmTshipXML
         Dim a As New Cls_WriteFile
         Dim n As Integer
         Dim i As Int16
-        Dim XmlDoc As XmlDocument
-        Dim XmlNode_Mast, XmlNode_Ovcn As XmlNode
-        Dim XmlNodeList_Mast As XmlNodeList
 
         Dim txtNew, fName, fname1 As String
-        Dim aa, s As String
         Dim nCount As Integer
         Dim strLine As String
         Dim f1 As Integer
-        Dim b, sF As String()
-        Dim foundCond As Boolean
+        Dim sF As String()
 
         fname1 = ""
         nCount = 0
