@@ -5,16 +5,13 @@ Partial Public Class frmTshipXML
 
         If lsTranship.CheckedItems.Count > 0 Then
 
-            Dim lscode As String = "MMAN"
             Dim lsNewref As String = ""
             Dim lbF As Boolean = False
 
             If Trim(sReferenceNo) = "" Then
 
                 Dim sSqlst As String
-                Dim dbTransStatus As String = "" 'D = Direct,T = Transship
                 Dim mod_tranship As String = ""
-                Dim companycode As String = ""
                 Dim code As String = ""
                 Dim applicanttaxno As String = ""
                 Dim applicantbranch As String = ""
@@ -32,13 +29,11 @@ Partial Public Class frmTshipXML
                 Dim seller_taxno As String = ""
                 Dim seller_branch As String = ""
                 Dim userid As String = ""
-                Dim resasw As String = ""
                 Dim goodDesc As String = ""
                 Dim podCode As String = ""
                 Dim polCode As String = ""
                 Dim mode As String = ""
                 Dim vesselname As String = ""
-                Dim strWhere As String = ""
                 Dim imp_tran As String = ""
                 Dim sak As String = ""
                 Dim arr_date As String = ""
