@@ -140,7 +140,6 @@ Partial Public Class frmDetailItem
                             Dim sCenSubProvinceTH As String = ""
                             Dim sCenProvinceTH As String = ""
                             Dim sCenPostCode As String = ""
-                            Dim sCenTel As String = ""
 
 
                             sBlno = txBLNo_im.Text
