@@ -264,7 +264,6 @@ Partial Public Class frmDetailItem
         ' Split on an empty string returns one empty element, so ss.Length > 0 is always true. The
         ' ss(0) = "" test is what lets a blank box pass without a warning.
         ss = Split(cbOrigin_im.Text, "|")
-        Dim a As Integer = UBound(ss)
         If ss.Length > 0 Then
             If ss(0) = "" Then
             Else
@@ -291,7 +290,6 @@ Partial Public Class frmDetailItem
         Dim ss() As String
         Dim Sql As String = ""
         ss = Split(cbOrigin_im.Text, "|")
-        Dim a As Integer = UBound(ss)
         If ss.Length > 0 Then
 
             If ss(0) = "" Then
@@ -324,7 +322,6 @@ Partial Public Class frmDetailItem
         Dim ss() As String
         Dim Sql As String = ""
         ss = Split(cbConsignment_im.Text, "|")
-        Dim a As Integer = UBound(ss)
         If ss.Length > 0 Then
             If ss(0) = "" Then
             Else
@@ -345,7 +342,6 @@ Partial Public Class frmDetailItem
         Dim ss() As String
         Dim Sql As String = ""
         ss = Split(cbConsignment_im.Text, "|")
-        Dim a As Integer = UBound(ss)
         If ss.Length > 0 Then
             If ss(0) = "" Then
             Else
@@ -371,7 +367,6 @@ Partial Public Class frmDetailItem
         Dim ss() As String
         Dim Sql As String = ""
         ss = Split(cbPurchase_ex.Text, "|")
-        Dim a As Integer = UBound(ss)
         If ss.Length > 0 Then
             If ss(0) = "" Then
             Else
@@ -392,7 +387,6 @@ Partial Public Class frmDetailItem
         Dim ss() As String
         Dim Sql As String = ""
         ss = Split(cbPurchase_ex.Text, "|")
-        Dim a As Integer = UBound(ss)
         If ss.Length > 0 Then
             If ss(0) = "" Then
             Else
@@ -418,7 +412,6 @@ Partial Public Class frmDetailItem
         Dim ss() As String
         Dim Sql As String = ""
         ss = Split(cbDestination_ex.Text, "|")
-        Dim a As Integer = UBound(ss)
         If ss.Length > 0 Then
             If ss(0) = "" Then
             Else
@@ -439,7 +432,6 @@ Partial Public Class frmDetailItem
         Dim ss() As String
         Dim Sql As String = ""
         ss = Split(cbDestination_ex.Text, "|")
-        Dim a As Integer = UBound(ss)
         If ss.Length > 0 Then
             If ss(0) = "" Then
             Else
