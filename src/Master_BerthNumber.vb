@@ -80,7 +80,6 @@ Public Class Master_BerthNumber
     Private Sub btn_Import_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Import.Click
         Dim Max As Integer = 0
         Dim Berid, Bername, Berdesc, berpn, bercd, sInsert As String
-        Dim i_cell As Int16 = 2
         Dim path As String = txt_filename.Text
         Dim myData As String
         Dim linesArr() As String
@@ -88,7 +87,6 @@ Public Class Master_BerthNumber
         Dim item As String
         Dim recArray() As String
 
-        Dim rowCount As Integer = 0
         ' Count-1 is the grid's new-row placeholder, so removal starts one below it and runs
         ' backwards to keep the indexes valid. Removing bound rows marks them deleted in sSQLrec.
         Max = DG_Berth.Rows.Count - 2
