@@ -308,12 +308,10 @@ Partial Public Class frmTranContBLDetail
 
     Private Sub cbOrigin_im_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbOrigin_im.Leave
         Dim act() As String
-        Dim siz As Integer
         Dim sSql As String = ""
         ' Split returns one element even for empty text, so act.Length > 0 is always true. The
         ' act(0) = "" test is what skips an empty box.
         act = Split(cbOrigin_im.Text, "|")
-        siz = UBound(act)
         If act.Length > 0 Then
             If act(0) = "" Then
 
@@ -340,10 +338,8 @@ Partial Public Class frmTranContBLDetail
     ''' </summary>
     Private Sub cbOrigin_im_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbOrigin_im.LostFocus
         Dim act() As String
-        Dim siz As Integer
         Dim sSql As String = ""
         act = Split(cbOrigin_im.Text, "|")
-        siz = UBound(act)
         If act.Length > 0 Then
             If act(0) = "" Then
 
@@ -365,10 +361,8 @@ Partial Public Class frmTranContBLDetail
 
     Private Sub cbConsignment_im_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbConsignment_im.Leave
         Dim act() As String
-        Dim siz As Integer
         Dim sSql As String = ""
         act = Split(cbConsignment_im.Text, "|")
-        siz = UBound(act)
         If act.Length > 0 Then
             If act(0) = "" Then
 
@@ -389,10 +383,8 @@ Partial Public Class frmTranContBLDetail
 
     Private Sub cbConsignment_im_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbConsignment_im.LostFocus
         Dim act() As String
-        Dim siz As Integer
         Dim sSql As String = ""
         act = Split(cbConsignment_im.Text, "|")
-        siz = UBound(act)
         If act.Length > 0 Then
             If act(0) = "" Then
 
@@ -414,10 +406,8 @@ Partial Public Class frmTranContBLDetail
 
     Private Sub cbPurchase_ex_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbPurchase_ex.Leave
         Dim act() As String
-        Dim siz As Integer
         Dim sSql As String = ""
         act = Split(cbPurchase_ex.Text, "|")
-        siz = UBound(act)
         If act.Length > 0 Then
             If act(0) = "" Then
 
@@ -438,10 +428,8 @@ Partial Public Class frmTranContBLDetail
 
     Private Sub cbPurchase_ex_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbPurchase_ex.LostFocus
         Dim act() As String
-        Dim siz As Integer
         Dim sSql As String = ""
         act = Split(cbPurchase_ex.Text, "|")
-        siz = UBound(act)
         If act.Length > 0 Then
             If act(0) = "" Then
 
@@ -463,10 +451,8 @@ Partial Public Class frmTranContBLDetail
 
     Private Sub cbDestination_ex_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbDestination_ex.Leave
         Dim act() As String
-        Dim siz As Integer
         Dim sSql As String = ""
         act = Split(cbDestination_ex.Text, "|")
-        siz = UBound(act)
         If act.Length > 0 Then
             If act(0) = "" Then
 
@@ -487,10 +473,8 @@ Partial Public Class frmTranContBLDetail
 
     Private Sub cbDestination_ex_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbDestination_ex.LostFocus
         Dim act() As String
-        Dim siz As Integer
         Dim sSql As String = ""
         act = Split(cbDestination_ex.Text, "|")
-        siz = UBound(act)
         If act.Length > 0 Then
             If act(0) = "" Then
 
