@@ -145,7 +145,6 @@ Partial Public Class frmDetailItem
 
     Private Sub SetDataToUI(ByVal refNo As String, ByVal itemNo As String, ByVal seq_im As String, ByVal seq_ex As String)
         Dim strSQL1, strSQL2 As String
-        Dim strType As String
 
         Try
             ' Clearing first means a key with no matching row leaves the form blank instead of
@@ -158,7 +157,6 @@ Partial Public Class frmDetailItem
             dt = sSQLrec.Tables("tship_imp_edi")
             ' If several rows match, the last one wins.
             For Each dr In dt.Rows
-                strType = ""
                 txBLNo_im.Text = dr("bl_no").ToString
                 txBLNo_im_old.Text = dr("bl_no").ToString
                 txSeq_im.Text = dr("Seq").ToString
@@ -231,8 +229,6 @@ Partial Public Class frmDetailItem
         Dim strBl_im1, strModeTran1, strVessel1 As String
         Dim strpol, strVoy1, strpol1 As String
 
-        Dim bTick As Boolean
-        Dim i As Integer
 
         Try
             'เรียกดูฟอร์รวมบิล
@@ -253,8 +249,6 @@ Partial Public Class frmDetailItem
             dt = sSQLrec.Tables("tship_imp_edi")
 
             lsDetail.Items.Clear()
-            bTick = False
-            i = 0
             For Each dr In dt.Rows
                 strBl_im = dr("bl_im").ToString
                 strModeTran = dr("mode_im").ToString
@@ -522,13 +516,11 @@ Partial Public Class frmDetailItem
     Private Sub cbModTran_ex_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbModTran_ex.Leave
         Dim sSQL As String = ""
         Dim atmp() As String
-        Dim n As Integer
 
         ' The text is split on "|" so a picked item such as "X | Y" reduces to "X " (with its
         ' trailing space). A bare code or a bare description is matched too, through the OR in the
         ' query.
         atmp = Split(cbModTran_ex.Text, "|", , CompareMethod.Binary)
-        n = UBound(atmp)
         If Trim(cbModTran_ex.Text) <> "" Then
             If UBound(atmp) >= 0 Then
                 Try
@@ -550,10 +542,8 @@ Partial Public Class frmDetailItem
     Private Sub cbModTran_im_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbModTran_im.Leave
         Dim sSQL As String = ""
         Dim atmp() As String
-        Dim n As Integer
 
         atmp = Split(cbModTran_im.Text, "|", , CompareMethod.Binary)
-        n = UBound(atmp)
         If Trim(cbModTran_im.Text) <> "" Then
             If UBound(atmp) >= 0 Then
                 Try
