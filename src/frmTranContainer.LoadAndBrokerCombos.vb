@@ -190,23 +190,15 @@ Partial Public Class frmTranContainer
             Dim AA As Boolean
             Dim expSQL As String
             Dim TblNo As String
-            Dim wSql As String
             Dim CntBL As Integer
             Dim tship_dec_no As String
             Dim noBL As String
-            Dim masterbl As String
             Dim label_status As String
-            Dim Atype As String
-            Dim Btype As String
 
             SqlConn = Conn.OpenConnection("")
 
             tship_dec_no = ""
             noBL = ""
-            masterbl = ""
-            Atype = ""
-            Btype = ""
-            wSql = ""
             label_status = ""
 
             '___________________________Display Detail BL Level of BL_____________________________________________________
