@@ -11,8 +11,7 @@ Partial Public Class frmTSHIP
     ''' </summary>
     Private Sub btSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btSave.Click
         Dim strg_sql As String = ""
-        Dim strg_sql2, sNo As String
-        sNo = ""
+        Dim strg_sql2 As String
         Dim _ok As Boolean = False
         Dim int_item As Integer = 0
         Dim dts As DataSet
