@@ -32,13 +32,11 @@ Partial Public Class frmTshipXML
         Dim i As Int16
 
         Dim txtNew, fName, fname1 As String
-        Dim nCount As Integer
         Dim strLine As String
         Dim f1 As Integer
         Dim sF As String()
 
         fname1 = ""
-        nCount = 0
         f1 = 0
         fName = ""
         ' fName is the last path segment. For example, "C:\edi\a.xml" gives fName "a.xml" and
