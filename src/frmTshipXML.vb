@@ -1,7 +1,7 @@
 Partial Public Class frmTshipXML
     Inherits System.Windows.Forms.Form
 
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btImTranship.Click
+    Private Sub btImTranship_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btImTranship.Click
 
         If lsTranship.CheckedItems.Count > 0 Then
 
