@@ -147,7 +147,7 @@ Partial Public Class frmTshipXML
         End If
     End Sub
 
-    Private Sub frmChg1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmTshipXML_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         lsSelect.Items.Clear()
         lsTranship.Items.Clear()
         lsTransit.Items.Clear()
