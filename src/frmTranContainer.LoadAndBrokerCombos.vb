@@ -15,17 +15,17 @@ Partial Public Class frmTranContainer
     ''' ItemSelectionChanged fires on deselection as well as selection, so this runs for both.
     ''' </summary>
     Private Sub lsDetail_ItemSelectionChanged(sender As System.Object, e As System.Windows.Forms.ListViewItemSelectionChangedEventArgs) Handles lsDetail.ItemSelectionChanged
-        Dim sRefno As String = ""
+        Dim sDecNo As String = ""
         Dim sSQL As String = ""
         Dim Tbno As String
         If lsDetail.Items.Count > 0 Then
             SqlConn = Conn.OpenConnection("")
             ' Column 1 holds tship_dec_no and column 3 the translated status, as built in
             ' Set_DataGrid; changing that column order breaks this lookup.
-            sRefno = lsDetail.Items(e.ItemIndex).SubItems(1).Text
+            sDecNo = lsDetail.Items(e.ItemIndex).SubItems(1).Text
             ' txRefno must already hold the loaded reference number; quotes are doubled so the
             ' value stays inside the SQL literal.
-            sSQL = "Select * from tgds_bl_edi where ReferenceNo = '" & Replace(txRefno.Text, "'", "''") & "' and tship_dec_no = '" & Replace(sRefno, "'", "''") & "'"
+            sSQL = "Select * from tgds_bl_edi where ReferenceNo = '" & Replace(txRefno.Text, "'", "''") & "' and tship_dec_no = '" & Replace(sDecNo, "'", "''") & "'"
             ds = Conn.SelectDataset(sSQL, "SelBL", SqlConn)
             dt = ds.Tables("SelBL")
             emtryDetail()
@@ -33,16 +33,16 @@ Partial Public Class frmTranContainer
                 Dim expSQL As String = ""
                 Dim wConnDB As DataSet
                 Dim wTable As DataTable
-                Dim Atype As String
-                Dim Btype As String
+                Dim Bl_im As String
+                Dim bl_ex As String
                 wConnDB = New DataSet
                 wTable = New DataTable
                 txTranDecNo_old.Text = dr("tship_dec_no").ToString
                 txTranDecNo.Text = dr("tship_dec_no").ToString
                 txNoBl.Text = dr("noBL").ToString
                 txStatus.Text = lsDetail.Items(e.ItemIndex).SubItems(3).Text
-                Atype = ""
-                Btype = ""
+                Bl_im = ""
+                bl_ex = ""
                 'Display item line
                 expSQL = " Select * from tgds_imp_edi Where ReferenceNo = '" & Replace(txRefno.Text, "'", "''") & "' and tship_dec_no = '" & Replace(txTranDecNo.Text, "'", "''") & "' order by tship_dec_no DESC"
                 Tbno = "Type"
@@ -54,12 +54,12 @@ Partial Public Class frmTranContainer
                 ' matches, only the import bills of the last one stay listed.
                 lsSubdet.Items.Clear()
                 For Each wRow As Object In wTable.Rows
-                    Atype = wRow("bl_no").ToString
+                    Bl_im = wRow("bl_no").ToString
                     Dim wConnDB2 As DataSet
                     Dim wTable2 As DataTable
                     wConnDB2 = New DataSet
                     wTable2 = New DataTable
-                    expSQL = " Select * from tgds_exp_edi Where ReferenceNo = '" & Replace(txRefno.Text, "'", "''") & "' and tship_dec_no = '" & Replace(txTranDecNo.Text, "'", "''") & "' and bl_no_im = '" & Replace(Atype, "'", "''") & "' order by tship_dec_no DESC"
+                    expSQL = " Select * from tgds_exp_edi Where ReferenceNo = '" & Replace(txRefno.Text, "'", "''") & "' and tship_dec_no = '" & Replace(txTranDecNo.Text, "'", "''") & "' and bl_no_im = '" & Replace(Bl_im, "'", "''") & "' order by tship_dec_no DESC"
                     Tbno = "Type"
                     Conn.CloseConnection(SqlConn)
                     SqlConn = Conn.OpenConnection("")
@@ -68,9 +68,9 @@ Partial Public Class frmTranContainer
                     ' Each import bill gives one sub-list row; with several export bills the row
                     ' shows the last one returned.
                     For Each wRow2 As Object In wTable2.Rows
-                        Btype = wRow2("bl_no").ToString
+                        bl_ex = wRow2("bl_no").ToString
                     Next
-                    AnyData = New String() {"", Atype, Btype}
+                    AnyData = New String() {"", Bl_im, bl_ex}
                     wItem = New ListViewItem(AnyData)
                     lsSubdet.Items.Add(wItem)
                 Next
