@@ -491,11 +491,11 @@ Partial Public Class frmTSHIP
         ' The fixed-width file is read as code page 874, the Windows Thai code page. Field offsets
         ' inside GenXML depend on this decoding.
         Dim isis As StreamReader = New StreamReader(pathsend, System.Text.Encoding.GetEncoding(874))
-        Dim cc As String = ""
-        Dim rr As String = ""
+        Dim controlXml As String = ""
+        Dim controlItemXml As String = ""
 
-        Dim nnn As String = ""
-        Dim hhh As String = ""
+        Dim permitXml As String = ""
+        Dim detailItemXml As String = ""
         txItemXML = ""
 
         Dim filexml As String = ""
@@ -516,23 +516,23 @@ Partial Public Class frmTSHIP
             ' control item, 61 a permit, 1441 a detail item. Lines of any other length are skipped
             ' without notice.
             If Len(txItemXML) = 559 Then
-                cc = GenXML.GenXMLTSHIPControl(txItemXML)
-                xmldoc2.Append(cc)
+                controlXml = GenXML.GenXMLTSHIPControl(txItemXML)
+                xmldoc2.Append(controlXml)
             ElseIf Len(txItemXML) = 1324 Then
                 ' Each new control item first closes the one before it. The footer after the loop
                 ' closes the last, so this count and those two footers must stay in step.
                 If itemseq > 0 Then
                     xmldoc2.Append(GenXML.FooterTSHIPControlItemXML)
                 End If
-                rr = GenXML.GenXMLTSHIPControlItem(txItemXML)
-                xmldoc2.Append(rr)
+                controlItemXml = GenXML.GenXMLTSHIPControlItem(txItemXML)
+                xmldoc2.Append(controlItemXml)
                 itemseq = itemseq + 1
             ElseIf Len(txItemXML) = 61 Then
-                nnn = GenXML.GenXMLTSHIPPermit(txItemXML)
-                xmldoc2.Append(nnn)
+                permitXml = GenXML.GenXMLTSHIPPermit(txItemXML)
+                xmldoc2.Append(permitXml)
             ElseIf Len(txItemXML) = 1441 Then
-                hhh = GenXML.GenXMLTSHIPDetailItem(txItemXML)
-                xmldoc2.Append(hhh)
+                detailItemXml = GenXML.GenXMLTSHIPDetailItem(txItemXML)
+                xmldoc2.Append(detailItemXml)
             End If
 
         Loop
