@@ -32,21 +32,21 @@ Public Class Master_Authority
             DG_Transpot.Columns.Remove("AuthorityTaxNo")
             DG_Transpot.Columns.Remove("AuthorityName")
 
-            Dim txt_track_no As New DataGridViewTextBoxColumn
-            With txt_track_no
+            Dim txtAuthorityTaxNo As New DataGridViewTextBoxColumn
+            With txtAuthorityTaxNo
                 .MaxInputLength = 17
                 .DataPropertyName = "AuthorityTaxNo"
                 .HeaderText = "Authority TaxNo"
             End With
-            DG_Transpot.Columns.Add(txt_track_no)
+            DG_Transpot.Columns.Add(txtAuthorityTaxNo)
 
-            Dim txt_ref_no As New DataGridViewTextBoxColumn
-            With txt_ref_no
+            Dim txtAuthorityName As New DataGridViewTextBoxColumn
+            With txtAuthorityName
                 .MaxInputLength = 200
                 .DataPropertyName = "AuthorityName"
                 .HeaderText = "Authority Name"
             End With
-            DG_Transpot.Columns.Add(txt_ref_no)
+            DG_Transpot.Columns.Add(txtAuthorityName)
 
             With DG_Transpot
                 ' Columns 0 and 1 are the two added above only if tblAuthority has no other
