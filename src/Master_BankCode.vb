@@ -96,10 +96,10 @@ Public Class Master_BankCode
     End Sub
 
     Private Sub btn_close_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_close.Click
-        Dim CustomerReg As New mainscreen
+        Dim frm_newMaster As New mainscreen
         Try
-            CustomerReg.MdiParent = My.Forms.MainMenu
-            CustomerReg.Show()
+            frm_newMaster.MdiParent = My.Forms.MainMenu
+            frm_newMaster.Show()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
