@@ -48,7 +48,7 @@ Public Class Master_PackUnit
     End Sub
     '======================= Import ======================
     Private Sub btn_Import_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Import.Click
-        Dim File_Name, P_unit_c, P_unit_n, str_date, del_date, Fname_tmp As String
+        Dim File_Name, P_unit_c, P_unit_n, str_date, del_date, fin_date As String
         File_Name = txt_filename.Text
 
         Dim n As Integer
@@ -61,9 +61,9 @@ Public Class Master_PackUnit
         PopupWait.Show()
         If Trim(txt_filename.Text) = "" Then
             Dim File_Name_Url As String = "http://refdata.example/cusref/REFPKG.TXT"
-            Dim str_url As String = My.Application.Info.DirectoryPath + "\download\REFPKG.txt"
-            Call Download_File(File_Name_Url, str_url)
-            txt_filename.Text = str_url
+            Dim str_file As String = My.Application.Info.DirectoryPath + "\download\REFPKG.txt"
+            Call Download_File(File_Name_Url, str_file)
+            txt_filename.Text = str_file
             File_Name = txt_filename.Text
         End If
         If File.Exists(File_Name) = True Then
@@ -103,24 +103,24 @@ Public Class Master_PackUnit
                 P_unit_n = Trim(Trim(Mid(Line_input, 3, 125)))
                 P_unit_n_s = Trim(Trim(Mid(Line_input, 128, 125)))
                 del_date = Trim(Mid(Line_input, 640, 8))
-                Fname_tmp = Mid(Line_input, 662, 8)
+                fin_date = Mid(Line_input, 662, 8)
                 str_date = ""
                 If del_date = "99999999" Then
                     str_date = "9999-12-31 00:00:00"
                 Else
                     str_date = CInt(Mid(del_date, 1, 4)) & "-" & Mid(del_date, 5, 2) & "-" & Mid(del_date, 7, 2) & " 00:00:00"
                 End If
-                If Fname_tmp = "99999999" Then
-                    Fname_tmp = "9999-12-31 00:00:00"
+                If fin_date = "99999999" Then
+                    fin_date = "9999-12-31 00:00:00"
                 Else
-                    Fname_tmp = CInt(Mid(Fname_tmp, 1, 4)) & "-" & Mid(Fname_tmp, 5, 2) & "-" & Mid(Fname_tmp, 7, 2) & " 00:00:00"
+                    fin_date = CInt(Mid(fin_date, 1, 4)) & "-" & Mid(fin_date, 5, 2) & "-" & Mid(fin_date, 7, 2) & " 00:00:00"
                 End If
 
                 dr.Item("G_UNITC") = P_unit_c
                 dr.Item("G_UNITN") = P_unit_n
                 dr.Item("G_UNITN_S") = P_unit_n_s
                 dr.Item("STR_DATE") = str_date
-                dr.Item("FIN_DATE") = Fname_tmp
+                dr.Item("FIN_DATE") = fin_date
                 dr.Item("CRE_AME") = ""
                 dt.Rows.Add(dr)
             Loop
