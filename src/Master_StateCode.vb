@@ -42,9 +42,9 @@ Public Class Master_StateCode
         If Not Directory.Exists(distinationPath) Then
             Directory.CreateDirectory(distinationPath)
         End If
-        Dim distokien As Shell32.Folder = shell.NameSpace(distinationPath)
-        Dim strCurrentFolder As Folder = shell.NameSpace(path)
-        distokien.CopyHere(strCurrentFolder.Items(), 4)
+        Dim destinationFolder As Shell32.Folder = shell.NameSpace(distinationPath)
+        Dim zipFolder As Folder = shell.NameSpace(path)
+        destinationFolder.CopyHere(zipFolder.Items(), 4)
         Kill(path)
     End Sub
 
@@ -149,7 +149,7 @@ Public Class Master_StateCode
         Dim extFilen As String = "", filePath As String = My.Application.Info.DirectoryPath + "\download\REFTRS.txt"
         Dim isNo As String, Row1 As Integer = 0, rowNo As Integer = 0, m As Integer = 0
         Dim StrCondit As String = "", SQLStr As String = ""
-        Dim Line, Line2 As String
+        Dim Line, folderPath As String
         Dim i As Integer = 0
 
         PopupWait.Show()
@@ -162,12 +162,12 @@ Public Class Master_StateCode
             delimited = Split(Replace(strFilename, "/", "\"), "\")
             shortFilename = delimited(delimited.Length - 1)
             extFilen = Mid(shortFilename, shortFilename.LastIndexOf(".") + 2)
-            Line2 = Replace(strFilename, shortFilename, "")
+            folderPath = Replace(strFilename, shortFilename, "")
             If UCase(Trim(extFilen)) = "ZIP" Then
                 Dim st As String = ""
                 st = Replace(UCase(strFilename), ".ZIP", "")
                 If Trim(UCase(shortFilename.Substring(shortFilename.Length - 3))) = "ZIP" Then
-                    UnZip(strFilename, Line2)
+                    UnZip(strFilename, folderPath)
                 End If
                 filePath = Replace(strFilename, "ZIP", "txt", Compare:=CompareMethod.Text)
             Else
