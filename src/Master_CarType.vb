@@ -77,7 +77,7 @@ Public Class Master_CarType
         Dim INFilename As String
         INFilename = txt_filename.Text
 
-        Dim Ifile, mcode, scode, mdesc, mdtst, mdtfin, mnt As String
+        Dim sLine, mcode, scode, mdesc, mdtst, mdtfin, mnt As String
         Dim Fileno As Int16
         Dim D_Count As Integer = 0
 
@@ -147,15 +147,15 @@ Public Class Master_CarType
 
                 dr = dt.NewRow()
 
-                Ifile = LineInput(Fileno)
+                sLine = LineInput(Fileno)
 
-                mcode = Trim(Mid(Ifile, 1, 2))
-                scode = Trim(Mid(Ifile, 3, 2))
-                mdesc = Trim(Mid(Ifile, 5, 256))
-                mdtst = Trim(Mid(Ifile, 261, 8))
+                mcode = Trim(Mid(sLine, 1, 2))
+                scode = Trim(Mid(sLine, 3, 2))
+                mdesc = Trim(Mid(sLine, 5, 256))
+                mdtst = Trim(Mid(sLine, 261, 8))
 
-                mdtfin = Trim(Mid(Ifile, 269, 8))
-                mnt = Trim(Mid(Ifile, 277, 1))
+                mdtfin = Trim(Mid(sLine, 269, 8))
+                mnt = Trim(Mid(sLine, 277, 1))
 
                 dr("MANCDE") = mcode
 
@@ -268,29 +268,29 @@ Public Class Master_CarType
     Private Sub Download_File(ByVal str_url As String, ByVal filename As String)
 
         Dim webUri As New System.Uri(str_url)
-        Dim datacustomer As String = My.Application.Info.DirectoryPath & "\download\"
+        Dim downloadDir As String = My.Application.Info.DirectoryPath & "\download\"
         Try
 
-            If System.IO.Directory.Exists(datacustomer) = False Then
-                MkDir(datacustomer)
+            If System.IO.Directory.Exists(downloadDir) = False Then
+                MkDir(downloadDir)
             End If
 
             Dim webreq As System.Net.HttpWebRequest = System.Net.WebRequest.Create(webUri)
             Dim webresponse As System.Net.HttpWebResponse = webreq.GetResponse()
-            Dim str As System.IO.Stream = webresponse.GetResponseStream()
+            Dim webstream As System.IO.Stream = webresponse.GetResponseStream()
             Dim by As Byte() = New Byte(4096) {}
             Dim chk As Integer
             Dim writeStream As System.IO.FileStream = New System.IO.FileStream(filename, FileMode.Create)
 
             Do
-                chk = str.Read(by, 0, 4096)
+                chk = webstream.Read(by, 0, 4096)
                 If chk > 0 Then
                     writeStream.Write(by, 0, chk)
                 End If
             Loop While chk > 0
 
             writeStream.Close()
-            str.Close()
+            webstream.Close()
             webresponse.Close()
 
         Catch ex As Exception
