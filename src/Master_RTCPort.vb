@@ -65,7 +65,7 @@ Public Class Master_RTCPort
         Dim sTextLine As String
         Dim sPortCode, sCountryCode, sPortName As String 'รหัส
 
-        Dim strNext As String
+        Dim strLocalFile As String
         Dim strUrl As String
         Dim nLine As Integer = 0
         sSQLrec.Clear()
@@ -73,17 +73,17 @@ Public Class Master_RTCPort
 
         dt = New DataTable("RTC")
 
-        Dim sCompColumn As New DataColumn("port_code")
-        sCompColumn.DataType = System.Type.GetType("System.String")
-        dt.Columns.Add(sCompColumn)
+        Dim colPortCode As New DataColumn("port_code")
+        colPortCode.DataType = System.Type.GetType("System.String")
+        dt.Columns.Add(colPortCode)
 
         Dim col3 As New DataColumn("country_code")
         col3.DataType = System.Type.GetType("System.String")
         dt.Columns.Add(col3)
 
-        Dim strColumn As New DataColumn("port_name")
-        strColumn.DataType = System.Type.GetType("System.String")
-        dt.Columns.Add(strColumn)
+        Dim colPortName As New DataColumn("port_name")
+        colPortName.DataType = System.Type.GetType("System.String")
+        dt.Columns.Add(colPortName)
         ' Copies the grid's current rows into the import table, so the imported set contains them
         ' plus the file rows.
         For intRows = DG_RTCPort.Rows.Count - 2 To 1 Step -1
@@ -98,9 +98,9 @@ Public Class Master_RTCPort
         ' imported.
         If Trim(txt_filename.Text) = "" Then
             strUrl = "http://tiffalive.tiffaedi.com/cusref/REFIPC.TXT"
-            strNext = My.Application.Info.DirectoryPath & "\download\REFIPC.txt"
-            Call Download_File(strUrl, strNext)
-            txt_filename.Text = strNext
+            strLocalFile = My.Application.Info.DirectoryPath & "\download\REFIPC.txt"
+            Call Download_File(strUrl, strLocalFile)
+            txt_filename.Text = strLocalFile
             strFileName = txt_filename.Text
         End If
 
@@ -174,7 +174,7 @@ Public Class Master_RTCPort
 
         ' The builder generates insert, update and delete commands for sSQLda from its "Select *
         ' from port" query; update and delete need a key column in that result.
-        Dim odbc As New SqlCommandBuilder(sSQLda)
+        Dim cb As New SqlCommandBuilder(sSQLda)
         ' GetChanges returns Nothing when nothing was edited, and both save paths are then
         ' skipped.
         changes = sSQLrec.GetChanges
