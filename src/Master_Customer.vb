@@ -242,7 +242,7 @@ Public Class Master_Customer
 
         Dim str As String
         Dim type As String
-        Dim strlong As String = "select * from customer where cust_code = '" & Replace(txt_code.Text, "'", "''") & "'"
+        Dim str_code As String = "select * from customer where cust_code = '" & Replace(txt_code.Text, "'", "''") & "'"
         Dim chktable As Integer
         If txt_code.Text = "" Or txt_code.Text = Nothing Then
             MsgBox("ยังไม่ได้ป้อนค่า Customer Code กรุณราป้อนค่า Customer Code")
@@ -254,7 +254,7 @@ Public Class Master_Customer
 
         Try
             SqlConn = Conn.OpenConnection("")
-            chktable = Conn.SelectData(strlong, "tblCustomer_cnt", SqlConn)
+            chktable = Conn.SelectData(str_code, "tblCustomer_cnt", SqlConn)
 
             ' A full label or its one-letter code in any case maps to the stored letter C, S, N or
             ' A. Any other text, blank included, stops the save before anything is written.
