@@ -46,12 +46,12 @@ Public Class Master_Product
     End Function
     Private Function Set_Dropdown2(ByVal str_sql As String, ByVal table_name As String, ByVal cb_name As ComboBox, ByVal display_name As String)
         Try
-            Dim str As DataTable = New DataTable
+            Dim dtt As DataTable = New DataTable
             SqlConn = Conn.OpenConnection("")
             sSQLrec = Conn.SelectDataset(str_sql, table_name, SqlConn)
-            str = sSQLrec.Tables(table_name)
+            dtt = sSQLrec.Tables(table_name)
             ' Each row overwrites Text, so the combo ends showing the last row's value.
-            For Each oRow As DataRow In str.Rows
+            For Each oRow As DataRow In dtt.Rows
                 cb_name.Text = oRow(display_name).ToString
             Next
             With cb_name
