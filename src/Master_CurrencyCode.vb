@@ -249,22 +249,22 @@ Public Class Master_CurrencyCode
 
 
         Try
-            Dim round As Integer
+            Dim iRead As Integer
             Dim buffer(4096) As Byte
             ' FileStream cannot create a file in a missing folder, so the folder is created first.
             If Not System.IO.Directory.Exists(origF) Then MkDir(origF)
             request = DirectCast(System.Net.WebRequest.Create(uri1), System.Net.HttpWebRequest)
             response = DirectCast(request.GetResponse, System.Net.HttpWebResponse)
             rStream = response.GetResponseStream
-            Dim iFile As New System.IO.FileStream(filename, System.IO.FileMode.Create)
+            Dim fStream As New System.IO.FileStream(filename, System.IO.FileMode.Create)
             Do
                 ' Read returns 0 only at the end of the stream, which ends the loop.
-                round = rStream.Read(buffer, 0, 4096)
-                If round > 0 Then
-                    iFile.Write(buffer, 0, round)
+                iRead = rStream.Read(buffer, 0, 4096)
+                If iRead > 0 Then
+                    fStream.Write(buffer, 0, iRead)
                 End If
-            Loop While round > 0
-            iFile.Close()
+            Loop While iRead > 0
+            fStream.Close()
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Warning!!")
