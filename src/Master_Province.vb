@@ -212,7 +212,7 @@ Public Class Master_Province
         Dim _requestGet As HttpWebRequest
         Dim _response As HttpWebResponse
         Dim _streamGet As Stream
-        Dim ktstream As Stream
+        Dim fstream As Stream
         Dim NEWDir As String
         Dim uriString = New System.Uri(str_url)
         NEWDir = My.Application.Info.DirectoryPath + "\download\"
@@ -228,14 +228,14 @@ Public Class Master_Province
 
             Dim buf(4096) As Byte
             Dim sz As Integer
-            ktstream = New FileStream(filename, FileMode.Create)
+            fstream = New FileStream(filename, FileMode.Create)
             Do
                 ' Reads up to 4096 bytes at a time. Read returns 0 only at the end of the stream,
                 ' which ends the loop.
                 sz = _streamGet.Read(buf, 0, 4096)
-                If sz > 0 Then ktstream.Write(buf, 0, sz)
+                If sz > 0 Then fstream.Write(buf, 0, sz)
             Loop While sz > 0
-            ktstream.Close()
+            fstream.Close()
             _streamGet.Close()
             _response.Close()
         Catch ex As Exception
