@@ -79,7 +79,7 @@ Public Class Master_BerthNumber
     Dim flagImport As Boolean = False
     Private Sub btn_Import_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Import.Click
         Dim Max As Integer = 0
-        Dim Berid, Bername, Berdesc, berpn, bercd, sInsert As String
+        Dim Berid, Bername, Berdesc, berpn, bercd, berowner As String
         Dim path As String = txt_filename.Text
         Dim myData As String
         Dim linesArr() As String
@@ -139,7 +139,7 @@ Public Class Master_BerthNumber
                     berpn = Trim(Mid(item, 262, 120))
                     bercd = Mid(item, 382, 5)
                     Berdesc = Trim(Mid(item, 387, 70))
-                    sInsert = Trim(Mid(item, 457, 120))
+                    berowner = Trim(Mid(item, 457, 120))
 
                     ' Lines with a blank code, such as a trailing empty line, are dropped.
                     If Trim(Berid) <> "" Then
@@ -150,7 +150,7 @@ Public Class Master_BerthNumber
                         dr("BerthPortNm") = berpn
                         dr("BerthPortCode") = bercd
                         dr("Province") = Berdesc
-                        dr("Owner") = sInsert
+                        dr("Owner") = berowner
                         dt.Rows.Add(dr)
                     End If
 
