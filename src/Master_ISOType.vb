@@ -90,7 +90,7 @@ Public Class Master_ISOType
         Dim ii As Integer = 0
 
         Dim xarray() As String
-        Dim NotFind As Boolean
+        Dim bFound As Boolean
         Dim xk, k As Int32
         Dim xline As Int32
         Dim sFilename As String
@@ -138,18 +138,18 @@ Public Class Master_ISOType
 
                     ' The first line with a given code wins, and later lines with the same code
                     ' are dropped. The match is exact and case-sensitive.
-                    NotFind = False
+                    bFound = False
 
                     ' Iterate each row  in the table.
                     For Each drow As Object In Me.dt.Rows
                         If drow("ISOType_Code").ToString() = ISOType_Code Then
-                            NotFind = True
+                            bFound = True
                             Exit For
                         End If
                     Next
 
                     If Not Trim(ISOType_Code) = "" Then
-                        If NotFind = False Then
+                        If bFound = False Then
                             Me.dr = dt.NewRow
                             Me.dr("ISOType_Code") = ISOType_Code
                             Me.dr("ISOType_Desc") = ISOType_Desc
