@@ -275,7 +275,7 @@ Public Class Frm_Report
         Dim dtB As New List(Of hman_bl_ediRow)
         Dim dtC As New List(Of hman_cont_ediRow)
         Try
-            Dim ro As Integer = 0
+            Dim cnt_unit As Integer = 0
             Dim ref As String = ""
 
             SqlConn = Conn.OpenConnection("")
@@ -370,7 +370,7 @@ Public Class Frm_Report
             Next
 
             SqlConn = Conn.OpenConnection("")
-            ro = 0
+            cnt_unit = 0
             Dim str_sql As String
 
             Dim str_Where As String = ""
@@ -397,18 +397,18 @@ Public Class Frm_Report
                             ' seq_no value that cannot be converted makes the query fail and no
                             ' report is shown.
                             str_sql = "Select * From hman_bl_edi where reference_no = '" & SqlText(sReferenceNo) & "'" & str_Where & " order by CAST(seq_no AS int)"
-                            ' ro holds what Conn.SelectData returns for the distinct pkg_unit
+                            ' cnt_unit holds what Conn.SelectData returns for the distinct pkg_unit
                             ' query. Only this branch narrows that query by str_Where. The pol
                             ' branch narrows it by pol, and the other branches count over the
                             ' whole reference.
-                            ro = Conn.SelectData("Select distinct pkg_unit From hman_bl_edi where reference_no = '" & SqlText(sReferenceNo) & "'" & str_Where + "", "cntunit", SqlConn)
+                            cnt_unit = Conn.SelectData("Select distinct pkg_unit From hman_bl_edi where reference_no = '" & SqlText(sReferenceNo) & "'" & str_Where + "", "cntunit", SqlConn)
                         Else
                             str_sql = "Select * From hman_bl_edi where reference_no = '" & SqlText(sReferenceNo) & "' and shed_no = '" & SqlText(Trim(shed)) & "'" & str_Where & " order by CAST(seq_no AS int)"
-                            ro = Conn.SelectData("Select distinct pkg_unit From hman_bl_edi where reference_no = '" & SqlText(sReferenceNo) & "'", "cntunit", SqlConn)
+                            cnt_unit = Conn.SelectData("Select distinct pkg_unit From hman_bl_edi where reference_no = '" & SqlText(sReferenceNo) & "'", "cntunit", SqlConn)
                         End If
                     Else
                         str_sql = "Select * From hman_bl_edi where reference_no = '" & SqlText(sReferenceNo) & "' and bl_no = '" & SqlText(Trim(BL)) & "'" & str_Where & " order by CAST(seq_no AS int)"
-                        ro = Conn.SelectData("Select distinct pkg_unit From hman_bl_edi where reference_no = '" & SqlText(sReferenceNo) & "'", "cntunit", SqlConn)
+                        cnt_unit = Conn.SelectData("Select distinct pkg_unit From hman_bl_edi where reference_no = '" & SqlText(sReferenceNo) & "'", "cntunit", SqlConn)
                     End If
                 Else
                     ' Choosing a delivery place switches the layout to CargoManifest_del.rpt for
@@ -416,11 +416,11 @@ Public Class Frm_Report
                     ' so later previews with other filters keep this layout.
                     CurrentReports = My.Application.Info.DirectoryPath & "\CargoManifest_del.rpt"
                     str_sql = "Select * From hman_bl_edi where reference_no = '" & SqlText(sReferenceNo) & "' and delivery_place = '" & SqlText(Trim(pod)) & "'" & str_Where & " order by CAST(seq_no AS int)"
-                    ro = Conn.SelectData("Select distinct pkg_unit From hman_bl_edi where reference_no = '" & SqlText(sReferenceNo) & "'", "cntunit", SqlConn)
+                    cnt_unit = Conn.SelectData("Select distinct pkg_unit From hman_bl_edi where reference_no = '" & SqlText(sReferenceNo) & "'", "cntunit", SqlConn)
                 End If
             Else
                 str_sql = "Select * From hman_bl_edi where reference_no = '" & SqlText(sReferenceNo) & "' and pol = '" & SqlText(Trim(pol)) & "'" & str_Where & " order by CAST(seq_no AS int)"
-                ro = Conn.SelectData("Select distinct pkg_unit From hman_bl_edi where reference_no = '" & SqlText(sReferenceNo) & "' and pol = '" & SqlText(Trim(pol)) & "'", "cntunit", SqlConn)
+                cnt_unit = Conn.SelectData("Select distinct pkg_unit From hman_bl_edi where reference_no = '" & SqlText(sReferenceNo) & "' and pol = '" & SqlText(Trim(pol)) & "'", "cntunit", SqlConn)
             End If
 
 
@@ -445,7 +445,7 @@ Public Class Frm_Report
                     item.marks_no = dr("marks_no").ToString.Replace("''", "'")
                     item.goods_desc = dr("goods_desc").ToString.Replace("''", "'")
                     item.shipper_all_desc = dr("shipper_detail").ToString.Replace("''", "'")
-                    item.cnt_pack = ro
+                    item.cnt_pack = cnt_unit
 
                     Dim rTB As New DataSet
                     Dim dataTb As New DataTable
@@ -996,8 +996,8 @@ Public Class Frm_Report
                 dataTb_B = rTB_B.Tables("pol")
 
 
-                For Each slogrow As Object In dataTb_B.Rows
-                    spol = slogrow("port_name").ToString
+                For Each polrow As Object In dataTb_B.Rows
+                    spol = polrow("port_name").ToString
                 Next
                 Conn.CloseConnection(SqlConn)
 
