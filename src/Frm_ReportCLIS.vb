@@ -622,63 +622,63 @@ Public Class Frm_ReportCLIS
     End Sub
 
     Private Function conLenToCode(ByVal len As String, ByVal scase As String) As String
-        Dim status As String
+        Dim lencode As String
         '1 = Text to Code
         If scase = "1" Then
             Select Case len
                 Case "10'"
-                    status = "1"
+                    lencode = "1"
                 Case "20'"
-                    status = "2"
+                    lencode = "2"
                 Case "30'"
-                    status = "3"
+                    lencode = "3"
                 Case "40'"
-                    status = "4"
+                    lencode = "4"
                 Case "24'"
-                    status = "B"
+                    lencode = "B"
                 Case "24'6''"
-                    status = "C"
+                    lencode = "C"
                 Case "41'"
-                    status = "G"
+                    lencode = "G"
                 Case "43'"
-                    status = "H"
+                    lencode = "H"
                 Case "45'"
-                    status = "L"
+                    lencode = "L"
                 Case "48'"
-                    status = "M"
+                    lencode = "M"
                 Case "49'"
-                    status = "N"
+                    lencode = "N"
 
             End Select
         Else 'code to Text
             Select Case len
                 Case "1"
-                    status = "10'"
+                    lencode = "10'"
                 Case "2"
-                    status = "20'"
+                    lencode = "20'"
                 Case "3"
-                    status = "30'"
+                    lencode = "30'"
                 Case "4"
-                    status = "40'"
+                    lencode = "40'"
                 Case "B"
-                    status = "24'"
+                    lencode = "24'"
                 Case "C"
-                    status = "24'6''"
+                    lencode = "24'6''"
                 Case "G"
-                    status = "41'"
+                    lencode = "41'"
                 Case "H"
-                    status = "43'"
+                    lencode = "43'"
                 Case "L"
-                    status = "45'"
+                    lencode = "45'"
                 Case "M"
-                    status = "48'"
+                    lencode = "48'"
                 Case "N"
-                    status = "49'"
+                    lencode = "49'"
             End Select
 
         End If
 
-        Return status
+        Return lencode
     End Function
     ''' <summary>
     ''' Converts container height between text and code. scase "1" converts text to code, and any
@@ -686,7 +686,7 @@ Public Class Frm_ReportCLIS
     ''' codes.
     ''' </summary>
     Private Function conHighToCode(ByVal H As String, ByVal W As String, ByVal scase As String) As String
-        Dim status As String
+        Dim Hcode As String
         '1 = Text to Code
         If scase = "1" Then
             ' Text to code returns the digit codes for width "8" and the letter codes otherwise.
@@ -694,39 +694,39 @@ Public Class Frm_ReportCLIS
             Select Case H
                 Case "8'"
                     If W = "8" Then
-                        status = "0"
+                        Hcode = "0"
                     End If
                 Case "8'6''"
                     If W = "8" Then
-                        status = "2"
+                        Hcode = "2"
                     Else
-                        status = "C"
+                        Hcode = "C"
                     End If
                 Case "9'"
                     If W = "8" Then
-                        status = "4"
+                        Hcode = "4"
                     Else
-                        status = "D"
+                        Hcode = "D"
                     End If
                 Case "9'6''"
                     If W = "8" Then
-                        status = "5"
+                        Hcode = "5"
                     Else
-                        status = "E"
+                        Hcode = "E"
                     End If
                 Case ">9'6''"
                     If W = "8" Then
-                        status = "6"
+                        Hcode = "6"
                     Else
-                        status = "F"
+                        Hcode = "F"
                     End If
                 Case "4'3''"
                     If W = "8" Then
-                        status = "8"
+                        Hcode = "8"
                     End If
                 Case "<=4'"
                     If W = "8" Then
-                        status = "9"
+                        Hcode = "9"
                     End If
 
             End Select
@@ -737,23 +737,23 @@ Public Class Frm_ReportCLIS
             Select Case H
                 Case "0"
                     If W = "8" Then
-                        status = "8'"
+                        Hcode = "8'"
                     End If
                 Case "2", "C"
-                    status = "8'6''"
+                    Hcode = "8'6''"
                 Case "4", "D"
-                    status = "9'"
+                    Hcode = "9'"
                 Case "5", "E"
-                    status = "9'6''"
+                    Hcode = "9'6''"
                 Case "6", "F"
-                    status = ">9'6''"
+                    Hcode = ">9'6''"
                 Case "8"
                     If W = "8" Then
-                        status = "4'3''"
+                        Hcode = "4'3''"
                     End If
                 Case "9"
                     If W = "8" Then
-                        status = "<=4'"
+                        Hcode = "<=4'"
                     End If
 
 
@@ -761,7 +761,7 @@ Public Class Frm_ReportCLIS
 
         End If
 
-        Return status
+        Return Hcode
     End Function
     Private Sub cbShed_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbShed.DropDown
 
