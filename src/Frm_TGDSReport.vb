@@ -246,7 +246,7 @@ Public Class Frm_TGDSReport
             ' because later lines still read ContNo, SealNo and other columns from it.
             For Each dr In dt.Rows
                 Dim tgds_ediR As New tgds_ediRow
-                Dim lbtblTrueders_Bond As String = ""
+                Dim lbtgds_ediR As String = ""
                 tgds_ediR.reference_no = sReferenceNo
                 tgds_ediR.tgds_dec_no = dr("TGDS_NO").ToString()
                 tgds_ediR.TranshipmentType = dr("TranshipmentType").ToString()
