@@ -267,7 +267,7 @@ Public Class Frm_TranshipReport
             sSQLrec = Conn.SelectDataset(ssql, "hman_edi", sqlConn)
             dt = sSQLrec.Tables("hman_edi")
 
-            Dim vessel_code As String = ""
+            Dim reference_no As String = ""
             Dim callsign As String = ""
             Dim voyage As String = ""
             Dim vessel As String = ""
@@ -278,7 +278,7 @@ Public Class Frm_TranshipReport
             For Each dr In dt.Rows
 
                 Dim vesselname As String = ""
-                vessel_code = sReferenceNo
+                reference_no = sReferenceNo
                 callsign = dr.Item("callsign").ToString
                 voyage = dr.Item("voyage").ToString
                 Dim DSVessel As New DataSet
