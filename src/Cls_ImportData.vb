@@ -9,7 +9,7 @@ Public Class Cls_ImportData
         Dim sRaceCode As String = ""
         Dim sMonth As String = ""
         Dim sYear As String = ""
-        Dim sSort As String = ""
+        Dim sDay As String = ""
 
 
         '###################### Function ImportCUSREP
@@ -134,8 +134,8 @@ Public Class Cls_ImportData
             If Trim(Microsoft.VisualBasic.Mid(sLineData, 23, 8)) <> "" Then
                 sYear = Microsoft.VisualBasic.Mid(sLineData, 23, 4)
                 sMonth = Microsoft.VisualBasic.Mid(sLineData, 27, 2)
-                sSort = Microsoft.VisualBasic.Mid(sLineData, 29, 2)
-                Tgl_view = sYear & "-" & sMonth & "-" & sSort
+                sDay = Microsoft.VisualBasic.Mid(sLineData, 29, 2)
+                Tgl_view = sYear & "-" & sMonth & "-" & sDay
 
             End If
             ssDate = Trim(Microsoft.VisualBasic.Mid(sLineData, 31, 8))
@@ -143,10 +143,10 @@ Public Class Cls_ImportData
                 If Trim(Microsoft.VisualBasic.Mid(sLineData, 39, 8)) <> "" Then
                     sYear = Microsoft.VisualBasic.Mid(sLineData, 39, 4)
                     sMonth = Microsoft.VisualBasic.Mid(sLineData, 43, 2)
-                    sSort = Microsoft.VisualBasic.Mid(sLineData, 45, 2)
+                    sDay = Microsoft.VisualBasic.Mid(sLineData, 45, 2)
                     Dim tgl_view_elc As String
 
-                    tgl_view_elc = sYear & "-" & sMonth & "-" & sSort
+                    tgl_view_elc = sYear & "-" & sMonth & "-" & sDay
                 End If
                 ssYear = Trim(Microsoft.VisualBasic.Mid(sLineData, 47, 8))
                 ssItemFrom = Trim(Microsoft.VisualBasic.Mid(sLineData, 55, 5))
