@@ -221,12 +221,12 @@ Public Class Cls_XMLTemplate
     ''' </summary>
     Function GenXMLTSHIPPermit(ByVal Line As String) As String
         Dim xmlK As New StringBuilder
-        Dim Number As String, Dates As String, Datekep As String
+        Dim Number As String, Authority As String, Datekep As String
         Dim LastEntry As String
 
         Number = Mid(Line, 1, 35)
         Datekep = Mid(Line, 36, 8)
-        Dates = Mid(Line, 44, 17)
+        Authority = Mid(Line, 44, 17)
         LastEntry = Mid(Line, 61, 1)
 
         xmlK.AppendLine("<Permit>")
@@ -235,7 +235,7 @@ Public Class Cls_XMLTemplate
         ' YYYYMMDD becomes YYYY-MM-DD. The text is only rearranged, never checked as a date.
         Datekep = Mid(Datekep, 1, 4) & "-" & Mid(Datekep, 5, 2) & "-" & Mid(Datekep, 7, 2)
         xmlK.AppendLine(String.Format("<Date>{0}</Date>", Trim(Datekep)))
-        xmlK.AppendLine(String.Format("<Authority>{0}</Authority>", ReplaceSPChar(Trim(Dates))))
+        xmlK.AppendLine(String.Format("<Authority>{0}</Authority>", ReplaceSPChar(Trim(Authority))))
         xmlK.AppendLine("</IssueInfo>")
         xmlK.AppendLine(String.Format("<LastEntry>{0}</LastEntry>", LastEntry))
         xmlK.AppendLine("</Permit>")
@@ -251,7 +251,7 @@ Public Class Cls_XMLTemplate
     Function GenXMLTSHIPDetailItem(ByVal Line As String) As String
         Dim xmlK As New StringBuilder
 
-        Dim ImportTransitEntry As String
+        Dim ModeOfTransport As String
         Dim VesselName As String
         Dim ArrivalDate As String
         Dim PortOfDischarge As String
@@ -323,7 +323,7 @@ Public Class Cls_XMLTemplate
 
         xmlK.AppendLine("<Item>")
         '----------------NewBLofImportExportS------------------------------------------
-        ImportTransitEntry = Mid(NewBLofImportExportS, 1, 1)
+        ModeOfTransport = Mid(NewBLofImportExportS, 1, 1)
         ' In the record the discharge port comes before the arrival date, but the XML writes the
         ' date first, inside BorderTransportMeans.
         VesselName = Mid(NewBLofImportExportS, 2, 35)
@@ -361,7 +361,7 @@ Public Class Cls_XMLTemplate
 
         xmlK.AppendLine("<ImportTransitEntry>")
         xmlK.AppendLine("<BorderTransportMeans>")
-        xmlK.AppendLine(String.Format("<ModeOfTransport>{0}</ModeOfTransport>", Trim(ImportTransitEntry)))
+        xmlK.AppendLine(String.Format("<ModeOfTransport>{0}</ModeOfTransport>", Trim(ModeOfTransport)))
         xmlK.AppendLine(String.Format("<VesselName>{0}</VesselName>", ReplaceSPChar(Trim(VesselName))))
         ArrivalDate = Mid(ArrivalDate, 1, 4) & "-" & Mid(ArrivalDate, 5, 2) & "-" & Mid(ArrivalDate, 7, 2)
         xmlK.AppendLine(String.Format("<ArrivalDate>{0}</ArrivalDate>", ArrivalDate))
@@ -797,7 +797,7 @@ Public Class Cls_XMLTemplate
         Dim Foreign As String
         Dim Baht As String
         Dim CurrencyCode As String
-        Dim Temp2 As String
+        Dim RateofExchange As String
 
         Dim OriginCountryCode As String
         Dim ConsignmentCountryCode As String
@@ -863,7 +863,7 @@ Public Class Cls_XMLTemplate
         Baht = Mid(NewBLofImportExportK, 774, 16)
         CurrencyCode = Mid(NewBLofImportExportK, 790, 3)
 
-        Temp2 = Mid(NewBLofImportExportK, 793, 12)
+        RateofExchange = Mid(NewBLofImportExportK, 793, 12)
 
 
         OriginCountryCode = Mid(NewBLofImportExportK, 805, 2)
@@ -930,11 +930,11 @@ Public Class Cls_XMLTemplate
             NewBLofImportExport.AppendLine(String.Format("<Baht>{0}</Baht>", Baht))
             NewBLofImportExport.AppendLine("</CIFValue>")
         End If
-        ' Temp2, the 12 characters at 793, is written as RateofExchange next to the currency code.
+        ' RateofExchange, the 12 characters at 793, is written as RateofExchange next to the currency code.
         If Trim(CurrencyCode) <> "" Then
             NewBLofImportExport.AppendLine(String.Format("<CurrencyCode>{0}</CurrencyCode>", CurrencyCode))
             Quantity2 = Mid(Quantity2, 1, 7) & "." & Mid(Quantity2, 8, 5)
-            NewBLofImportExport.AppendLine(String.Format("<RateofExchange>{0}</RateofExchange>", Temp2))
+            NewBLofImportExport.AppendLine(String.Format("<RateofExchange>{0}</RateofExchange>", RateofExchange))
         End If
         NewBLofImportExport.AppendLine(String.Format("<OriginCountryCode>{0}</OriginCountryCode>", Trim(OriginCountryCode)))
         NewBLofImportExport.AppendLine(String.Format("<ConsignmentCountryCode>{0}</ConsignmentCountryCode>", Trim(ConsignmentCountryCode)))
