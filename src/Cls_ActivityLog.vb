@@ -27,7 +27,7 @@ Public Class Cls_ActivityLog
         Dim str_ed_m As String = ""
         Dim str_ed_y As String = ""
 
-        Dim str_date As String = ""
+        Dim str_sql As String = ""
 
         If Trim(sdate) = "" Then
         Else
@@ -45,32 +45,32 @@ Public Class Cls_ActivityLog
 
         ' SET DATEFORMAT ymd makes SQL Server read the built literals as year-month-day, whatever
         ' the session language.
-        str_date = "set dateFormat ymd "
+        str_sql = "set dateFormat ymd "
         ' This prefix ends in WHERE or AND, so one of the date branches below has to complete it.
         If Trim(refer) = "" Then
-            str_date = str_date & " SELECT * FROM tblActivityResponse WHERE "
+            str_sql = str_sql & " SELECT * FROM tblActivityResponse WHERE "
         Else
-            str_date = str_date & "SELECT * FROM tblActivityResponse WHERE EntryNo = '" & Replace(Trim(refer), "'", "''") & "' AND "
+            str_sql = str_sql & "SELECT * FROM tblActivityResponse WHERE EntryNo = '" & Replace(Trim(refer), "'", "''") & "' AND "
         End If
 
         ' With no dates the prefix is rebuilt from scratch, which drops the trailing WHERE or AND.
         If Trim(sdate) = "" And Trim(edate) = "" Then
             If Trim(refer) = "" Then
-                str_date = "set dateFormat ymd " & "SELECT * FROM tblActivityResponse "
+                str_sql = "set dateFormat ymd " & "SELECT * FROM tblActivityResponse "
             Else
-                str_date = "set dateFormat ymd " & "SELECT * FROM tblActivityResponse WHERE EntryNo = '" & Replace(Trim(refer), "'", "''") & "'"
+                str_sql = "set dateFormat ymd " & "SELECT * FROM tblActivityResponse WHERE EntryNo = '" & Replace(Trim(refer), "'", "''") & "'"
             End If
         ElseIf Trim(sdate) <> "" And Trim(edate) = "" Then
-            str_date = str_date & " StatDatetime >= '" & str_sd_y & "-" & str_sd_m & "-" & str_sd_d & " 00:00:00' "
+            str_sql = str_sql & " StatDatetime >= '" & str_sd_y & "-" & str_sd_m & "-" & str_sd_d & " 00:00:00' "
         ElseIf Trim(sdate) = "" And Trim(edate) <> "" Then
             ' Using 23:59:59 lets rows from the end day itself match.
-            str_date = str_date & " StatDatetime <= '" & str_ed_y & "-" & str_ed_m & "-" & str_ed_d & " 23:59:59' "
+            str_sql = str_sql & " StatDatetime <= '" & str_ed_y & "-" & str_ed_m & "-" & str_ed_d & " 23:59:59' "
         ElseIf Trim(sdate) <> "" And Trim(edate) <> "" Then
-            str_date = str_date & " StatDatetime >= '" & str_sd_y & "-" & str_sd_m & "-" & str_sd_d & " 00:00:00' "
-            str_date = str_date & " AND  StatDatetime <= '" & str_ed_y & "-" & str_ed_m & "-" & str_ed_d & " 23:59:59' "
+            str_sql = str_sql & " StatDatetime >= '" & str_sd_y & "-" & str_sd_m & "-" & str_sd_d & " 00:00:00' "
+            str_sql = str_sql & " AND  StatDatetime <= '" & str_ed_y & "-" & str_ed_m & "-" & str_ed_d & " 23:59:59' "
         End If
 
-        Return str_date
+        Return str_sql
     End Function
 
     ''' <summary>
