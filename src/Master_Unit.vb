@@ -61,7 +61,7 @@ Public Class Master_Unit
     Private Sub btn_Import_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Import.Click
 
         Dim path = txt_filename.Text
-        Dim strFile As String
+        Dim strLine As String
         Dim lineNo As Integer = 0
         Dim intFile As Short
 
@@ -107,13 +107,13 @@ Public Class Master_Unit
             While Not EOF(intFile)
                 dr = dt.NewRow
 
-                strFile = LineInput(intFile)
+                strLine = LineInput(intFile)
 
                 ' Fixed-width layout: the code is in columns 1-3 and the name in columns 4-38. For
                 ' example, "KGMKilogram" gives "KGM" and "Kilogram". A short or blank line still
                 ' adds a row, with empty strings.
-                unit_code = Trim(Mid(strFile, 1, 3))
-                unit_name = Trim(Mid(strFile, 4, 35))
+                unit_code = Trim(Mid(strLine, 1, 3))
+                unit_name = Trim(Mid(strLine, 4, 35))
                 dr.Item("unit_code") = unit_code
                 dr.Item("unit_name") = unit_name
 
