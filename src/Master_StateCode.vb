@@ -65,7 +65,7 @@ Public Class Master_StateCode
 
 
             'Create a stream for the file
-            Dim FileStream As System.IO.Stream = tmpResponse.GetResponseStream
+            Dim tmpStream As System.IO.Stream = tmpResponse.GetResponseStream
             'A buffer (4 KB)
             Dim Buffer(1024 * 4) As Byte
             Dim Bytes As Integer
@@ -74,7 +74,7 @@ Public Class Master_StateCode
             Dim MyFile As New System.IO.FileStream(filename, IO.FileMode.Create)
             'Do the transfer
             Do
-                Bytes = FileStream.Read(Buffer, 0, 4096)
+                Bytes = tmpStream.Read(Buffer, 0, 4096)
                 If Bytes > 0 Then
                     MyFile.Write(Buffer, 0, Bytes)
                 End If
@@ -83,7 +83,7 @@ Public Class Master_StateCode
             'Close the file
             MyFile.Close()
             'Close the stream
-            FileStream.Close()
+            tmpStream.Close()
             tmpResponse.Close()
 
         Catch wex As Exception
