@@ -371,10 +371,10 @@ Public Class Frm_DOReport
                 Dim ds1 As New DataSet
                 Dim dt1 As New DataTable
                 Dim CsgADD As String = ""
-                Dim chkCust As String
-                chkCust = Replace(dr("consignee_code").ToString, "'", "''")
+                Dim str_cust As String
+                str_cust = Replace(dr("consignee_code").ToString, "'", "''")
                 SqlConn = Conn.OpenConnection("")
-                sSql1 = "Select * From customer Where cust_code = '" & chkCust & "'"
+                sSql1 = "Select * From customer Where cust_code = '" & str_cust & "'"
                 ds1 = Conn.SelectDataset(sSql1, "consignee", SqlConn)
                 dt1 = ds1.Tables("consignee")
                 For Each dr1 As Object In dt1.Rows
