@@ -400,8 +400,8 @@ Public Class Frm_OpenReport
                 Else
                     rsSQLsub = "Select * From hman_cont_det where reference_no = '" & SqlText(sReferenceNo) & "' and bl_no = '" & SqlText(dr("bl_no").ToString) & "'"
                 End If
-                Dim swwords As Integer = 0
-                Dim wwords As Integer = 0
+                Dim cntCont As Integer = 0
+                Dim NCONT As Integer = 0
                 sSQLrec = Conn.SelectDataset(rsSQLsub, "hman_cont_det", SqlConn)
                 dt = sSQLrec.Tables("hman_cont_det")
                 ' Stored as text; this is the number of container rows for this bill.
