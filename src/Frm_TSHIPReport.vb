@@ -323,16 +323,16 @@ Public Class Frm_TSHIPReport
                 ' This sums every tship_bl_edi row for the reference, not per item. Each value is
                 ' rounded to two places through the format before adding, so 1234.567 adds
                 ' 1234.57. A value that fails to convert is skipped.
-                For Each ANyRow In dt.Rows
+                For Each AnyRow In dt.Rows
                     Try
-                        wdValue += CDbl(CDec(ANyRow("InvoiceValueForeign").ToString).ToString("##,###.#0"))
+                        wdValue += CDbl(CDec(AnyRow("InvoiceValueForeign").ToString).ToString("##,###.#0"))
                     Catch ex As Exception
                         wdValue = wdValue
 
                     End Try
                     ' The printed currency comes from the last row read, whatever the other rows
                     ' hold.
-                    currency = ANyRow("InvoiceCurrencyCode").ToString
+                    currency = AnyRow("InvoiceCurrencyCode").ToString
                 Next
                 ' A zero total, no rows, or no convertible values leaves Amt blank. Otherwise
                 ' 1234.5 with USD prints "1,234.50  USD". A value below 1 has no leading zero, so
@@ -389,8 +389,8 @@ Public Class Frm_TSHIPReport
                     dt = ds.Tables("Remark")
                     ' This lookup and the ones below keep the last matching row. When nothing
                     ' matches, the field stays unset.
-                    For Each ANyRow In dt.Rows
-                        hold_bl.Remark = ANyRow("Remark").ToString
+                    For Each AnyRow In dt.Rows
+                        hold_bl.Remark = AnyRow("Remark").ToString
                     Next
                     Conn.CloseConnection(SqlConn)
 
@@ -398,24 +398,24 @@ Public Class Frm_TSHIPReport
                     SqlConn = Conn.OpenConnection("")
                     ds = Conn.SelectDataset(Sqlremark, "ports", SqlConn)
                     dt = ds.Tables("ports")
-                    For Each ANyRow In dt.Rows
-                        hold_bl.POD_im = ANyRow("port_code").ToString & " - " & ANyRow("port_name").ToString
+                    For Each AnyRow In dt.Rows
+                        hold_bl.POD_im = AnyRow("port_code").ToString & " - " & AnyRow("port_name").ToString
                     Next
                     Conn.CloseConnection(SqlConn)
                     Sqlremark = " Select * from port_lodgement where lodgement_code = '" & SqlText(dr("ShedNo").ToString) & "'"
                     SqlConn = Conn.OpenConnection("")
                     ds = Conn.SelectDataset(Sqlremark, "shed", SqlConn)
                     dt = ds.Tables("shed")
-                    For Each ANyRow In dt.Rows
-                        hold_bl.shedno_im = ANyRow("lodgement_code").ToString & " " & ANyRow("lodgement_name").ToString
+                    For Each AnyRow In dt.Rows
+                        hold_bl.shedno_im = AnyRow("lodgement_code").ToString & " " & AnyRow("lodgement_name").ToString
                     Next
                     Conn.CloseConnection(SqlConn)
                     Sqlremark = " Select * from country where country_code = '" & SqlText(dr("OriginCountry").ToString) & "'"
                     SqlConn = Conn.OpenConnection("")
                     ds = Conn.SelectDataset(Sqlremark, "country", SqlConn)
                     dt = ds.Tables("country")
-                    For Each ANyRow In dt.Rows
-                        hold_bl.OriginCountry = ANyRow("country_code").ToString & " ( " & ANyRow("country_name").ToString & " )"
+                    For Each AnyRow In dt.Rows
+                        hold_bl.OriginCountry = AnyRow("country_code").ToString & " ( " & AnyRow("country_name").ToString & " )"
                     Next
                     Conn.CloseConnection(SqlConn)
 
@@ -423,10 +423,10 @@ Public Class Frm_TSHIPReport
                     SqlConn = Conn.OpenConnection("")
                     ds = Conn.SelectDataset(Sqlremark, "tship_bl_edi", SqlConn)
                     dt = ds.Tables("tship_bl_edi")
-                    For Each ANyRow In dt.Rows
-                        hold_bl.GoodsDescEN = ANyRow("GoodsDescEN").ToString & " , " & ANyRow("GoodsDescTH").ToString
-                        hold_bl.Tariff = ANyRow("TariffCode").ToString
-                        hold_bl.Statistic = ANyRow("StatisticalCode").ToString
+                    For Each AnyRow In dt.Rows
+                        hold_bl.GoodsDescEN = AnyRow("GoodsDescEN").ToString & " , " & AnyRow("GoodsDescTH").ToString
+                        hold_bl.Tariff = AnyRow("TariffCode").ToString
+                        hold_bl.Statistic = AnyRow("StatisticalCode").ToString
 
                         Dim ds_stat As New DataSet
                         Dim dt_stat As New DataTable
@@ -436,8 +436,8 @@ Public Class Frm_TSHIPReport
                         ds_stat = Conn.SelectDataset(str_stat, "statU", SqlConn)
                         dt_stat = ds_stat.Tables("statU")
                         Dim stat As String = ""
-                        For Each ANyRow_stat In dt_stat.Rows
-                            stat = ANyRow_stat("G_UNIT").ToString
+                        For Each AnyRow_stat In dt_stat.Rows
+                            stat = AnyRow_stat("G_UNIT").ToString
                         Next
 
                         ' The statistical code is shown with its unit, so 000 with G_UNIT KG gives
@@ -459,24 +459,24 @@ Public Class Frm_TSHIPReport
                     ' Reassigning ds and dt inside this loop does not disturb it, because For Each
                     ' keeps the rows collection it started with. With several exit rows, the last
                     ' row's values stay in hold_bl.
-                    For Each ANyRow In dt.Rows
+                    For Each AnyRow In dt.Rows
                         hold_bl.reference_no = sReferenceNo
-                        hold_bl.item_no = ANyRow("ItemNo").ToString
-                        If ANyRow("mbl_no").ToString = "" Then
-                            hold_bl.bl_no_ex = "ใบตราส่งของถ่ายลำ (ปลายทาง) เลขที่ " & ANyRow("bl_no").ToString
+                        hold_bl.item_no = AnyRow("ItemNo").ToString
+                        If AnyRow("mbl_no").ToString = "" Then
+                            hold_bl.bl_no_ex = "ใบตราส่งของถ่ายลำ (ปลายทาง) เลขที่ " & AnyRow("bl_no").ToString
                         Else
-                            hold_bl.bl_no_ex = "ใบตราส่งของถ่ายลำ (ปลายทาง) เลขที่ " & ANyRow("mbl_no").ToString & "/" & ANyRow("bl_no").ToString
+                            hold_bl.bl_no_ex = "ใบตราส่งของถ่ายลำ (ปลายทาง) เลขที่ " & AnyRow("mbl_no").ToString & "/" & AnyRow("bl_no").ToString
                         End If
-                        hold_bl.VesselName_ex = ANyRow("VesselName").ToString
-                        hold_bl.pack_ex = ANyRow("Package").ToString
-                        hold_bl.packU_ex = ANyRow("PackageUnit").ToString
-                        hold_bl.GrossWeight_ex = ANyRow("GrossWeight").ToString
-                        hold_bl.GrossWeightU_ex = ANyRow("GrossWeightUnit").ToString
+                        hold_bl.VesselName_ex = AnyRow("VesselName").ToString
+                        hold_bl.pack_ex = AnyRow("Package").ToString
+                        hold_bl.packU_ex = AnyRow("PackageUnit").ToString
+                        hold_bl.GrossWeight_ex = AnyRow("GrossWeight").ToString
+                        hold_bl.GrossWeightU_ex = AnyRow("GrossWeightUnit").ToString
                         ' As with ArrivalDate, a blank or unparsable DepartureDate ends the whole
                         ' report build through the outer Catch.
-                        hold_bl.DepartureDate_ex = CDate(ANyRow("DepartureDate").ToString).ToString("dd-MM-yyyy")
+                        hold_bl.DepartureDate_ex = CDate(AnyRow("DepartureDate").ToString).ToString("dd-MM-yyyy")
 
-                        Sqlremark = " Select * from port where port_code = '" & SqlText(ANyRow("POL").ToString) & "'"
+                        Sqlremark = " Select * from port where port_code = '" & SqlText(AnyRow("POL").ToString) & "'"
                         SqlConn = Conn.OpenConnection("")
                         ds = Conn.SelectDataset(Sqlremark, "ports", SqlConn)
                         dt = ds.Tables("ports")
@@ -484,7 +484,7 @@ Public Class Frm_TSHIPReport
                             hold_bl.POL_ex = portRow("port_code").ToString & " - " & portRow("port_name").ToString
                         Next
                         Conn.CloseConnection(SqlConn)
-                        Sqlremark = " Select * from port_lodgement where lodgement_code = '" & SqlText(ANyRow("ShedNo").ToString) & "'"
+                        Sqlremark = " Select * from port_lodgement where lodgement_code = '" & SqlText(AnyRow("ShedNo").ToString) & "'"
                         SqlConn = Conn.OpenConnection("")
                         ds = Conn.SelectDataset(Sqlremark, "shed", SqlConn)
                         dt = ds.Tables("shed")
@@ -492,7 +492,7 @@ Public Class Frm_TSHIPReport
                             hold_bl.shedno_ex = shedRow("lodgement_code").ToString & " " & shedRow("lodgement_name").ToString
                         Next
                         Conn.CloseConnection(SqlConn)
-                        Sqlremark = " Select * from country where country_code = '" & SqlText(ANyRow("DestinationCountry").ToString) & "'"
+                        Sqlremark = " Select * from country where country_code = '" & SqlText(AnyRow("DestinationCountry").ToString) & "'"
                         SqlConn = Conn.OpenConnection("")
                         ds = Conn.SelectDataset(Sqlremark, "country", SqlConn)
                         dt = ds.Tables("country")
@@ -511,14 +511,14 @@ Public Class Frm_TSHIPReport
                     sql_str = "Select * From tship_permit_edi where ReferenceNo = '" & SqlText(sReferenceNo) & "' and ItemNo = '" & SqlText(hold_bl.item_no) & "'"
                     ds = Conn.SelectDataset(sql_str, "hman_cont_permit", SqlConn)
                     dt = ds.Tables("hman_cont_permit")
-                    For Each ANyRow In dt.Rows
+                    For Each AnyRow In dt.Rows
                         ' Permit numbers are joined in read order, for example "P1, P2". The list
                         ' goes into the ModeofTransport_ex slot, and nothing else in this method
                         ' sets that slot.
                         If Trim(permit) = "" Then
-                            permit = ANyRow("PermitNo").ToString
+                            permit = AnyRow("PermitNo").ToString
                         Else
-                            permit = permit + ", " + ANyRow("PermitNo").ToString
+                            permit = permit + ", " + AnyRow("PermitNo").ToString
                         End If
                     Next
                     hold_bl.ModeofTransport_ex = permit
