@@ -133,7 +133,7 @@ Public Class Master_country
         ' The builder generates the insert, update and delete commands for sSQLda from its select.
         ' The imported columns are named country_code and country_name so those commands can find
         ' them.
-        Dim da As SqlCommandBuilder = New SqlCommandBuilder(sSQLda)
+        Dim cb As SqlCommandBuilder = New SqlCommandBuilder(sSQLda)
         changes = sSQLrec.GetChanges
         If Not changes Is Nothing Then
             ' An import replaces the whole country table: all rows are deleted first, then the
