@@ -6,7 +6,7 @@ Public Class Cls_ImportData
     ''' a row with no cells.
     ''' </summary>
     Public Function ImportCUSREP(ByVal sLineData As String) As DataGridViewRow
-        Dim sRaceCode As String = ""
+        Dim sVoyageNo As String = ""
         Dim sMonth As String = ""
         Dim sYear As String = ""
         Dim sDay As String = ""
@@ -126,7 +126,7 @@ Public Class Cls_ImportData
             drw.Cells.Add(dCel)
 
             If Trim(Microsoft.VisualBasic.Mid(sLineData, 6, 17)) <> "" Then
-                sRaceCode = Trim(Microsoft.VisualBasic.Mid(sLineData, 6, 17))
+                sVoyageNo = Trim(Microsoft.VisualBasic.Mid(sLineData, 6, 17))
             End If
 
             ' Only the first 8 characters are checked for blanks. The year, month and last two
