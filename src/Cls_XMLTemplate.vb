@@ -610,7 +610,7 @@ Public Class Cls_XMLTemplate
         Dim CarLicense As String
         Dim CarCode As String
         Dim CarProvince As String
-        Dim CarProvinceEN As String
+        Dim CarCountryCode As String
 
 
         Dim GPSID As String
@@ -649,7 +649,7 @@ Public Class Cls_XMLTemplate
         GPSID = Mid(Line, 288, 35)
         CarCode = Mid(Line, 323, 4)
         CarProvince = Mid(Line, 327, 2)
-        CarProvinceEN = Mid(Line, 329, 2)
+        CarCountryCode = Mid(Line, 329, 2)
         License = Mid(Line, 331, 10)
         ProvinceCode = Mid(Line, 341, 2)
         CountryCode = Mid(Line, 343, 2)
@@ -694,7 +694,7 @@ Public Class Cls_XMLTemplate
             xmlK.AppendLine(String.Format("<License>{0}</License>", Trim(CarLicense)))
             xmlK.AppendLine(String.Format("<CarType>{0}</CarType>", Trim(CarCode)))
             xmlK.AppendLine(String.Format("<ProvinceCode>{0}</ProvinceCode>", Trim(CarProvince)))
-            xmlK.AppendLine(String.Format("<CountryCode>{0}</CountryCode>", Trim(CarProvinceEN)))
+            xmlK.AppendLine(String.Format("<CountryCode>{0}</CountryCode>", Trim(CarCountryCode)))
             xmlK.AppendLine("</CarInfo>")
         End If
         If trim(GPSID) <> "" Then xmlK.AppendLine(String.Format("<GPSID>{0}</GPSID>", Trim(GPSID)))
