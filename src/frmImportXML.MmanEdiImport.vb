@@ -10,10 +10,10 @@ Partial Public Class frmImportXML
     Private Sub ImportMMAN_edi(ByVal path As String)
         Dim dr, dr1 As DataRow
         Dim str As String
-        Dim file_name As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
+        Dim sFileContent As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
         Dim id_type As String
         Dim hou_num As String
-        Dim str_voy As String
+        Dim shipagent_code As String
         Dim file_id As String
         Dim new_seq As String
         Dim fold_new_seq As String
@@ -24,26 +24,26 @@ Partial Public Class frmImportXML
         Dim num_seq As Integer
         Dim old_form As String
         Dim strshipagent_code As String
-        Dim ves_name As String
+        Dim un_no As String
         Dim agent_code As String
-        Dim callsign As String
+        Dim voyage As String
         Dim no_bl As String
         Dim out_ac As String
-        Dim vol_in As String
+        Dim im_callsign As String
         Dim goods_no As String
         Dim unit_id As String
         Dim bso As String
-        Dim port_load As String
+        Dim port_h02 As String
         Dim import_date As String
-        Dim con_name As String
+        Dim imo_class As String
         Dim remark As String
         Dim blank_datetime As String
 
         Dim shpr As String
-        Dim NumRow1 As String
-        Dim exrate1 As String
-        Dim NumRow2 As String
-        Dim exrate2 As String
+        Dim gross_weight_h02 As String
+        Dim weight_unit_h02 As String
+        Dim measure_h02 As String
+        Dim measure_unit_h02 As String
         Dim ship_cargo_marks As String
         Dim ship_cargo_good_desc As String
         Dim shp_addr1 As String
@@ -61,18 +61,18 @@ Partial Public Class frmImportXML
         Dim nmfd As String
         Dim num_s As Integer
         Dim tspt_act As String
-        Dim gcms_imp_date As String
+        Dim process_ind As String
         Dim arr_date As String
-        Dim box_no As String
+        Dim BL_No As String
         Dim no As String
         Dim no1 As String
-        Dim tin_no As String
+        Dim container_no As String
         Dim h(0) As Char
         h(0) = CChar(vbCr)
         Dim sa() As String
         ' A trailing CR leaves an empty last element. For "HOU…CR H01…CR", the array is {"HOU…",
         ' "H01…", ""} and UBound is 2.
-        sa = file_name.Split(h)
+        sa = sFileContent.Split(h)
         remark = ""
         blank_datetime = ""
         phone_no = ""
@@ -232,41 +232,41 @@ Partial Public Class frmImportXML
             Select Case id_type
                 Case "HOU"
                     agent_code = ""
-                    ' HOU layout (1-based): 4–16 shipagent code, 17–26 callsign, 27–39 agent code,
+                    ' HOU layout (1-based): 4–16 shipagent code, 17–26 voyage, 27–39 agent code,
                     ' 40–46, 47–50, 51–58 date, 59–60.
-                    str_voy = Mid(str, 4, 13)
+                    shipagent_code = Mid(str, 4, 13)
 
-                    callsign = Trim(Mid(str, 17, 10))
+                    voyage = Trim(Mid(str, 17, 10))
                     agent_code = Mid(str, 27, 13)
-                    vol_in = Trim(Mid(str, 40, 7))
+                    im_callsign = Trim(Mid(str, 40, 7))
                     fold_new_seq = Mid(str, 47, 4)
                     imp_date = Mid(str, 51, 8)
                     ' An 8-character value ABCDEFGH becomes "ABCD-EF-GH 00:00:00".
                     import_date = Mid(imp_date, 1, 4) & "-" & Mid(imp_date, 5, 2) & "-" & Mid(imp_date, 7, 2) & " 00:00:00"
-                    gcms_imp_date = Mid(str, 59, 2)
+                    process_ind = Mid(str, 59, 2)
                     dr1 = dtHMMAN.NewRow
-                    dr1(0) = callsign
+                    dr1(0) = voyage
                     ' The lookup value has its quotes doubled because it is concatenated into the
                     ' SQL literal. Column 1 keeps the value only when the master table returns a
                     ' row for it; otherwise it is blanked, a warning is shown, and the import goes
                     ' on.
-                    If Conn.SelectData("Select * from callsign Where callsign = '" & Replace(vol_in, "'", "''") & "'", "callsign", modGParam.SqlConn) > 0 Then
-                        dr1(1) = vol_in
+                    If Conn.SelectData("Select * from callsign Where callsign = '" & Replace(im_callsign, "'", "''") & "'", "callsign", modGParam.SqlConn) > 0 Then
+                        dr1(1) = im_callsign
                     Else
-                        MsgBox("Callsign = " & vol_in & " ไม่มีอยู่ใน Master Callsign")
+                        MsgBox("Callsign = " & im_callsign & " ไม่มีอยู่ใน Master Callsign")
                         dr1(1) = ""
                     End If
                     Conn.CloseConnection(modGParam.SqlConn)
                     dr1(2) = ""
-                    dr1(3) = gcms_imp_date
+                    dr1(3) = process_ind
                     modGParam.SqlConn = Conn.OpenConnection(modGParam.StrConn)
-                    ds = Conn.SelectDataset("Select * from shipagent Where shipagent_code = '" & Replace(str_voy, "'", "''") & "'", "ship", modGParam.SqlConn)
+                    ds = Conn.SelectDataset("Select * from shipagent Where shipagent_code = '" & Replace(shipagent_code, "'", "''") & "'", "ship", modGParam.SqlConn)
                     dt = ds.Tables("ship")
                     ' Whether the code is unknown or has an empty tax_id, columns 4 and 5 end up
                     ' blank. The warning shown differs, and the import continues in both cases.
                     If dt.Rows.Count > 0 Then
                         If dt.Rows(0).Item("tax_id").ToString = "" Then
-                            MsgBox("Shipagent Code = " & str_voy & " ไม่มี Tax Id กรุณาบันทึกใน Master shipagent")
+                            MsgBox("Shipagent Code = " & shipagent_code & " ไม่มี Tax Id กรุณาบันทึกใน Master shipagent")
                             dr1(4) = ""
                             dr1(5) = ""
                         Else
@@ -274,7 +274,7 @@ Partial Public Class frmImportXML
                             dr1(5) = dt.Rows(0).Item("shipagent_branch").ToString
                         End If
                     Else
-                        MsgBox("Shipagent Code = " & str_voy & " ไม่มีใน Master shipagent กรุณาเพิ่มข้อมูล")
+                        MsgBox("Shipagent Code = " & shipagent_code & " ไม่มีใน Master shipagent กรุณาเพิ่มข้อมูล")
                         dr1(4) = ""
                         dr1(5) = ""
                     End If
@@ -303,7 +303,7 @@ Partial Public Class frmImportXML
                     dr1(8) = import_date
                     dr1(9) = user_id
                     dr1(10) = ""
-                    dr1(11) = str_voy
+                    dr1(11) = shipagent_code
                     dr1(12) = agent_code
 
                     dtHMMAN.Rows.Add(dr1)
@@ -322,30 +322,30 @@ Partial Public Class frmImportXML
                             num_seq = 0
                             descrip_all = ""
                             marks_all = ""
-                            box_no = Trim(Mid(str, 4, 35))
+                            BL_No = Trim(Mid(str, 4, 35))
                             old_bl_no = Mid(str, 4, 35)
                             ' The decimal point is implied: 12 integer characters plus 3 decimals.
                             ' For example, "000000001234" and "500" are passed on as
                             ' "000000001234.500".
-                            NumRow1 = gen.FormatNumber(Mid(str, 39, 12) & "." & Mid(str, 51, 3), "1")
-                            exrate1 = Mid(str, 54, 3)
+                            gross_weight_h02 = gen.FormatNumber(Mid(str, 39, 12) & "." & Mid(str, 51, 3), "1")
+                            weight_unit_h02 = Mid(str, 54, 3)
                             ' This field has the same implied decimal as above, with 9 integer
                             ' characters plus 3 decimals.
-                            NumRow2 = gen.FormatNumber(Mid(str, 57, 9) & "." & Mid(str, 66, 3), "1")
-                            exrate2 = Mid(str, 69, 3)
-                            port_load = Mid(str, 72, 5)
+                            measure_h02 = gen.FormatNumber(Mid(str, 57, 9) & "." & Mid(str, 66, 3), "1")
+                            measure_unit_h02 = Mid(str, 69, 3)
+                            port_h02 = Mid(str, 72, 5)
                             out_ac = Mid(str, 77, 1)
                             bso = Mid(str, 78, 1)
                             ' A blank or "X" in position 78 is stored as "O".
                             If Trim(bso) = "" Or UCase(Trim(bso)) = "X" Then
                                 bso = "O"
                             End If
-                            dr(0) = box_no
-                            dr(1) = NumRow1
-                            dr(2) = exrate1
-                            dr(3) = NumRow2
-                            dr(4) = exrate2
-                            dr(9) = port_load
+                            dr(0) = BL_No
+                            dr(1) = gross_weight_h02
+                            dr(2) = weight_unit_h02
+                            dr(3) = measure_h02
+                            dr(4) = measure_unit_h02
+                            dr(9) = port_h02
                             dr(51) = out_ac
                             dr(50) = bso
                             ' These columns are preset to "" so that a bill without H04 lines
@@ -477,18 +477,18 @@ Partial Public Class frmImportXML
                     End Select
                 Case "H09"
                     num_seq += 1
-                    ' H09 layout: 4–15 tin_no, 16–18, 19–22.
-                    tin_no = Mid(str, 4, 12)
-                    con_name = Mid(str, 16, 3)
-                    ves_name = Mid(str, 19, 4)
+                    ' H09 layout: 4–15 container_no, 16–18, 19–22.
+                    container_no = Mid(str, 4, 12)
+                    imo_class = Mid(str, 16, 3)
+                    un_no = Mid(str, 19, 4)
                     ' A blank value or a numeric zero gives "1", and anything else gives "2". When
                     ' CInt throws on non-numeric text, that also gives "2". For example, "0000" →
                     ' "1", "0012" → "2", "AB12" → "2".
-                    If Trim(ves_name) = "" Then
+                    If Trim(un_no) = "" Then
                         tspt_act = "1"
                     Else
                         Try
-                            If CInt(ves_name) = 0 Then
+                            If CInt(un_no) = 0 Then
                                 tspt_act = "1"
                             Else
                                 tspt_act = "2"
@@ -498,12 +498,12 @@ Partial Public Class frmImportXML
                         End Try
                     End If
                     dr1 = dtSMMAN.NewRow
-                    dr1(0) = tin_no
+                    dr1(0) = container_no
                     dr1(1) = ""
                     dr1(2) = "N"
                     dr1(3) = tspt_act
-                    dr1(4) = ves_name
-                    dr1(5) = con_name
+                    dr1(4) = un_no
+                    dr1(5) = imo_class
                     dr1(6) = ""
                     ' The container is linked to its bill by the untrimmed 35-character H02 field,
                     ' whereas dr(0) holds the trimmed value. Joins must account for this.
