@@ -18,7 +18,7 @@ Partial Public Class frmImportXML
         ' CRLF and LF become CR and the text is split on carriage returns, so CR, CRLF and LF
         ' files all give one record per element. Lengths are counted in characters after decoding
         ' with code page 874, not in bytes.
-        Dim FileReader As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
+        Dim sTmp As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
         Dim rowX As DataRow
         Dim companyTaxNo, day As String
         Dim Imdgx As DataGridViewCell
@@ -32,7 +32,7 @@ Partial Public Class frmImportXML
         Dim idx As Integer
 
         Dim strVslsn, username, year2 As String
-        Arr = FileReader.Split(vbCr)
+        Arr = sTmp.Split(vbCr)
         day = "" : month = "" : year2 = "" : FirstIn = "" : strHouseBlNo = "" : strVslsn = "" : username = "" : companyTaxNo = ""
         SqlConn = Conn.OpenConnection(StrConn)
         ' At least one profile row with flag '1' must exist, or Rows(0) throws. Only the first
