@@ -12,12 +12,12 @@ Partial Public Class frmImportXML
         Dim cella As DataGridViewCell
         Dim rowa As DataGridViewRow
 
-        Dim dt_det As DataTable
+        Dim dt_head As DataTable
         ' CRLF and LF become CR when reading, so splitting on the carriage return alone gives
         ' one record per entry.
         Dim lines As String() = str.Split(vbCrLf)
         Dim doc_no As String
-        Dim unused_text, rec_type, linex As String
+        Dim unused_text, rec_type, d As String
         shipagent_code = ""
         ref_imex = ""
         doc_no = ""
@@ -38,18 +38,18 @@ Partial Public Class frmImportXML
             Conn.CloseConnection(SqlConn)
         End Try
 
-        dt_det = New DataTable("HCUSREP")
-        dt_det.Columns.Add("col1", GetType(String))
-        dt_det.Columns.Add("col2", GetType(String))
-        dt_det.Columns.Add("col3", GetType(String))
-        dt_det.Columns.Add("col4", GetType(String))
-        dt_det.Columns.Add("col5", GetType(String))
-        dt_det.Columns.Add("col6", GetType(String))
-        dt_det.Columns.Add("col7", GetType(String))
-        dt_det.Columns.Add("col8", GetType(String))
-        dt_det.Columns.Add("col9", GetType(String))
-        dt_det.Columns.Add("col10", GetType(String))
-        dt_det.Columns.Add("col11", GetType(String))
+        dt_head = New DataTable("HCUSREP")
+        dt_head.Columns.Add("col1", GetType(String))
+        dt_head.Columns.Add("col2", GetType(String))
+        dt_head.Columns.Add("col3", GetType(String))
+        dt_head.Columns.Add("col4", GetType(String))
+        dt_head.Columns.Add("col5", GetType(String))
+        dt_head.Columns.Add("col6", GetType(String))
+        dt_head.Columns.Add("col7", GetType(String))
+        dt_head.Columns.Add("col8", GetType(String))
+        dt_head.Columns.Add("col9", GetType(String))
+        dt_head.Columns.Add("col10", GetType(String))
+        dt_head.Columns.Add("col11", GetType(String))
 
         Dim dt_dcus As DataTable
         dt_dcus = New DataTable("DCUSREP")
@@ -74,7 +74,7 @@ Partial Public Class frmImportXML
             End If
             rec_type = Mid(line, 1, 3)
             If rec_type = "MAS" Then
-                dr = dt_det.NewRow
+                dr = dt_head.NewRow
 
                 dr(0) = Trim(Mid(line, 17, 10))
                 SqlConn = Conn.OpenConnection(StrConn)
@@ -108,14 +108,14 @@ Partial Public Class frmImportXML
                 End If
                 Conn.CloseConnection(SqlConn)
 
-                linex = Mid(line, 47, 8)
+                d = Mid(line, 47, 8)
                 ' The eight characters at 47-54 are taken as yyyyMMdd, and digits 1-4, 5-6 and 7-8
                 ' become "yyyy-MM-dd 00:00:00".
-                dr(8) = Mid(linex, 1, 4) + "-" + Mid(linex, 5, 2) + "-" + Mid(linex, 7, 2) + " 00:00:00"
+                dr(8) = Mid(d, 1, 4) + "-" + Mid(d, 5, 2) + "-" + Mid(d, 7, 2) + " 00:00:00"
                 dr(9) = ""
                 dr(10) = agent_user_id
 
-                dt_det.Rows.Add(dr)
+                dt_head.Rows.Add(dr)
             Else
                 If rec_type = "M01" Then ' inv detail
                     ' The count includes every M01 line reached, and is shown as the detail total.
@@ -161,7 +161,7 @@ Partial Public Class frmImportXML
             End If
         Next
 
-        dghead.DataSource = dt_det
+        dghead.DataSource = dt_head
         ' Column indexes follow the col1..col11 order above, so reordering the columns changes
         ' which fields become editable.
         dghead.Columns.Item(0).ReadOnly = False
