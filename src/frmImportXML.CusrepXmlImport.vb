@@ -40,11 +40,11 @@ Partial Public Class frmImportXML
         ' Mid is 1-based and LastIndexOf is 0-based, so +2 starts just after the dot. For example,
         ' "C:\a\b.xml" has the dot at index 6, and Mid(path, 8) gives "xml". With no dot, the
         ' index is -1 and Mid returns the whole path, so the XML check fails.
-        Dim nameFact As String = Mid(path, path.LastIndexOf(".") + 2)
+        Dim filetype As String = Mid(path, path.LastIndexOf(".") + 2)
         Dim NameF As String = Mid(path, path.LastIndexOf("\") + 2)
 
         ' The extension check ignores case.
-        If UCase(nameFact) = "XML" Then
+        If UCase(filetype) = "XML" Then
             Dim xmlFile As XmlDocument
             Dim ChildNodesList As XmlNodeList
 
@@ -56,8 +56,8 @@ Partial Public Class frmImportXML
             ChildNodesList = xmlFile.SelectNodes("/CustomsVesselSchedule/DocumentControl")
 
             If ChildNodesList.Count > 0 Then
-                Dim rowdetail As DataRow
-                Dim IMPortID As String = ""
+                Dim rowxml2 As DataRow
+                Dim ImportID As String = ""
                 Dim VoyageNumber As String = "", moto As String = ""
                 Dim memberr As String = "", BLNumber As String = "", containerno As String = ""
                 Dim xUserid As String = ""
@@ -73,9 +73,9 @@ Partial Public Class frmImportXML
                     Conn.CloseConnection(SqlConn)
                 End Try
 
-                ' There are 14 columns, one per rowdetail index 0 to 13, filled in the loop below.
-                Dim Detail = New DataTable("HCUSREP")
-                With Detail
+                ' There are 14 columns, one per rowxml2 index 0 to 13, filled in the loop below.
+                Dim dtX = New DataTable("HCUSREP")
+                With dtX
                     .Columns.Add(New Data.DataColumn("col1", GetType(String)))
                     .Columns.Add(New Data.DataColumn("col2", GetType(String)))
                     .Columns.Add(New Data.DataColumn("col3", GetType(String)))
@@ -133,20 +133,20 @@ Partial Public Class frmImportXML
                     SetgridHeaderStyle(dghead)
 
                     ' One header row is built for each DocumentControl.
-                    rowdetail = Detail.NewRow
+                    rowxml2 = dtX.NewRow
                     SqlConn = Conn.OpenConnection(StrConn)
 
                     ' A call sign missing from the master table leaves column 0 blank after a
                     ' message. The row is still added.
                     If Conn.SelectData("Select * from callsign Where callsign = '" & Replace(element.Item("Callsign").InnerText, "'", "''") & "'", "callsign", SqlConn) > 0 Then
-                        rowdetail(0) = element.Item("Callsign").InnerText
+                        rowxml2(0) = element.Item("Callsign").InnerText
                     Else
                         MsgBox("Callsign ไม่มีอยู่ใน Master Callsign")
-                        rowdetail(0) = ""
+                        rowxml2(0) = ""
                     End If
                     Conn.CloseConnection(SqlConn)
 
-                    rowdetail(1) = element.Item("ProcessingIndicator").InnerText
+                    rowxml2(1) = element.Item("ProcessingIndicator").InnerText
 
                     '' ===== ใส่ข้อมูล ShipAgentInfo ======
                     SqlConn = Conn.OpenConnection(StrConn)
@@ -156,29 +156,29 @@ Partial Public Class frmImportXML
 
                     For Each elementshipAgent In nodeshipAgent
                         If Conn.SelectData("Select * from shipagent Where tax_id = '" + Replace(elementshipAgent.Item("TaxNumber").InnerText, "'", "''") + "'", "shipagent", SqlConn) > 0 Then
-                            rowdetail(2) = elementshipAgent.Item("TaxNumber").InnerText
+                            rowxml2(2) = elementshipAgent.Item("TaxNumber").InnerText
                             ' Branch is the only optional child here. A missing Branch falls back
                             ' to "000000", the same branch given to newly inserted agents. Every
                             ' other child read in this method must exist, because Item returns
                             ' Nothing and InnerText then throws.
                             If elementshipAgent.Item("Branch") Is Nothing Then
-                                rowdetail(3) = "000000"
+                                rowxml2(3) = "000000"
                             Else
-                                rowdetail(3) = elementshipAgent.Item("Branch").InnerText
+                                rowxml2(3) = elementshipAgent.Item("Branch").InnerText
                             End If
                         Else
                             Conn.Update_Insert_Delete_Data("Insert Into shipagent(shipagent_code,tax_id,company_tax_id,shipagent_branch)values('" + Replace(elementshipAgent.Item("TaxNumber").InnerText, "'", "''") + "','" + Replace(elementshipAgent.Item("TaxNumber").InnerText, "'", "''") + "','" + Replace(elementshipAgent.Item("TaxNumber").InnerText, "'", "''") + "','000000')", SqlConn)
-                            rowdetail(2) = elementshipAgent.Item("TaxNumber").InnerText
-                            rowdetail(3) = "000000"
+                            rowxml2(2) = elementshipAgent.Item("TaxNumber").InnerText
+                            rowxml2(3) = "000000"
                         End If
                     Next
                     Conn.CloseConnection(SqlConn)
 
-                    rowdetail(4) = element.Item("ModeOfTransport").InnerText
-                    rowdetail(5) = element.Item("TypeOfTransport").InnerText
-                    rowdetail(6) = element.Item("VesselName").InnerText
-                    rowdetail(7) = element.Item("MasterName").InnerText
-                    rowdetail(8) = element.Item("Nationality").InnerText
+                    rowxml2(4) = element.Item("ModeOfTransport").InnerText
+                    rowxml2(5) = element.Item("TypeOfTransport").InnerText
+                    rowxml2(6) = element.Item("VesselName").InnerText
+                    rowxml2(7) = element.Item("MasterName").InnerText
+                    rowxml2(8) = element.Item("Nationality").InnerText
 
                     '' ===== ใส่ข้อมูล TonnageInfo ======
                     Dim nodeTonnageInfo As XmlNodeList
@@ -187,15 +187,15 @@ Partial Public Class frmImportXML
                     nodeTonnageInfo = element.SelectNodes("TonnageInfo")
 
                     For Each elementTonnageInfo In nodeTonnageInfo
-                        rowdetail(9) = gen.FormatNumber(elementTonnageInfo.Item("DeadWeight").InnerText, "3")
-                        rowdetail(10) = gen.FormatNumber(elementTonnageInfo.Item("Gross").InnerText, "1")
-                        rowdetail(11) = gen.FormatNumber(elementTonnageInfo.Item("Net").InnerText, "1")
+                        rowxml2(9) = gen.FormatNumber(elementTonnageInfo.Item("DeadWeight").InnerText, "3")
+                        rowxml2(10) = gen.FormatNumber(elementTonnageInfo.Item("Gross").InnerText, "1")
+                        rowxml2(11) = gen.FormatNumber(elementTonnageInfo.Item("Net").InnerText, "1")
                     Next
 
-                    rowdetail(12) = element.Item("IMONumber").InnerText
-                    rowdetail(13) = xUserid
+                    rowxml2(12) = element.Item("IMONumber").InnerText
+                    rowxml2(13) = xUserid
 
-                    Detail.Rows.Add(rowdetail)
+                    dtX.Rows.Add(rowxml2)
 
                 Next
 
@@ -265,7 +265,7 @@ Partial Public Class frmImportXML
                     Next
                 End If
 
-                dghead.DataSource = Detail
+                dghead.DataSource = dtX
                 ' On the header grid, column 3 (branch) is opened for editing.
                 dghead.Columns(3).ReadOnly = False
 
