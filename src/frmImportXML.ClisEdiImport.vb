@@ -24,7 +24,7 @@ Partial Public Class frmImportXML
         Dim osellCode As String
         Dim BSANNO As String
 
-        Dim voyage As String
+        Dim call_sign As String
         Dim ssr As String
         Dim VslCode As String
         Dim Vessel As String
@@ -69,7 +69,7 @@ Partial Public Class frmImportXML
         Dim DDATE As String
         Dim SHIPCODE As String
         Dim temp As String
-        Dim NxtLoc As String
+        Dim ShipAgentCode As String
         Dim FPCode As String
         Dim FPTemp As String
         Dim FPTemp2 As String
@@ -185,9 +185,9 @@ Partial Public Class frmImportXML
                 If Itemcnt = 1 Then
 
                     ssr = Trim(Mid(line, 14, 10))
-                    voyage = Trim(Mid(line, 74, 7))
+                    call_sign = Trim(Mid(line, 74, 7))
                     temp = Mid(line, 297, 2)
-                    NxtLoc = Mid(line, 1, 13)
+                    ShipAgentCode = Mid(line, 1, 13)
                     loc2 = Mid(line, 32, 8)
                     ' Columns 32-39 hold an 8-digit yyyyMMdd value. For example "12345678" becomes
                     ' "1234-56-78 00:00:00".
@@ -201,11 +201,11 @@ Partial Public Class frmImportXML
                     ' The value from columns 74-80 is checked against the callsign master. When it
                     ' is missing, a message is shown, the cell is left blank, and the import goes
                     ' on.
-                    If Conn.SelectData("Select * from callsign Where callsign = '" + Replace(voyage, "'", "''") + "'", "callsign", modGParam.SqlConn) > 0 Then
-                        oRow(1) = voyage
+                    If Conn.SelectData("Select * from callsign Where callsign = '" + Replace(call_sign, "'", "''") + "'", "callsign", modGParam.SqlConn) > 0 Then
+                        oRow(1) = call_sign
                     Else
 
-                        MsgBox("Callsign = " & voyage & " Not Found In Master Callsign")
+                        MsgBox("Callsign = " & call_sign & " Not Found In Master Callsign")
                         oRow(1) = ""
                     End If
                     Conn.CloseConnection(modGParam.SqlConn)
@@ -214,14 +214,14 @@ Partial Public Class frmImportXML
                     oRow(3) = temp
                     modGParam.SqlConn = Conn.OpenConnection(modGParam.StrConn)
                     ' The 13-character code from columns 1-13 is matched without trimming.
-                    ds = Conn.SelectDataset("Select * from shipagent Where shipagent_code = '" + Replace(NxtLoc, "'", "''") + "'", "ship", modGParam.SqlConn)
+                    ds = Conn.SelectDataset("Select * from shipagent Where shipagent_code = '" + Replace(ShipAgentCode, "'", "''") + "'", "ship", modGParam.SqlConn)
                     dt = ds.Tables("ship")
 
                     If dt.Rows.Count > 0 Then
                         ' An agent row with an empty tax_id is handled the same as an agent that
                         ' is not found.
                         If dt.Rows(0).Item("tax_id").ToString = "" Then
-                            MsgBox("Shipagent Code = " & NxtLoc & " Not Found In Master shipagent, Please Insert Data")
+                            MsgBox("Shipagent Code = " & ShipAgentCode & " Not Found In Master shipagent, Please Insert Data")
                             oRow(4) = ""
                             oRow(5) = ""
                         Else
@@ -230,7 +230,7 @@ Partial Public Class frmImportXML
                             oRow(5) = dt.Rows(0).Item("shipagent_branch").ToString
                         End If
                     Else
-                        MsgBox("Shipagent Code = " & NxtLoc & " Not Found In Master shipagent, Please Insert Data")
+                        MsgBox("Shipagent Code = " & ShipAgentCode & " Not Found In Master shipagent, Please Insert Data")
                         oRow(4) = ""
                         oRow(5) = ""
                     End If
@@ -239,7 +239,7 @@ Partial Public Class frmImportXML
                     oRow(6) = DDATE
                     oRow(7) = USERCode
                     oRow(8) = ""
-                    oRow(9) = NxtLoc
+                    oRow(9) = ShipAgentCode
                     dtGridviewH.Rows.Add(oRow)
 
                 End If
