@@ -112,7 +112,7 @@ Partial Public Class frmImportXML
                 tableSealDetail.Columns.Add("col5", GetType(String))
                 tableSealDetail.Columns.Add("col6", GetType(String))
 
-                Dim PartyTaxContRoot As String = ""
+                Dim containerno As String = ""
                 Dim CountData As Integer = 0
                 Dim CountCont As Integer = 0
 
@@ -219,7 +219,7 @@ Partial Public Class frmImportXML
                             ' Holds the last container number seen, and the missing-element
                             ' messages below quote it. A shipment with no ContainerInfo reports
                             ' the previous shipment's number, or blank for the first.
-                            PartyTaxContRoot = ContainerInfo.Item("Number").InnerText
+                            containerno = ContainerInfo.Item("Number").InnerText
 
                             NewRow.Item(1) = ContainerInfo.Item("TaxNumber").InnerText
                             If ContainerInfo.Item("Branch") Is Nothing Then
@@ -231,7 +231,7 @@ Partial Public Class frmImportXML
                             If Not ContainerInfo.Item("SizeAndTypeCode") Is Nothing Then
                                 NewRow.Item(13) = ContainerInfo.Item("SizeAndTypeCode").InnerText
                             Else
-                                MsgBox("Element 'SizeAndTypeCode' Not found in Container : " & PartyTaxContRoot)
+                                MsgBox("Element 'SizeAndTypeCode' Not found in Container : " & containerno)
                                 ' Leaving here skips the grid binding at the end. The grids keep
                                 ' what they showed before, and nothing from this file is
                                 ' displayed.
@@ -247,7 +247,7 @@ Partial Public Class frmImportXML
                             If Not ContainerInfo.Item("Status") Is Nothing Then
                                 NewRow.Item(15) = Trim(ContainerInfo.Item("Status").InnerText)
                             Else
-                                MsgBox("Element 'Status' Not found in Container : " & PartyTaxContRoot)
+                                MsgBox("Element 'Status' Not found in Container : " & containerno)
                                 Exit Sub
                             End If
 
@@ -351,21 +351,21 @@ Partial Public Class frmImportXML
                         If Not root.Item("PortOfLoading") Is Nothing Then
                             NewRow.Item(3) = Trim(root.Item("PortOfLoading").InnerText)
                         Else
-                            MsgBox("Element 'Port Of Loading' Not found in Container : " & PartyTaxContRoot)
+                            MsgBox("Element 'Port Of Loading' Not found in Container : " & containerno)
                             Exit Sub
                         End If
 
                         If Not root.Item("PlaceOfOrigin") Is Nothing Then
                             NewRow.Item(4) = Trim(root.Item("PlaceOfOrigin").InnerText)
                         Else
-                            MsgBox("Element 'Place Of Origin' Not found in Container : " & PartyTaxContRoot)
+                            MsgBox("Element 'Place Of Origin' Not found in Container : " & containerno)
                             Exit Sub
                         End If
 
                         If Not root.Item("PortOfDischarge") Is Nothing Then
                             NewRow.Item(5) = Trim(root.Item("PortOfDischarge").InnerText)
                         Else
-                            MsgBox("Element 'Port Of Discharge' Not found in Container : " & PartyTaxContRoot)
+                            MsgBox("Element 'Port Of Discharge' Not found in Container : " & containerno)
                             Exit Sub
                         End If
 
