@@ -14,7 +14,7 @@ Partial Public Class frmImportXML
         ' for the split below.
         Dim txt As String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
         Dim dr As DataRow
-        Dim CallSign, arrCallSign, OldBLNo, NewBLNo As String
+        Dim CurBLNo, PrevBLNo, OldBLNo, NewBLNo As String
         Dim BLCount, Count As Integer
         Dim YY, MM, DD, row As String
         Dim cellObj As DataGridViewCell
@@ -28,7 +28,7 @@ Partial Public Class frmImportXML
         ' text after the last CR becomes an empty final element, which the blank-line check stops
         ' on.
         Dim txtline() As String = txt.Split(vbCrLf)
-        YY = "" : MM = "" : DD = "" : BSN = "" : CallSign = "" : XmlUserID = "" : OldBLNo = ""
+        YY = "" : MM = "" : DD = "" : BSN = "" : CurBLNo = "" : XmlUserID = "" : OldBLNo = ""
         SqlConn = Conn.OpenConnection(StrConn)
         Try
             ' The user ID stamped into every header row comes from the first profile row with flag
@@ -146,10 +146,10 @@ Partial Public Class frmImportXML
         dt_container.Columns.Add("col8", System.Type.GetType("System.String"))
         dt_container.Columns.Add("col9", System.Type.GetType("System.String"))
 
-        ' CallSign holds the key of the most recent BL line. arrCallSign holds the key that was in
+        ' CurBLNo holds the key of the most recent BL line. PrevBLNo holds the key that was in
         ' effect for the previous container line. Comparing the two flags the first container
         ' after each new BL.
-        OldBLNo = "" : NewBLNo = "" : CallSign = "" : arrCallSign = "" : row = "" : BLCount = 0 : Count = 0
+        OldBLNo = "" : NewBLNo = "" : CurBLNo = "" : PrevBLNo = "" : row = "" : BLCount = 0 : Count = 0
         Dim Count_Cont As Integer = 0 : BSN = ""
         For Each line As String In txtline
             Count = Count + 1
@@ -239,7 +239,7 @@ Partial Public Class frmImportXML
                 Else
                     ' Type "8" marks the first container after a BL change and "7" marks the ones
                     ' that follow. Before any container, both keys are "", so they compare equal.
-                    If CallSign = arrCallSign Then
+                    If CurBLNo = PrevBLNo Then
                         dr(1) = "7"
                     Else
                         dr(1) = "8"
@@ -250,11 +250,11 @@ Partial Public Class frmImportXML
                 dr(4) = Trim(Mid(line, 21, 4))
                 dr(5) = Trim(Mid(line, 25, 4))
                 dr(6) = ""
-                dr(7) = CallSign
+                dr(7) = CurBLNo
                 dr(8) = Count_Cont.ToString
                 ' This must run after the type is decided, so that the next container line
                 ' compares against this BL.
-                arrCallSign = CallSign
+                PrevBLNo = CurBLNo
                 dt_container.Rows.Add(dr)
             ElseIf Len(line) = 34 Then
                 Count_Cont = Count_Cont + 1
@@ -264,7 +264,7 @@ Partial Public Class frmImportXML
                     If UCase(Trim(Mid(line, 34, 1))) = "N" Then
                         dr(1) = "7"
                     Else
-                        If CallSign = arrCallSign Then
+                        If CurBLNo = PrevBLNo Then
                             dr(1) = "7"
                         Else
                             dr(1) = "8"
@@ -290,16 +290,16 @@ Partial Public Class frmImportXML
                     dr(3) = "2"
                 End If
                 dr(6) = Trim(Mid(line, 34, 1))
-                dr(7) = CallSign
+                dr(7) = CurBLNo
                 dr(8) = Count_Cont
-                arrCallSign = dr(7)
+                PrevBLNo = dr(7)
                 dt_container.Rows.Add(dr)
             ElseIf Len(line) = 4460 Then
                 BLCount = BLCount + 1
                 Count_Cont = 0
                 dr = dts.NewRow
                 dr(0) = Trim(Mid(line, 1, 35))
-                CallSign = Trim(Mid(line, 1, 35))
+                CurBLNo = Trim(Mid(line, 1, 35))
                 ' Amounts join an 8-digit integer part and a 3-digit fraction with a dot before
                 ' formatting. Example: "00012345" and "678" become "00012345.678".
                 dr(1) = gen.FormatNumber(Trim(Mid(line, 3254, 8)) & "." & Trim(Mid(line, 3262, 3)), "1")
@@ -457,7 +457,7 @@ Partial Public Class frmImportXML
                 Count_Cont = 0
                 dr = dts.NewRow
                 dr(0) = Trim(Mid(line, 14, 35))
-                CallSign = Trim(Mid(line, 14, 35))
+                CurBLNo = Trim(Mid(line, 14, 35))
                 If Trim(Mid(line, 2316, 11)) = "" Then
                     dr(1) = ""
                     dr(2) = ""
