@@ -246,7 +246,7 @@ Partial Public Class frmImportXML
                     End If
 
 
-                    Dim sub_branch_Master As String = ""
+                    Dim TaxSac As String = ""
 
                     Conn.CloseConnection(SqlConn)
                     rowHead.Item(2) = xmlnode_Control.Item("ReceivedControlNumber").InnerText
@@ -277,14 +277,14 @@ Partial Public Class frmImportXML
 
                             ' Column 11 carries the ship agent tax number. It stays "" when the
                             ' DocumentControl has no ShipAgentInfo.
-                            sub_branch_Master = xmlnode_ship_Info.Item("TaxNumber").InnerText
+                            TaxSac = xmlnode_ship_Info.Item("TaxNumber").InnerText
 
                         Else
 
                             Conn.Update_Insert_Delete_Data("Insert Into shipagent(shipagent_code,tax_id,company_tax_id,shipagent_branch)values('" + xmlnode_ship_Info.Item("TaxNumber").InnerText.Replace("'", "''") + "','" + xmlnode_ship_Info.Item("TaxNumber").InnerText.Replace("'", "''") + "','" + xmlnode_ship_Info.Item("TaxNumber").InnerText.Replace("'", "''") + "','000000')", SqlConn)
                             rowHead.Item(4) = xmlnode_ship_Info.Item("TaxNumber").InnerText
                             rowHead.Item(5) = "000000"
-                            sub_branch_Master = xmlnode_ship_Info.Item("TaxNumber").InnerText
+                            TaxSac = xmlnode_ship_Info.Item("TaxNumber").InnerText
                         End If
 
                     Next
@@ -316,7 +316,7 @@ Partial Public Class frmImportXML
                     rowHead.Item(8) = xmlnode_Control.Item("BerthDate").InnerText & " 00:00:00"
                     rowHead.Item(9) = User_id
                     rowHead.Item(10) = ""
-                    rowHead.Item(11) = sub_branch_Master
+                    rowHead.Item(11) = TaxSac
                     rowHead.Item(12) = ""
 
                     dt_Head.Rows.Add(rowHead)
