@@ -294,22 +294,22 @@ Partial Public Class frmImportXML
 
         Try
 
-            Dim splogview As New Process
-            splogview.StartInfo.FileName = ProcessPath
-            splogview.StartInfo.WindowStyle = ProcessWindowStyle.Normal
+            Dim myProcess As New Process
+            myProcess.StartInfo.FileName = ProcessPath
+            myProcess.StartInfo.WindowStyle = ProcessWindowStyle.Normal
 
             ' An argument that is blank or only spaces is not passed at all. Trim of Nothing gives
             ' "", so a missing argument behaves the same way.
             If Trim(arg) <> "" Then
-                splogview.StartInfo.Arguments = arg
+                myProcess.StartInfo.Arguments = arg
             End If
 
-            splogview.Start()
+            myProcess.Start()
             ' The exit code is never read. The caller learns only that the program has ended.
-            splogview.WaitForExit()
+            myProcess.WaitForExit()
             ' Close releases this Process object's resources. The program has already exited by
             ' this point.
-            splogview.Close()
+            myProcess.Close()
 
         Catch ex As Exception
             ' Every exception from starting, waiting or closing ends here. It is shown only as
