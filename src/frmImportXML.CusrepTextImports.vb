@@ -22,12 +22,12 @@ Partial Public Class frmImportXML
         dim ctx as String = My.Computer.FileSystem.ReadAllText(path, System.Text.Encoding.GetEncoding(874)).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
         dim lines() as String = ctx.Split(vbCr)
         Dim drow As DataRow
-        Dim Bond As String = ""
-        Dim portd As String = ""
-        Dim crmode As String = ""
-        Dim period As String = ""
-        Dim OOC As String = ""
-        Dim MOT As String = ""
+        Dim sDay As String = ""
+        Dim sSecond As String = ""
+        Dim sTime As String = ""
+        Dim sYear As String = ""
+        Dim sMinute As String = ""
+        Dim sMonth As String = ""
         Dim usr As String = ""
 
         SqlConn = Conn.OpenConnection(StrConn)
@@ -136,18 +136,18 @@ Partial Public Class frmImportXML
                 drow(0) = Microsoft.VisualBasic.Trim(Mid(l, 6, 17))
                 drow(1) = Microsoft.VisualBasic.Trim(Mid(l, 1, 5))
 
-                period = Mid(l, 23, 4)
-                MOT = Mid(l, 27, 2)
-                Bond = Mid(l, 29, 2)
+                sYear = Mid(l, 23, 4)
+                sMonth = Mid(l, 27, 2)
+                sDay = Mid(l, 29, 2)
                 ' The 8-character time may or may not contain colons. It is normalised to
                 ' hh:mm:ss, so both "10:30:00" and "103000  " become "10:30:00".
                 Dim tarr As String = Mid(l, 31, 8)
                 tarr = Replace(tarr, ":", "")
-                crmode = Mid(tarr, 1, 2) & ":" & Mid(tarr, 3, 2) & ":" & Mid(tarr, 5, 2)
+                sTime = Mid(tarr, 1, 2) & ":" & Mid(tarr, 3, 2) & ":" & Mid(tarr, 5, 2)
 
                 ' The three pieces (4, 2 and 2 characters) are joined with dashes, followed by a
                 ' space and the time. This gives the text form NNNN-NN-NN hh:mm:ss.
-                drow(2) = period & "-" & MOT & "-" & Bond & " " & crmode
+                drow(2) = sYear & "-" & sMonth & "-" & sDay & " " & sTime
                 drow(3) = Microsoft.VisualBasic.Trim(Mid(l, 55, 5))
                 drow(4) = Microsoft.VisualBasic.Trim(Mid(l, 60, 5))
                 drow(5) = Microsoft.VisualBasic.Trim(Mid(l, 65, 5))
@@ -220,14 +220,14 @@ Partial Public Class frmImportXML
                 drow(0) = Microsoft.VisualBasic.Trim(Mid(l, 19, 17))
                 drow(1) = Mid(l, 14, 5)
 
-                period = Mid(l, 36, 4)
-                MOT = Mid(l, 40, 2)
-                Bond = Mid(l, 42, 2)
-                crmode = Mid(l, 44, 2)
-                OOC = Mid(l, 46, 2)
-                portd = Mid(l, 48, 2)
+                sYear = Mid(l, 36, 4)
+                sMonth = Mid(l, 40, 2)
+                sDay = Mid(l, 42, 2)
+                sTime = Mid(l, 44, 2)
+                sMinute = Mid(l, 46, 2)
+                sSecond = Mid(l, 48, 2)
 
-                drow(2) = period & "-" & MOT & "-" & Bond & " " & crmode & ":" & OOC & ":" & portd
+                drow(2) = sYear & "-" & sMonth & "-" & sDay & " " & sTime & ":" & sMinute & ":" & sSecond
                 drow(3) = ""
                 drow(4) = Microsoft.VisualBasic.Trim(Mid(l, 60, 5))
                 drow(5) = ""
@@ -397,19 +397,19 @@ Partial Public Class frmImportXML
                 drow(13) = usr
                 verDT.Rows.Add(drow)
 
-                Dim strperiod As String
-                Dim crmode As String
+                Dim str_date As String
+                Dim str_time As String
                 drowdet = verDT1.NewRow()
                 drowdet(0) = Microsoft.VisualBasic.Trim(Mid(strTmp, 15, 10))
                 drowdet(1) = Mid(strTmp, 145, 5)
-                strperiod = Mid(strTmp, 128, 8)
-                crmode = Microsoft.VisualBasic.Trim(Mid(strTmp, 136, 4))
+                str_date = Mid(strTmp, 128, 8)
+                str_time = Microsoft.VisualBasic.Trim(Mid(strTmp, 136, 4))
                 ' A 4-digit hhmm value becomes hh:mm:00, so "0930" becomes "09:30:00".
-                crmode = Mid(crmode, 1, 2) & ":" & Mid(crmode, 3, 2) & ":" & "00"
+                str_time = Mid(str_time, 1, 2) & ":" & Mid(str_time, 3, 2) & ":" & "00"
 
                 ' The 8-character value is split 4-2-2 and joined with dashes, matching the text
                 ' form used by the fixed-width detail rows.
-                drowdet(2) = Mid(strperiod, 1, 4) & "-" & Mid(strperiod, 5, 2) & "-" & Mid(strperiod, 7, 2) & " " & crmode
+                drowdet(2) = Mid(str_date, 1, 4) & "-" & Mid(str_date, 5, 2) & "-" & Mid(str_date, 7, 2) & " " & str_time
                 drowdet(3) = ""
                 drowdet(4) = Mid(strTmp, 152, 5)
                 drowdet(5) = ""
