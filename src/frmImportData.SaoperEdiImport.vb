@@ -12,7 +12,7 @@ Partial Public Class frmImportData
         ' CRLF and LF become CR and the text is split on CR, so CR, CRLF and LF files all give
         ' one record per line.
         Dim str() As String = ff.Replace(vbCrLf, vbCr).Replace(vbLf, vbCr).Split(Chr(13))
-        Dim dr_head As DataRow, dr_detail As DataRow, aerline As New DataTable("HCUSREP"), detail As New DataTable("DCUSREP")
+        Dim dr_head As DataRow, dr_detail As DataRow, dt_head As New DataTable("HCUSREP"), dt_detail As New DataTable("DCUSREP")
         Dim callSign As String = "", bound As String = "", mawb As String = "", acType As String = "", hawb As String = "", tax As String = "", Branch As String = "", ship As String = ""
         Dim total As Integer = 0
         'Open Database
@@ -24,28 +24,28 @@ Partial Public Class frmImportData
         Dim userImport As String = dt.Rows(0)("xml_user_id").ToString
         Dim taxId As String = dt.Rows(0)("company_tax_no").ToString
 
-        aerline.Columns.Add("col1", GetType(String))
-        aerline.Columns.Add("col2", GetType(String))
-        aerline.Columns.Add("col3", GetType(String))
-        aerline.Columns.Add("col4", GetType(String))
-        aerline.Columns.Add("col5", GetType(String))
-        aerline.Columns.Add("col6", GetType(String))
-        aerline.Columns.Add("col7", GetType(String))
-        aerline.Columns.Add("col8", GetType(String))
-        aerline.Columns.Add("col9", GetType(String))
-        aerline.Columns.Add("col10", GetType(String))
-        aerline.Columns.Add("col11", GetType(String))
+        dt_head.Columns.Add("col1", GetType(String))
+        dt_head.Columns.Add("col2", GetType(String))
+        dt_head.Columns.Add("col3", GetType(String))
+        dt_head.Columns.Add("col4", GetType(String))
+        dt_head.Columns.Add("col5", GetType(String))
+        dt_head.Columns.Add("col6", GetType(String))
+        dt_head.Columns.Add("col7", GetType(String))
+        dt_head.Columns.Add("col8", GetType(String))
+        dt_head.Columns.Add("col9", GetType(String))
+        dt_head.Columns.Add("col10", GetType(String))
+        dt_head.Columns.Add("col11", GetType(String))
 
 
-        detail.Columns.Add("col1", GetType(String))
-        detail.Columns.Add("col2", GetType(String))
-        detail.Columns.Add("col3", GetType(String))
-        detail.Columns.Add("col4", GetType(String))
-        detail.Columns.Add("col5", GetType(String))
-        detail.Columns.Add("col6", GetType(String))
-        detail.Columns.Add("col7", GetType(String))
-        detail.Columns.Add("col8", GetType(String))
-        detail.Columns.Add("col9", GetType(String))
+        dt_detail.Columns.Add("col1", GetType(String))
+        dt_detail.Columns.Add("col2", GetType(String))
+        dt_detail.Columns.Add("col3", GetType(String))
+        dt_detail.Columns.Add("col4", GetType(String))
+        dt_detail.Columns.Add("col5", GetType(String))
+        dt_detail.Columns.Add("col6", GetType(String))
+        dt_detail.Columns.Add("col7", GetType(String))
+        dt_detail.Columns.Add("col8", GetType(String))
+        dt_detail.Columns.Add("col9", GetType(String))
 
         total = 0
 
@@ -57,7 +57,7 @@ Partial Public Class frmImportData
                 ' detail. Other types are skipped.
                 Dim sub1 As String = Mid(s, 1, 3)
                 If sub1 = "MAS" Then
-                    dr_head = aerline.NewRow
+                    dr_head = dt_head.NewRow
                     dr_head(0) = Trim(Mid(s, 17, 10))
                     'Get callsign
                     SqlConn = Conn.OpenConnection(StrConn)
@@ -91,11 +91,11 @@ Partial Public Class frmImportData
                     dr_head(8) = Mid(d, 1, 4) & "-" & Mid(d, 5, 2) & "-" & Mid(d, 7, 2) & " 00:00:00"
                     dr_head(9) = ""
                     dr_head(10) = userImport
-                    aerline.Rows.Add(dr_head)
+                    dt_head.Rows.Add(dr_head)
                 ElseIf sub1 = "M01" Then
                     ' Counts detail records for the warning text and the result label.
                     total = total + 1
-                    dr_detail = detail.NewRow
+                    dr_detail = dt_detail.NewRow
                     SqlConn = Conn.OpenConnection(StrConn)
                     ds = Conn.SelectDataset("Select * from shipagent Where shipagent_code = '" & Replace(Trim(Mid(s, 67, 13)), "'", "''") & "'", "ship", SqlConn)
                     dt = ds.Tables("ship")
@@ -127,7 +127,7 @@ Partial Public Class frmImportData
                     dr_detail(6) = gen.FormatNumber(Mid(s, 57, 7), "3")
                     dr_detail(7) = ""
                     dr_detail(8) = ""
-                    detail.Rows.Add(dr_detail)
+                    dt_detail.Rows.Add(dr_detail)
                 End If
             Else
                 ' The first blank record ends the import, so records after a blank line are
@@ -135,7 +135,7 @@ Partial Public Class frmImportData
                 Exit For
             End If
         Next
-        dghead.DataSource = aerline
+        dghead.DataSource = dt_head
         ' Columns are addressed by index, so the order they were added in fixes which ones are
         ' editable.
         dghead.Columns(0).ReadOnly = False
@@ -143,7 +143,7 @@ Partial Public Class frmImportData
         dghead.Columns(3).ReadOnly = False
         dghead.Columns(8).ReadOnly = False
         dghead.Columns(9).ReadOnly = False
-        dgdetail.DataSource = detail
+        dgdetail.DataSource = dt_detail
         dgdetail.Columns(4).ReadOnly = False
         dgdetail.Columns(5).ReadOnly = False
         lbDet.Text = total.ToString & " Opt Tax Id.(s)"
