@@ -40,7 +40,7 @@ Partial Public Class frmImportData
         Dim temp, tempbook, xxshipcode As String
         Dim counter, counter2 As Integer
         Dim xval As String
-        Dim xHBL, xuserid As String
+        Dim str_container, xuserid As String
         Dim foundRows() As DataRow
         Dim xfilter As String
 
@@ -51,7 +51,7 @@ Partial Public Class frmImportData
         xxshipcode = ""
         xName = ""
         xStr = ""
-        xHBL = ""
+        str_container = ""
         xuserid = ""
 
         modGParam.SqlConn = Conn.OpenConnection(modGParam.StrConn)
@@ -127,7 +127,7 @@ Partial Public Class frmImportData
         xCallLayout = ""
         counter = 0
         counter2 = 0
-        xHBL = ""
+        str_container = ""
 
         For Each xval In re
             ' The first blank line ends the file. Any lines after it are ignored, so trailing
@@ -175,16 +175,16 @@ Partial Public Class frmImportData
                 ' gives "00001234.500".
                 drrow(2) = gen.FormatNumber(Mid(xval, 263, 8) & "." & Trim(Mid(xval, 271, 3)), "1")
                 drrow(3) = Trim(Mid(xval, 274, 1))
-                drrow(4) = xHBL
+                drrow(4) = str_container
                 drrow(5) = counter2.ToString
                 dttemp3.Rows.Add(drrow)
 
             ElseIf Len(xval) = 775 Then
-                ' xHBL is set before the duplicate check. Items following a repeated bill
+                ' str_container is set before the duplicate check. Items following a repeated bill
                 ' therefore attach to it, and their numbering continues from the earlier items.
-                xHBL = Trim(Mid(xval, 1, 17))
+                str_container = Trim(Mid(xval, 1, 17))
 
-                xfilter = "col1 = '" & xHBL & "'"
+                xfilter = "col1 = '" & str_container & "'"
                 foundRows = dttemp2.Select(xfilter)
 
                 ' Only the first record for each bill number is kept. counter counts these
@@ -334,7 +334,7 @@ Partial Public Class frmImportData
                     dttemp2.Rows.Add(drrow)
                 End If
             Else
-                MsgBox("Import File Not Match in Layout !!!" & xHBL)
+                MsgBox("Import File Not Match in Layout !!!" & str_container)
                 emtryGrid()
                 Exit Sub
             End If
