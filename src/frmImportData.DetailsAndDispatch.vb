@@ -244,8 +244,8 @@ Partial Public Class frmImportData
                 ' For "C:\a\list.xlsx", LastIndexOf gives 9 and Mid starts at 11, giving "xlsx".
                 ' With no dot, LastIndexOf is -1, Mid starts at 1, and the whole path is returned,
                 ' which never matches XLS or XLSX.
-                Dim strFilename As String = Mid(txPathSource.Text, txPathSource.Text.LastIndexOf(".") + 2)
-                If UCase(strFilename) = "XLS" Or UCase(strFilename) = "XLSX" Then
+                Dim strFileType As String = Mid(txPathSource.Text, txPathSource.Text.LastIndexOf(".") + 2)
+                If UCase(strFileType) = "XLS" Or UCase(strFileType) = "XLSX" Then
                     ' If the conversion tool is missing, nothing is converted and no message is
                     ' shown. The path is still rewritten to .txt below, so the import then expects
                     ' a text file that may not exist.
