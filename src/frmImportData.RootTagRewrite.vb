@@ -5,15 +5,15 @@ Partial Public Class frmImportData
     Private Sub checkFileT(ByVal strfile As String)
         Dim varWriteNad As New Cls_WriteFile
         Dim strnewline As String = ""
-        Dim blankline As Integer = 0
+        Dim intLines As Integer = 0
         Dim ubounlines As Integer = 0
         Dim newfilename As String = ""
         ' The file name is what follows the last "\" or "/", so Test.xml is made in the file's own folder.
         Dim arrayname() As String = Split(strfile.Replace("/", "\"), "\")
         ubounlines = UBound(arrayname)
         newfilename = arrayname(ubounlines)
-        Dim filenamenew As String = strfile.Replace(newfilename, "")
-        blankline = 0
+        Dim strPath As String = strfile.Replace(newfilename, "")
+        intLines = 0
         If File.Exists(strfile) = True Then
             Dim filebk As Short = FreeFile()
             FileOpen(filebk, strfile, OpenMode.Input, OpenAccess.Read)
@@ -21,19 +21,19 @@ Partial Public Class frmImportData
                 Dim linetext As String = LineInput(filebk)
                 ' Only lines that are neither blank nor an XML declaration alone (after any byte
                 ' order mark) are counted. A declaration line plus one line holding the whole
-                ' document gives blankline = 1, which selects the single-line branch below.
+                ' document gives intLines = 1, which selects the single-line branch below.
                 If (InStr(linetext, "<?xml") > 0 And Trim(linetext).EndsWith("?>")) Or Trim(linetext) = "" Then
                 Else
-                    blankline = blankline + 1
+                    intLines = intLines + 1
                 End If
             Loop
             FileClose(filebk)
         End If
         ' Every output line is written to Test.xml in the file's folder. WriteLog is used only
         ' while that file does not exist yet, so one left from an earlier run is deleted first.
-        Dim tempfilename As String = filenamenew & "\Test.xml"
+        Dim tempfilename As String = strPath & "\Test.xml"
         If File.Exists(tempfilename) = True Then Kill(tempfilename)
-        If blankline > 1 Then
+        If intLines > 1 Then
             If File.Exists(strfile) = True Then
                 Dim filebk As Short = FreeFile()
                 FileOpen(filebk, strfile, OpenMode.Input, OpenAccess.Read)
