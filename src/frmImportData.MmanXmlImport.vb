@@ -742,16 +742,16 @@ Partial Public Class frmImportData
 
                         For Each dgList As Object In nodeList2
                             ValliNo = ValliNo + 1
-                            Dim ReportTP_row As DataRow
+                            Dim row_container_detail As DataRow
 
-                            ReportTP_row = dtS.NewRow()
+                            row_container_detail = dtS.NewRow()
 
                             ' Number, Status, RackIndicator and GoodsCargoType are required on
                             ' every ContainerDetail.
-                            ReportTP_row(0) = dgList.Item("Number").InnerText
-                            ReportTP_row(1) = dgList.Item("Status").InnerText
-                            ReportTP_row(2) = dgList.Item("RackIndicator").InnerText
-                            ReportTP_row(3) = dgList.Item("GoodsCargoType").InnerText
+                            row_container_detail(0) = dgList.Item("Number").InnerText
+                            row_container_detail(1) = dgList.Item("Status").InnerText
+                            row_container_detail(2) = dgList.Item("RackIndicator").InnerText
+                            row_container_detail(3) = dgList.Item("GoodsCargoType").InnerText
 
 
                             ' Same cargo-type rule as the BL row: a positive or non-numeric
@@ -760,35 +760,35 @@ Partial Public Class frmImportData
                             If Not dgList.Item("UNDGNumber") Is Nothing Then
                                 Try
                                     If CInt(dgList.Item("UNDGNumber").InnerText) > 0 Then
-                                        ReportTP_row(4) = dgList.Item("UNDGNumber").InnerText
-                                        ReportTP_row(3) = "2"
+                                        row_container_detail(4) = dgList.Item("UNDGNumber").InnerText
+                                        row_container_detail(3) = "2"
                                     Else
-                                        ReportTP_row(4) = dgList.Item("UNDGNumber").InnerText
-                                        ReportTP_row(3) = dgList.Item("GoodsCargoType").InnerText 'GoodsCargoType
+                                        row_container_detail(4) = dgList.Item("UNDGNumber").InnerText
+                                        row_container_detail(3) = dgList.Item("GoodsCargoType").InnerText 'GoodsCargoType
                                     End If
                                 Catch ex As Exception
-                                    ReportTP_row(4) = dgList.Item("UNDGNumber").InnerText
-                                    ReportTP_row(3) = "2"
+                                    row_container_detail(4) = dgList.Item("UNDGNumber").InnerText
+                                    row_container_detail(3) = "2"
                                 End Try
                             Else
-                                ReportTP_row(4) = ""
-                                ReportTP_row(3) = dgList.Item("GoodsCargoType").InnerText
+                                row_container_detail(4) = ""
+                                row_container_detail(3) = dgList.Item("GoodsCargoType").InnerText
                             End If
 
 
                             ' A missing IMOClass leaves the IM class column DBNull rather than "".
                             If Not dgList.Item("IMOClass") Is Nothing Then
-                                ReportTP_row(5) = dgList.Item("IMOClass").InnerText
+                                row_container_detail(5) = dgList.Item("IMOClass").InnerText
                             Else
                             End If
 
-                            ReportTP_row(6) = dgList.Item("LastEntry").InnerText
-                            ReportTP_row(7) = MasterBL
+                            row_container_detail(6) = dgList.Item("LastEntry").InnerText
+                            row_container_detail(7) = MasterBL
                             ' The integer line number is stored as text in the string column, for
                             ' example "1", "2", "3" per BL.
-                            ReportTP_row(8) = ValliNo
+                            row_container_detail(8) = ValliNo
 
-                            dtS.Rows.Add(ReportTP_row)
+                            dtS.Rows.Add(row_container_detail)
                         Next
                     Next
 
