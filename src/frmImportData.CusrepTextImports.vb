@@ -21,11 +21,11 @@ Partial Public Class frmImportData
         Dim r_head As DataRow
         Dim r_detail As DataRow
         ar_line = lines.Split(Chr(13))
-        Dim str_cusrep As String = ""
-        Dim str_ex As String = ""
-        Dim str_voy_flight As String = ""
-        Dim str_voy_year As String = ""
-        Dim str_date As String = ""
+        Dim str_second As String = ""
+        Dim str_day As String = ""
+        Dim str_month As String = ""
+        Dim str_year As String = ""
+        Dim str_clock As String = ""
         Dim str_time As String = ""
         Dim userid As String = ""
         '//Read ค่าไว้เก็บก่อน เพื่อขึ้น Grid ว่าเป็นไฟล์ไหน เวลาไหน
@@ -129,17 +129,17 @@ Partial Public Class frmImportData
                 r_detail = t_detail.NewRow()
                 r_detail(0) = Trim(Mid(line, 6, 17))
                 r_detail(1) = Trim(Mid(line, 1, 5))
-                str_voy_year = Mid(line, 23, 4)
-                str_voy_flight = Mid(line, 27, 2)
-                str_ex = Mid(line, 29, 2)
+                str_year = Mid(line, 23, 4)
+                str_month = Mid(line, 27, 2)
+                str_day = Mid(line, 29, 2)
                 ' Colons are stripped and then put back, so "10:30:00" and "103000" both give
                 ' "10:30:00".
                 str_time = Mid(line, 31, 8)
                 str_time = Replace(str_time, ":", "")
-                str_date = Mid(str_time, 1, 2) & ":" & Mid(str_time, 3, 2) & ":" & Mid(str_time, 5, 2)
+                str_clock = Mid(str_time, 1, 2) & ":" & Mid(str_time, 3, 2) & ":" & Mid(str_time, 5, 2)
                 ' The result has the form "yyyy-mm-dd hh:mm:ss", built from the 4-, 2- and
                 ' 2-character fields plus the rebuilt time.
-                r_detail(2) = str_voy_year & "-" & str_voy_flight & "-" & str_ex & " " & str_date
+                r_detail(2) = str_year & "-" & str_month & "-" & str_day & " " & str_clock
 
                 r_detail(3) = Trim(Mid(line, 55, 5))
                 r_detail(4) = Trim(Mid(line, 60, 5))
@@ -216,16 +216,16 @@ Partial Public Class frmImportData
                 r_detail = t_detail.NewRow()
                 r_detail(0) = Trim(Mid(line, 19, 17))
                 r_detail(1) = Mid(line, 14, 5)
-                str_voy_year = Mid(line, 36, 4)
-                str_voy_flight = Mid(line, 40, 2)
+                str_year = Mid(line, 36, 4)
+                str_month = Mid(line, 40, 2)
 
-                str_ex = Mid(line, 42, 2)
-                str_date = Mid(line, 44, 2)
+                str_day = Mid(line, 42, 2)
+                str_clock = Mid(line, 44, 2)
                 str_time = Mid(line, 46, 2)
-                str_cusrep = Mid(line, 48, 2)
-                ' Here the date and time are read as six separate fields. str_date, str_time and
-                ' str_cusrep hold the three 2-character time parts, giving "yyyy-mm-dd hh:mm:ss".
-                r_detail(2) = str_voy_year & "-" & str_voy_flight & "-" & str_ex & " " & str_date & ":" & str_time & ":" & str_cusrep
+                str_second = Mid(line, 48, 2)
+                ' Here the date and time are read as six separate fields. str_clock, str_time and
+                ' str_second hold the three 2-character time parts, giving "yyyy-mm-dd hh:mm:ss".
+                r_detail(2) = str_year & "-" & str_month & "-" & str_day & " " & str_clock & ":" & str_time & ":" & str_second
 
                 ' The 97 layout has no values for these columns, so they are left blank.
                 r_detail(3) = ""
