@@ -27,9 +27,9 @@ Partial Public Class frmImportData
         Dim gross_weight_h02, weight_unit_h02, measure_h02, measure_unit_h02, port_h02, consign_type_h02, cargo_type_h02 As String
         Dim qty_h07 As String
         Dim no_code, im_callsign As String
-        Dim sm_no_h09, sm_type_h09, sm_qty_h09, sm_mode_h09 As String
-        Dim str_postdate, flight_in_num, flight_out_num As String
-        Dim houseno, house_no As String
+        Dim sm_no_h09, imo_class, un_no, sm_mode_h09 As String
+        Dim str_postdate, flight_in_num, process_ind As String
+        Dim shipagent_code, voyage As String
         Dim detail_h04, detail_h05, detail_h06, detail_h08, detail_h10 As String
         Dim name_h04, name_h05, name_h06 As String
         Dim address_h04, address_h05, address_h06 As String
@@ -39,7 +39,7 @@ Partial Public Class frmImportData
         Dim mawb_h01 As String
         Dim str_call, str_tr_flight_in, callsign_new, str_rec_h09_1 As String
         Dim i_Row_Data, count_mawb, line_no As Integer
-        Dim h01_day, h01_month, h01_year As String
+        Dim import_date, h01_month, h01_year As String
         Dim txt_bl08, txt_bl10 As String
         Dim ex As Exception
 
@@ -200,20 +200,20 @@ Partial Public Class frmImportData
 
                 Case "HOU"
                     no_code = ""
-                    ' HOU layout: 4-16 ship-agent code (left untrimmed), 17-26 house number, 27-39
-                    ' agent code, 40-46 call sign, 51-58 date as yyyyMMdd, 59-60 flight_out_num.
-                    houseno = Mid(sFileLine, 4, 13)
-                    house_no = Trim(Mid(sFileLine, 17, 10))
+                    ' HOU layout: 4-16 ship-agent code (left untrimmed), 17-26 voyage, 27-39
+                    ' agent code, 40-46 call sign, 51-58 date as yyyyMMdd, 59-60 process_ind.
+                    shipagent_code = Mid(sFileLine, 4, 13)
+                    voyage = Trim(Mid(sFileLine, 17, 10))
                     no_code = Mid(sFileLine, 27, 13)
                     im_callsign = Trim(Mid(sFileLine, 40, 7))
                     flight_in_num = Mid(sFileLine, 47, 4)
                     str_postdate = Mid(sFileLine, 51, 8)
                     ' Turns yyyyMMdd into "yyyy-MM-dd 00:00:00".
-                    h01_day = Mid(str_postdate, 1, 4) & "-" & Mid(str_postdate, 5, 2) & "-" & Mid(str_postdate, 7, 2) & " 00:00:00"
-                    flight_out_num = Mid(sFileLine, 59, 2)
+                    import_date = Mid(str_postdate, 1, 4) & "-" & Mid(str_postdate, 5, 2) & "-" & Mid(str_postdate, 7, 2) & " 00:00:00"
+                    process_ind = Mid(sFileLine, 59, 2)
 
                     dra1 = dt1.NewRow
-                    dra1(0) = house_no
+                    dra1(0) = voyage
 
                     ' An unknown call sign raises a warning and is left blank instead of stopping
                     ' the import; the header row is still added.
@@ -226,17 +226,17 @@ Partial Public Class frmImportData
                     Conn.CloseConnection(SqlConn)
 
                     dra1(2) = ""
-                    dra1(3) = flight_out_num
+                    dra1(3) = process_ind
 
                     SqlConn = Conn.OpenConnection(StrConn)
                     ' Both the ship-agent code and the agent code are looked up in shipagent. A
                     ' missing row or an empty tax_id raises a warning and leaves tax id and branch
                     ' blank, but the header row is kept.
-                    ds = Conn.SelectDataset("Select * from shipagent Where shipagent_code = '" & Replace(houseno, "'", "''") & "'", "ship", SqlConn)
+                    ds = Conn.SelectDataset("Select * from shipagent Where shipagent_code = '" & Replace(shipagent_code, "'", "''") & "'", "ship", SqlConn)
                     dt = ds.Tables("ship")
                     If dt.Rows.Count > 0 Then
                         If dt.Rows(0)("tax_id").ToString = "" Then
-                            MsgBox("Shipagent Code = " & houseno & " ไม่มี Tax Id กรุณาบันทึกใน Master shipagent")
+                            MsgBox("Shipagent Code = " & shipagent_code & " ไม่มี Tax Id กรุณาบันทึกใน Master shipagent")
                             dra1(4) = ""
                             dra1(5) = ""
                         Else
@@ -244,7 +244,7 @@ Partial Public Class frmImportData
                             dra1(5) = dt.Rows(0)("shipagent_branch").ToString
                         End If
                     Else
-                        MsgBox("Shipagent Code = " & houseno & " ไม่มีใน Master shipagent กรุณาเพิ่มข้อมูล")
+                        MsgBox("Shipagent Code = " & shipagent_code & " ไม่มีใน Master shipagent กรุณาเพิ่มข้อมูล")
                         dra1(4) = ""
                         dra1(5) = ""
                     End If
@@ -270,10 +270,10 @@ Partial Public Class frmImportData
                     End If
                     Conn.CloseConnection(SqlConn)
 
-                    dra1(8) = h01_day
+                    dra1(8) = import_date
                     dra1(9) = user_id
                     dra1(10) = ""
-                    dra1(11) = houseno
+                    dra1(11) = shipagent_code
                     dra1(12) = no_code
 
                     dt1.Rows.Add(dra1)
@@ -453,16 +453,16 @@ Partial Public Class frmImportData
                     ' Containers are numbered 1, 2, ... within the current bill.
                     line_no += 1
                     sm_no_h09 = Mid(sFileLine, 4, 12)
-                    sm_type_h09 = Mid(sFileLine, 16, 3)
-                    sm_qty_h09 = Mid(sFileLine, 19, 4)
-                    ' Mode is "1" when the 4-character quantity is blank or zero. Anything else is
+                    imo_class = Mid(sFileLine, 16, 3)
+                    un_no = Mid(sFileLine, 19, 4)
+                    ' Mode is "1" when the 4-character UN number is blank or zero. Anything else is
                     ' "2", including text CInt cannot convert: " 0" gives 1, "  12" gives 2, "AB"
                     ' gives 2.
-                    If Trim(sm_qty_h09) = "" Then
+                    If Trim(un_no) = "" Then
                         sm_mode_h09 = "1"
                     Else
                         Try
-                            If CInt(sm_qty_h09) = 0 Then
+                            If CInt(un_no) = 0 Then
                                 sm_mode_h09 = "1"
                             Else
                                 sm_mode_h09 = "2"
@@ -477,8 +477,8 @@ Partial Public Class frmImportData
                     dra1(1) = ""
                     dra1(2) = "N"
                     dra1(3) = sm_mode_h09
-                    dra1(4) = sm_qty_h09
-                    dra1(5) = sm_type_h09
+                    dra1(4) = un_no
+                    dra1(5) = imo_class
                     dra1(6) = ""
                     ' This is the untrimmed 35-character bill number, so matching it to the
                     ' trimmed dt_detail column 0 needs a trim.
@@ -494,7 +494,7 @@ Partial Public Class frmImportData
 
         dghead.DataSource = dt1
         ' Columns exist only after binding, so these settings must follow the DataSource
-        ' assignment. The house number, column 2 and the date become editable.
+        ' assignment. The voyage, column 2 and the date become editable.
         dghead.Columns(0).ReadOnly = False
         dghead.Columns(2).ReadOnly = False
         dghead.Columns(8).ReadOnly = False
