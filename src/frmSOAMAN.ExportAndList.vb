@@ -80,14 +80,14 @@ Partial Public Class frmSOAMAN
                 Next
 
                 Dim status As String
-                Dim cnt_operator, gross_weigth, gross_unit, gross_weigth_full, gross_weigth_post, no_package, no_package_unit, flag_end, no_of_hbl, no_of_cont As String
+                Dim cnt_operator, Operator_branch, gross_unit, gross_weigth_full, gross_weigth_post, no_package, no_package_unit, flag_end, no_of_hbl, no_of_cont As String
                 Dim Computed() As String
 
                 cnt = 0
                 For M = 0 To Me.lsSAOMAN.Items.Count - 1
                     status = "N"
                     cnt_operator = ""
-                    gross_weigth = ""
+                    Operator_branch = ""
                     gross_unit = ""
                     no_of_hbl = ""
                     no_of_cont = ""
@@ -99,7 +99,7 @@ Partial Public Class frmSOAMAN
                     flag_end = ""
                     If lsSAOMAN.Items(M).Checked Then
                         cnt_operator = lsSAOMAN.Items(M).SubItems(4).Text
-                        gross_weigth = lsSAOMAN.Items(M).SubItems(5).Text
+                        Operator_branch = lsSAOMAN.Items(M).SubItems(5).Text
 
                         no_of_hbl = gen.FormatNumber(lsSAOMAN.Items(M).SubItems(6).Text, "2") 'ตรวจสอบรูปแบบที่ไฟล์ทำไว้ก่อน
                         no_of_cont = gen.FormatNumber(lsSAOMAN.Items(M).SubItems(7).Text, "2") 'ตรวจสอบรูปแบบที่ไฟล์ทำไว้ก่อน
@@ -200,7 +200,7 @@ Partial Public Class frmSOAMAN
                         ' Column 5 is the one the selection handler shows as operator branch,
                         ' written here as a 6-wide zero-filled field. The detail field widths add
                         ' up to 17+6+5+6+8+3+3+8+2+1 = 59.
-                        SOA_detail = gen.FullSpace(cnt_operator, 17) + gen.FullZero(gross_weigth, 6) + gen.FullSpace(no_of_hbl, 5) + gen.FullSpace(no_of_cont, 6)
+                        SOA_detail = gen.FullSpace(cnt_operator, 17) + gen.FullZero(Operator_branch, 6) + gen.FullSpace(no_of_hbl, 5) + gen.FullSpace(no_of_cont, 6)
                         SOA_detail = SOA_detail + gen.FullSpaceFront(gross_weigth_full, 8) + gen.FullZero(gross_weigth_post, 3) + gen.FullSpace(gross_unit, 3) + gen.FullSpaceFront(no_package, 8)
                         SOA_detail = SOA_detail + gen.FullSpace(Trim(no_package_unit), 2) + gen.FullSpace(status, 1)
 
