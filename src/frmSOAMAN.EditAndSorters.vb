@@ -19,7 +19,7 @@ Partial Public Class frmSOAMAN
 
     Private Sub btSEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btSEdit.Click
         Dim cn As Boolean = False
-        Dim oh As String = ""
+        Dim old_ctrn As String = ""
         Dim old_callsign As String = ""
         Dim old_voyage As String = ""
         Dim old_usr As String = ""
@@ -43,7 +43,7 @@ Partial Public Class frmSOAMAN
             ' values. If no row matches, every old text value stays empty, so none of the text
             ' fields below is logged.
             For Each dr In dt.Rows
-                oh = dr.Item("received_ctrn_no").ToString()
+                old_ctrn = dr.Item("received_ctrn_no").ToString()
                 old_callsign = dr.Item("callsign").ToString()
                 old_voyage = dr.Item("voyage").ToString()
                 old_usr = dr.Item("edi_user_id").ToString()
@@ -64,15 +64,15 @@ Partial Public Class frmSOAMAN
             ' A field is logged only when it had a stored value and the form now holds a different
             ' one. A blank field that is filled in is never logged. The same rule applies to every
             ' text field below.
-            If oh = "" Then
-            ElseIf oh = txRCVNo.Text Then
+            If old_ctrn = "" Then
+            ElseIf old_ctrn = txRCVNo.Text Then
             Else
                 fields = "Receive Control No"
                 ' All log rows are inserted on the same connection before the update runs, and
                 ' nothing rolls them back. If the update then fails or throws, the log rows stay
                 ' in place.
                 lgs = "INSERT INTO tblLogEditField(DocType,RefNo,FieldNameEdit,OldData,NewData,LastUser,LastUpdate) "
-                lgs += "VALUES('SAOPER','" & SqlStr(txRefNo.Text) & "','" & fields & "','" & SqlStr(oh) & "','" & SqlStr(txRCVNo.Text) & "','" & SqlStr(sLoginUser) & "',getdate())"
+                lgs += "VALUES('SAOPER','" & SqlStr(txRefNo.Text) & "','" & fields & "','" & SqlStr(old_ctrn) & "','" & SqlStr(txRCVNo.Text) & "','" & SqlStr(sLoginUser) & "',getdate())"
                 Conn.Update_Insert_Delete_Data(lgs, SqlConn)
             End If
 
