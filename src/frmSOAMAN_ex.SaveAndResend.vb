@@ -28,7 +28,7 @@ Partial Public Class frmSOAMAN_ex
 
         Dim SO_cmd As String = ""
         Dim new_ref_no As String = ""
-        Dim new_seq_no, copy_seq_no As Integer
+        Dim new_seq_no, inSeq As Integer
         ' Required fields are checked in this order. Focus goes to the first empty one and nothing
         ' is written.
         If cbOperator.Text = "" Then
@@ -80,8 +80,8 @@ Partial Public Class frmSOAMAN_ex
             If txRefNo.Text = "" Then
                 new_seq_no = 0
                 ' The header seq_no is one past the value getSeqNo returns, e.g. 41 gives 42.
-                copy_seq_no = gen.getSeqNo("mman_edi")
-                copy_seq_no = copy_seq_no + 1
+                inSeq = gen.getSeqNo("mman_edi")
+                inSeq = inSeq + 1
                 new_ref_no = gen.GenerateRefno("SAOPER", "")
                 SqlConn = Conn.OpenConnection("")
                 Try
@@ -99,7 +99,7 @@ Partial Public Class frmSOAMAN_ex
                     End If
                     SO_cmd = "Insert INTO mman_edi(seq_no,reference_no,voyage, callsign, arrival_date, shipagent_code, company_tax_no, shipagent_tax_id, port_of_discharge, "
                     SO_cmd = SO_cmd + "edi_user_id, last_user, last_update, active_status,received_ctrn_no,processing_indicator,berth_no)values"
-                    SO_cmd = SO_cmd + "(" + copy_seq_no.ToString + ",'" + new_ref_no + "','" & SqlText(txVoy.Text) & "','" & SqlText(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
+                    SO_cmd = SO_cmd + "(" + inSeq.ToString + ",'" + new_ref_no + "','" & SqlText(txVoy.Text) & "','" & SqlText(txCallsign.Text) & "','" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','"
                     SO_cmd = SO_cmd + SqlText(txShipCode.Text) + "','" & SqlText(txComTaxNo.Text) & "','" & SqlText(txShipId.Text) & "','" & SqlText(txPOD.Text) & "','"
                     SO_cmd = SO_cmd + SqlText(txUserId.Text) + "','" & SqlText(Trim(sLoginUser)) & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','Y','" & SqlText(txRCVNo.Text) & "','" & SqlText(flag_status) & "','" & SqlText(txBerthNo.Text) & "')"
                     executed = Conn.Update_Insert_Delete_Data(SO_cmd, SqlConn)
