@@ -7,27 +7,27 @@ Partial Public Class frmSOAMAN_ex
             MsgBox("กรุณาเลือก Detail ในการ Export ข้อมูลด้วย")
             Exit Sub
         Else
-            Dim sLine, serviceCode, Voy, callsign, portcode As String
-            Dim ArrivalDate, priority, DepartDate, datetime, ArrivalDisTime As String
+            Dim sLine, sCarrierCode, Voy, callsign, portcode As String
+            Dim ArrivalDate, sReserve, sReserve2, sReserve3, sModeAttach As String
             Dim BLRef As String
-            Dim sLift, PkgAmt, feelCode As String
-            Dim sUCR, sUCRDESC As String
+            Dim sBlank, PkgAmt, sPlacard As String
+            Dim sGrWt, sPackUnit As String
             Dim partPrefix, partSuffix As String
             sLine = ""
             portcode = ""
-            serviceCode = ""
+            sCarrierCode = ""
             Voy = ""
             ArrivalDate = ""
             callsign = ""
-            ArrivalDisTime = ""
-            DepartDate = ""
-            priority = ""
-            datetime = ""
-            sLift = ""
-            sUCR = ""
-            sUCRDESC = ""
+            sModeAttach = ""
+            sReserve2 = ""
+            sReserve = ""
+            sReserve3 = ""
+            sBlank = ""
+            sGrWt = ""
+            sPackUnit = ""
             PkgAmt = ""
-            feelCode = ""
+            sPlacard = ""
             BLRef = ""
             partPrefix = ""
             partSuffix = ""
@@ -85,26 +85,26 @@ Partial Public Class frmSOAMAN_ex
                 Conn.CloseConnection(SqlConn)
                 ' Rows(0) throws when no shipagent row matches the tax id. The Catch then shows
                 ' the exception, and by that point MMAN.txt has already been deleted.
-                serviceCode = (gen.FullSpace(Mid(dt.Rows(0)("shipagent_code").ToString, 1, 13), 13))
+                sCarrierCode = (gen.FullSpace(Mid(dt.Rows(0)("shipagent_code").ToString, 1, 13), 13))
                 Voy = (gen.FullSpace(Mid(txVoy.Text, 1, 10), 10))
                 callsign = (gen.FullSpace(Mid(txCallsign.Text, 1, 7), 7))
                 portcode = (gen.FullSpace(txPOD.Text, 5))
-                ' Priority, depart date and time have no source here and are sent as blank fields
+                ' sReserve, sReserve2 and sReserve3 have no source here and are sent as blank fields
                 ' of 2, 2 and 4.
-                priority = (gen.FullSpace("", 2))
-                DepartDate = (gen.FullSpace("", 2))
-                datetime = (gen.FullSpace("", 4))
+                sReserve = (gen.FullSpace("", 2))
+                sReserve2 = (gen.FullSpace("", 2))
+                sReserve3 = (gen.FullSpace("", 4))
 
                 'มี Header จะทำเป็น Detail หลาย Line
                 ArrivalDate = dtpArrival.Value.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture)
                 ' The same "22" goes into every header, whatever the arrival time picked.
-                ArrivalDisTime = (gen.FullSpace(Trim("22"), 2))
+                sModeAttach = (gen.FullSpace(Trim("22"), 2))
 
 
                 ' Header layout is "MAS" plus fields sized 13, 10, 7, 5, 2, 2, 4, 8 and 2 in that
                 ' order. Mid caps the first three at their widths before sizing.
-                sLine = "MAS" & serviceCode & Voy & callsign & portcode &
-                            priority & DepartDate & datetime & ArrivalDate & ArrivalDisTime
+                sLine = "MAS" & sCarrierCode & Voy & callsign & portcode &
+                            sReserve & sReserve2 & sReserve3 & ArrivalDate & sModeAttach
 
                 ' The file was just deleted, so the header goes through WriteLog and creates it.
                 ' The detail lines that follow go through AppendLog, which keeps the header as the
@@ -123,7 +123,7 @@ Partial Public Class frmSOAMAN_ex
                     If (lsSAOMAN.Items(rowAmt).Checked = True) Then
                         CountRow = CountRow + 1
                         ' The first 35 columns of each M01 line are always blank.
-                        sLift = gen.FullSpace("", 35)
+                        sBlank = gen.FullSpace("", 35)
                         sAmt = gen.FormatNumber(lsSAOMAN.Items(rowAmt).SubItems(8).Text, "2")
 
                         ' FormatNumber gives two decimals, so "1234.50" splits into "1234" and
@@ -139,16 +139,16 @@ Partial Public Class frmSOAMAN_ex
                         End If
                         ' The amount field is 15 columns with no decimal point: a 12-column whole
                         ' part from FullSpaceFront, then a 3-column fraction.
-                        sUCR = partPrefix & partSuffix
-                        sUCRDESC = (gen.FullSpace(lsSAOMAN.Items(rowAmt).SubItems(9).Text, 3))
+                        sGrWt = partPrefix & partSuffix
+                        sPackUnit = (gen.FullSpace(lsSAOMAN.Items(rowAmt).SubItems(9).Text, 3))
                         ' The package count is formatted to two decimals before FullZero sizes it
                         ' to 7 columns.
                         PkgAmt = (gen.FullZero(gen.FormatNumber(lsSAOMAN.Items(rowAmt).SubItems(10).Text, "2"), 7))
-                        feelCode = (gen.FullSpace(lsSAOMAN.Items(rowAmt).SubItems(11).Text, 3))
+                        sPlacard = (gen.FullSpace(lsSAOMAN.Items(rowAmt).SubItems(11).Text, 3))
                         BLRef = (gen.FullSpace(lsSAOMAN.Items(rowAmt).SubItems(12).Text, 13))
                         ' Detail layout is "M01", 35 blanks, amount 15, unit 3, package count 7,
                         ' code 3 and BL reference 13.
-                        sLine = ("M01" & sLift & sUCR & sUCRDESC & PkgAmt & feelCode & BLRef)
+                        sLine = ("M01" & sBlank & sGrWt & sPackUnit & PkgAmt & sPlacard & BLRef)
                         If (File.Exists(sPath)) = True Then
                             Wlog.AppendLog(sPath, sLine)
                         Else
@@ -174,27 +174,27 @@ Partial Public Class frmSOAMAN_ex
             MsgBox("กรุณาเลือก Detail ในการ Export ข้อมูลด้วย")
             Exit Sub
         Else
-            Dim sLine, serviceCode, Voy, callsign, portcode As String
-            Dim ArrivalDate, priority, DepartDate, datetime, ArrivalDisTime As String
+            Dim sLine, sCarrierCode, Voy, callsign, portcode As String
+            Dim ArrivalDate, sReserve, sReserve2, sReserve3, sModeAttach As String
             Dim BLRef As String
-            Dim sLift, PkgAmt, feelCode As String
-            Dim sUCR, sUCRDESC As String
+            Dim sBlank, PkgAmt, sPlacard As String
+            Dim sGrWt, sPackUnit As String
             Dim partPrefix, partSuffix As String
             sLine = ""
             portcode = ""
-            serviceCode = ""
+            sCarrierCode = ""
             Voy = ""
             ArrivalDate = ""
             callsign = ""
-            ArrivalDisTime = ""
-            DepartDate = ""
-            priority = ""
-            datetime = ""
-            sLift = ""
-            sUCR = ""
-            sUCRDESC = ""
+            sModeAttach = ""
+            sReserve2 = ""
+            sReserve = ""
+            sReserve3 = ""
+            sBlank = ""
+            sGrWt = ""
+            sPackUnit = ""
             PkgAmt = ""
-            feelCode = ""
+            sPlacard = ""
             BLRef = ""
             partPrefix = ""
             partSuffix = ""
@@ -239,22 +239,22 @@ Partial Public Class frmSOAMAN_ex
                 ds = Conn.SelectDataset("Select * from shipagent Where tax_id = '" + Replace(Trim(txShipId.Text), "'", "''") + "'", "ship", SqlConn)
                 dt = ds.Tables("ship")
                 Conn.CloseConnection(SqlConn)
-                serviceCode = (gen.FullSpace(Mid(dt.Rows(0)("shipagent_code").ToString, 1, 13), 13))
+                sCarrierCode = (gen.FullSpace(Mid(dt.Rows(0)("shipagent_code").ToString, 1, 13), 13))
                 Voy = (gen.FullSpace(Mid(txVoy.Text, 1, 10), 10))
                 callsign = (gen.FullSpace(Mid(txCallsign.Text, 1, 7), 7))
                 portcode = (gen.FullSpace(txPOD.Text, 5))
-                priority = (gen.FullSpace("", 2))
-                DepartDate = (gen.FullSpace("", 2))
-                datetime = (gen.FullSpace("", 4))
+                sReserve = (gen.FullSpace("", 2))
+                sReserve2 = (gen.FullSpace("", 2))
+                sReserve3 = (gen.FullSpace("", 4))
 
                 'มี Header จะทำเป็น Detail หลาย Line
                 ArrivalDate = dtpArrival.Value.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture)
 
-                ArrivalDisTime = (gen.FullSpace(Trim("22"), 2))
+                sModeAttach = (gen.FullSpace(Trim("22"), 2))
 
 
-                sLine = "MAS" & serviceCode & Voy & callsign & portcode &
-                            priority & DepartDate & datetime & ArrivalDate & ArrivalDisTime
+                sLine = "MAS" & sCarrierCode & Voy & callsign & portcode &
+                            sReserve & sReserve2 & sReserve3 & ArrivalDate & sModeAttach
 
                 If (File.Exists(sPath)) = True Then
                     Wlog.AppendLog(sPath, sLine)
@@ -267,7 +267,7 @@ Partial Public Class frmSOAMAN_ex
                 For rowAmt = 0 To ((lsSAOMAN.Items.Count) - 1)
                     If (lsSAOMAN.Items(rowAmt).Checked = True) Then
                         CountRow = CountRow + 1
-                        sLift = gen.FullSpace("", 35)
+                        sBlank = gen.FullSpace("", 35)
                         sAmt = gen.FormatNumber(lsSAOMAN.Items(rowAmt).SubItems(8).Text, "2")
 
                         aSplit = Split(sAmt, ".")
@@ -279,12 +279,12 @@ Partial Public Class frmSOAMAN_ex
                             partPrefix = gen.FullSpaceFront(aSplit(0), 12)
                             partSuffix = "000"
                         End If
-                        sUCR = partPrefix & partSuffix
-                        sUCRDESC = (gen.FullSpace(lsSAOMAN.Items(rowAmt).SubItems(9).Text, 3))
+                        sGrWt = partPrefix & partSuffix
+                        sPackUnit = (gen.FullSpace(lsSAOMAN.Items(rowAmt).SubItems(9).Text, 3))
                         PkgAmt = (gen.FullZero(gen.FormatNumber(lsSAOMAN.Items(rowAmt).SubItems(10).Text, "2"), 7))
-                        feelCode = (gen.FullSpace(lsSAOMAN.Items(rowAmt).SubItems(11).Text, 3))
+                        sPlacard = (gen.FullSpace(lsSAOMAN.Items(rowAmt).SubItems(11).Text, 3))
                         BLRef = (gen.FullSpace(lsSAOMAN.Items(rowAmt).SubItems(12).Text, 13))
-                        sLine = ("M01" & sLift & sUCR & sUCRDESC & PkgAmt & feelCode & BLRef)
+                        sLine = ("M01" & sBlank & sGrWt & sPackUnit & PkgAmt & sPlacard & BLRef)
                         If (File.Exists(sPath)) = True Then
                             Wlog.AppendLog(sPath, sLine)
                         Else
@@ -304,12 +304,12 @@ Partial Public Class frmSOAMAN_ex
     Private Sub btCopyRef_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btCopyRef.Click
         Dim sSql As String = ""
         Dim sSql2, sSqlDel, sSqlDtlDel As String
-        Dim checkDup As Boolean
+        Dim bFlag As Boolean
         Dim TekRefNo, RcvNo As String
         Dim rowAmt, partSeq As Integer
 
         RcvNo = ""
-        checkDup = False
+        bFlag = False
         TekRefNo = ""
         rowAmt = 0
         ' The new header takes the next mman_edi sequence number. The copied detail rows keep the
@@ -340,9 +340,9 @@ Partial Public Class frmSOAMAN_ex
             sSql &= "select '" & partSeq.ToString & "','" & TekRefNo & "',voyage, callsign, arrival_date, shipagent_code, company_tax_no, shipagent_tax_id, port_of_discharge, "
             sSql &= "edi_user_id, '" & sLoginUser & "', getdate(), active_status,received_ctrn_no,processing_indicator,berth_no,company_branch,shipagent_branch "
             sSql &= " from mman_edi Where reference_no = '" & Replace(txRefNo.Text, "'", "''") & "'"
-            checkDup = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
+            bFlag = Conn.Update_Insert_Delete_Data(sSql, SqlConn)
             ' Detail rows are copied only when the header insert has succeeded.
-            If checkDup = True Then
+            If bFlag = True Then
                 sSql2 = ""
                 ' Copied detail rows are reset: every label_status flag becomes 'N' and
                 ' active_status becomes 'Y'. The last user and time are set to the current login
@@ -352,7 +352,7 @@ Partial Public Class frmSOAMAN_ex
                 sSql2 &= " Select seq_no,'" & TekRefNo & "',voyage,callsign,arrival_date,priority_no,gwt,wt_unit ,total_pkg , pkg_unit, no_hbl, no_container,agent_code, container_opt_tax_id, container_opt_branch, "
                 sSql2 &= "'" & sLoginUser & "',getdate(),'N',last_entry,'Y','N','N','N','N' "
                 sSql2 &= " from mman_bl_edi Where reference_no = '" & Replace(txRefNo.Text, "'", "''") & "'"
-                checkDup = Conn.Update_Insert_Delete_Data(sSql2, SqlConn)
+                bFlag = Conn.Update_Insert_Delete_Data(sSql2, SqlConn)
                 MsgBox("Copy Reference : " & txRefNo.Text & " To Reference : " & TekRefNo & " Completed")
                 gen.Updaterefno("SAOPER")
                 SetDataToUI(TekRefNo)
