@@ -139,11 +139,11 @@ Partial Public Class frmSOAMAN_ex
         Dim old_call As String = ""
         Dim old_voy As String = ""
         Dim old_usr As String = ""
-        Dim old_com As String = ""
-        Dim old_ship As String = ""
-        Dim old_chatno As String = ""
+        Dim old_shipid As String = ""
+        Dim old_shipBranch As String = ""
+        Dim old_taxno As String = ""
         Dim old_shipbr As String = ""
-        Dim old_chatbr As String = ""
+        Dim old_ComBranch As String = ""
         Dim old_arr As Date
         Dim old_pod As String = ""
         Try
@@ -160,10 +160,10 @@ Partial Public Class frmSOAMAN_ex
                 old_call = dr("callsign").ToString
                 old_voy = dr("voyage").ToString
                 old_usr = dr("edi_user_id").ToString
-                old_com = dr("shipagent_tax_id").ToString
-                old_chatno = dr("company_tax_no").ToString
-                old_ship = dr("shipagent_branch").ToString
-                old_chatbr = dr("company_branch").ToString
+                old_shipid = dr("shipagent_tax_id").ToString
+                old_taxno = dr("company_tax_no").ToString
+                old_shipBranch = dr("shipagent_branch").ToString
+                old_ComBranch = dr("company_branch").ToString
                 ' A null arrival_date leaves old_arr at the default Date.
                 If Not IsDBNull(dr("arrival_date")) Then old_arr = CDate(dr("arrival_date").ToString)
                 old_pod = dr("port_of_discharge").ToString
@@ -208,36 +208,36 @@ Partial Public Class frmSOAMAN_ex
                 Conn.Update_Insert_Delete_Data(sSql, SqlConn)
             End If
 
-            If old_com = "" Then
-            ElseIf old_com = txShipId.Text Then
+            If old_shipid = "" Then
+            ElseIf old_shipid = txShipId.Text Then
             Else
                 sNewField = "Ship Agent Tax ID"
                 sSql = "INSERT INTO tblLogEditField(DocType,RefNo,FieldNameEdit,OldData,NewData,LastUser,LastUpdate) "
-                sSql += "VALUES('SAOPER','" & SqlText(txRefNo.Text) & "','" & sNewField & "','" & SqlText(old_com) & "','" & SqlText(txShipId.Text) & "','" & SqlText(sLoginUser) & "',getdate())"
+                sSql += "VALUES('SAOPER','" & SqlText(txRefNo.Text) & "','" & sNewField & "','" & SqlText(old_shipid) & "','" & SqlText(txShipId.Text) & "','" & SqlText(sLoginUser) & "',getdate())"
                 Conn.Update_Insert_Delete_Data(sSql, SqlConn)
             End If
-            If old_ship = "" Then
-            ElseIf old_ship = txShipBranch.Text Then
+            If old_shipBranch = "" Then
+            ElseIf old_shipBranch = txShipBranch.Text Then
             Else
                 sNewField = "Ship Agent Branch"
                 sSql = "INSERT INTO tblLogEditField(DocType,RefNo,FieldNameEdit,OldData,NewData,LastUser,LastUpdate) "
-                sSql += "VALUES('SAOPER','" & SqlText(txRefNo.Text) & "','" & sNewField & "','" & SqlText(old_ship) & "','" & SqlText(txShipBranch.Text) & "','" & SqlText(sLoginUser) & "',getdate())"
+                sSql += "VALUES('SAOPER','" & SqlText(txRefNo.Text) & "','" & sNewField & "','" & SqlText(old_shipBranch) & "','" & SqlText(txShipBranch.Text) & "','" & SqlText(sLoginUser) & "',getdate())"
                 Conn.Update_Insert_Delete_Data(sSql, SqlConn)
             End If
-            If old_chatno = "" Then
-            ElseIf old_chatno = txComTaxNo.Text Then
+            If old_taxno = "" Then
+            ElseIf old_taxno = txComTaxNo.Text Then
             Else
                 sNewField = "Company Tax No"
                 sSql = "INSERT INTO tblLogEditField(DocType,RefNo,FieldNameEdit,OldData,NewData,LastUser,LastUpdate) "
-                sSql += "VALUES('SAOPER','" & SqlText(txRefNo.Text) & "','" & sNewField & "','" & SqlText(old_chatno) & "','" & SqlText(txComTaxNo.Text) & "','" & SqlText(sLoginUser) & "',getdate())"
+                sSql += "VALUES('SAOPER','" & SqlText(txRefNo.Text) & "','" & sNewField & "','" & SqlText(old_taxno) & "','" & SqlText(txComTaxNo.Text) & "','" & SqlText(sLoginUser) & "',getdate())"
                 Conn.Update_Insert_Delete_Data(sSql, SqlConn)
             End If
-            If old_chatbr = "" Then
-            ElseIf old_chatbr = txComBranch.Text Then
+            If old_ComBranch = "" Then
+            ElseIf old_ComBranch = txComBranch.Text Then
             Else
                 sNewField = "Company Branch"
                 sSql = "INSERT INTO tblLogEditField(DocType,RefNo,FieldNameEdit,OldData,NewData,LastUser,LastUpdate) "
-                sSql += "VALUES('SAOPER','" & SqlText(txRefNo.Text) & "','" & sNewField & "','" & SqlText(old_chatbr) & "','" & SqlText(txComBranch.Text) & "','" & SqlText(sLoginUser) & "',getdate())"
+                sSql += "VALUES('SAOPER','" & SqlText(txRefNo.Text) & "','" & sNewField & "','" & SqlText(old_ComBranch) & "','" & SqlText(txComBranch.Text) & "','" & SqlText(sLoginUser) & "',getdate())"
                 Conn.Update_Insert_Delete_Data(sSql, SqlConn)
             End If
             If old_pod = "" Then
@@ -312,7 +312,7 @@ Partial Public Class frmSOAMAN_ex
             strSqld = " Select shipagent_name as Show,tax_id  from shipagent where tax_id is not null  "
             Set_Dropdown(strSqld, "shipagent", txShipId, "Show", "tax_id")
         Else
-            Dim strcut As Integer
+            Dim index As Integer
             strSqld = " Select shipagent_name as Show,tax_id  from shipagent where tax_id is not null  "
             Dim itemcheck As String
             itemcheck = ""
@@ -320,9 +320,9 @@ Partial Public Class frmSOAMAN_ex
             Set_Dropdown(strSqld, "shipagent", txShipId, "Show", "tax_id")
             ' The start index 1 makes the search begin at the third item and wrap around. A result
             ' of 0 or -1 leaves the current selection unchanged.
-            strcut = txShipId.FindStringExact(itemcheck, If(txShipId.Items.Count > 2, 1, -1))
-            If strcut > 0 Then
-                txShipId.SelectedIndex = strcut
+            index = txShipId.FindStringExact(itemcheck, If(txShipId.Items.Count > 2, 1, -1))
+            If index > 0 Then
+                txShipId.SelectedIndex = index
             End If
         End If
     End Sub
@@ -415,7 +415,7 @@ Partial Public Class frmSOAMAN_ex
             strSqld = " Select shipagent_name as Show,tax_id  from shipagent where tax_id is not null  "
             Set_Dropdown(strSqld, "shipagent", txComTaxNo, "Show", "tax_id")
         Else
-            Dim strcut As Integer
+            Dim index As Integer
             strSqld = " Select shipagent_name as Show,tax_id  from shipagent where tax_id is not null  "
             Dim itemcheck As String
             itemcheck = ""
@@ -423,9 +423,9 @@ Partial Public Class frmSOAMAN_ex
             Set_Dropdown(strSqld, "shipagent", txComTaxNo, "Show", "tax_id")
             ' The start index 1 makes the search begin at the third item and wrap around. A result
             ' of 0 or -1 leaves the current selection unchanged.
-            strcut = txComTaxNo.FindStringExact(itemcheck, If(txComTaxNo.Items.Count > 2, 1, -1))
-            If strcut > 0 Then
-                txComTaxNo.SelectedIndex = strcut
+            index = txComTaxNo.FindStringExact(itemcheck, If(txComTaxNo.Items.Count > 2, 1, -1))
+            If index > 0 Then
+                txComTaxNo.SelectedIndex = index
             End If
         End If
     End Sub
