@@ -6,8 +6,8 @@ Partial Public Class frmSOAMAN_ex
 
     Private Sub cbOperator_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbOperator.SelectionChangeCommitted
         Dim sqlstr As String = ""
-        Dim tStatusRep As DataSet = New DataSet
-        Dim dtStatusRep As DataTable = New DataTable
+        Dim objMySet As DataSet = New DataSet
+        Dim objMyTable As DataTable = New DataTable
 
         If IsDBNull(cbOperator.SelectedValue) Or cbOperator.SelectedValue.ToString = vbNullString Then
             Exit Sub
@@ -18,12 +18,12 @@ Partial Public Class frmSOAMAN_ex
         sqlstr = " Select shipagent_code,shipagent_name ,shipagent_branch  from shipagent Where tax_id = '" & Replace(cbOperator.SelectedValue.ToString, "'", "''") & "'"
 
         SqlConn = Conn.OpenConnection("")
-        tStatusRep = Conn.SelectDataset(sqlstr, "Type", SqlConn)
-        dtStatusRep = tStatusRep.Tables("Type")
+        objMySet = Conn.SelectDataset(sqlstr, "Type", SqlConn)
+        objMyTable = objMySet.Tables("Type")
 
         ' If several shipagent rows share the tax id, the last row wins. If there are none, the
         ' three fields keep their previous values.
-        For Each dr In dtStatusRep.Rows
+        For Each dr In objMyTable.Rows
 
             txOpname.Text = dr("shipagent_name").ToString
             txOpBranch.Text = dr("shipagent_branch").ToString
@@ -150,11 +150,11 @@ Partial Public Class frmSOAMAN_ex
         If lsSAOMAN.SelectedItems.Count > 0 Then
    
             With lsSAOMAN
-                Dim tableName As String = ""
+                Dim ostr As String = ""
                 Dim tbox As New DataSet
-                tableName = "select tax_id from shipagent where tax_id = '" & Replace(.SelectedItems(0).SubItems(4).Text, "'", "''") & "'"
+                ostr = "select tax_id from shipagent where tax_id = '" & Replace(.SelectedItems(0).SubItems(4).Text, "'", "''") & "'"
                 ' The operator list is refilled with only this line's tax id, not the full list.
-                Set_Dropdown(tableName, "tax_id", cbOperator, "tax_id", "tax_id")
+                Set_Dropdown(ostr, "tax_id", cbOperator, "tax_id", "tax_id")
                 cbOperator_old.Text = .SelectedItems(0).SubItems(4).Text
                 ' Column positions in lsSAOMAN are 3 name, 4 tax id, 5 branch, 6 to 11 counts,
                 ' weight and units, 12 agent, and 13 to 17 statuses. Adding a column shifts every
