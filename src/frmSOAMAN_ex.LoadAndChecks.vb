@@ -22,12 +22,12 @@ Partial Public Class frmSOAMAN_ex
         Dim iLoop As Integer
         Dim iLen As Integer
         Dim sChar As String
-        Dim blnInvalid As Boolean
+        Dim validString As Boolean
 
         iLen = Len(text)
 
         sChar = ""
-        blnInvalid = True
+        validString = True
 
         For iLoop = 1 To iLen
 
@@ -37,11 +37,11 @@ Partial Public Class frmSOAMAN_ex
 
             If iChar > 128 Then
 
-                blnInvalid = False
+                validString = False
 
                 Exit For
             Else
-                blnInvalid = True
+                validString = True
                 sChar = ""
             End If
 
