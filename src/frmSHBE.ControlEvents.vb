@@ -473,21 +473,21 @@ Partial Public Class frmSHBE
     End Sub
 
     Private Sub btnAddSub_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddSub.Click
-        Dim smODKey As String = ""
+        Dim sModKey As String = ""
         ' The key written into each reason row depends on the doc type. Any other type leaves it
         ' empty.
         If Trim(cbDoctype.Text) = "VSED" Then
             'RMMAN
-            smODKey = txVessel.Text
+            sModKey = txVessel.Text
         ElseIf Trim(cbDoctype.Text) = "SAOPER" Then
             'RMMAN
-            smODKey = cbOperator.Text
+            sModKey = cbOperator.Text
         ElseIf Trim(cbDoctype.Text) = "CLIS" Then
             'RMMAN
-            smODKey = txContainerNo.Text
+            sModKey = txContainerNo.Text
         ElseIf Trim(cbDoctype.Text) = "MMAN" Then
             'RMMAN
-            smODKey = txBLNo.Text
+            sModKey = txBLNo.Text
         End If
 
         ' An empty seq means add a new row. A filled seq means update the row at indexUpdate,
@@ -495,14 +495,14 @@ Partial Public Class frmSHBE
         If txSDSeq.Text = "" Then
             ' The new seq is the row count plus one, e.g. three rows give "4".
             txSDSeq.Text = (lsSubDet.Items.Count) + 1
-            AnyData = {"", txSDSeq.Text, txRefNo.Text, cbDoctype.Text, smODKey, cbReaType.Text, cbReaCode.Text}
+            AnyData = {"", txSDSeq.Text, txRefNo.Text, cbDoctype.Text, sModKey, cbReaType.Text, cbReaCode.Text}
             wItem = New ListViewItem(AnyData)
             lsSubDet.Items.Add(wItem)
         Else
             lsSubDet.Items(CInt(indexUpdate)).SubItems(1).Text = txSDSeq.Text
             lsSubDet.Items(CInt(indexUpdate)).SubItems(2).Text = txRefNo.Text
             lsSubDet.Items(CInt(indexUpdate)).SubItems(3).Text = txDseq.Text
-            lsSubDet.Items(CInt(indexUpdate)).SubItems(4).Text = smODKey
+            lsSubDet.Items(CInt(indexUpdate)).SubItems(4).Text = sModKey
             lsSubDet.Items(CInt(indexUpdate)).SubItems(5).Text = cbReaType.Text
             lsSubDet.Items(CInt(indexUpdate)).SubItems(6).Text = cbReaCode.Text
         End If
