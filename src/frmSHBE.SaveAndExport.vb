@@ -278,14 +278,14 @@ Partial Public Class frmSHBE
 
         Dim sValueH As String = ""
         Dim sMrn As String = ""
-        Dim sRcneNo As String = ""
+        Dim sPodPol As String = ""
         Dim sRcbTax As String = ""
         Dim sRcbBran As String = ""
         Dim sRta As String = ""
         Dim sRtb As String = ""
         Dim sRtd As String = ""
         Dim sRte As String = ""
-        Dim sProType As String = ""
+        Dim sRcneNo As String = ""
         Dim sTrtp As String = ""
         Dim sCid As String = ""
         Dim sDsq As String = ""
@@ -332,15 +332,15 @@ Partial Public Class frmSHBE
             sRtd = gen.FullSpace(Trim(txVoy.Text), 17)
             sCid = gen.FullSpace(dtpArrival.Value.ToString("yyyyMMdd", CultureInfo.InvariantCulture), 8)
             sDat = gen.FullSpace(cbDoctype.Text, 10)
-            sProType = gen.FullSpace(txRCNNo.Text, 17)
-            sRcneNo = gen.FullSpace(txPOD.Text, 5)
+            sRcneNo = gen.FullSpace(txRCNNo.Text, 17)
+            sPodPol = gen.FullSpace(txPOD.Text, 5)
             sTrtp = gen.FullSpace(sTrtp, 1)
             sOperatorBran = gen.FullSpace(txUserId.Text, 35)
 
-            ' Record order is set by this concatenation, not by the variable names. sProType holds
-            ' the received control no, sRcneNo the POD and sOperatorBran the XML user id. The
+            ' Record order is set by this concatenation, not by the variable names. sRcneNo holds
+            ' the received control no, sPodPol the POD and sOperatorBran the XML user id. The
             ' widths passed sum to 13+17+6+10+1+5+17+35+17+8+17+6+35 = 187.
-            sValueH = sMrn & sRcbTax & sRcbBran & sDat & sTrtp & sRcneNo & sProType & sRte & sRtd & sCid _
+            sValueH = sMrn & sRcbTax & sRcbBran & sDat & sTrtp & sPodPol & sRcneNo & sRte & sRtd & sCid _
                       & sRta & sRtb & sOperatorBran
             ' The first write creates the file and later writes append. The same check repeats for
             ' every record.
