@@ -24,7 +24,7 @@ Partial Public Class frmImportData
         Dim from_h01, str_bl_h02, str_bl_h02_pre, qty_dop, user_id, tax_no, row0col43 As String
         Dim dt_detail, dt1, dt2 As DataTable
         Dim str_rec_h02 As String
-        Dim gross_weight_h02, weight_unit_h02, measure_h02, measure_unit_h02, port_h02, consign_type_h02, cargo_type_h02 As String
+        Dim gross_weight_h02, weight_unit_h02, measure_h02, measure_unit_h02, port_h02, cargo_type_h02, cargo_move_h02 As String
         Dim qty_h07 As String
         Dim no_code, im_callsign As String
         Dim sm_no_h09, imo_class, un_no, sm_mode_h09 As String
@@ -308,18 +308,18 @@ Partial Public Class frmImportData
                             measure_h02 = gen.FormatNumber(Mid(sFileLine, 57, 9) & "." & Mid(sFileLine, 66, 3), "1")
                             measure_unit_h02 = Mid(sFileLine, 69, 3)
                             port_h02 = Mid(sFileLine, 72, 5)
-                            consign_type_h02 = Mid(sFileLine, 77, 1)
-                            cargo_type_h02 = Mid(sFileLine, 78, 1)
-                            ' A blank or X cargo type becomes O.
-                            If Trim(cargo_type_h02) = "" Or UCase(Trim(cargo_type_h02)) = "X" Then cargo_type_h02 = "O"
+                            cargo_type_h02 = Mid(sFileLine, 77, 1)
+                            cargo_move_h02 = Mid(sFileLine, 78, 1)
+                            ' A blank or X cargo movement becomes O.
+                            If Trim(cargo_move_h02) = "" Or UCase(Trim(cargo_move_h02)) = "X" Then cargo_move_h02 = "O"
                             dra(0) = BL_No
                             dra(1) = gross_weight_h02
                             dra(2) = weight_unit_h02
                             dra(3) = measure_h02
                             dra(4) = measure_unit_h02
                             dra(9) = port_h02
-                            dra(51) = consign_type_h02
-                            dra(50) = cargo_type_h02
+                            dra(51) = cargo_type_h02
+                            dra(50) = cargo_move_h02
                             ' The H04 party columns are pre-cleared so a bill without H04 holds
                             ' empty strings. Columns 20-37, which H05 and H06 fill, are not
                             ' cleared here and stay DBNull when those records are missing.
