@@ -28,11 +28,11 @@ Partial Public Class frmImportXML
         Dim agent_code As String
         Dim voyage As String
         Dim no_bl As String
-        Dim out_ac As String
+        Dim cargo_type_h02 As String
         Dim im_callsign As String
         Dim goods_no As String
         Dim unit_id As String
-        Dim bso As String
+        Dim cargo_move_h02 As String
         Dim port_h02 As String
         Dim import_date As String
         Dim imo_class As String
@@ -334,11 +334,11 @@ Partial Public Class frmImportXML
                             measure_h02 = gen.FormatNumber(Mid(str, 57, 9) & "." & Mid(str, 66, 3), "1")
                             measure_unit_h02 = Mid(str, 69, 3)
                             port_h02 = Mid(str, 72, 5)
-                            out_ac = Mid(str, 77, 1)
-                            bso = Mid(str, 78, 1)
+                            cargo_type_h02 = Mid(str, 77, 1)
+                            cargo_move_h02 = Mid(str, 78, 1)
                             ' A blank or "X" in position 78 is stored as "O".
-                            If Trim(bso) = "" Or UCase(Trim(bso)) = "X" Then
-                                bso = "O"
+                            If Trim(cargo_move_h02) = "" Or UCase(Trim(cargo_move_h02)) = "X" Then
+                                cargo_move_h02 = "O"
                             End If
                             dr(0) = BL_No
                             dr(1) = gross_weight_h02
@@ -346,8 +346,8 @@ Partial Public Class frmImportXML
                             dr(3) = measure_h02
                             dr(4) = measure_unit_h02
                             dr(9) = port_h02
-                            dr(51) = out_ac
-                            dr(50) = bso
+                            dr(51) = cargo_type_h02
+                            dr(50) = cargo_move_h02
                             ' These columns are preset to "" so that a bill without H04 lines
                             ' holds empty strings rather than DBNull.
                             dr(11) = ""
