@@ -32,7 +32,30 @@ Public Class Session
         Me.User = user
     End Sub
 
+    ' A local transaction holds its database's lock from begin to commit or rollback, so other sessions
+    ' wait for it as they would for SQL Server's locks; its work is a SQLite savepoint.
+    Private transactionDb As Database
+    Private Shared lastTransactionId As Long
+    Public TransactionId As Long
+
+    Public Sub BeginTransaction()
+        Threading.Monitor.Enter(Db.Lock)
+        transactionDb = Db
+        TransactionId = Threading.Interlocked.Increment(lastTransactionId)
+        Db.Exec("SAVEPOINT tran")
+    End Sub
+
+    Public Sub EndTransaction(commit As Boolean)
+        If transactionDb Is Nothing Then Return
+        If Not commit Then transactionDb.Exec("ROLLBACK TO tran")
+        transactionDb.Exec("RELEASE tran")
+        Threading.Monitor.Exit(transactionDb.Lock)
+        transactionDb = Nothing
+        TransactionId = 0
+    End Sub
+
     Public Sub Reset()
+        EndTransaction(False)
         Db = LoginDatabase
         FmtOnly = False
         NoBrowse = False

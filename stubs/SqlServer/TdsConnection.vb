@@ -1,7 +1,7 @@
 ' SQL Server stand-in, written for the ZenneLin project: one client connection speaking TDS 7.x as
 ' System.Data.SqlClient needs it: PRELOGIN (answered without encryption), LOGIN7 with a SQL login,
 ' SQL batches, RPC requests (sp_executesql with typed parameters, sp_reset_connection), the
-' reset-connection flag of pooled connections, and ATTENTION.
+' reset-connection flag of pooled connections, local transactions, and ATTENTION.
 Option Strict On
 Option Infer On
 
@@ -67,9 +67,11 @@ Public Class TdsConnection
                         w.Done(&HFD, TdsWriter.DONE_ATTN, 0, 0)
                         Send(w)
                     Case &HE
+                        If session Is Nothing Then Exit While
+                        If (status And &H18) <> 0 Then session.Reset()
                         Dim w As New TdsWriter
-                        w.ErrorTok(New TsqlError(50000, 16, 1, "Transaction manager requests are not supported by this server."))
-                        w.Done(&HFD, TdsWriter.DONE_ERROR, 0, 0)
+                        If (status And &H18) <> 0 Then w.EnvChangeResetAck()
+                        HandleTransaction(data, w)
                         Send(w)
                     Case Else
                         Log("unknown packet type " & type)
@@ -84,6 +86,7 @@ Public Class TdsConnection
             Console.Error.WriteLine("[" & spid & "] connection error: " & ex.ToString())
         Finally
             Log("connection ends")
+            If session IsNot Nothing Then session.EndTransaction(False)
             Try
                 client.Close()
             Catch
@@ -239,6 +242,27 @@ Public Class TdsConnection
         Else
             w.Done(&HFD, 0, 0, 0)
         End If
+    End Sub
+
+    ' Transaction manager request of SqlConnection.BeginTransaction and SqlTransaction.Commit/Rollback:
+    ' begin (5), commit (7) and rollback (8) of a local transaction, answered with its ENVCHANGE.
+    Private Sub HandleTransaction(d As Byte(), w As TdsWriter)
+        Dim off = SkipAllHeaders(d)
+        Dim request = BitConverter.ToUInt16(d, off)
+        Select Case request
+            Case 5
+                session.BeginTransaction()
+                w.EnvChangeTransaction(8, session.TransactionId, 0)
+            Case 7, 8
+                Dim id = session.TransactionId
+                session.EndTransaction(request = 7)
+                w.EnvChangeTransaction(If(request = 7, 9, 10), 0, id)
+            Case Else
+                w.ErrorTok(New TsqlError(50000, 16, 1, "Transaction manager request " & request & " is not supported by this server."))
+                w.Done(&HFD, TdsWriter.DONE_ERROR, 0, 0)
+                Return
+        End Select
+        w.Done(&HFD, 0, 0, 0)
     End Sub
 
     ' ------------------------------------------------------------------ RPC

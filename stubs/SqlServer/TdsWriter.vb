@@ -90,6 +90,20 @@ Public Class TdsWriter
                          End Sub)
     End Sub
 
+    ' ENVCHANGE of a transaction (8 begin, 9 commit, 10 rollback): the new and old 8-byte descriptors, 0 for none.
+    Public Sub EnvChangeTransaction(type As Integer, newId As Long, oldId As Long)
+        WithLength(&HE3, Sub()
+                             B(type)
+                             For Each id In {newId, oldId}
+                                 If id = 0 Then
+                                     B(0)
+                                 Else
+                                     B(8) : I64(id)
+                                 End If
+                             Next
+                         End Sub)
+    End Sub
+
     Public Sub EnvChangeResetAck()
         WithLength(&HE3, Sub()
                              B(18)
