@@ -205,16 +205,22 @@ Public Class Master_CarType
         changes = sSQLrec.GetChanges
         If Not changes Is Nothing Then
             If flagImport Then
-
+                Dim tr As SqlTransaction = Nothing
                 Try
                     SqlConn = Conn.OpenConnection("")
-                    Conn.Update_Insert_Delete_Data(Delcmd, SqlConn)
+                    tr = SqlConn.BeginTransaction()
+                    Dim cmdDelete As New SqlCommand(Delcmd, SqlConn, tr)
+                    cmdDelete.ExecuteNonQuery()
                     ' Updating the copy leaves every row Added after a refused save, so the next Save
-                    ' deletes the table again and sends the whole list.
+                    ' deletes the table again and sends the whole list; the delete is undone with it.
+                    sSQLda.SelectCommand.Connection = SqlConn
+                    sSQLda.SelectCommand.Transaction = tr
                     sSQLda.Update(changes.Tables("Customer"))
+                    tr.Commit()
                     Conn.CloseConnection(SqlConn)
                     MsgBox("Update Success")
                 Catch ex As SqlException
+                    If tr IsNot Nothing Then tr.Rollback()
                     Dim msg As String = ""
                     If InStr(UCase(ex.Message), "DUPLICATE", CompareMethod.Text) > 0 Then
                         msg = "มีข้อมูล Duplicate ไม่สามารถบันทึกได้"
