@@ -211,6 +211,18 @@ Public Class ReferenceImportTests
         Assert.Equal("True|B0003", found)
     End Sub
 
+    ' A save of an imported file that the database refuses (a code twice) leaves the table as it was
+    ' (issue 43, finds 12 ...).
+    <Fact>
+    Public Sub RefusedImportSaveKeepsTheTable()
+        App.Exec("delete from CarType")
+        App.Exec("insert into CarType (MANCDE, SUBCDE, TYPDSC) values ('09', '09', 'KEEP')")
+        Dim twice = Chosen("REFCAR.TXT")
+        File.WriteAllLines(twice, File.ReadAllLines(twice).Concat(File.ReadAllLines(twice).Take(1)))
+        Assert.Contains("Duplicate", Import(Of Master_CarType)(App.Main.CarTypeToolStripMenuItem, "", twice))
+        Assert.Equal({"09|09|KEEP"}, Rows("select MANCDE, SUBCDE, TYPDSC from CarType"))
+    End Sub
+
     <Fact>
     Public Sub MissingChosenFileClosesPopupAndKeepsTable()
         App.Exec("delete from RFPROVINCE")
