@@ -119,7 +119,8 @@ Public Class Cls_ImportData
         ElseIf Len(sLineData) = 101 Then
             Dim Tgl As String = ""
             Dim Tgl_view As String = ""
-            ' Unlike in the header, this is the only value added to the returned row.
+            Dim tgl_view_elc As String = ""
+            ' The size is added first. The other fields are added after parsing, in field order.
             ssSize = Trim(Microsoft.VisualBasic.Mid(sLineData, 1, 5))
             dCel = New DataGridViewTextBoxCell
             dCel.Value = ssSize
@@ -144,7 +145,6 @@ Public Class Cls_ImportData
                     sYear = Microsoft.VisualBasic.Mid(sLineData, 39, 4)
                     sMonth = Microsoft.VisualBasic.Mid(sLineData, 43, 2)
                     sDay = Microsoft.VisualBasic.Mid(sLineData, 45, 2)
-                    Dim tgl_view_elc As String
 
                     tgl_view_elc = sYear & "-" & sMonth & "-" & sDay
                 End If
@@ -169,6 +169,11 @@ Public Class Cls_ImportData
             ssRetailPrice = Trim(Microsoft.VisualBasic.Mid(sLineData, 97, 3))
             ssCSO = Trim(Microsoft.VisualBasic.Mid(sLineData, 100, 1))
             ssUnitItem = Trim(Microsoft.VisualBasic.Mid(sLineData, 101, 1))
+            For Each sField As String In New String() {sVoyageNo, Tgl_view, ssDate, tgl_view_elc, ssYear, ssItemFrom, ssItemTo, ssColor, ssMallLocation, ssLocation, ssSizeCode, ssPurchasePrice, ssRetailPrice, ssCSO, ssUnitItem}
+                dCel = New DataGridViewTextBoxCell
+                dCel.Value = sField
+                drw.Cells.Add(dCel)
+            Next
             '##################################################
         Else
             ' This is shown once per mismatched line, so a file with many bad lines raises many
