@@ -209,6 +209,8 @@ Partial Public Class SendReceive
                             AnyData = New String() {"", ref_no, mToKen, Company, "", comp_name, "", "RMMAN", ""}
                             wItem = New ListViewItem(AnyData)
                             lst_header.Items.Add(wItem)
+                            ' The detail lines below are read by the type of the changed document.
+                            Company = Trim(Mid(sTmp, 37, 10))
                         ElseIf Len(sTmp) = 82 Then
                             If Company = "VSED" Then
                                 decla_no = ""
