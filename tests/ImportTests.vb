@@ -396,6 +396,16 @@ Public Class ImportTests
         P10.Close(f)
     End Sub
 
+    ' Cls_ImportData.ImportCUSREP, a 101-character detail line: the row holds every field in field order,
+    ' not the size alone (issue 43).
+    <Fact>
+    Public Sub CusrepDetailLineRowHoldsEveryField()
+        Dim sLine = "THBKKP10V001          2025011508:00:0020250116ADNO0001SGSINCNSHAB01  0001000020000030" & "00001500500GENNY"
+        Assert.Equal(101, sLine.Length)
+        Dim aCell = New Cls_ImportData().ImportCUSREP(sLine).Cells.Cast(Of DataGridViewCell)().Select(Function(c) CStr(c.Value)).ToArray()
+        Assert.Equal({"THBKK", "P10V001", "2025-01-15", "08:00:00", "2025-01-16", "ADNO0001", "SGSIN", "CNSHA", "B01", "00010", "00020", "000030", "00001500.500", "GEN", "N", "Y"}, aCell)
+    End Sub
+
     ' MMAN flat, a bill in the 3514-character layout whose amounts are blank: they stay blank, and the unit is
     ' the one after the quantity (issue 37).
     <Fact>

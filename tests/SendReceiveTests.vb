@@ -151,6 +151,21 @@ Public Class SendReceiveTests
         File.Delete(sFlat)
     End Sub
 
+    ' A change manifest of an MMAN: each detail line lists its container operator and bill (issue 43).
+    <Fact>
+    Public Sub ChangeManifestDetailListsOperatorAndBill()
+        Const sRef = "P10RMDET00001"
+        Dim f = OpenSend()
+        Dim sFlat = Path.Combine(UI.AppDir, "Txt", "RMMAN95.TXT")
+        P10.WriteLines(sFlat, {(sRef & "0105551000011".PadRight(17) & "000000" & "MMAN").PadRight(187),
+                               ("A" & "0105551000022".PadRight(17) & "00000000001" & "P10U1234567".PadRight(17) & "P10BL0201").PadRight(81) & "Y"})
+        UI.Run(Sub() f.chkRMMAN.Checked = True)
+        Assert.Equal({sRef, "0105551000022", "P10BL0201", "RMMAN"}, UI.RunGet(Function() {f.lst_detail.Items(0).SubItems(1).Text, f.lst_detail.Items(0).SubItems(4).Text, f.lst_detail.Items(0).SubItems(5).Text, f.lst_detail.Items(0).SubItems(9).Text}))
+        UI.Run(Sub() f.chkRMMAN.Checked = False)
+        P10.Close(f)
+        File.Delete(sFlat)
+    End Sub
+
     ' TSHIP or TGDS ticked while the applicant folder holds no flat file for it lists nothing.
     <Fact>
     Public Sub TshipOrTgdsWithNoFlatFileListsNothing()
