@@ -113,9 +113,9 @@ Partial Public Class frmTranContBLDetail
                             goodsEx = ""
                             'Import EDI
                             blNo = txBLNo_im.Text : mblNo = txMbl_im.Text : ModeTran = cbModTran_im.Text
-                            Vessel = cbVessel_im.Text.Replace("'", "''") : Pod = txPOD.Text
+                            Vessel = cbVessel_im.Text : Pod = txPOD.Text
                             cneename = txConsignee_im.Text : cneeCn = cbCneeCn_im.Text
-                            GoodName = txGoods_im.Text.Replace("'", "''") : Pol = txPOL_im.Text
+                            GoodName = txGoods_im.Text : Pol = txPOL_im.Text
                             Pkg = Replace(txPackage_im.Text, ",", "") : PUnit = cbPUnit_im.Text
                             GrWt = Replace(txGross_im.Text, ",", "") : GrUnit = cbGUnit_im.Text
                             shed = cbShed_im.Text
@@ -132,6 +132,36 @@ Partial Public Class frmTranContBLDetail
                             If CIF_inv = "" Then CIF_inv = "0"
                             '/*******************CONNECT TO DB********************/
                             SqlConn = Conn.OpenConnection("")
+                            ' The typed values go in as parameters; numbers as the SQL text read them.
+                            Dim cmdIm As New SqlCommand("", SqlConn)
+                            cmdIm.Parameters.AddWithValue("@ReferenceNo", sReferenceNo)
+                            cmdIm.Parameters.AddWithValue("@tship_dec_no", sItemNo)
+                            cmdIm.Parameters.AddWithValue("@bl_no", blNo)
+                            cmdIm.Parameters.AddWithValue("@mbl_no", mblNo)
+                            cmdIm.Parameters.AddWithValue("@ModeofTransport", ModeTran)
+                            cmdIm.Parameters.AddWithValue("@VesselName", Vessel)
+                            cmdIm.Parameters.AddWithValue("@DischargePort", Pod)
+                            cmdIm.Parameters.AddWithValue("@ArrivalDate", dtpArrival_im.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture))
+                            cmdIm.Parameters.AddWithValue("@ConsineeName", cneename)
+                            cmdIm.Parameters.AddWithValue("@ConsineeCountry", cneeCn)
+                            cmdIm.Parameters.AddWithValue("@GoodsDesc", GoodName)
+                            cmdIm.Parameters.AddWithValue("@Package", SqlNum(Pkg))
+                            cmdIm.Parameters.AddWithValue("@PackageUnit", PUnit)
+                            cmdIm.Parameters.AddWithValue("@GrossWeight", SqlNum(GrWt))
+                            cmdIm.Parameters.AddWithValue("@GrossWeightUnit", GrUnit)
+                            cmdIm.Parameters.AddWithValue("@NetWeight", SqlNum(NWt))
+                            cmdIm.Parameters.AddWithValue("@NetWeightUnit", NUnit)
+                            cmdIm.Parameters.AddWithValue("@Quantity", SqlNum(Qty))
+                            cmdIm.Parameters.AddWithValue("@QuantityUnit", QUnit)
+                            cmdIm.Parameters.AddWithValue("@CIFValueForeign", SqlNum(OrgCIF))
+                            cmdIm.Parameters.AddWithValue("@CIFValueBaht", SqlNum(CIF_inv))
+                            cmdIm.Parameters.AddWithValue("@CurrencyCode", Curr)
+                            cmdIm.Parameters.AddWithValue("@ExchangeRate", SqlNum(rate_inv))
+                            cmdIm.Parameters.AddWithValue("@OriginCountry", Origin)
+                            cmdIm.Parameters.AddWithValue("@ConsigmentCountry", destination)
+                            cmdIm.Parameters.AddWithValue("@POL", Pol)
+                            cmdIm.Parameters.AddWithValue("@ShedNo", shed)
+                            cmdIm.Parameters.AddWithValue("@bl_no_ex", txBLNo_ex.Text)
 
                             'Insert /Update ตาราง EDI
                             '============ START UPDATE/INSERT BL Import EDI ===========
@@ -142,23 +172,27 @@ Partial Public Class frmTranContBLDetail
                                 '============== Insert BL IMPORT EDI ================
 
                                 'GEN SEQ NO.
-                                txSeq_im.Text = CStr(gen.getSeqNoApp("Select max(Seq) as seqno from tgds_imp_edi Where ReferenceNo = '" & sReferenceNo & "' and tship_dec_no = '" & sItemNo & "' ", "tgds_imp_edi"))
+                                txSeq_im.Text = CStr(gen.getSeqNoApp("Select max(Seq) as seqno from tgds_imp_edi Where ReferenceNo = '" & Replace(sReferenceNo, "'", "''") & "' and tship_dec_no = '" & Replace(sItemNo, "'", "''") & "' ", "tgds_imp_edi"))
 
                                 sql_im = "Insert INTO tgds_imp_edi(ReferenceNo, tship_dec_no, bl_no, mbl_no, ModeofTransport, VesselName, DischargePort, ArrivalDate, ConsineeName, ConsineeCountry"
                                 sql_im &= ", GoodsDesc, Package, PackageUnit, GrossWeight, GrossWeightUnit, NetWeight, NetWeightUnit, Quantity, QuantityUnit, CIFValueForeign"
                                 sql_im &= ", CIFValueBaht, CurrencyCode, ExchangeRate, OriginCountry, ConsigmentCountry, POL, ShedNo, LastEntry,bl_no_ex,Seq)values"
-                                sql_im &= "('" & sReferenceNo & "','" & sItemNo & "','" & blNo & "','" & mblNo & "','" & ModeTran & "','" & Vessel & "','" & Pod & "','" & dtpArrival_im.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','" & cneename & "','" & cneeCn & "'"
-                                sql_im &= ",'" & GoodName & "'," & Pkg & ",'" & PUnit & "'," & GrWt & ",'" & GrUnit & "'," & NWt & ",'" & NUnit & "'," & Qty & ",'" & QUnit & "'," & OrgCIF
-                                sql_im &= "," & CIF_inv & ",'" & Curr & "'," & rate_inv & ",'" & Origin & "','" & destination & "','" & Pol & "','" & shed & "','N','" & txBLNo_ex.Text & "'," & txSeq_im.Text & ")"
-                                chk = Conn.Update_Insert_Delete_Data(sql_im, SqlConn)
+                                sql_im &= "(@ReferenceNo,@tship_dec_no,@bl_no,@mbl_no,@ModeofTransport,@VesselName,@DischargePort,@ArrivalDate,@ConsineeName,@ConsineeCountry"
+                                sql_im &= ",@GoodsDesc,@Package,@PackageUnit,@GrossWeight,@GrossWeightUnit,@NetWeight,@NetWeightUnit,@Quantity,@QuantityUnit,@CIFValueForeign"
+                                sql_im &= ",@CIFValueBaht,@CurrencyCode,@ExchangeRate,@OriginCountry,@ConsigmentCountry,@POL,@ShedNo,'N',@bl_no_ex,@Seq)"
+                                cmdIm.CommandText = sql_im
+                                cmdIm.Parameters.AddWithValue("@Seq", SqlNum(txSeq_im.Text))
+                                chk = cmdIm.ExecuteNonQuery() > 0
 
 
                             ElseIf txSeq_im.Text <> "" Then
 
-                                sql_im = "Update tgds_imp_edi Set bl_no = '" & blNo & "', mbl_no = '" & txMbl_im.Text & "', ModeofTransport = '" & ModeTran & "', VesselName = '" & Vessel & "', DischargePort = '" & Pod & "', ArrivalDate = '" & dtpArrival_im.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "', ConsineeName = '" & cneename & "', ConsineeCountry = '" & cneeCn & "'"
-                                sql_im &= ", GoodsDesc = '" & GoodName & "', Package = " & Pkg & ", PackageUnit = '" & PUnit & "', GrossWeight = " & GrWt & ", GrossWeightUnit = '" & GrUnit & "', NetWeight = " & NWt & ", NetWeightUnit = '" & NUnit & "', Quantity = " & Qty & ", QuantityUnit = '" & QUnit & "',CIFValueForeign = " & OrgCIF & ", CIFValueBaht = " & CIF_inv & ", CurrencyCode = '" & Curr & "', ExchangeRate = " & rate_inv & ",OriginCountry = '" & cbOrigin_im.Text & "', ConsigmentCountry = '" & cbConsignment_im.Text & "', POL = '" & Pol & "', ShedNo = '" & shed & "', bl_no_ex = '" & txBLNo_ex.Text & "'"
-                                sql_im &= " Where ReferenceNo = '" & sReferenceNo & "' and tship_dec_no = '" & sItemNo & "' and Seq = " & txSeq_im.Text
-                                chk = Conn.Update_Insert_Delete_Data(sql_im, SqlConn)
+                                sql_im = "Update tgds_imp_edi Set bl_no = @bl_no, mbl_no = @mbl_no, ModeofTransport = @ModeofTransport, VesselName = @VesselName, DischargePort = @DischargePort, ArrivalDate = @ArrivalDate, ConsineeName = @ConsineeName, ConsineeCountry = @ConsineeCountry"
+                                sql_im &= ", GoodsDesc = @GoodsDesc, Package = @Package, PackageUnit = @PackageUnit, GrossWeight = @GrossWeight, GrossWeightUnit = @GrossWeightUnit, NetWeight = @NetWeight, NetWeightUnit = @NetWeightUnit, Quantity = @Quantity, QuantityUnit = @QuantityUnit,CIFValueForeign = @CIFValueForeign, CIFValueBaht = @CIFValueBaht, CurrencyCode = @CurrencyCode, ExchangeRate = @ExchangeRate,OriginCountry = @OriginCountry, ConsigmentCountry = @ConsigmentCountry, POL = @POL, ShedNo = @ShedNo, bl_no_ex = @bl_no_ex"
+                                sql_im &= " Where ReferenceNo = @ReferenceNo and tship_dec_no = @tship_dec_no and Seq = @Seq"
+                                cmdIm.CommandText = sql_im
+                                cmdIm.Parameters.AddWithValue("@Seq", SqlNum(txSeq_im.Text))
+                                chk = cmdIm.ExecuteNonQuery() > 0
 
                             End If
                             Conn.CloseConnection(SqlConn)
@@ -169,17 +203,42 @@ Partial Public Class frmTranContBLDetail
                             '********************************************************
                             'Export EDI
                             blNo = txBLNo_ex.Text : ModeTran = cbModTran_ex.Text
-                            Vessel = cbVessel_ex.Text.Replace("'", "''") : Pol = txPOL_ex.Text
+                            Vessel = cbVessel_ex.Text : Pol = txPOL_ex.Text
                             Pkg = Replace(txPackage_ex.Text, ",", "") : PUnit = cbPUnit_ex.Text
                             GrWt = Replace(txGross_ex.Text, ",", "") : GrUnit = cbGUnit_ex.Text
                             shed = cbShed_ex.Text
                             NWt = Replace(txNet_ex.Text, ",", "") : NUnit = cbNUnit_ex.Text
                             Qty = txQty_ex.Text : QUnit = cbQUnit_ex.Text
-                            goodsEx = txGoods_ex.Text.Replace("'", "''")
+                            goodsEx = txGoods_ex.Text
                             If NWt = "" Then NWt = "0"
                             If Qty = "" Then Qty = "0"
                             shipname = txShipper_ex.Text : shipCn = cbShipCn_ex.Text
                             SqlConn = Conn.OpenConnection("")
+                            Dim cmdEx As New SqlCommand("", SqlConn)
+                            cmdEx.Parameters.AddWithValue("@ReferenceNo", sReferenceNo)
+                            cmdEx.Parameters.AddWithValue("@tship_dec_no", sItemNo)
+                            cmdEx.Parameters.AddWithValue("@bl_no", blNo)
+                            cmdEx.Parameters.AddWithValue("@mbl_no", txMbl_ex.Text)
+                            cmdEx.Parameters.AddWithValue("@ModeofTransport", ModeTran)
+                            cmdEx.Parameters.AddWithValue("@VesselName", Vessel)
+                            cmdEx.Parameters.AddWithValue("@Voyage", txVoy_ex.Text)
+                            cmdEx.Parameters.AddWithValue("@DepartureDate", dtpDeparture_ex.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture))
+                            cmdEx.Parameters.AddWithValue("@LoadPort", Pol)
+                            cmdEx.Parameters.AddWithValue("@ShipperName", shipname)
+                            cmdEx.Parameters.AddWithValue("@ShipperCountry", shipCn)
+                            cmdEx.Parameters.AddWithValue("@GoodsDesc", goodsEx)
+                            cmdEx.Parameters.AddWithValue("@Package", SqlNum(Pkg))
+                            cmdEx.Parameters.AddWithValue("@PackageUnit", PUnit)
+                            cmdEx.Parameters.AddWithValue("@GrossWeight", SqlNum(GrWt))
+                            cmdEx.Parameters.AddWithValue("@GrossWeightUnit", GrUnit)
+                            cmdEx.Parameters.AddWithValue("@NetWeight", SqlNum(NWt))
+                            cmdEx.Parameters.AddWithValue("@NetWeightUnit", NUnit)
+                            cmdEx.Parameters.AddWithValue("@Quantity", SqlNum(Qty))
+                            cmdEx.Parameters.AddWithValue("@QuantityUnit", QUnit)
+                            cmdEx.Parameters.AddWithValue("@PurchaseCountry", cbPurchase_ex.Text)
+                            cmdEx.Parameters.AddWithValue("@DestinationCountry", cbDestination_ex.Text)
+                            cmdEx.Parameters.AddWithValue("@ShedNo", shed)
+                            cmdEx.Parameters.AddWithValue("@bl_no_im", txBLNo_im.Text)
 
                             '========== START IF CHK BLNO TO CREATE OR UPDATE TGDS_EXP_EDI =============
                             '==========================================================================
@@ -190,17 +249,21 @@ Partial Public Class frmTranContBLDetail
                                 sql_ex = "Insert INTO tgds_exp_edi(ReferenceNo, tship_dec_no, bl_no, mbl_no, ModeofTransport, VesselName, Voyage, DepartureDate, LoadPort, ShipperName, ShipperCountry"
                                 sql_ex &= ", GoodsDesc, Package, PackageUnit, GrossWeight, GrossWeightUnit, NetWeight,NetWeightUnit , Quantity, QuantityUnit"
                                 sql_ex &= ", PurchaseCountry, DestinationCountry, ShedNo, bl_no_im, LastEntry,Seq)values"
-                                sql_ex &= "('" & sReferenceNo & "','" & sItemNo & "','" & blNo & "','" & txMbl_ex.Text & "','" & ModeTran & "','" & Vessel & "','" & txVoy_ex.Text & "','" & dtpDeparture_ex.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','" & Pol & "','" & shipname & "','" & shipCn & "'"
-                                sql_ex &= ",'" & goodsEx & "'," & Pkg & ",'" & PUnit & "'," & GrWt & ",'" & GrUnit & "'," & NWt & ",'" & NUnit & "'," & Qty & ",'" & QUnit & "'"
-                                sql_ex &= ",'" & cbPurchase_ex.Text & "','" & cbDestination_ex.Text & "','" & shed & "','" & txBLNo_im.Text & "','N'," & txSeq_ex.Text & ")"
-                                chk = Conn.Update_Insert_Delete_Data(sql_ex, SqlConn)
+                                sql_ex &= "(@ReferenceNo,@tship_dec_no,@bl_no,@mbl_no,@ModeofTransport,@VesselName,@Voyage,@DepartureDate,@LoadPort,@ShipperName,@ShipperCountry"
+                                sql_ex &= ",@GoodsDesc,@Package,@PackageUnit,@GrossWeight,@GrossWeightUnit,@NetWeight,@NetWeightUnit,@Quantity,@QuantityUnit"
+                                sql_ex &= ",@PurchaseCountry,@DestinationCountry,@ShedNo,@bl_no_im,'N',@Seq)"
+                                cmdEx.CommandText = sql_ex
+                                cmdEx.Parameters.AddWithValue("@Seq", SqlNum(txSeq_ex.Text))
+                                chk = cmdEx.ExecuteNonQuery() > 0
 
                             Else
-                                sql_ex = "Update tgds_exp_edi Set bl_no = '" & blNo & "', mbl_no = '" & txMbl_ex.Text & "', ModeofTransport = '" & ModeTran & "', VesselName = '" & Vessel & "', Voyage = '" & txVoy_ex.Text & "', LoadPort = '" & Pol & "', DepartureDate = '" & dtpDeparture_ex.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "', ShipperName = '" & shipname & "', ShipperCountry = '" & shipCn & "'"
-                                sql_ex &= ", GoodsDesc = '" & goodsEx & "',Package = " & Pkg & ", PackageUnit = '" & PUnit & "', GrossWeight = " & GrWt & ", GrossWeightUnit = '" & GrUnit & "', NetWeight = " & NWt & ", NetWeightUnit = '" & NUnit & "', Quantity = " & Qty & ", QuantityUnit = '" & QUnit & "'"
-                                sql_ex &= ", PurchaseCountry = '" & cbPurchase_ex.Text & "', DestinationCountry = '" & cbDestination_ex.Text & "',ShedNo = '" & shed & "', bl_no_im = '" & txBLNo_im.Text & "' "
-                                sql_ex &= " Where ReferenceNo = '" & sReferenceNo & "' and tship_dec_no = '" & sItemNo & "' and Seq = " & txSeq_ex.Text
-                                chk = Conn.Update_Insert_Delete_Data(sql_ex, SqlConn)
+                                sql_ex = "Update tgds_exp_edi Set bl_no = @bl_no, mbl_no = @mbl_no, ModeofTransport = @ModeofTransport, VesselName = @VesselName, Voyage = @Voyage, LoadPort = @LoadPort, DepartureDate = @DepartureDate, ShipperName = @ShipperName, ShipperCountry = @ShipperCountry"
+                                sql_ex &= ", GoodsDesc = @GoodsDesc,Package = @Package, PackageUnit = @PackageUnit, GrossWeight = @GrossWeight, GrossWeightUnit = @GrossWeightUnit, NetWeight = @NetWeight, NetWeightUnit = @NetWeightUnit, Quantity = @Quantity, QuantityUnit = @QuantityUnit"
+                                sql_ex &= ", PurchaseCountry = @PurchaseCountry, DestinationCountry = @DestinationCountry,ShedNo = @ShedNo, bl_no_im = @bl_no_im "
+                                sql_ex &= " Where ReferenceNo = @ReferenceNo and tship_dec_no = @tship_dec_no and Seq = @Seq"
+                                cmdEx.CommandText = sql_ex
+                                cmdEx.Parameters.AddWithValue("@Seq", SqlNum(txSeq_ex.Text))
+                                chk = cmdEx.ExecuteNonQuery() > 0
 
                             End If
                             '========== END FINISH IF CHK BLNO TO CREATE TGDS_EDI =============
@@ -225,6 +288,11 @@ Partial Public Class frmTranContBLDetail
 
 
     End Sub
+
+    ' A number box's text as its SQL literal was read: invariant point and sign, no group separators.
+    Private Function SqlNum(ByVal value As String) As Decimal
+        Return Decimal.Parse(value, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture)
+    End Function
 
 #End Region
 
