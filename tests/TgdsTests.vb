@@ -245,4 +245,56 @@ Public Class TgdsTests
         Assert.Equal({"A0280ZLT00011", "A0280ZLT00012"}, lines.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString).ToArray())
         Assert.Equal("JOB-ZLTG", App.Query("Select JOBNO from tgds_edi Where ReferenceNo = '" & ref & "'").Rows(0)(0).ToString)
     End Sub
+
+    ' A line's B/L pair keyed in frmTranContBLDetail with apostrophes in the consignee and shipper
+    ' names: saved (insert), reopened from the list, changed and saved again (update).
+    <Fact>
+    Public Sub BillDetailSavesAndReopensNamesWithAnApostrophe()
+        Tship.Arrange()
+        Dim frm = App.OpenFromMenu(Of frmTranContainer)(App.Main.TransToolStripMenuItem)
+        Dim ref = UI.RunGet(Function()
+                                frm.cbTranshipType.Text = "1"
+                                frm.cbIndicator.Text = "28"
+                                frm.txMovement.Text = "3"
+                                Tship.Ctl(Of Button)(frm, "btHSave").PerformClick()
+                                Tship.Ctl(Of TextBox)(frm, "txTranDecNo").Text = "A0280ZLT00031"
+                                frm.txNoBl.Text = "1"
+                                Tship.Ctl(Of Button)(frm, "btSave").PerformClick()
+                                Return frm.txRefno.Text
+                            End Function)
+        Dim reopened As String = ""
+        Tship.Dialog("frmTranContBLDetail", Sub(f)
+                                                Dim t = Sub(name As String, value As String) Tship.Ctl(Of Control)(f, name).Text = value
+                                                t("txBLNo_im", "ZLTBL4-IN") : t("cbModTran_im", "1") : t("cbVessel_im", "ZLT INBOUND")
+                                                t("txPOD", "ZL01") : t("txPOL_im", "SGQZ2") : t("cbShed_im", "ZL01")
+                                                t("txConsignee_im", "O'HARA CONSIGNEE CO") : t("cbCneeCn_im", "TH") : t("txGoods_im", "SILK FABRIC")
+                                                t("txPackage_im", "10") : t("cbPUnit_im", "ZP") : t("txGross_im", "1,250.5") : t("cbGUnit_im", "KGM")
+                                                t("cbOrigin_im", "SG") : t("cbConsignment_im", "TH")
+                                                t("txBLNo_ex", "ZLTBL4-OUT") : t("cbModTran_ex", "1") : t("cbVessel_ex", "ZLT OUTBOUND") : t("txVoy_ex", "V0504")
+                                                t("txPOL_ex", "ZL02") : t("cbShed_ex", "ZL02") : t("txShipper_ex", "ZLT SHIPPER'S PTE") : t("cbShipCn_ex", "SG")
+                                                t("txPackage_ex", "10") : t("cbPUnit_ex", "ZP") : t("txGross_ex", "1250.5") : t("cbGUnit_ex", "KGM")
+                                                t("cbPurchase_ex", "TH") : t("cbDestination_ex", "SG")
+                                                Tship.Ctl(Of Button)(f, "btSave").PerformClick()
+                                                ' Reopened from the list, the names come back as typed; then changed and saved.
+                                                Dim ls = Tship.Ctl(Of ListView)(f, "lsDetail")
+                                                ls.Items(0).Selected = True
+                                                Raise(ls, "Click")
+                                                reopened = Tship.Ctl(Of TextBox)(f, "txConsignee_im").Text & "|" & Tship.Ctl(Of TextBox)(f, "txShipper_ex").Text
+                                                t("txConsignee_im", "D'SOUZA TRADING") : t("txShipper_ex", "L'ETOILE PTE")
+                                                Tship.Ctl(Of Button)(f, "btSave").PerformClick()
+                                                Tship.Ctl(Of Button)(f, "btClose").PerformClick()
+                                            End Sub)
+        ' The saved line is still in the boxes: its B/L detail opens from Detail.
+        UI.ClearMessages()
+        UI.Run(Sub() frm.btFDA.PerformClick())
+        Tship.CheckDialogs()
+        Assert.Equal("Save Data BL Completed | Save Data BL Completed", UI.AllMessages())
+        Assert.Equal("O'HARA CONSIGNEE CO|ZLT SHIPPER'S PTE", reopened)
+        Dim imRow = App.Query("Select * from tgds_imp_edi Where ReferenceNo = '" & ref & "'").Rows(0)
+        Assert.Equal("D'SOUZA TRADING|ZLTBL4-OUT", imRow("ConsineeName").ToString & "|" & imRow("bl_no_ex").ToString)
+        Assert.Equal(1250.5D, CDec(imRow("GrossWeight")))
+        Dim exRow = App.Query("Select * from tgds_exp_edi Where ReferenceNo = '" & ref & "'").Rows(0)
+        Assert.Equal("L'ETOILE PTE|ZLTBL4-IN|" & imRow("Seq").ToString, exRow("ShipperName").ToString & "|" & exRow("bl_no_im").ToString & "|" & exRow("Seq").ToString)
+        UI.Run(Sub() frm.Close())
+    End Sub
 End Class
