@@ -177,37 +177,51 @@ Partial Public Class frmCLIS
                     If cbUNNo.Text <> "" Then vUNText = cbUNNo.Text
                     If cbIMOClass.Text <> "" Then vIMOclass = cbIMOClass.Text
 
-                    vInputValue = "Update baplie_bl_edi Set container_no = '" & txContainerNo.Text & "',container_opt_tax_id = '" & cbOperator.Text & "', conrtainer_opt_branch = '" & txOptBranch.Text _
-                                        & "' ,pol = '" & txPOL.Text & "' ,original_pol = '" & txOrigin.Text & "' , pod = '" & txPOD.Text & "', delivery_place = '" & txDel.Text & "',container_status_seq = '" & txStatus_seq.Text & "',"
+                    vInputValue = "Update baplie_bl_edi Set container_no = @container_no,container_opt_tax_id = @container_opt_tax_id, conrtainer_opt_branch = @conrtainer_opt_branch" _
+                                        & " ,pol = @pol ,original_pol = @original_pol , pod = @pod, delivery_place = @delivery_place,container_status_seq = @container_status_seq,"
 
                     vInputValue = vInputValue _
-                                        & "shed_number = '" & cbShed.Text & "', transit_pod = '" & txTransit.Text _
-                                        & "', final_port = '" & txFinal.Text & "', stowage_position = '" & txStowage.Text _
-                                        & "', second_vessel_callsign = '" & tx2Vessel.Text & "', second_voyage_no = '" & tx2Voy.Text _
-                                        & "', container_sizetype = '" & vSize & "', container_action = '" & vAction _
-                                        & "', status = '" & vCstatus & "', container_type = '" & vCType & "',"
+                                        & "shed_number = @shed_number, transit_pod = @transit_pod" _
+                                        & ", final_port = @final_port, stowage_position = @stowage_position" _
+                                        & ", second_vessel_callsign = @second_vessel_callsign, second_voyage_no = @second_voyage_no" _
+                                        & ", container_sizetype = @container_sizetype, container_action = @container_action" _
+                                        & ", status = @status, container_type = @container_type,"
 
                     vInputValue = vInputValue _
-                                        & "container_material = '" & vMaterial & "', reefer_temperature = '" & txTemperature.Text _
-                                        & "',msg_status = '" & cbTemper.Text & "', overheight = '" & txOverHeight.Text _
-                                        & "', overlength_fore = '" & txOverFore.Text & "', overlength_after = '" & txOverAfter.Text _
-                                        & "', overwidth_right = '" & txOverRight.Text & "', overwidth_left = '" & txOverLeft.Text _
-                                        & "', seal_no = '" & txEseal.Text & "', un_number = '" & vUNText & "', imo_class = '" & vIMOclass _
-                                        & "', commodity_name = '" & txCommodity.Text & "', "
+                                        & "container_material = @container_material, reefer_temperature = @reefer_temperature" _
+                                        & ",msg_status = @msg_status, overheight = @overheight" _
+                                        & ", overlength_fore = @overlength_fore, overlength_after = @overlength_after" _
+                                        & ", overwidth_right = @overwidth_right, overwidth_left = @overwidth_left" _
+                                        & ", seal_no = @seal_no, un_number = @un_number, imo_class = @imo_class" _
+                                        & ", commodity_name = @commodity_name, "
 
                     vInputValue = vInputValue _
-                                        & "gwt = " & gen.FormatNumber(txGross.Text, "2") & ", wt_unit = '" & cbGUnit.Text _
-                                        & "', freetext_remark = '" & txRemark.Text & "', last_user = '" & sLoginUser _
-                                        & "', last_update = getdate(), container_length = '" & conLenToCode(cbLen.Text, 1) & "', container_height = '" & conHighToCode(cbHigh.Text, txW.Text, 1) & "', container_weight = '" & txW.Text & "', container_size = '" & cbISOType.Text _
-                                        & "',cnee_name = '" & txCnee.Text & "'"
+                                        & "gwt = @gwt, wt_unit = @wt_unit" _
+                                        & ", freetext_remark = @freetext_remark, last_user = @last_user" _
+                                        & ", last_update = getdate(), container_length = @container_length, container_height = @container_height, container_weight = @container_weight, container_size = @container_size" _
+                                        & ",cnee_name = @cnee_name"
 
                     vInputValue = vInputValue _
-                                        & " where reference_no = '" & txRefNo.Text & "' and container_no = '" & txContainerNo_old.Text & "'"
+                                        & " where reference_no = @reference_no and container_no = @container_no_old"
 
 
                     SqlConn = Conn.OpenConnection("")
 
-                    vInterim = Conn.Update_Insert_Delete_Data(vInputValue, SqlConn)
+                    Dim cmdUpdate As New System.Data.SqlClient.SqlCommand(vInputValue, SqlConn)
+                    With cmdUpdate.Parameters
+                        .AddWithValue("@container_no", txContainerNo.Text) : .AddWithValue("@container_opt_tax_id", cbOperator.Text) : .AddWithValue("@conrtainer_opt_branch", txOptBranch.Text)
+                        .AddWithValue("@pol", txPOL.Text) : .AddWithValue("@original_pol", txOrigin.Text) : .AddWithValue("@pod", txPOD.Text) : .AddWithValue("@delivery_place", txDel.Text) : .AddWithValue("@container_status_seq", txStatus_seq.Text)
+                        .AddWithValue("@shed_number", cbShed.Text) : .AddWithValue("@transit_pod", txTransit.Text) : .AddWithValue("@final_port", txFinal.Text) : .AddWithValue("@stowage_position", txStowage.Text)
+                        .AddWithValue("@second_vessel_callsign", tx2Vessel.Text) : .AddWithValue("@second_voyage_no", tx2Voy.Text) : .AddWithValue("@container_sizetype", vSize) : .AddWithValue("@container_action", vAction)
+                        .AddWithValue("@status", vCstatus) : .AddWithValue("@container_type", vCType) : .AddWithValue("@container_material", vMaterial) : .AddWithValue("@reefer_temperature", txTemperature.Text)
+                        .AddWithValue("@msg_status", cbTemper.Text) : .AddWithValue("@overheight", txOverHeight.Text) : .AddWithValue("@overlength_fore", txOverFore.Text) : .AddWithValue("@overlength_after", txOverAfter.Text)
+                        .AddWithValue("@overwidth_right", txOverRight.Text) : .AddWithValue("@overwidth_left", txOverLeft.Text) : .AddWithValue("@seal_no", txEseal.Text) : .AddWithValue("@un_number", vUNText) : .AddWithValue("@imo_class", vIMOclass)
+                        .AddWithValue("@commodity_name", txCommodity.Text) : .AddWithValue("@gwt", CDec(gen.FormatNumber(txGross.Text, "2"))) : .AddWithValue("@wt_unit", cbGUnit.Text)
+                        .AddWithValue("@freetext_remark", txRemark.Text) : .AddWithValue("@last_user", "" & sLoginUser) : .AddWithValue("@container_length", "" & conLenToCode(cbLen.Text, 1))
+                        .AddWithValue("@container_height", "" & conHighToCode(cbHigh.Text, txW.Text, 1)) : .AddWithValue("@container_weight", txW.Text) : .AddWithValue("@container_size", cbISOType.Text) : .AddWithValue("@cnee_name", txCnee.Text)
+                        .AddWithValue("@reference_no", txRefNo.Text) : .AddWithValue("@container_no_old", txContainerNo_old.Text)
+                    End With
+                    vInterim = cmdUpdate.ExecuteNonQuery() > 0
 
 
                     If vInterim = True Then
