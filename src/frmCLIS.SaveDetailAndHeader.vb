@@ -100,18 +100,29 @@ Partial Public Class frmCLIS
                                         & "container_material, reefer_temperature, msg_status, overheight, overlength_fore, overlength_after, overwidth_right, overwidth_left, seal_no, un_number, imo_class, commodity_name, " _
                                         & "gwt, wt_unit, freetext_remark, last_user, last_update, last_entry, label_status, active_status,container_length,container_height,container_weight,container_size, label_status_bkk, label_status_lcb, label_status_md,label_status_b2b,container_status_seq,cnee_name" _
                                         & ")values" _
-                                        & "(" & vSeq.ToString & "," & vSeq.ToString & ",'" & vRefno & "','" & txVoy.Text & "','" & txCallsign.Text & "','" _
-                                        & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','1','" _
-                                        & txContainerNo.Text & "','" & cbOperator.Text & "','" & txOptBranch.Text & "','" & txPOL.Text & "','" & txOrigin.Text & "','" & txPOD.Text & "','" & txDel.Text & "','" _
-                                        & cbShed.Text & "','" & txTransit.Text & "','" & txFinal.Text & "','" & txStowage.Text & "','" & tx2Vessel.Text & "','" & tx2Voy.Text & "','" & vSize & "','" & vAction & "','" _
-                                        & vCstatus & "','" & vCType & "','" & vMaterial & "','" & txTemperature.Text & "','" & cbTemper.Text & "','" & txOverHeight.Text & "','" & txOverFore.Text & "','" & txOverAfter.Text & "','" _
-                                        & txOverRight.Text & "','" & txOverLeft.Text & "','" & txEseal.Text & "','" & vUNNo & "','" & vIMOclass & "','" & txCommodity.Text & "'," _
-                                        & gen.FormatNumber(txGross.Text, "2") & ",'" & cbGUnit.Text & "','" & txRemark.Text & "','" & sLoginUser & "',getdate(),'N','N','Y','" _
-                                        & conLenToCode(cbLen.Text, 1) & "','" & conHighToCode(cbHigh.Text, txW.Text, 1) & "','" & txW.Text & "','" & cbISOType.Text & "','N','N','N','N','" & txStatus_seq.Text & "','" & txCnee.Text & "')"
+                                        & "(@seq_no,@priority_no,@reference_no,@voyage,@callsign," _
+                                        & "@arrival_date,'1'," _
+                                        & "@container_no,@container_opt_tax_id,@conrtainer_opt_branch,@pol,@original_pol,@pod,@delivery_place," _
+                                        & "@shed_number,@transit_pod,@final_port,@stowage_position,@second_vessel_callsign,@second_voyage_no,@container_sizetype,@container_action," _
+                                        & "@status,@container_type,@container_material,@reefer_temperature,@msg_status,@overheight,@overlength_fore,@overlength_after," _
+                                        & "@overwidth_right,@overwidth_left,@seal_no,@un_number,@imo_class,@commodity_name," _
+                                        & "@gwt,@wt_unit,@freetext_remark,@last_user,getdate(),'N','N','Y'," _
+                                        & "@container_length,@container_height,@container_weight,@container_size,'N','N','N','N',@container_status_seq,@cnee_name)"
 
                     SqlConn = Conn.OpenConnection("")
 
-                    vInterim = Conn.Update_Insert_Delete_Data(vInputValue, SqlConn)
+                    Dim cmdInsert As New System.Data.SqlClient.SqlCommand(vInputValue, SqlConn)
+                    With cmdInsert.Parameters
+                        .AddWithValue("@seq_no", vSeq) : .AddWithValue("@priority_no", vSeq) : .AddWithValue("@reference_no", vRefno) : .AddWithValue("@voyage", txVoy.Text) : .AddWithValue("@callsign", txCallsign.Text)
+                        .AddWithValue("@arrival_date", dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture))
+                        .AddWithValue("@container_no", txContainerNo.Text) : .AddWithValue("@container_opt_tax_id", cbOperator.Text) : .AddWithValue("@conrtainer_opt_branch", txOptBranch.Text) : .AddWithValue("@pol", txPOL.Text) : .AddWithValue("@original_pol", txOrigin.Text) : .AddWithValue("@pod", txPOD.Text) : .AddWithValue("@delivery_place", txDel.Text)
+                        .AddWithValue("@shed_number", cbShed.Text) : .AddWithValue("@transit_pod", txTransit.Text) : .AddWithValue("@final_port", txFinal.Text) : .AddWithValue("@stowage_position", txStowage.Text) : .AddWithValue("@second_vessel_callsign", tx2Vessel.Text) : .AddWithValue("@second_voyage_no", tx2Voy.Text) : .AddWithValue("@container_sizetype", vSize) : .AddWithValue("@container_action", vAction)
+                        .AddWithValue("@status", vCstatus) : .AddWithValue("@container_type", vCType) : .AddWithValue("@container_material", vMaterial) : .AddWithValue("@reefer_temperature", txTemperature.Text) : .AddWithValue("@msg_status", cbTemper.Text) : .AddWithValue("@overheight", txOverHeight.Text) : .AddWithValue("@overlength_fore", txOverFore.Text) : .AddWithValue("@overlength_after", txOverAfter.Text)
+                        .AddWithValue("@overwidth_right", txOverRight.Text) : .AddWithValue("@overwidth_left", txOverLeft.Text) : .AddWithValue("@seal_no", txEseal.Text) : .AddWithValue("@un_number", vUNNo) : .AddWithValue("@imo_class", vIMOclass) : .AddWithValue("@commodity_name", txCommodity.Text)
+                        .AddWithValue("@gwt", CDec(gen.FormatNumber(txGross.Text, "2"))) : .AddWithValue("@wt_unit", cbGUnit.Text) : .AddWithValue("@freetext_remark", txRemark.Text) : .AddWithValue("@last_user", "" & sLoginUser)
+                        .AddWithValue("@container_length", "" & conLenToCode(cbLen.Text, 1)) : .AddWithValue("@container_height", "" & conHighToCode(cbHigh.Text, txW.Text, 1)) : .AddWithValue("@container_weight", txW.Text) : .AddWithValue("@container_size", cbISOType.Text) : .AddWithValue("@container_status_seq", txStatus_seq.Text) : .AddWithValue("@cnee_name", txCnee.Text)
+                    End With
+                    vInterim = cmdInsert.ExecuteNonQuery() > 0
                     Conn.CloseConnection(SqlConn)
 
                     txStatus.Text = "New"
