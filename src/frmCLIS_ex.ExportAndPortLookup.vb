@@ -278,8 +278,8 @@ Partial Public Class frmCLIS_ex
                             Kill(sFile)
                             Exit Sub
                         End If
-                        If txProcessing.Text = "23" Then
-                            If sPos = "" Then
+                        If sProcess = "23" Then
+                            If Trim(sPos) = "" Then
                                 MsgBox("Container No : " & sCont_No & " Processing Indicator เป็น Import กรุณาใส่ค่า Stowage Position ก่อน Export Data ")
                                 Kill(sFile)
                                 Exit Sub
