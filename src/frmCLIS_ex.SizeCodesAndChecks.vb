@@ -302,8 +302,8 @@ Partial Public Class frmCLIS_ex
     End Sub
 
     Private Sub txStowage_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txStowage.Leave
-        ' Only processing code "23" requires a stowage position; other codes pass without a check.
-        If txProcessing.Text = "23" Then '---------------------ขาเข้า-----------------------
+        ' Only an import (IMPORT, processing code 23) requires a stowage position; others pass without a check.
+        If UCase(txProcessing.Text) = "IMPORT" Then '---------------------ขาเข้า-----------------------
             If Len(Trim(txStowage.Text)) <= 0 Then
                 MsgBox("ข้อมูลขาเข้า ต้องป้อน Stowage Position ด้วย")
                 SelectAgain(txStowage)
