@@ -182,15 +182,18 @@ Public Class ClisTests
         Dim refNo = SaveHeader(f, arrival, "C303S")
         EnterContainer(f, "ZLCU3030101", TwoRacks)
 
-        ' Edit: the container picked, its remark changed, Save; both racks are kept.
+        ' Edit: the container picked, its remark and seal (with an apostrophe) changed, Save; both
+        ' racks are kept.
         UI.ClearMessages()
         UI.Run(Sub()
                    ClickRow(Lv(f, "lsCLIS"), 1, "ZLCU3030101")
                    Ctl(f, "txRemark").Text = "KEEP DRY"
+                   Ctl(f, "txEseal").Text = "O'SEAL 303"
                    Click(f, "btSave")
                End Sub)
         Assert.Contains("Save Detail Success", UI.AllMessages())
         Assert.Equal("KEEP DRY", Scalar("Select freetext_remark From baplie_bl_edi Where reference_no = '" & refNo & "'"))
+        Assert.Equal("O'SEAL 303", Scalar("Select seal_no From baplie_bl_edi Where reference_no = '" & refNo & "'"))
         Assert.Equal("2", Scalar("Select count(*) From baplie_rack_det Where reference_no = '" & refNo & "'"))
 
         ' "...." beside Receive Control No.: a vessel schedule picked, its control number taken; and
