@@ -41,8 +41,8 @@ Public Class ClisTests
     End Function
 
     ' One container as a person enters it: Add, operator, ports, shed, stowage, size type, status,
-    ' weight, then its racks in Rack Detail (number, weight, description, Add each); Save.
-    Private Sub EnterContainer(ByVal f As Form, ByVal cont As String, ByVal racks As String()())
+    ' weight, a seal when given, then its racks in Rack Detail (number, weight, description, Add each); Save.
+    Private Sub EnterContainer(ByVal f As Form, ByVal cont As String, ByVal racks As String()(), Optional ByVal seal As String = "")
         UI.ClearMessages()
         UI.Run(Sub()
                    Click(f, "btAdd")
@@ -60,6 +60,7 @@ Public Class ClisTests
                    TypeAndLeave(Ctl(f, "txGross"), "12345.67")
                    Ctl(f, "cbGUnit").Text = "KGM"
                    Ctl(f, "txCommodity").Text = "CANNED TUNA"
+                   If seal <> "" Then Ctl(f, "txEseal").Text = seal
                    Click(f, "btRackDetail")
                    For Each r In racks
                        If r.Length = 1 Then
@@ -92,10 +93,11 @@ Public Class ClisTests
         Assert.Equal(AGENT_TAX, h.Rows(0)("shipagent_tax_id").ToString())
         Assert.Equal("Y", Scalar("Select baplie_tran From vessel_edi Where seq_no = 900301"))
 
-        EnterContainer(f, "ZLCU3010101", TwoRacks)
+        EnterContainer(f, "ZLCU3010101", TwoRacks, "O'SEAL 301")
         Dim c = App.Query("Select * From baplie_bl_edi Where reference_no = '" & refNo & "'")
         Assert.Equal(1, c.Rows.Count)
         Assert.Equal("ZLCU3010101", c.Rows(0)("container_no").ToString())
+        Assert.Equal("O'SEAL 301", c.Rows(0)("seal_no").ToString())
         Assert.Equal("Z", c.Rows(0)("status").ToString())
         Assert.Equal("45G1", c.Rows(0)("container_sizetype").ToString())
         Assert.Equal(12345.67D, CDec(c.Rows(0)("gwt")))
