@@ -490,4 +490,36 @@ Public Class ClisTests
         Assert.Equal("ZLCU3090101", Scalar("Select container_no From baplie_bl_edi Where reference_no = '" & copyRef & "'"))
         UI.Run(Sub() x.Close())
     End Sub
+
+    ' The export form on an import vessel (IMPORT, as the vessel picker lists the indicator the import
+    ' side last set): Export stops, with no file, at a container with a blank stowage position, and
+    ' leaving that position blank is refused, as on the import form (issue 43, find 25).
+    <Fact>
+    Public Sub ExportClisOnAnImportStopsAtABlankStowagePosition()
+        Dim arrival As New Date(2031, 6, 20, 6, 0, 0)
+        Arrange("ZLCL10", 900310, "C310S", arrival, "23")
+        Dim x = App.OpenFromMenu(Of frmCLIS_ex)(App.Main.ContainerListToolStripMenuItem2)
+        sProcessing = "23"
+        Dim refNo = SaveHeader(x, arrival, "C310S")
+        Assert.Equal("IMPORT", UI.RunGet(Function() Ctl(x, "txProcessing").Text))
+        EnterContainer(x, "ZLCU3100101", New String()() {})
+        App.Exec("Update baplie_bl_edi Set stowage_position = '' Where reference_no = '" & refNo & "'")
+        Dim flat = FlatFile("baplie_xml_file")
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   Tick(Lv(x, "lsCLIS"), 1, "ZLCU3100101")
+                   Click(x, "btExport")
+               End Sub)
+        Assert.Contains("Stowage Position", UI.AllMessages())
+        Assert.DoesNotContain("Export File Complete", UI.AllMessages())
+        Assert.False(IO.File.Exists(flat))
+
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   TypeAndLeave(Ctl(x, "txStowage"), "")
+                   Ctl(x, "txStowage").Text = "0120304"
+               End Sub)
+        Assert.Contains("ข้อมูลขาเข้า ต้องป้อน Stowage Position ด้วย", UI.AllMessages())
+        UI.Run(Sub() x.Close())
+    End Sub
 End Class
