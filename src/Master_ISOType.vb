@@ -62,7 +62,7 @@ Public Class Master_ISOType
         Catch ex As Exception
             Conn.CloseConnection(sqlConn)
         End Try
-
+        flagImport = False
     End Sub
 
     Private Sub btn_browe_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_browe.Click
