@@ -199,13 +199,21 @@ Public Class Master_ISOType
             ' Every imported row is in the Added state and becomes an insert through the ISOType
             ' adapter.
             If flagImport = True Then
+                Dim tr As SqlTransaction = Nothing
                 Try
                     sqlConn = Conn.OpenConnection("")
-                    Conn.Update_Insert_Delete_Data(strsql, sqlConn)
+                    tr = sqlConn.BeginTransaction()
+                    Dim cmdDelete As New SqlCommand(strsql, sqlConn, tr)
+                    cmdDelete.ExecuteNonQuery()
+                    ' A refused insert undoes the delete with it.
+                    sSQLda.SelectCommand.Connection = sqlConn
+                    sSQLda.SelectCommand.Transaction = tr
                     sSQLda.Update(changes.Tables("Customer"))
+                    tr.Commit()
                     Conn.CloseConnection(sqlConn)
                     MsgBox("Update Success")
                 Catch xSql As SqlException
+                    If tr IsNot Nothing Then tr.Rollback()
                     Dim strError As String = ""
 
                     ' Messages are chosen by matching text in the SQL Server error message.
