@@ -139,13 +139,21 @@ Public Class Master_country
             ' An import replaces the whole country table: all rows are deleted first, then the
             ' imported rows are inserted.
             If flagImport = True Then
+                Dim tr As SqlTransaction = Nothing
                 Try
                     SqlConn = Conn.OpenConnection("")
-                    Conn.Update_Insert_Delete_Data(strsqlD, SqlConn)
+                    tr = SqlConn.BeginTransaction()
+                    Dim cmdDelete As New SqlCommand(strsqlD, SqlConn, tr)
+                    cmdDelete.ExecuteNonQuery()
+                    ' A refused insert undoes the delete with it.
+                    sSQLda.SelectCommand.Connection = SqlConn
+                    sSQLda.SelectCommand.Transaction = tr
                     sSQLda.Update(changes.Tables("Customer"))
+                    tr.Commit()
                     Conn.CloseConnection(SqlConn)
                     MsgBox("Update Success", MsgBoxStyle.OkOnly)
                 Catch exSql As SqlException
+                    If tr IsNot Nothing Then tr.Rollback()
                     Dim ErrorMessage As String = ""
                     ' Errors are classified by searching the SQL Server message text for keywords.
                     If InStr(UCase(exSql.Message), "DUPLICATE", CompareMethod.Text) > 0 Then
