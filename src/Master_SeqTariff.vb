@@ -404,6 +404,7 @@ Public Class Master_SeqTariff
         End If
         sSQLrec.Clear()
         Set_DataGrid()
+        flagImport = False
         txt_filename.Text = ""
     End Sub
 
