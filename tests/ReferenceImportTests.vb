@@ -230,4 +230,52 @@ Public Class ReferenceImportTests
         Import(Of Master_Province)(App.Main.ProvinceToolStripMenuItem, "", Path.Combine(Path.GetTempPath(), "zl-p7-none", "REFPRVDWL.TXT"), False)
         Assert.Equal({"77|P7 KEEP"}, Rows("select PROVINCE, DESCR from RFPROVINCE"))
     End Sub
+
+    ' As RefusedImportSaveKeepsTheTable, for the ISO types (a code twice, in another case) and the
+    ' countries (a code twice) (issue 43, find 12).
+    <Fact>
+    Public Sub RefusedIsoTypeAndCountryImportSavesKeepTheTables()
+        App.Exec("delete from ISOType")
+        App.Exec("insert into ISOType (ISOType_Code, ISOType_Desc) values ('Z9', 'KEEP')")
+        Dim iso = Chosen("ISOTYPE.TXT")
+        File.WriteAllLines(iso, File.ReadAllLines(iso).Concat({"22g0GENERAL - LOWER CASE"}))
+        Assert.Contains("Duplicate", Import(Of Master_ISOType)(App.Main.ISOTypeToolStripMenuItem, "", iso, popup:=False))
+        Assert.Equal({"Z9|KEEP"}, Rows("select ISOType_Code, ISOType_Desc from ISOType"))
+        App.Exec("delete from country")
+        App.Exec("insert into country (country_code, country_name) values ('ZZ', 'KEEP')")
+        Dim icc = Chosen("REFICC.TXT")
+        File.WriteAllLines(icc, File.ReadAllLines(icc).Concat(File.ReadAllLines(icc).Take(1)))
+        Assert.Contains("Duplicate", Import(Of Master_country)(App.Main.CountryToolStripMenuItem, "", icc))
+        Assert.Equal({"ZZ|KEEP"}, Rows("select country_code, country_name from country"))
+    End Sub
+
+    ' After an import is saved, a grid edit saved next is stored as an edit: not as a second import
+    ' that empties the ISO types, nor dropped from the tariff sequences (issue 43, find 15).
+    <Fact>
+    Public Sub EditAfterImportSaveIsStored()
+        Dim iso = Chosen("ISOTYPE.TXT")
+        Dim frm = App.OpenFromMenu(Of Master_ISOType)(App.Main.ISOTypeToolStripMenuItem)
+        UI.Run(Sub()
+                   frm.txt_filename.Text = iso
+                   frm.btn_Import.PerformClick()
+                   frm.btn_Csave.PerformClick()
+                   CType(frm.DG_ISOType.DataSource, DataTable).Select("ISOType_Code = 'G0'")(0)("ISOType_Desc") = "P43 EDITED"
+                   frm.btn_Csave.PerformClick()
+                   frm.Close()
+               End Sub)
+        Assert.Equal({"G0|P43 EDITED", "G1|GENERAL - PASSIVE VENTS AT UPPER PART", "R0|THERMAL - MECHANICALLY REFRIGERATED", "U1|OPEN TOP - REMOVABLE TOP MEMBERS"},
+                     Rows("select ISOType_Code, ISOType_Desc from ISOType order by ISOType_Code"))
+        Dim zip = Chosen("REFDRT.ZIP")
+        Dim seq = App.OpenFromMenu(Of Master_SeqTariff)(App.Main.TariffSeqToolStripMenuItem)
+        UI.Run(Sub()
+                   seq.txt_filename.Text = zip
+                   seq.btn_Import.PerformClick()
+                   seq.btn_Csave.PerformClick()
+                   CType(seq.DG_ISOType.DataSource, DataTable).Select("TAR_SE = '00002'")(0)("ANN_REMARK") = "P43 EDITED"
+                   seq.btn_Csave.PerformClick()
+                   seq.Close()
+               End Sub)
+        Assert.Equal({"00001|PURE-BRED BREEDING HORSES", "00001|DOGFISH AND OTHER SHARKS", "00002|P43 EDITED", "00001|TELEPHONES FOR CELLULAR NETWORKS"},
+                     Rows("select TAR_SE, ANN_REMARK from REFDRT order by TAR_CL, TAR_SE"))
+    End Sub
 End Class
