@@ -163,19 +163,26 @@ Public Class Master_ContSizeType
         changes = sSQLrec.GetChanges()
         If changes IsNot Nothing Then
             If Me.flagImport = True Then
+                Dim tr As SqlTransaction = Nothing
                 Try
 
                     SqlConn = Conn.OpenConnection("")
+                    tr = modGParam.SqlConn.BeginTransaction()
 
-                    Call Conn.Update_Insert_Delete_Data(sSQLC, modGParam.SqlConn)
+                    Dim cmdDelete As New SqlCommand(sSQLC, modGParam.SqlConn, tr)
+                    cmdDelete.ExecuteNonQuery()
 
                     ' Updating the copy leaves every row Added after a refused save, so the next Save
-                    ' deletes the table again and sends the whole list.
+                    ' deletes the table again and sends the whole list; the delete is undone with it.
+                    sSQLda.SelectCommand.Connection = modGParam.SqlConn
+                    sSQLda.SelectCommand.Transaction = tr
                     sSQLda.Update(changes.Tables("Customer"))
+                    tr.Commit()
 
                     Conn.CloseConnection(modGParam.SqlConn)
                     MsgBox("Update Success")
                 Catch exSQL As SqlException
+                    If tr IsNot Nothing Then tr.Rollback()
                     Dim strErrorMessage As String = ""
                     If InStr(UCase(exSQL.Message), "DUPLICATE", CompareMethod.Text) > 0 Then
                         strErrorMessage = "มีข้อมูล Duplicate ไม่สามารถบันทึกได้"
