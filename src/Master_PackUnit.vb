@@ -157,13 +157,20 @@ Public Class Master_PackUnit
         changes = sSQLrec.GetChanges()
         If Not (changes Is Nothing) Then
             If flagImport = True Then
+                Dim tr As SqlTransaction = Nothing
                 Try
                     modGParam.SqlConn = Conn.OpenConnection("")
-                    Conn.Update_Insert_Delete_Data(strDelete, modGParam.SqlConn)
+                    tr = modGParam.SqlConn.BeginTransaction()
+                    Dim cmdDelete As New SqlCommand(strDelete, modGParam.SqlConn, tr)
+                    cmdDelete.ExecuteNonQuery()
+                    sSQLda.SelectCommand.Connection = modGParam.SqlConn
+                    sSQLda.SelectCommand.Transaction = tr
                     sSQLda.Update(changes.Tables("Customer"))
+                    tr.Commit()
                     Conn.CloseConnection(modGParam.SqlConn)
                     MsgBox("Update Success")
                 Catch Oex As SqlException
+                    If tr IsNot Nothing Then tr.Rollback()
                     Dim Merr As String = ""
                     If InStr(UCase(Oex.Message), "DUPLICATE", vbTextCompare) > 0 Then
                         Merr = "มีข้อมูล Duplicate ไม่สามารถบันทึกได้"
