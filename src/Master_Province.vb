@@ -131,7 +131,7 @@ Public Class Master_Province
         Dim cb As SqlCommandBuilder
         Dim sSQL As String = ""
         ' With an import pending, every RFPROVINCE row is deleted before the imported rows are
-        ' inserted, so the file replaces the whole table.
+        ' inserted, so the file replaces the whole table; a refused insert undoes the delete.
         sSQL = "delete from RFPROVINCE"
         cb = New SqlCommandBuilder(sSQLda)
 
@@ -140,17 +140,24 @@ Public Class Master_Province
         changes = sSQLrec.GetChanges
         If changes IsNot Nothing Then
             If flagImport = True Then
+                Dim tr As SqlTransaction = Nothing
                 Try
                     SqlConn = Conn.OpenConnection("")
+                    tr = SqlConn.BeginTransaction()
                     ' Update Data Has Delete
-                    Conn.Update_Insert_Delete_Data(sSQL, SqlConn)
+                    Dim cmdDelete As New SqlCommand(sSQL, SqlConn, tr)
+                    cmdDelete.ExecuteNonQuery()
                     ' Imported rows are all newly added, so this call only issues inserts, built
-                    ' from the columns of the RFPROVINCE select.
+                    ' from the columns of the RFPROVINCE select, in the same transaction as the delete.
+                    sSQLda.SelectCommand.Connection = SqlConn
+                    sSQLda.SelectCommand.Transaction = tr
                     sSQLda.Update(changes.Tables("Customer"))
+                    tr.Commit()
                     Conn.CloseConnection(SqlConn)
                     MsgBox("Update Success")
 
                 Catch SQLE As SqlException
+                    If tr IsNot Nothing Then tr.Rollback()
                     Dim msg As String = ""
 
                     ' Matches on SQL Server message text, ignoring case, to choose a message for
