@@ -183,17 +183,24 @@ Public Class Master_RTCPort
 
             If flagImport Then
                 PopupWait.Show()
+                Dim tr As SqlTransaction = Nothing
                 Try
                     SqlConn = Conn.OpenConnection("")
+                    tr = SqlConn.BeginTransaction()
 
                     ' Every port row is deleted before the imported rows are inserted, so the
-                    ' table ends up holding only the imported set.
-                    Conn.Update_Insert_Delete_Data(sdel_file, SqlConn)
+                    ' table ends up holding only the imported set; a refused insert undoes both.
+                    Dim cmdDelete As New SqlCommand(sdel_file, SqlConn, tr)
+                    cmdDelete.ExecuteNonQuery()
+                    sSQLda.SelectCommand.Connection = SqlConn
+                    sSQLda.SelectCommand.Transaction = tr
                     sSQLda.Update(changes.Tables("RTC"))
+                    tr.Commit()
                     Conn.CloseConnection(SqlConn)
                     MsgBox("Update Success")
 
                 Catch ex As SqlClient.SqlException
+                    If tr IsNot Nothing Then tr.Rollback()
                     Dim sMsgError As String = ""
 
                     ' The SQL Server error text is matched by keyword to pick the message shown to
