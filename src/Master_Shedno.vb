@@ -174,20 +174,27 @@ Public Class Master_Shedno
         If Not (changes Is Nothing) Then
             If flagImport = True Then
                 'This is the first time to import data from file. Case of replace all old data with these data.
+                Dim tr As SqlClient.SqlTransaction = Nothing
                 Try
                     SqlConn = Conn.OpenConnection("")
+                    tr = SqlConn.BeginTransaction()
 
                     'Delete old data
-                    Conn.Update_Insert_Delete_Data(strDel, SqlConn)
+                    Dim cmdDelete As New SqlClient.SqlCommand(strDel, SqlConn, tr)
+                    cmdDelete.ExecuteNonQuery()
 
-                    'Insert new data
+                    'Insert new data, in the same transaction as the delete
+                    sSQLda.SelectCommand.Connection = SqlConn
+                    sSQLda.SelectCommand.Transaction = tr
                     sSQLda.Update(changes.Tables("RTC"))
+                    tr.Commit()
 
                     Conn.CloseConnection(SqlConn)
 
                     MsgBox("Update Success")
 
                 Catch ex2 As SqlClient.SqlException
+                    If tr IsNot Nothing Then tr.Rollback()
                     Dim errstr As String
 
                     errstr = ""
