@@ -159,17 +159,25 @@ Public Class Master_Unit
             ' flagImport selects replace-all from the imported table, or only the grid edits to
             ' tblUnit.
             If flagImport = True Then
+                Dim tr As SqlTransaction = Nothing
                 Try
                     SqlConn = Conn.OpenConnection("")
+                    tr = SqlConn.BeginTransaction()
                     ' The whole unit table is deleted first. Every imported row is in the Added
                     ' state, so the Update below inserts them all, and the import replaces the
-                    ' list rather than merging with it.
-                    Conn.Update_Insert_Delete_Data(STRSql, SqlConn)
+                    ' list rather than merging with it. Both run in one transaction, so a refused
+                    ' insert undoes the delete.
+                    Dim cmdDelete As New SqlCommand(STRSql, SqlConn, tr)
+                    cmdDelete.ExecuteNonQuery()
+                    sSQLda.SelectCommand.Connection = SqlConn
+                    sSQLda.SelectCommand.Transaction = tr
                     sSQLda.Update(changes.Tables("Customer"))
+                    tr.Commit()
                     Conn.CloseConnection(SqlConn)
                     MsgBox("Update Success")
 
                 Catch ex As SqlException
+                    If tr IsNot Nothing Then tr.Rollback()
                     Dim msg As String = ""
                     ' The message shown is chosen from the text of the server's error message.
                     If InStr(UCase(ex.Message), "DUPLICATE", CompareMethod.Text) > 0 Then
