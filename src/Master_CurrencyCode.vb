@@ -178,16 +178,23 @@ Public Class Master_CurrencyCode
             ' Import path: every row of the imported table is in the Added state, so after the
             ' delete the adapter inserts the whole list.
             If flagImport = True Then
+                Dim tr As SqlClient.SqlTransaction = Nothing
                 Try
 
                     SqlConn = Conn.OpenConnection("")
-                    Conn.Update_Insert_Delete_Data(strDelete, SqlConn)
+                    tr = SqlConn.BeginTransaction()
+                    Dim cmdDelete As New SqlClient.SqlCommand(strDelete, SqlConn, tr)
+                    cmdDelete.ExecuteNonQuery()
                     ' Updating the copy leaves every row Added after a refused save, so the next Save
-                    ' deletes the table again and sends the whole list.
+                    ' deletes the table again and sends the whole list; the delete is undone with it.
+                    sSQLda.SelectCommand.Connection = SqlConn
+                    sSQLda.SelectCommand.Transaction = tr
                     sSQLda.Update(changes.Tables("Customer"))
+                    tr.Commit()
                     Conn.CloseConnection(SqlConn)
                     MsgBox("Update Success")
                 Catch ex As SqlClient.SqlException
+                    If tr IsNot Nothing Then tr.Rollback()
                     Dim strErr_Msg As String = ""
 
                     ' The error kind is found by searching the SQL Server message text.
