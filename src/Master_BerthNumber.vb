@@ -193,17 +193,24 @@ Public Class Master_BerthNumber
 
         If Not (changes Is Nothing) Then
             If Me.flagImport = True Then
+                Dim tr As SqlTransaction = Nothing
                 Try
                     SqlConn = Conn.OpenConnection("")
-                    Conn.Update_Insert_Delete_Data(sql, SqlConn)
+                    tr = SqlConn.BeginTransaction()
+                    Dim cmdDelete As New SqlCommand(sql, SqlConn, tr)
+                    cmdDelete.ExecuteNonQuery()
                     ' Updating the copy leaves every row Added after a refused save, so the next Save
-                    ' deletes the table again and sends the whole list.
+                    ' deletes the table again and sends the whole list; the delete is undone with it.
+                    sSQLda.SelectCommand.Connection = SqlConn
+                    sSQLda.SelectCommand.Transaction = tr
                     sSQLda.Update(changes.Tables("Customer"))
+                    tr.Commit()
 
                     Conn.CloseConnection(SqlConn)
                     MsgBox("Update Success")
 
                 Catch ex As SqlException
+                    If tr IsNot Nothing Then tr.Rollback()
                     Dim SQLx As String
                     SQLx = ""
                     ' The error kind is found by matching text in the server message, because no
