@@ -60,6 +60,8 @@ Public Class Master_BerthNumber
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
         End Try
+        ' After a reload, Save writes edits back to the BerthNumber rows instead of an import.
+        flagImport = False
     End Sub
     Private Sub btn_browe_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_browe.Click
         OPFile.InitialDirectory = System.Environment.CurrentDirectory
