@@ -209,10 +209,23 @@ Public Class ReferenceImportTests
                                   Return code
                               End Function)
         Assert.Equal("True|B0003", found)
+        ' In one form, an edit saved after the import's save changes that row alone (issue 43: the
+        ' import path stayed on and the edit's save emptied the table).
+        Dim again = App.OpenFromMenu(Of Master_BerthNumber)(App.Main.BerthNumberToolStripMenuItem1)
+        UI.Run(Sub()
+                   UI.Field(Of TextBox)(again, "txt_filename").Text = Chosen("BERTH.TXT")
+                   UI.Field(Of Button)(again, "btn_Import").PerformClick()
+                   UI.Field(Of Button)(again, "btn_Csave").PerformClick()
+                   CType(again.DG_Berth.DataSource, DataTable).Select("BerthNo = 'B0002'")(0)("Owner") = "LCMT EDITED"
+                   UI.Field(Of Button)(again, "btn_Csave").PerformClick()
+                   again.Close()
+               End Sub)
+        Assert.Equal({"B0001|HUTCHISON LAEM CHABANG", "B0002|LCMT EDITED", "B0003|PORT AUTHORITY OF THAILAND"},
+                     Rows("select BerthNo, Owner from BerthNumber order by BerthNo"))
     End Sub
 
     ' A save of an imported file that the database refuses (a code twice) leaves the table as it was
-    ' (issue 43, finds 12 ...).
+    ' (issue 43, finds 12, 13, 16, 17, 18, 20, 21 and the same fault in BerthNumber and CurrencyCode).
     <Fact>
     Public Sub RefusedImportSaveKeepsTheTable()
         App.Exec("delete from CarType")
@@ -221,7 +234,30 @@ Public Class ReferenceImportTests
         File.WriteAllLines(twice, File.ReadAllLines(twice).Concat(File.ReadAllLines(twice).Take(1)))
         Assert.Contains("Duplicate", Import(Of Master_CarType)(App.Main.CarTypeToolStripMenuItem, "", twice))
         Assert.Equal({"09|09|KEEP"}, Rows("select MANCDE, SUBCDE, TYPDSC from CarType"))
+        Assert.Equal({"99Z9|KEEP"}, RefusedImport(Of Master_ContSizeType)(App.Main.ContainerSizeTypeToolStripMenuItem, "REFCTC.TXT", "REFCTC", "CTRCDE, CTRDSC", "99Z9"))
+        Assert.Equal({"ZZ|KEEP"}, RefusedImport(Of Master_PackUnit)(App.Main.PackUnitToolStripMenuItem, "REFPKG.TXT", "RFPKG", "G_UNITC, G_UNITN", "ZZ"))
+        Assert.Equal({"77|KEEP"}, RefusedImport(Of Master_Province)(App.Main.ProvinceToolStripMenuItem, "REFPRVDWL.TXT", "RFPROVINCE", "PROVINCE, DESCR", "77"))
+        Assert.Equal({"ZZKEP|KEEP"}, RefusedImport(Of Master_RTCPort)(App.Main.ISOPortToolStripMenuItem1, "REFIPC.TXT", "port", "port_code, port_name", "ZZKEP"))
+        Assert.Equal({"9999|KEEP"}, RefusedImport(Of Master_Shedno)(App.Main.ShedNoToolStripMenuItem, "REFARS.TXT", "port_lodgement", "lodgement_code, lodgement_name", "9999"))
+        Assert.Equal({"ZZZ|KEEP"}, RefusedImport(Of Master_Unit)(App.Main.UnitToolStripMenuItem, "RFUNT.TXT", "unit", "unit_code, unit_name", "ZZZ"))
+        Assert.Equal({"ZZZ|KEEP"}, RefusedImport(Of Master_CurrencyCode)(App.Main.CurrencyCodeToolStripMenuItem, "RFICU.TXT", "CURRENCY", "CURRENCY_CODE, CURRENCY_DESC", "ZZZ"))
+        ' BerthNumber has no code key: a berth name of the file's full 256 characters is too long.
+        Dim berth = File.ReadAllLines(Chosen("BERTH.TXT"), Text.Encoding.GetEncoding(874))(1)
+        Assert.Equal({"B0099|KEEP"}, RefusedImport(Of Master_BerthNumber)(App.Main.BerthNumberToolStripMenuItem1, "BERTH.TXT", "BerthNumber", "BerthNo, BerthName", "B0099",
+                     "B0009" & String.Concat(Enumerable.Repeat("LONG BERTH NAME ", 16)) & berth.Substring(261), "มีขนาดเกินกว่า"))
     End Sub
+
+    ' Keeps one row (code, 'KEEP') in table, imports the served file with its first line again (or
+    ' the line given), saves, and returns the table's rows after the refused save.
+    Private Function RefusedImport(Of T As Form)(ByVal item As ToolStripMenuItem, ByVal name As String, ByVal table As String, ByVal cols As String, ByVal code As String, Optional ByVal extra As String = Nothing, Optional ByVal msg As String = "Duplicate") As String()
+        App.Exec("delete from " & table)
+        App.Exec("insert into " & table & " (" & cols & ") values ('" & code & "', 'KEEP')")
+        Dim twice = Chosen(name)
+        Dim enc = Text.Encoding.GetEncoding(874)
+        File.WriteAllLines(twice, File.ReadAllLines(twice, enc).Concat({If(extra, File.ReadAllLines(twice, enc)(0))}), enc)
+        Assert.Contains(msg, Import(Of T)(item, "", twice, popup:=GetType(T) IsNot GetType(Master_BerthNumber)))
+        Return Rows("select " & cols & " from " & table)
+    End Function
 
     <Fact>
     Public Sub MissingChosenFileClosesPopupAndKeepsTable()
