@@ -225,7 +225,8 @@ Public Class ReferenceImportTests
     End Sub
 
     ' A save of an imported file that the database refuses (a code twice) leaves the table as it was
-    ' (issue 43, finds 12, 13, 16, 17, 18, 20, 21 and the same fault in BerthNumber and CurrencyCode).
+    ' (issue 43, finds 12, 13, 16, 17, 18, 20, 21 and the same fault in BerthNumber, CurrencyCode, country
+    ' and ISOType).
     <Fact>
     Public Sub RefusedImportSaveKeepsTheTable()
         App.Exec("delete from CarType")
@@ -241,6 +242,9 @@ Public Class ReferenceImportTests
         Assert.Equal({"9999|KEEP"}, RefusedImport(Of Master_Shedno)(App.Main.ShedNoToolStripMenuItem, "REFARS.TXT", "port_lodgement", "lodgement_code, lodgement_name", "9999"))
         Assert.Equal({"ZZZ|KEEP"}, RefusedImport(Of Master_Unit)(App.Main.UnitToolStripMenuItem, "RFUNT.TXT", "unit", "unit_code, unit_name", "ZZZ"))
         Assert.Equal({"ZZZ|KEEP"}, RefusedImport(Of Master_CurrencyCode)(App.Main.CurrencyCodeToolStripMenuItem, "RFICU.TXT", "CURRENCY", "CURRENCY_CODE, CURRENCY_DESC", "ZZZ"))
+        Assert.Equal({"ZZ|KEEP"}, RefusedImport(Of Master_country)(App.Main.CountryToolStripMenuItem, "REFICC.TXT", "country", "country_code, country_name", "ZZ"))
+        ' ISO types: a code twice, in another case.
+        Assert.Equal({"Z9|KEEP"}, RefusedImport(Of Master_ISOType)(App.Main.ISOTypeToolStripMenuItem, "ISOTYPE.TXT", "ISOType", "ISOType_Code, ISOType_Desc", "Z9", "22g0GENERAL - LOWER CASE"))
         ' BerthNumber has no code key: a berth name of the file's full 256 characters is too long.
         Dim berth = File.ReadAllLines(Chosen("BERTH.TXT"), Text.Encoding.GetEncoding(874))(1)
         Assert.Equal({"B0099|KEEP"}, RefusedImport(Of Master_BerthNumber)(App.Main.BerthNumberToolStripMenuItem1, "BERTH.TXT", "BerthNumber", "BerthNo, BerthName", "B0099",
@@ -255,7 +259,7 @@ Public Class ReferenceImportTests
         Dim twice = Chosen(name)
         Dim enc = Text.Encoding.GetEncoding(874)
         File.WriteAllLines(twice, File.ReadAllLines(twice, enc).Concat({If(extra, File.ReadAllLines(twice, enc)(0))}), enc)
-        Assert.Contains(msg, Import(Of T)(item, "", twice, popup:=GetType(T) IsNot GetType(Master_BerthNumber)))
+        Assert.Contains(msg, Import(Of T)(item, "", twice, popup:=GetType(T) IsNot GetType(Master_BerthNumber) AndAlso GetType(T) IsNot GetType(Master_ISOType)))
         Return Rows("select " & cols & " from " & table)
     End Function
 
@@ -265,24 +269,6 @@ Public Class ReferenceImportTests
         App.Exec("insert into RFPROVINCE (PROVINCE, DESCR) values ('77', 'P7 KEEP')")
         Import(Of Master_Province)(App.Main.ProvinceToolStripMenuItem, "", Path.Combine(Path.GetTempPath(), "zl-p7-none", "REFPRVDWL.TXT"), False)
         Assert.Equal({"77|P7 KEEP"}, Rows("select PROVINCE, DESCR from RFPROVINCE"))
-    End Sub
-
-    ' As RefusedImportSaveKeepsTheTable, for the ISO types (a code twice, in another case) and the
-    ' countries (a code twice) (issue 43, find 12).
-    <Fact>
-    Public Sub RefusedIsoTypeAndCountryImportSavesKeepTheTables()
-        App.Exec("delete from ISOType")
-        App.Exec("insert into ISOType (ISOType_Code, ISOType_Desc) values ('Z9', 'KEEP')")
-        Dim iso = Chosen("ISOTYPE.TXT")
-        File.WriteAllLines(iso, File.ReadAllLines(iso).Concat({"22g0GENERAL - LOWER CASE"}))
-        Assert.Contains("Duplicate", Import(Of Master_ISOType)(App.Main.ISOTypeToolStripMenuItem, "", iso, popup:=False))
-        Assert.Equal({"Z9|KEEP"}, Rows("select ISOType_Code, ISOType_Desc from ISOType"))
-        App.Exec("delete from country")
-        App.Exec("insert into country (country_code, country_name) values ('ZZ', 'KEEP')")
-        Dim icc = Chosen("REFICC.TXT")
-        File.WriteAllLines(icc, File.ReadAllLines(icc).Concat(File.ReadAllLines(icc).Take(1)))
-        Assert.Contains("Duplicate", Import(Of Master_country)(App.Main.CountryToolStripMenuItem, "", icc))
-        Assert.Equal({"ZZ|KEEP"}, Rows("select country_code, country_name from country"))
     End Sub
 
     ' After an import is saved, a grid edit saved next is stored as an edit: not as a second import
