@@ -131,10 +131,10 @@ Partial Public Class frmCLIS_ex
                 txCnee.Text = dr("cnee_name").ToString
                 ' The status values come from the list row, not from baplie_bl_edi, so the list
                 ' must already carry these columns.
-                txStatus.Text = lsCLIS.SelectedItems(0).SubItems(7).Text
-                txStatus_bkk.Text = lsCLIS.SelectedItems(0).SubItems(8).Text
-                txStatus_lcb.Text = lsCLIS.SelectedItems(0).SubItems(9).Text
-                txStatus_md.Text = lsCLIS.SelectedItems(0).SubItems(10).Text
+                txStatus.Text = lsCLIS.SelectedItems(0).SubItems(9).Text
+                txStatus_bkk.Text = lsCLIS.SelectedItems(0).SubItems(10).Text
+                txStatus_lcb.Text = lsCLIS.SelectedItems(0).SubItems(11).Text
+                txStatus_md.Text = lsCLIS.SelectedItems(0).SubItems(12).Text
 
                 sWHERE = ""
                 cbContSizeType.Text = dr("container_sizetype").ToString
