@@ -522,4 +522,28 @@ Public Class ClisTests
         Assert.Contains("ข้อมูลขาเข้า ต้องป้อน Stowage Position ด้วย", UI.AllMessages())
         UI.Run(Sub() x.Close())
     End Sub
+
+    ' Search on the export form shows the container it finds, with its own label statuses, though
+    ' another container was shown before (issue 45, find 26).
+    <Fact>
+    Public Sub ExportClisSearchShowsTheContainerFound()
+        Dim arrival As New Date(2031, 6, 22, 18, 0, 0)
+        Arrange("ZLCL11", 900311, "C311N", arrival, "22")
+        Dim x = App.OpenFromMenu(Of frmCLIS_ex)(App.Main.ContainerListToolStripMenuItem2)
+        SaveHeader(x, arrival, "C311N")
+        EnterContainer(x, "ZLCU3110101", New String()() {}, "SEAL 3111")
+        EnterContainer(x, "ZLCU3110102", New String()() {}, "SEAL 3112")
+        UI.Run(Sub()
+                   ClickRow(Lv(x, "lsCLIS"), 1, "ZLCU3110101")
+                   Assert.Equal("SEAL 3111", Ctl(x, "txEseal").Text)
+                   Ctl(x, "txSContainer").Text = "ZLCU3110102"
+                   Click(x, "btSearch")
+                   Assert.Equal("ZLCU3110102", Lv(x, "lsCLIS").SelectedItems(0).SubItems(1).Text)
+                   Assert.Equal("ZLCU3110102", Ctl(x, "txContainerNo").Text)
+                   Assert.Equal("SEAL 3112", Ctl(x, "txEseal").Text)
+                   Assert.Equal("New", Ctl(x, "txStatus").Text)
+                   Assert.Equal("New", Ctl(x, "txStatus_md").Text)
+                   x.Close()
+               End Sub)
+    End Sub
 End Class
