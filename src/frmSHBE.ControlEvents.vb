@@ -501,7 +501,7 @@ Partial Public Class frmSHBE
         Else
             lsSubDet.Items(CInt(indexUpdate)).SubItems(1).Text = txSDSeq.Text
             lsSubDet.Items(CInt(indexUpdate)).SubItems(2).Text = txRefNo.Text
-            lsSubDet.Items(CInt(indexUpdate)).SubItems(3).Text = txDseq.Text
+            lsSubDet.Items(CInt(indexUpdate)).SubItems(3).Text = cbDoctype.Text
             lsSubDet.Items(CInt(indexUpdate)).SubItems(4).Text = sModKey
             lsSubDet.Items(CInt(indexUpdate)).SubItems(5).Text = cbReaType.Text
             lsSubDet.Items(CInt(indexUpdate)).SubItems(6).Text = cbReaCode.Text
