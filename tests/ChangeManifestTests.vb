@@ -195,6 +195,13 @@ Public Class ChangeManifestTests
         r = App.Query("Select * from rmman_rea_det Where reference_no = '" & sRef & "' and Item_no = 1")
         Assert.Equal(1, r.Rows.Count)
         Assert.Equal({"1", "02", "R002"}, P8C.Cols(r.Rows(0), "seq_no", "reatype", "reacode"))
+
+        ' A reason picked and changed keeps its doc type and key in the list (issue 45, find 32).
+        UI.Run(Sub()
+                   P8C.ClickRow(lsSubDet, 0)
+                   P8C.AddReason(f, "02", "R009")
+                   Assert.Equal({"SAOPER", "0105558000022", "02", "R009"}, P8C.Cells(lsSubDet, 0, 3, 6))
+               End Sub)
         P8C.Close(f)
     End Sub
 
