@@ -128,12 +128,12 @@ Partial Public Class frmCLIS
                 txOverLeft.Text = dr.Item("overwidth_left").ToString
                 txCommodity.Text = dr.Item("commodity_name").ToString
                 txCnee.Text = dr.Item("cnee_name").ToString
-                ' Status columns 7 to 10 come from the selected list row, not the query, so lsCLIS
-                ' needs at least 11 columns.
-                txStatus.Text = lsCLIS.SelectedItems.Item(0).SubItems(7).Text
-                txStatus_bkk.Text = lsCLIS.SelectedItems.Item(0).SubItems(8).Text
-                txStatus_lcb.Text = lsCLIS.SelectedItems.Item(0).SubItems(9).Text
-                txStatus_md.Text = lsCLIS.SelectedItems.Item(0).SubItems(10).Text
+                ' Status columns 9 to 12 come from the selected list row, not the query, so lsCLIS
+                ' needs at least 13 columns.
+                txStatus.Text = lsCLIS.SelectedItems.Item(0).SubItems(9).Text
+                txStatus_bkk.Text = lsCLIS.SelectedItems.Item(0).SubItems(10).Text
+                txStatus_lcb.Text = lsCLIS.SelectedItems.Item(0).SubItems(11).Text
+                txStatus_md.Text = lsCLIS.SelectedItems.Item(0).SubItems(12).Text
                 sFlag = ""
                 ' ISO Code 
                 cbContSizeType.Text = dr.Item("container_sizetype").ToString
