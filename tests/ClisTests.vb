@@ -523,24 +523,30 @@ Public Class ClisTests
         UI.Run(Sub() x.Close())
     End Sub
 
-    ' Search on the export form shows the container it finds, with its own label statuses, though
-    ' another container was shown before (issue 45, find 26).
+    ' Search shows the container it finds, with its own label statuses, though another container was
+    ' shown before, on the import and the export form (issue 45, find 26).
     <Fact>
-    Public Sub ExportClisSearchShowsTheContainerFound()
+    Public Sub ClisSearchShowsTheContainerFound()
         Dim arrival As New Date(2031, 6, 22, 18, 0, 0)
-        Arrange("ZLCL11", 900311, "C311N", arrival, "22")
-        Dim x = App.OpenFromMenu(Of frmCLIS_ex)(App.Main.ContainerListToolStripMenuItem2)
-        SaveHeader(x, arrival, "C311N")
-        EnterContainer(x, "ZLCU3110101", New String()() {}, "SEAL 3111")
-        EnterContainer(x, "ZLCU3110102", New String()() {}, "SEAL 3112")
+        Arrange("ZLCL11", 900311, "C311N", arrival, "23")
+        SearchShowsTheContainerFound(App.OpenFromMenu(Of frmCLIS)(App.Main.ContainerListToolStripMenuItem1), arrival, "C311N", "ZLCU31101")
+        Dim arrivalEx As New Date(2031, 6, 23, 18, 0, 0)
+        Arrange("ZLCL12", 900312, "C312N", arrivalEx, "22")
+        SearchShowsTheContainerFound(App.OpenFromMenu(Of frmCLIS_ex)(App.Main.ContainerListToolStripMenuItem2), arrivalEx, "C312N", "ZLCU31201")
+    End Sub
+
+    Private Sub SearchShowsTheContainerFound(ByVal x As Form, ByVal arrival As Date, ByVal voy As String, ByVal cont As String)
+        SaveHeader(x, arrival, voy)
+        EnterContainer(x, cont & "01", New String()() {}, "SEAL 1")
+        EnterContainer(x, cont & "02", New String()() {}, "SEAL 2")
         UI.Run(Sub()
-                   ClickRow(Lv(x, "lsCLIS"), 1, "ZLCU3110101")
-                   Assert.Equal("SEAL 3111", Ctl(x, "txEseal").Text)
-                   Ctl(x, "txSContainer").Text = "ZLCU3110102"
+                   ClickRow(Lv(x, "lsCLIS"), 1, cont & "01")
+                   Assert.Equal("SEAL 1", Ctl(x, "txEseal").Text)
+                   Ctl(x, "txSContainer").Text = cont & "02"
                    Click(x, "btSearch")
-                   Assert.Equal("ZLCU3110102", Lv(x, "lsCLIS").SelectedItems(0).SubItems(1).Text)
-                   Assert.Equal("ZLCU3110102", Ctl(x, "txContainerNo").Text)
-                   Assert.Equal("SEAL 3112", Ctl(x, "txEseal").Text)
+                   Assert.Equal(cont & "02", Lv(x, "lsCLIS").SelectedItems(0).SubItems(1).Text)
+                   Assert.Equal(cont & "02", Ctl(x, "txContainerNo").Text)
+                   Assert.Equal("SEAL 2", Ctl(x, "txEseal").Text)
                    Assert.Equal("New", Ctl(x, "txStatus").Text)
                    Assert.Equal("New", Ctl(x, "txStatus_md").Text)
                    x.Close()
