@@ -107,6 +107,7 @@ Partial Public Class SendReceive
 
                     If msgType = "VSER" OrElse msgType = "VSER_BKK" OrElse msgType = "VSER_LCB" OrElse msgType = "VSER_MD" OrElse msgType = "VSER_OPS" OrElse msgType = "VSER_B2B" Then
                         fileType = "VSL"
+                        Conn.CloseConnection(SqlConn)
                         seq_Br = gen.getSeqNoString("response_msg  where doc_type = '" & fileType & "'") + 1
 
                         SqlConn = Conn.OpenConnection("")
@@ -148,6 +149,7 @@ Partial Public Class SendReceive
 
                     ElseIf msgType = "SAOR" OrElse msgType = "SAOR_BKK" OrElse msgType = "SAOR_LCB" OrElse msgType = "SAOR_MD" OrElse msgType = "SAOR_OPS" OrElse msgType = "SAOR_B2B" Then
                         fileType = "CTL"
+                        Conn.CloseConnection(SqlConn)
                         seq_Br = gen.getSeqNoString("response_msg  where doc_type = '" & fileType & "'") + 1
 
                         SqlConn = Conn.OpenConnection("")
@@ -190,6 +192,7 @@ Partial Public Class SendReceive
 
                     ElseIf msgType = "MMAR" OrElse msgType = "MMAR_BKK" OrElse msgType = "MMAR_LCB" OrElse msgType = "MMAR_MD" OrElse msgType = "MMAR_OPS" OrElse msgType = "MMAR_B2B" Then
                         fileType = "MBL"
+                        Conn.CloseConnection(SqlConn)
                         seq_Br = gen.getSeqNoString("response_msg  where doc_type = '" & fileType & "'") + 1
 
                         SqlConn = Conn.OpenConnection("")
@@ -232,6 +235,7 @@ Partial Public Class SendReceive
 
                     ElseIf msgType = "CLSR" OrElse msgType = "CLSR_BKK" OrElse msgType = "CLSR_LCB" OrElse msgType = "CLSR_MD" OrElse msgType = "CLSR_OPS" OrElse msgType = "CLSR_B2B" Then
                         fileType = "CLS"
+                        Conn.CloseConnection(SqlConn)
                         seq_Br = gen.getSeqNoString("response_msg  where doc_type = '" & fileType & "'") + 1
 
                         SqlConn = Conn.OpenConnection("")
@@ -274,6 +278,7 @@ Partial Public Class SendReceive
 
                     ElseIf msgType = "CAMR" OrElse msgType = "CAMR_BKK" OrElse msgType = "CAMR_LCB" OrElse msgType = "CAMR_MD" OrElse msgType = "CAMR_OPS" OrElse msgType = "CAMR_B2B" Then
                         fileType = "CCL"
+                        Conn.CloseConnection(SqlConn)
                         seq_Br = gen.getSeqNoString("response_msg  where doc_type = '" & fileType & "'") + 1
 
                         SqlConn = Conn.OpenConnection("")
