@@ -138,6 +138,7 @@ Partial Public Class frmImportData
                     ' import.
                     ddr(9) = ""
                 End If
+                Conn.CloseConnection(SqlConn)
                 ddr(10) = uname
                 dtshippingH.Rows.Add(ddr)
             ElseIf Len(ln) = 59 Then
