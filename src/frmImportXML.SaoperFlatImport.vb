@@ -147,6 +147,7 @@ Partial Public Class frmImportXML
                 Else
                     rowX(9) = ""
                 End If
+                Conn.CloseConnection(SqlConn)
                 rowX(10) = username
                 HSAOPER.Rows.Add(rowX)
             ElseIf Len(row) = 59 Then
