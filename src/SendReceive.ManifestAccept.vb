@@ -519,8 +519,10 @@ Partial Public Class SendReceive
 
         Catch ex As Exception
             ' Any exception stops processing of the remaining messages. Statements already
-            ' executed are not rolled back, because each one runs on its own.
+            ' executed are not rolled back, because each one runs on its own. The exception is
+            ' passed on, so the caller keeps the file for the next scan.
             Conn.CloseConnection(SqlConn)
+            Throw
         End Try
     End Sub
 
