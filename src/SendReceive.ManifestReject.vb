@@ -319,6 +319,7 @@ Partial Public Class SendReceive
             End If
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            Throw
         End Try
     End Sub
 
