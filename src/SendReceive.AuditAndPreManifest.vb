@@ -106,6 +106,7 @@ Partial Public Class SendReceive
             ' No transaction is used, so statements already run are not undone when a later one
             ' fails.
             Conn.CloseConnection(SqlConn)
+            Throw
         End Try
 
     End Sub
