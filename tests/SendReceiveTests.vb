@@ -117,6 +117,62 @@ Public Class SendReceiveTests
         P10.Close(AuditOkOpensTracking())
     End Sub
 
+    ' An accept that can't be stored in full (the second bill's message starts with no declaration number, and
+    ' its first 16 characters don't fit the declaration number's column) is not filed as received: the answer
+    ' stays in the receive folder for the next receive; the first bill is accepted, the second stays sent
+    ' (issue 45).
+    <Fact>
+    Public Sub AcceptThatCannotBeStoredStaysToBeReceivedAgain()
+        Const sRef = "P10MMACC00001"
+        P10.Arrange()
+        App.Exec("Insert Into hman_edi(seq_no, reference_no, voyage, callsign, arrival_date, berth_date, processing_indicator, shipagent_code, container_opt_tax_id, company_tax_no, received_ctrn_no, active_status) values (902, '" & sRef & "', 'P10V102', 'ZLP10A', '2025-01-21 00:00:00', '2025-01-21 00:00:00', '23', 'P10AGENT', '0105551000022', '0105551000011', 'RCN0000102', 'Y')")
+        For Each sBL In {"P10BL0111", "P10BL0112"}
+            App.Exec("Insert Into hman_bl_edi(seq_no, priority_no, reference_no, bl_no, callsign, voyage, arrival_date, pol, port_of_discharge, label_status, active_status) values (1, 1, '" & sRef & "', '" & sBL & "', 'ZLP10A', 'P10V102', '2025-01-21 00:00:00', 'SGSIN', 'THBKK', 'S', 'Y')")
+        Next
+        Dim sAnswer = Path.Combine(UI.AppDir, "XML", "In", "ebxml_MMAA_" & sRef & "_0001_0000_RECV_20250121120000_TCD.XML")
+        File.WriteAllText(sAnswer, "<ManifestResponse><DocumentControl><ReferenceNumber>" & sRef & "</ReferenceNumber><MessageType>MMAA</MessageType><RegistrationID>TH0041010353980000000010001T5</RegistrationID></DocumentControl>" &
+            "<ManifestAccept><ReceivedControlNumber>RCN0000102</ReceivedControlNumber><PortCode>THBKK</PortCode><DocumentNumber>P10BL0111</DocumentNumber><Message>MMMACC00001-001 MASTER BL ACCEPTED</Message></ManifestAccept>" &
+            "<ManifestAccept><ReceivedControlNumber>RCN0000102</ReceivedControlNumber><PortCode>THBKK</PortCode><DocumentNumber>P10BL0112</DocumentNumber><Message>BILL OF LADING ACCEPTED</Message></ManifestAccept></ManifestResponse>")
+
+        Send(OpenSend())
+
+        Dim b = App.Query("Select bl_no, label_status from hman_bl_edi Where reference_no = '" & sRef & "' Order By bl_no")
+        Assert.Equal({"P10BL0111", "A"}, P10.Cols(b.Rows(0), 0, 2))
+        Assert.Equal({"P10BL0112", "S"}, P10.Cols(b.Rows(1), 0, 2))
+        Assert.True(File.Exists(sAnswer), "the answer was taken as received")
+        Assert.False(File.Exists(Path.Combine(UI.AppDir, "XML", "In", "Back", Path.GetFileName(sAnswer))))
+        File.Delete(sAnswer)
+        P10.Close(AuditOkOpensTracking())
+    End Sub
+
+    ' A reject of several bills leaves no connection to the database open: the program holds no more after
+    ' Send than before (issue 45).
+    <Fact>
+    Public Sub RejectOfSeveralBillsLeavesNoConnectionOpen()
+        Const sRef = "P10MMREJ00002"
+        P10.Arrange()
+        App.Exec("Insert Into hman_edi(seq_no, reference_no, voyage, callsign, arrival_date, berth_date, processing_indicator, shipagent_code, container_opt_tax_id, company_tax_no, received_ctrn_no, active_status) values (903, '" & sRef & "', 'P10V103', 'ZLP10A', '2025-01-22 00:00:00', '2025-01-22 00:00:00', '23', 'P10AGENT', '0105551000022', '0105551000011', 'RCN0000103', 'Y')")
+        ' The manifest's flat file: the sample's header and four bills, none with a port of loading.
+        Dim aLine = File.ReadAllLines(DataFile("mman_flat.txt"), P10.Thai)
+        Dim aFlat As New List(Of String) From {P10.Overlay(aLine(0), 1, sRef)}
+        For i = 1 To 4
+            Dim sBL = "P10BL012" & i
+            App.Exec("Insert Into hman_bl_edi(seq_no, priority_no, reference_no, bl_no, callsign, voyage, arrival_date, pol, port_of_discharge, label_status, label_status_bkk, label_status_md, active_status) values (" & i & ", " & i & ", '" & sRef & "', '" & sBL & "', 'ZLP10A', 'P10V103', '2025-01-22 00:00:00', 'SGSIN', 'THBKK', 'N', 'N', 'N', 'Y')")
+            aFlat.Add(P10.Overlay(P10.Overlay(aLine(1), 1, sBL.PadRight(35)), 36, "     "))
+        Next
+        P10.WriteLines(Path.Combine(UI.AppDir, "Txt", "MMAN95.TXT"), aFlat)
+
+        Dim f = OpenSend()
+        UI.Run(Sub() f.chkMMAN.Checked = True)
+        Dim nBefore = SqlConnections()
+        Send(f)
+        Dim nAfter = SqlConnections()
+
+        Assert.Equal(4, App.Query("Select * from hman_bl_edi Where reference_no = '" & sRef & "' and label_status = 'E'").Rows.Count)
+        Assert.True(nAfter <= nBefore, "connections open before Send: " & nBefore & ", after: " & nAfter)
+        P10.Close(AuditOkOpensTracking())
+    End Sub
+
     ' Send needs an agency: with none ticked nothing is marked sent and the gateway is not started.
     <Fact>
     Public Sub SendWithoutAgencyIsRefused()
@@ -185,6 +241,13 @@ Public Class SendReceiveTests
 
     Private Shared Function DataFile(ByVal sName As String) As String
         Return Path.GetFullPath(Path.Combine(UI.AppDir, "..", "..", "..", "data", sName))
+    End Function
+
+    ' The connections this machine holds open to the SQL Server stand-in: the program's, pooled ones included.
+    Private Shared Function SqlConnections() As Integer
+        Dim m = Text.RegularExpressions.Regex.Match(modGParam.StrConn, "Server=[^;,]*,(\d+)")
+        Dim sPort = ":" & CInt(If(m.Success, m.Groups(1).Value, "1433")).ToString("X4")
+        Return File.ReadAllLines("/proc/net/tcp").Skip(1).Select(Function(l) l.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)).Count(Function(a) a(2).EndsWith(sPort) AndAlso a(3) = "01")
     End Function
 
     ' Writes the flat file a document form would write (into the profile's folder, .\Txt), taken from a
