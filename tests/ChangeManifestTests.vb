@@ -335,6 +335,29 @@ Public Class ChangeManifestTests
         P8C.Close(f)
     End Sub
 
+    ' Import XML Res of the flat layout's header alone (no operator line yet): once it is read, the connection
+    ' of its port lookup is closed (issue 45).
+    <Fact>
+    Public Sub ImportResponseOfAHeaderAloneLeavesNoConnectionOpen()
+        Dim f = P8C.Open()
+        Dim sFile = SaoperFlat(vbCrLf)
+        File.WriteAllText(sFile, File.ReadAllLines(sFile, P8C.Thai)(0) & vbCrLf, P8C.Thai)
+        UI.Run(Sub() P8C.PickDoctype(f, "SAOPER"))
+        Dim nHead = -1, state = ConnectionState.Open
+        UI.OnDialog("frmImportXML", Sub(dlg) P8C.Posted(dlg, Sub()
+                                                                 Dim x = CType(dlg, frmImportXML)
+                                                                 x.txPathSource.Text = sFile
+                                                                 x.btImport.PerformClick()
+                                                                 nHead = CType(x.dghead.DataSource, DataTable).Rows.Count
+                                                                 state = modGParam.SqlConn.State
+                                                                 x.btClose.PerformClick()
+                                                             End Sub))
+        P8C.RunStep(Sub() f.btImResData.PerformClick())
+        Assert.Equal(1, nHead)
+        Assert.Equal(ConnectionState.Closed, state)
+        P8C.Close(f)
+    End Sub
+
     ' Import XML Res of a file with LF-only line breaks reads its lines as with CR LF (issue 37).
     <Fact>
     Public Sub ImportResponseReadsLfOnlyLineBreaks()

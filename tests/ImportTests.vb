@@ -69,6 +69,19 @@ Public Class ImportTests
         P10.Close(f)
     End Sub
 
+    ' A flat file of the report's header alone (no operator line yet): once it is read, the connection of its
+    ' port lookup is closed (issue 45).
+    <Fact>
+    Public Sub SaoperHeaderAloneLeavesNoConnectionOpen()
+        Dim f = P10.OpenImport()
+        Dim sFile = P10.Work("saoper_flat.txt")
+        P10.WriteLines(sFile, File.ReadAllLines(sFile, P10.Thai).Take(1))
+        P10.Import(f, 1, sFile, f.rbXML)
+        Assert.Equal("THBKK", P10.Grid(f.dghead).Rows(0)(9))
+        Assert.Equal(ConnectionState.Closed, UI.RunGet(Function() modGParam.SqlConn.State))
+        P10.Close(f)
+    End Sub
+
     <Fact>
     Public Sub SaoperSaveStoresTheDocument()
         Dim f = P10.OpenImport()
