@@ -223,71 +223,87 @@ Public Class Master_StateCode
             Dim SQLSTR_Delete As String = ""
             SQLSTR_Delete = "Delete from REFTRS"
             SqlConn = Conn.OpenConnection("")
-            Conn.Update_Insert_Delete_Data(SQLSTR_Delete, SqlConn)
-            Conn.CloseConnection(SqlConn)
-            PopupWait.Show()
-            While file.EndOfStream <> True
-                Line = file.ReadLine()
-                If Line <> "" Then
-                    Dim TAR_CL As String = "", TAR_ST As String = "", THAIDESCR As String = ""
-                    Dim ENGDESCR As String = "", MY_UNIT As String = "", ANN_NO As String = ""
-                    Dim CRE_AME As String = "", ANN_DATE As String, STR_DATE As String = "", FIN_DATE As String = ""
-                    Dim CRE_AMET As String = "", STR_DATET As String = "", FIN_DATET As String = ""
+            ' The delete and the inserts are one transaction: a line the database refuses, or whose
+            ' date is not a number, undoes them all; the import is refused with a message and
+            ' REFTRS keeps its rows.
+            Dim tr As SqlTransaction = SqlConn.BeginTransaction()
+            Dim cmd As New SqlCommand(SQLSTR_Delete, SqlConn, tr)
+            Try
+                cmd.ExecuteNonQuery()
+                PopupWait.Show()
+                While file.EndOfStream <> True
+                    Line = file.ReadLine()
+                    If Line <> "" Then
+                        Dim TAR_CL As String = "", TAR_ST As String = "", THAIDESCR As String = ""
+                        Dim ENGDESCR As String = "", MY_UNIT As String = "", ANN_NO As String = ""
+                        Dim CRE_AME As String = "", ANN_DATE As String, STR_DATE As String = "", FIN_DATE As String = ""
+                        Dim CRE_AMET As String = "", STR_DATET As String = "", FIN_DATET As String = ""
 
-                    TAR_CL = Mid(Line, 1, 12)
-                    TAR_ST = Mid(Line, 13, 3)
-                    THAIDESCR = Trim(Mid(Line, 16, 256))
-                    ENGDESCR = Mid(Line, 272, 256)
-                    MY_UNIT = Trim(Mid(Line, 528, 3))
-                    ANN_NO = Mid(Line, 531, 10)
-                    ANN_DATE = Trim(Mid(Line, 541, 8))
-                    STR_DATE = Trim(Mid(Line, 549, 8))
-                    FIN_DATE = Mid(Line, 557, 8)
-                    CRE_AME = ""
+                        TAR_CL = Mid(Line, 1, 12)
+                        TAR_ST = Mid(Line, 13, 3)
+                        THAIDESCR = Trim(Mid(Line, 16, 256))
+                        ENGDESCR = Mid(Line, 272, 256)
+                        MY_UNIT = Trim(Mid(Line, 528, 3))
+                        ANN_NO = Mid(Line, 531, 10)
+                        ANN_DATE = Trim(Mid(Line, 541, 8))
+                        STR_DATE = Trim(Mid(Line, 549, 8))
+                        FIN_DATE = Mid(Line, 557, 8)
+                        CRE_AME = ""
 
-                    If STR_DATE = "99999999" Then
-                        STR_DATET = "9999-12-31 00:00:00"
-                    Else
+                        If STR_DATE = "99999999" Then
+                            STR_DATET = "9999-12-31 00:00:00"
+                        Else
 
-                        STR_DATET = CInt(Mid(STR_DATE, 1, 4)) & "-" & Mid(STR_DATE, 5, 2) & "-" & Mid(STR_DATE, 7, 2) & " " & "00:00:00"
+                            STR_DATET = CInt(Mid(STR_DATE, 1, 4)) & "-" & Mid(STR_DATE, 5, 2) & "-" & Mid(STR_DATE, 7, 2) & " " & "00:00:00"
+
+                        End If
+
+                        If FIN_DATE = "99999999" Then
+                            FIN_DATET = "9999-12-31 00:00:00"
+                        Else
+
+                            FIN_DATET = CInt(Mid(FIN_DATE, 1, 4)) & "-" & Mid(FIN_DATE, 5, 2) & "-" & Mid(FIN_DATE, 7, 2) & " " & "00:00:00"
+
+                        End If
+
+                        If ANN_DATE = "99999999" Then
+                            CRE_AMET = "9999-12-31 00:00:00"
+                        Else
+
+                            CRE_AMET = CInt(Mid(ANN_DATE, 1, 4)) & "-" & Mid(ANN_DATE, 5, 2) & "-" & Mid(ANN_DATE, 7, 2) & " " & "00:00:00"
+
+                        End If
+
+
+                        SQLSTR = ""
+                        SQLSTR = ""
+                        SQLSTR = "Insert Into REFTRS(TAR_CL, TAR_ST, THAIDESCR, ENGDESCR, " _
+                            & "G_UNIT, ANN_NO, ANN_DATE, STR_DATE, FIN_DATE, CRE_AME)"
+                        SQLSTR = SQLSTR & "values('" & SqlText(TAR_CL) & "','" & SqlText(TAR_ST) & "','" & SqlText(THAIDESCR) _
+                        & "','" & SqlText(ENGDESCR) & "','" & SqlText(MY_UNIT) & "','" & SqlText(ANN_NO) _
+                        & "','" & SqlText(CRE_AMET) & "','" & SqlText(STR_DATET) _
+                        & "','" & SqlText(FIN_DATET) & "','" & SqlText(CRE_AME) & "')"
+                        cmd.CommandText = SQLSTR
+                        cmd.ExecuteNonQuery()
 
                     End If
-
-                    If FIN_DATE = "99999999" Then
-                        FIN_DATET = "9999-12-31 00:00:00"
-                    Else
-
-                        FIN_DATET = CInt(Mid(FIN_DATE, 1, 4)) & "-" & Mid(FIN_DATE, 5, 2) & "-" & Mid(FIN_DATE, 7, 2) & " " & "00:00:00"
-
-                    End If
-
-                    If ANN_DATE = "99999999" Then
-                        CRE_AMET = "9999-12-31 00:00:00"
-                    Else
-
-                        CRE_AMET = CInt(Mid(ANN_DATE, 1, 4)) & "-" & Mid(ANN_DATE, 5, 2) & "-" & Mid(ANN_DATE, 7, 2) & " " & "00:00:00"
-
-                    End If
-
-
-                    SqlConn = Conn.OpenConnection("")
-                    SQLSTR = ""
-                    SQLSTR = ""
-                    SQLSTR = "Insert Into REFTRS(TAR_CL, TAR_ST, THAIDESCR, ENGDESCR, " _
-                        & "G_UNIT, ANN_NO, ANN_DATE, STR_DATE, FIN_DATE, CRE_AME)"
-                    SQLSTR = SQLSTR & "values('" & SqlText(TAR_CL) & "','" & SqlText(TAR_ST) & "','" & SqlText(THAIDESCR) _
-                    & "','" & SqlText(ENGDESCR) & "','" & SqlText(MY_UNIT) & "','" & SqlText(ANN_NO) _
-                    & "','" & SqlText(CRE_AMET) & "','" & SqlText(STR_DATET) _
-                    & "','" & SqlText(FIN_DATET) & "','" & SqlText(CRE_AME) & "')"
-                    Try
-
-                        Conn.Update_Insert_Delete_Data(SQLSTR, SqlConn)
-                    Catch ex As Exception
-                    End Try
-                    Conn.CloseConnection(SqlConn)
-
+                End While
+                tr.Commit()
+            Catch ex As Exception
+                tr.Rollback()
+                Dim msgStr As String = ""
+                If InStr(UCase(ex.Message), "DUPLICATE", CompareMethod.Text) > 0 Then
+                    msgStr = "มีข้อมูล Duplicate ไม่สามารถบันทึกได้"
+                ElseIf InStr(UCase(ex.Message), "CANNOT INSERT THE VALUE NULL", CompareMethod.Text) > 0 Then
+                    msgStr = "ป้อนข้อมูลไม่ครบ ไม่สามารถบันทึกได้"
+                ElseIf InStr(UCase(ex.Message), "TRUNCATED", CompareMethod.Text) > 0 Then
+                    msgStr = "Field ข้อมูลที่่ป้อน มีขนาดเกินกว่า ฐานข้อมูลกำหนด ไม่สามารถบันทึกได้"
+                Else
+                    msgStr = "Other Error is Not Save"
                 End If
-            End While
+                MessageBox.Show(msgStr, "ZenneLin")
+            End Try
+            Conn.CloseConnection(SqlConn)
             file.Close()
             sSQLrec.Clear()
             Set_DataGrid()
