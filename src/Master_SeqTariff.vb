@@ -270,67 +270,82 @@ Public Class Master_SeqTariff
             Dim fileReader As New System.IO.StreamReader(filename, System.Text.Encoding.GetEncoding(874))
             strQuery = "Delete from REFDRT"
             SqlConn = Conn.OpenConnection("")
-            Conn.Update_Insert_Delete_Data(strQuery, SqlConn)
+            ' The delete and the inserts are one transaction: a line the database refuses, or whose
+            ' date is not a number, undoes them all; the import is refused with a message and
+            ' REFDRT keeps its rows.
+            Dim tr As SqlTransaction = SqlConn.BeginTransaction()
+            Dim cmd As New SqlCommand(strQuery, SqlConn, tr)
+            Try
+                cmd.ExecuteNonQuery()
+                While Not fileReader.EndOfStream
+                    strline = fileReader.ReadLine()
+                    TAR_CL = Mid(strline, 1, 12)
+                    TAR_SE = Mid(strline, 13, 5)
+                    PRIVILEGE = Trim(Mid(strline, 18, 3))
+                    DUTY_CODE = Mid(strline, 21, 1)
+                    AD_V = Trim(Mid(strline, 22, 18))
+                    SPEC_CODE = Mid(strline, 40, 18)
+                    SPEC_DUTY = Trim(Mid(strline, 58, 3))
+                    CRE_AME = Mid(strline, 61, 10)
+                    STR_DATE = Trim(Mid(strline, 71, 8))
+                    DESCR = Trim(Mid(strline, 79, 256))
+                    FIN_DATE = Trim(Mid(strline, 335, 8))
+                    ANN_DATE = Mid(strline, 343, 8)
+                    ANN_NO = "1"
+                    ANN_REMARK = Mid(strline, 351, 3000)
+                    ANN_REMARK2 = Trim(Mid(strline, 3351, 512))
+                    If FIN_DATE = "99999999" Then
+                        FIN_DATE_STR = "9999-12-31 00:00:00"
+                    Else
+                        FIN_DATE_STR = CInt(Mid(FIN_DATE, 1, 4)) & "-" & _
+                        Mid(FIN_DATE, 5, 2) & "-" & Mid(FIN_DATE, 7, 2) & _
+                        " 00:00:00"
+                    End If
+
+                    If ANN_DATE = "99999999" Then
+                        ANN_DATE_STR = "9999-12-31 00:00:00"
+                    Else
+                        ANN_DATE_STR = CInt(Mid(ANN_DATE, 1, 4)) & "-" & _
+                        Mid(ANN_DATE, 5, 2) & "-" & Mid(ANN_DATE, 7, 2) & _
+                        " 00:00:00"
+                    End If
+
+                    If STR_DATE = "99999999" Then
+                        STR_DATE_STR = "9999-12-31 00:00:00"
+                    Else
+                        STR_DATE_STR = CInt(Mid(STR_DATE, 1, 4)) & "-" & _
+                        Mid(STR_DATE, 5, 2) & "-" & Mid(STR_DATE, 7, 2) & _
+                         " 00:00:00"
+                    End If
+
+                    strQuery = ""
+                    strQuery = "Insert Into REFDRT(TAR_CL, TAR_SE, PRIVILEGE, DUTY_CODE, AD_V, SPEC_DUTY, SPEC_CODE, ANN_NO, ANN_DATE, ANN_REMARK, STR_DATE, FIN_DATE, CRE_AME, DESCR, ANN_REMARK2)"
+                    strQuery += "values('" & TAR_CL.Replace("'", "''") & "','" & TAR_SE.Replace("'", "''") & "','" & PRIVILEGE.Replace("'", "''") & "','" & DUTY_CODE.Replace("'", "''") & "'," & _
+                        AD_V & "," & SPEC_CODE & ",'" & SPEC_DUTY.Replace("'", "''") & "'"
+                    strQuery += ",'" & CRE_AME.Replace("'", "''") & "','" & STR_DATE_STR.Replace("'", "''") & "','" & DESCR.Replace("'", "''") & "','" & FIN_DATE_STR.Replace("'", "''") & "','" & _
+                        ANN_DATE_STR.Replace("'", "''") & "','" & ANN_NO & "','" & ANN_REMARK.Replace("'", "''") & "','" & ANN_REMARK2.Replace("'", "''") & "')"
+                    If IsNumeric(AD_V) AndAlso IsNumeric(SPEC_CODE) Then
+                        cmd.CommandText = strQuery
+                        cmd.ExecuteNonQuery()
+                    End If
+
+                End While
+                tr.Commit()
+            Catch ex As Exception
+                tr.Rollback()
+                Dim strErr As String = ""
+                If InStr(UCase((ex.Message)), "DUPLICATE", CompareMethod.Text) > 0 Then
+                    strErr = "มีข้อมูล Duplicate ไม่สามารถบันทึกได้"
+                ElseIf InStr(UCase((ex.Message)), "CANNOT INSERT THE VALUE NULL", CompareMethod.Text) > 0 Then
+                    strErr = "ป้อนข้อมูลไม่ครบ ไม่สามารถบันทึกได้"
+                ElseIf InStr(UCase((ex.Message)), "TRUNCATED", CompareMethod.Text) > 0 Then
+                    strErr = "Field ข้อมูลที่่ป้อน มีขนาดเกินกว่า ฐานข้อมูลกำหนด ไม่สามารถบันทึกได้"
+                Else
+                    strErr = "Other Error is Not Save"
+                End If
+                MessageBox.Show(strErr, "ZenneLin")
+            End Try
             Conn.CloseConnection(SqlConn)
-            While Not fileReader.EndOfStream
-                strline = fileReader.ReadLine()
-                TAR_CL = Mid(strline, 1, 12)
-                TAR_SE = Mid(strline, 13, 5)
-                PRIVILEGE = Trim(Mid(strline, 18, 3))
-                DUTY_CODE = Mid(strline, 21, 1)
-                AD_V = Trim(Mid(strline, 22, 18))
-                SPEC_CODE = Mid(strline, 40, 18)
-                SPEC_DUTY = Trim(Mid(strline, 58, 3))
-                CRE_AME = Mid(strline, 61, 10)
-                STR_DATE = Trim(Mid(strline, 71, 8))
-                DESCR = Trim(Mid(strline, 79, 256))
-                FIN_DATE = Trim(Mid(strline, 335, 8))
-                ANN_DATE = Mid(strline, 343, 8)
-                ANN_NO = "1"
-                ANN_REMARK = Mid(strline, 351, 3000)
-                ANN_REMARK2 = Trim(Mid(strline, 3351, 512))
-                If FIN_DATE = "99999999" Then
-                    FIN_DATE_STR = "9999-12-31 00:00:00"
-                Else
-                    FIN_DATE_STR = CInt(Mid(FIN_DATE, 1, 4)) & "-" & _
-                    Mid(FIN_DATE, 5, 2) & "-" & Mid(FIN_DATE, 7, 2) & _
-                    " 00:00:00"
-                End If
-
-                If ANN_DATE = "99999999" Then
-                    ANN_DATE_STR = "9999-12-31 00:00:00"
-                Else
-                    ANN_DATE_STR = CInt(Mid(ANN_DATE, 1, 4)) & "-" & _
-                    Mid(ANN_DATE, 5, 2) & "-" & Mid(ANN_DATE, 7, 2) & _
-                    " 00:00:00"
-                End If
-
-                If STR_DATE = "99999999" Then
-                    STR_DATE_STR = "9999-12-31 00:00:00"
-                Else
-                    STR_DATE_STR = CInt(Mid(STR_DATE, 1, 4)) & "-" & _
-                    Mid(STR_DATE, 5, 2) & "-" & Mid(STR_DATE, 7, 2) & _
-                     " 00:00:00"
-                End If
-
-                SqlConn = Conn.OpenConnection("")
-
-                strQuery = ""
-                strQuery = "Insert Into REFDRT(TAR_CL, TAR_SE, PRIVILEGE, DUTY_CODE, AD_V, SPEC_DUTY, SPEC_CODE, ANN_NO, ANN_DATE, ANN_REMARK, STR_DATE, FIN_DATE, CRE_AME, DESCR, ANN_REMARK2)"
-                strQuery += "values('" & TAR_CL.Replace("'", "''") & "','" & TAR_SE.Replace("'", "''") & "','" & PRIVILEGE.Replace("'", "''") & "','" & DUTY_CODE.Replace("'", "''") & "'," & _
-                    AD_V & "," & SPEC_CODE & ",'" & SPEC_DUTY.Replace("'", "''") & "'"
-                strQuery += ",'" & CRE_AME.Replace("'", "''") & "','" & STR_DATE_STR.Replace("'", "''") & "','" & DESCR.Replace("'", "''") & "','" & FIN_DATE_STR.Replace("'", "''") & "','" & _
-                    ANN_DATE_STR.Replace("'", "''") & "','" & ANN_NO & "','" & ANN_REMARK.Replace("'", "''") & "','" & ANN_REMARK2.Replace("'", "''") & "')"
-                If IsNumeric(AD_V) AndAlso IsNumeric(SPEC_CODE) Then
-                    Try
-                        Conn.Update_Insert_Delete_Data(strQuery, SqlConn)
-                    Catch ex As Exception
-
-                    End Try
-                End If
-                Conn.CloseConnection(SqlConn)
-
-            End While
             fileReader.Close()
 
             If sSQLrec.Tables.Contains("Customer") Then
