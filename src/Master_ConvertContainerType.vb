@@ -92,7 +92,8 @@ Public Class Master_ConvertContainerType
 
     Private Sub btAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btAdd.Click
         ' The last grid row is the new-row placeholder, and making it current starts a new entry.
+        ' Its cell 1 is taken, because column 0 is hidden and a hidden cell cannot be current.
         Dim i As Integer = DG_Transpot.Rows.Count - 1
-        DG_Transpot.CurrentCell = DG_Transpot.Rows(i).Cells(0)
+        DG_Transpot.CurrentCell = DG_Transpot.Rows(i).Cells(1)
     End Sub
 End Class
