@@ -264,9 +264,10 @@ Public Class Master_BerthNumber
 
     Private Sub btAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btAdd.Click
         Dim iRow As Integer
-        ' The last row is the new-row placeholder, and moving there starts a new entry.
+        ' The last row is the new-row placeholder, and moving there starts a new entry. Its cell 1
+        ' is taken, because column 0 is hidden and a hidden cell cannot be current.
         iRow = DG_Berth.Rows.Count - 1
-        DG_Berth.CurrentCell = DG_Berth.Rows(iRow).Cells(0)
+        DG_Berth.CurrentCell = DG_Berth.Rows(iRow).Cells(1)
     End Sub
 
     'search
