@@ -285,8 +285,9 @@ Public Class Master_CurrencyCode
 
     Private Sub btAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btAdd.Click
         Dim iRow As Integer = DG_Currency.Rows.Count - 1
-        ' Moves to the last grid row, the new-row line, so typing there starts a new record.
-        DG_Currency.CurrentCell = DG_Currency.Rows(iRow).Cells(0)
+        ' Moves to the last grid row, the new-row line, so typing there starts a new record. Its
+        ' cell 1 is taken, because column 0 is hidden and a hidden cell cannot be current.
+        DG_Currency.CurrentCell = DG_Currency.Rows(iRow).Cells(1)
     End Sub
 
 End Class
