@@ -84,8 +84,9 @@ Public Class Master_RTCPort
         Dim colPortName As New DataColumn("port_name")
         colPortName.DataType = System.Type.GetType("System.String")
         dt.Columns.Add(colPortName)
-        ' Copies the grid's current rows into the import table, so the imported set contains them
-        ' plus the file rows.
+        ' The loop finds no grid rows to copy, because sSQLrec.Clear() above has emptied the grid's
+        ' table: the import holds the file rows alone, and Save replaces the port table with them,
+        ' as the other masters' imports do.
         For intRows = DG_RTCPort.Rows.Count - 2 To 1 Step -1
             dr = dt.NewRow
             dr("port_code") = DG_RTCPort.Item(0, intRows).Value
@@ -148,7 +149,7 @@ Public Class Master_RTCPort
             ' path.
             DG_RTCPort.DataSource = sSQLrec.Tables("RTC")
             flagImport = True
-            ' The count covers file lines only, not rows copied from the grid or skipped lines.
+            ' The count covers the file rows added, not the skipped lines.
             MsgBox("Import Record : " + VBLine.ToString)
 
         Else
