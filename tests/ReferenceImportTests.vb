@@ -263,6 +263,41 @@ Public Class ReferenceImportTests
         Return Rows("select " & cols & " from " & table)
     End Function
 
+    ' A tariff import whose text holds a line the database refuses (a key twice) or a line with a
+    ' blank date is refused as a whole with a message, and the table keeps its rows (issue 45, finds
+    ' 38, 49, 50 and the same faults in the other tariff import).
+    <Fact>
+    Public Sub RefusedTariffImportKeepsTheTable()
+        Dim trs = File.ReadAllLines(ZipText("REFTRS"), Text.Encoding.GetEncoding(874))(0)
+        Dim drt = File.ReadAllLines(ZipText("REFDRT"), Text.Encoding.GetEncoding(874))(0)
+        ' The start date of REFTRS is characters 549-556, the end date of REFDRT characters 335-342.
+        For Each extra In {trs, trs.Substring(0, 548) & Space(8) & trs.Substring(556)}
+            Assert.Equal({"99999999|999|KEEP"}, RefusedTariffImport(Of Master_StateCode)(App.Main.TariffStatToolStripMenuItem, "REFTRS", "TAR_CL, TAR_ST, THAIDESCR, STR_DATE", extra, If(extra Is trs, "Duplicate", "Other Error is Not Save")))
+        Next
+        For Each extra In {drt, drt.Substring(0, 334) & Space(8) & drt.Substring(342)}
+            Assert.Equal({"99999999|99999|KEEP"}, RefusedTariffImport(Of Master_SeqTariff)(App.Main.TariffSeqToolStripMenuItem, "REFDRT", "TAR_CL, TAR_SE, DESCR", extra, If(extra Is drt, "Duplicate", "Other Error is Not Save")))
+        Next
+    End Sub
+
+    ' The text a served tariff ZIP holds.
+    Private Shared Function ZipText(ByVal name As String) As String
+        Return Path.GetFullPath(Path.Combine(UI.AppDir, "..", "..", "..", "..", "stubs", "RefData", "zip", name, name & ".txt"))
+    End Function
+
+    ' Keeps one row (tariff 99999999, named KEEP) in table, imports the ZIP's text as a chosen file
+    ' with the line extra added, and returns the table's rows (tariff, sequence, name) afterwards.
+    Private Function RefusedTariffImport(Of T As Form)(ByVal item As ToolStripMenuItem, ByVal table As String, ByVal cols As String, ByVal extra As String, ByVal msg As String) As String()
+        App.Exec("delete from " & table)
+        App.Exec("insert into " & table & " (" & cols & ") values ('99999999', '" & If(table = "REFTRS", "999", "99999") & "', 'KEEP'" & If(table = "REFTRS", ", '2024-01-01'", "") & ")")
+        Dim dir = Path.Combine(Path.GetTempPath(), "zl-p45-chosen")
+        Directory.CreateDirectory(dir)
+        Dim chosen = Path.Combine(dir, table & ".txt")
+        Dim enc = Text.Encoding.GetEncoding(874)
+        File.WriteAllLines(chosen, File.ReadAllLines(ZipText(table), enc).Concat({extra}), enc)
+        Assert.Contains(msg, Import(Of T)(item, "", chosen, False))
+        Return Rows("select " & String.Join(",", cols.Split(","c).Take(3)) & " from " & table)
+    End Function
+
     <Fact>
     Public Sub MissingChosenFileClosesPopupAndKeepsTable()
         App.Exec("delete from RFPROVINCE")
