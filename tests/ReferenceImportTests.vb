@@ -289,7 +289,7 @@ Public Class ReferenceImportTests
     Private Function RefusedTariffImport(Of T As Form)(ByVal item As ToolStripMenuItem, ByVal table As String, ByVal cols As String, ByVal extra As String, ByVal msg As String) As String()
         App.Exec("delete from " & table)
         App.Exec("insert into " & table & " (" & cols & ") values ('99999999', '" & If(table = "REFTRS", "999", "99999") & "', 'KEEP'" & If(table = "REFTRS", ", '2024-01-01'", "") & ")")
-        Dim dir = Path.Combine(Path.GetTempPath(), "zl-p45-chosen")
+        Dim dir = Path.Combine(Path.GetTempPath(), "zl-tariff-chosen")
         Directory.CreateDirectory(dir)
         Dim chosen = Path.Combine(dir, table & ".txt")
         Dim enc = Text.Encoding.GetEncoding(874)
