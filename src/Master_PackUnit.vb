@@ -95,35 +95,47 @@ Public Class Master_PackUnit
             dt.Columns.Add(dc_B_n69)
             Dim Line_input As String
             Dim P_unit_n_s As String
-            Do While Not EOF(FileNumber)
+            ' A line whose date is blank or not a number refuses the import: the file and PopupWait
+            ' are closed, and the grid, whose rows were cleared above, is loaded again, so a Save
+            ' after it deletes nothing.
+            Try
+                Do While Not EOF(FileNumber)
 
-                dr = dt.NewRow
-                Line_input = LineInput(FileNumber)
-                P_unit_c = Trim(Mid(Line_input, 1, 2))
-                P_unit_n = Trim(Trim(Mid(Line_input, 3, 125)))
-                P_unit_n_s = Trim(Trim(Mid(Line_input, 128, 125)))
-                del_date = Trim(Mid(Line_input, 640, 8))
-                fin_date = Mid(Line_input, 662, 8)
-                str_date = ""
-                If del_date = "99999999" Then
-                    str_date = "9999-12-31 00:00:00"
-                Else
-                    str_date = CInt(Mid(del_date, 1, 4)) & "-" & Mid(del_date, 5, 2) & "-" & Mid(del_date, 7, 2) & " 00:00:00"
-                End If
-                If fin_date = "99999999" Then
-                    fin_date = "9999-12-31 00:00:00"
-                Else
-                    fin_date = CInt(Mid(fin_date, 1, 4)) & "-" & Mid(fin_date, 5, 2) & "-" & Mid(fin_date, 7, 2) & " 00:00:00"
-                End If
+                    dr = dt.NewRow
+                    Line_input = LineInput(FileNumber)
+                    P_unit_c = Trim(Mid(Line_input, 1, 2))
+                    P_unit_n = Trim(Trim(Mid(Line_input, 3, 125)))
+                    P_unit_n_s = Trim(Trim(Mid(Line_input, 128, 125)))
+                    del_date = Trim(Mid(Line_input, 640, 8))
+                    fin_date = Mid(Line_input, 662, 8)
+                    str_date = ""
+                    If del_date = "99999999" Then
+                        str_date = "9999-12-31 00:00:00"
+                    Else
+                        str_date = CInt(Mid(del_date, 1, 4)) & "-" & Mid(del_date, 5, 2) & "-" & Mid(del_date, 7, 2) & " 00:00:00"
+                    End If
+                    If fin_date = "99999999" Then
+                        fin_date = "9999-12-31 00:00:00"
+                    Else
+                        fin_date = CInt(Mid(fin_date, 1, 4)) & "-" & Mid(fin_date, 5, 2) & "-" & Mid(fin_date, 7, 2) & " 00:00:00"
+                    End If
 
-                dr.Item("G_UNITC") = P_unit_c
-                dr.Item("G_UNITN") = P_unit_n
-                dr.Item("G_UNITN_S") = P_unit_n_s
-                dr.Item("STR_DATE") = str_date
-                dr.Item("FIN_DATE") = fin_date
-                dr.Item("CRE_AME") = ""
-                dt.Rows.Add(dr)
-            Loop
+                    dr.Item("G_UNITC") = P_unit_c
+                    dr.Item("G_UNITN") = P_unit_n
+                    dr.Item("G_UNITN_S") = P_unit_n_s
+                    dr.Item("STR_DATE") = str_date
+                    dr.Item("FIN_DATE") = fin_date
+                    dr.Item("CRE_AME") = ""
+                    dt.Rows.Add(dr)
+                Loop
+            Catch ex As InvalidCastException
+                PopupWait.Close()
+                FileClose(FileNumber)
+                MessageBox.Show("Other Error is Not Save", "ZenneLin")
+                sSQLrec.Clear()
+                Call Set_DataGrid()
+                Exit Sub
+            End Try
 
             PopupWait.Close()
             '======================== clr =======================
