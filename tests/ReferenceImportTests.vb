@@ -226,7 +226,7 @@ Public Class ReferenceImportTests
 
     ' A save of an imported file that the database refuses (a code twice) leaves the table as it was
     ' (issue 43, finds 12, 13, 16, 17, 18, 20, 21 and the same fault in BerthNumber, CurrencyCode, country
-    ' and ISOType).
+    ' and ISOType), as does a pack unit file the import itself refuses.
     <Fact>
     Public Sub RefusedImportSaveKeepsTheTable()
         App.Exec("delete from CarType")
@@ -249,6 +249,17 @@ Public Class ReferenceImportTests
         Dim berth = File.ReadAllLines(Chosen("BERTH.TXT"), Text.Encoding.GetEncoding(874))(1)
         Assert.Equal({"B0099|KEEP"}, RefusedImport(Of Master_BerthNumber)(App.Main.BerthNumberToolStripMenuItem1, "BERTH.TXT", "BerthNumber", "BerthNo, BerthName", "B0099",
                      "B0009" & String.Concat(Enumerable.Repeat("LONG BERTH NAME ", 16)) & berth.Substring(261), "มีขนาดเกินกว่า"))
+        ' Pack units: a line with a blank start date (characters 640-647) refuses the import itself with
+        ' a message, and a Save after it keeps every row (issue 47, find 70).
+        App.Exec("delete from RFPKG")
+        App.Exec("insert into RFPKG (G_UNITC, G_UNITN) values ('ZY', 'KEEP')")
+        App.Exec("insert into RFPKG (G_UNITC, G_UNITN) values ('ZZ', 'KEEP')")
+        Dim pkg = Chosen("REFPKG.TXT")
+        Dim enc = Text.Encoding.GetEncoding(874)
+        Dim first = File.ReadAllLines(pkg, enc)(0)
+        File.WriteAllLines(pkg, File.ReadAllLines(pkg, enc).Concat({first.Substring(0, 639) & Space(8) & first.Substring(647)}), enc)
+        Assert.Contains("Other Error is Not Save", Import(Of Master_PackUnit)(App.Main.PackUnitToolStripMenuItem, "", pkg))
+        Assert.Equal({"ZY|KEEP", "ZZ|KEEP"}, Rows("select G_UNITC, G_UNITN from RFPKG order by G_UNITC"))
     End Sub
 
     ' Keeps one row (code, 'KEEP') in table, imports the served file with its first line again (or
