@@ -286,8 +286,9 @@ Partial Public Class frmMMAN_ex
                 ' An empty sequence box means a new row; otherwise the row at indexUpdate, set by
                 ' lsSubDet_Click, is overwritten.
                 If txSDSeq.Text = "" Then
-                    ' New rows are numbered from the current count, e.g. three rows give "4".
-                    txSDSeq.Text = lsSubDet.Items.Count + 1
+                    ' New rows are numbered one past the highest sequence listed, e.g. rows 1 and 3
+                    ' give "4".
+                    txSDSeq.Text = NextSubSeq()
                     'Add
                     AnyData = {"", txSDSeq.Text, txRefno.Text, txBLNo.Text, txContainerNo.Text, cbConStatus.Text, txRackInd.Text, CStr(cbSCargoType.SelectedValue), cbSIMOClass.Text, cbSUNNo.Text}
                     ' Columns: 0 blank, 1 seq, 2 reference, 3 BL, 4 container, 5 status, 6 rack, 7
@@ -359,6 +360,14 @@ Partial Public Class frmMMAN_ex
         End If
     End Sub
 
+    Private Function NextSubSeq() As Integer
+        Dim wMax As Integer = 0
+        Dim wSeq As Integer = 0
+        For Each wRow As ListViewItem In lsSubDet.Items
+            If Integer.TryParse(wRow.SubItems(1).Text, wSeq) AndAlso wSeq > wMax Then wMax = wSeq
+        Next
+        Return wMax + 1
+    End Function
     ''' <summary>
     ''' Removes the first selected row, then clears the entry fields so the empty sequence box makes
     ''' the next save an add rather than an update at a stale indexUpdate.
