@@ -266,8 +266,8 @@ Partial Public Class frmMMAN_ex
 
                 txUserId.Text = dr("user_id").ToString
                 ' The text is converted implicitly to a Date. A blank or unparseable arrival_date,
-                ' or one outside the picker's range, throws, and the Catch skips the remaining
-                ' fields.
+                ' or one outside the picker's range, throws, and the Catch shows the error and
+                ' skips the remaining fields.
                 dtpArrival.Value = dr("arrival_date").ToString
 
                 txBerthNo.Text = dr("Berth_no").ToString
@@ -290,6 +290,7 @@ Partial Public Class frmMMAN_ex
 
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MsgBox(ex.Message)
         End Try
     End Sub
 
