@@ -767,8 +767,33 @@ Public Class MmanTests
                    list.Items(list.Items.Count - 1).Selected = True
                    Raise(list, "Click")
                    Assert.Equal("2", CStr(Cbo(x, "cbSCargoType").SelectedValue))
+                   ' After a row is deleted the next one is numbered past the highest (issue 47).
+                   list.Items(list.Items.Count - 1).Selected = False
+                   list.Items(0).Selected = True
+                   Click(x, "btnDelSub")
+                   Ctl(x, "txContainerNo").Text = "ZLMU2180103"
+                   Click(x, "btnAddSub")
+                   Assert.Equal({"2", "3"}, {list.Items(0).SubItems(1).Text, list.Items(1).SubItems(1).Text})
                    x.Close()
                End Sub)
+    End Sub
+
+    ' Export side: a header whose arrival date is blank, opened through Edit, shows the error
+    ' instead of leaving the last reference's date on screen without a word (issue 47).
+    <Fact>
+    Public Sub ExportMmanHeaderWithBlankDateShowsTheError()
+        Dim arrival As New Date(2031, 5, 22, 18, 0, 0)
+        Arrange("ZLMM22", 900222, "M222N", arrival, "22")
+        App.Exec("Insert Into hman_edi (reference_no, processing_indicator, voyage, callsign, shipagent_code) Values ('ZLMS220000001', '22', 'M222N', 'ZLMM22', '" & AGENT & "')")
+        Dim x = App.OpenFromMenu(Of frmMMAN_ex)(App.Main.MasterSeaCargoToolStripMenuItem1)
+        OnSelectData("ZLMS220000001")
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   Click(x, "btEdit")
+                   Assert.Equal("ZLMS220000001", Ctl(x, "txRefno").Text)
+               End Sub)
+        Assert.Contains("Date", UI.AllMessages())
+        UI.Run(Sub() x.Close())
     End Sub
 
     ' Export side (issue 37): a cargo type typed but not picked opens its list; of two B/Ls selected,
