@@ -368,6 +368,7 @@ Partial Public Class frmMMAN_ex
         Next
         Return wMax + 1
     End Function
+
     ''' <summary>
     ''' Removes the first selected row, then clears the entry fields so the empty sequence box makes
     ''' the next save an add rather than an update at a stale indexUpdate.
