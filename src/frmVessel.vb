@@ -516,18 +516,33 @@ Public Class frmVessel
                         txCall_old.Text = seq_no.ToString
                     End If
                 Else
-                    strSql = "Update vessel_edi set vessel = '" & txVessel.Text.Replace("'", "''") & "', ad_date = '" & dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',user_id = '" & SqlEsc(txUserid.Text) & "'"
-                    strSql = strSql & ",port_of_discharge = '" & SqlEsc(txPOD.Text) & "',type_of_transport = '" & SqlEsc(txTypeTransport.Text) & "',shipagent_tax_id = '" & SqlEsc(txShipTaxno.Text) & "'"
-                    strSql = strSql & ",last_user = '" & SqlEsc(Trim(sLoginUser)) & "', voyage = '" & SqlEsc(txVoy.Text) & "'"
-                    strSql = strSql & ",last_update = '" & Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',berth_no = '" & SqlEsc(txBerthNo.Text) & "' "
-                    ' This matches on callsign, port and arrival day only, not on voyage or
-                    ' processing indicator. A changed voyage is therefore written onto every
-                    ' processing indicator of that day. port_of_discharge is both set and matched,
-                    ' so it cannot change through this path.
-                    strSql = strSql & " where callsign = '" & SqlEsc(cmbCallsign.SelectedValue.ToString) & "' and port_of_discharge = '" & SqlEsc(txPOD.Text) & "'" & _
-                    " and (year(arrival_date) = " & dtpArrival.Value.ToString("yyyy", System.Globalization.CultureInfo.InvariantCulture) & " and month(arrival_date) = " & dtpArrival.Value.ToString("MM") & _
-                    " and day(arrival_date) = " & dtpArrival.Value.ToString("dd") & " )"
-                    ChkUpdate = Conn.Update_Insert_Delete_Data(strSql, SqlConn)
+                    strSql = "Update vessel_edi set vessel = @vessel, ad_date = @ad_date, user_id = @user_id"
+                    strSql = strSql & ",port_of_discharge = @pod, type_of_transport = @type_of_transport, shipagent_tax_id = @shipagent_tax_id"
+                    strSql = strSql & ",last_user = @last_user, voyage = @voyage"
+                    strSql = strSql & ",last_update = @last_update, berth_no = @berth_no "
+                    ' This matches the one schedule found above: callsign, voyage, processing indicator,
+                    ' port and arrival day, so the other voyages and indicators of that callsign, port
+                    ' and day keep their rows. voyage and port_of_discharge are both set and matched,
+                    ' so neither can change through this path.
+                    strSql = strSql & " where callsign = @callsign and voyage = @voyage and processing_indicator = @processing_indicator and port_of_discharge = @pod" & _
+                    " and (year(arrival_date) = @year and month(arrival_date) = @month and day(arrival_date) = @day )"
+                    Dim cmdUpdate As New SqlCommand(strSql, SqlConn)
+                    cmdUpdate.Parameters.AddWithValue("@vessel", txVessel.Text)
+                    cmdUpdate.Parameters.AddWithValue("@ad_date", dtpArrival.Value.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture))
+                    cmdUpdate.Parameters.AddWithValue("@user_id", txUserid.Text)
+                    cmdUpdate.Parameters.AddWithValue("@pod", txPOD.Text)
+                    cmdUpdate.Parameters.AddWithValue("@type_of_transport", txTypeTransport.Text)
+                    cmdUpdate.Parameters.AddWithValue("@shipagent_tax_id", txShipTaxno.Text)
+                    cmdUpdate.Parameters.AddWithValue("@last_user", Trim(sLoginUser))
+                    cmdUpdate.Parameters.AddWithValue("@voyage", txVoy.Text)
+                    cmdUpdate.Parameters.AddWithValue("@last_update", Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture))
+                    cmdUpdate.Parameters.AddWithValue("@berth_no", txBerthNo.Text)
+                    cmdUpdate.Parameters.AddWithValue("@callsign", cmbCallsign.SelectedValue.ToString)
+                    cmdUpdate.Parameters.AddWithValue("@processing_indicator", cmbProcess.SelectedValue.ToString)
+                    cmdUpdate.Parameters.AddWithValue("@year", dtpArrival.Value.Year)
+                    cmdUpdate.Parameters.AddWithValue("@month", dtpArrival.Value.Month)
+                    cmdUpdate.Parameters.AddWithValue("@day", dtpArrival.Value.Day)
+                    ChkUpdate = cmdUpdate.ExecuteNonQuery() > 0
                 End If
                 ' After the schedule row is written, the voyage, and for the manifest tables the
                 ' berth, are copied into the linked records. Only tables whose flag on the re-read
