@@ -248,8 +248,9 @@ Partial Public Class frmSOAMAN_ex
                 Me.txVoy.Text = dr("voyage").ToString
                 Me.txPOD.Text = dr("port_of_discharge").ToString
                 ' The string converts implicitly to a date. An empty or unparsable arrival_date
-                ' throws here. The catch below then ends the load quietly, so the company tax
-                ' number, branch, berth and company name keep whatever they showed before.
+                ' throws here. The catch below then ends the load with the error shown, and the
+                ' company tax number, branch, berth and company name keep whatever they showed
+                ' before.
                 Me.dtpArrival.Value = dr("arrival_date").ToString
                 Me.txComTaxNo.Text = dr("company_tax_no").ToString
                 Me.txComBranch.Text = dr("company_branch").ToString
@@ -279,7 +280,7 @@ Partial Public Class frmSOAMAN_ex
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
-
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
