@@ -152,8 +152,8 @@ Partial Public Class frmSOAMAN
 
     ''' <summary>
     ''' Fills the header fields for one reference number. If several rows match, each overwrites the
-    ''' fields, so the last row wins. Any exception closes the connection and leaves whatever fields
-    ''' were already set.
+    ''' fields, so the last row wins. Any exception closes the connection, shows its message and
+    ''' leaves whatever fields were already set.
     ''' </summary>
     Private Sub SetDataToUI(ByVal refNo As String)
         Try
@@ -195,7 +195,7 @@ Partial Public Class frmSOAMAN
                 txVoy.Text = dr("voyage").ToString
                 txPOD.Text = dr("port_of_discharge").ToString
                 ' The stored value goes in as a string. If it does not convert to a date, the
-                ' catch is reached and the fields after this line stay unfilled.
+                ' catch is reached, shows the error, and the fields after this line stay unfilled.
                 dtpArrival.Value = dr("arrival_date").ToString()
                 txComTaxNo.Text = dr("company_tax_no").ToString ' นำมาใส่เพื่อ gen consolidator name
                 txComBranch.Text = dr("company_branch").ToString 'ไม่เคยใส่
@@ -220,6 +220,7 @@ Partial Public Class frmSOAMAN
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
