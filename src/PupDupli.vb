@@ -75,7 +75,7 @@ Public Class PupDupli
 
         ' This runs after the list is bound, so cbRef.Text is the first reference in the list.
         If sDocPass = "VSED" Then
-            sSQL = "Select top 1 reference_no From cusrep_edi order by reference_no"
+            sSQL = "Select top 1 port_of_discharge,port_of_discharge as pol From cusrep_edi where reference_no = @reference_no"
         ElseIf sDocPass = "SAOPER" Then
             sSQL = "Select top 1 port_of_discharge,port_of_discharge as pol  From mman_edi where reference_no = '" & Replace(cbRef.Text, "'", "''") & "'"
         ElseIf sDocPass = "MMAN" Then
@@ -86,7 +86,11 @@ Public Class PupDupli
 
         SqlConn = Conn.OpenConnection("")
         Try
-            sSQLrec = Conn.SelectDataset(sSQL, "POD", SqlConn)
+            ' The VSED query takes the reference as a parameter; the other queries ignore it.
+            Dim daPOD As New SqlDataAdapter(sSQL, SqlConn)
+            daPOD.SelectCommand.Parameters.AddWithValue("@reference_no", cbRef.Text)
+            sSQLrec = New DataSet
+            daPOD.Fill(sSQLrec, "POD")
             dt = sSQLrec.Tables("POD")
             If dt.Rows.Count > 0 Then
                 If sProcessing = "22" AndAlso dt.Columns.Contains("pol") Then
@@ -167,7 +171,7 @@ Public Class PupDupli
                 ' Each branch's query must return the columns read below: pol for process 22,
                 ' port_of_discharge for 23.
                 If sDocPass = "VSED" Then
-                    sSQL = "Select top 1 reference_no From cusrep_edi order by reference_no"
+                    sSQL = "Select top 1 port_of_discharge,port_of_discharge as pol From cusrep_edi where reference_no = @reference_no"
                 ElseIf sDocPass = "SAOPER" Then
                     sSQL = "Select top 1 port_of_discharge,port_of_discharge as pol  From mman_edi where reference_no = '" & Replace(cbRef.Text, "'", "''") & "'"
                 ElseIf sDocPass = "MMAN" Then
@@ -176,7 +180,11 @@ Public Class PupDupli
                     sSQL = "Select top 1 pod as port_of_discharge,pol From baplie_bl_edi where reference_no = '" & Replace(cbRef.Text, "'", "''") & "' "
                 End If
                 SqlConn = Conn.OpenConnection("")
-                sSQLrec = Conn.SelectDataset(sSQL, "POD", SqlConn)
+                ' The VSED query takes the reference as a parameter; the other queries ignore it.
+                Dim daPOD As New SqlDataAdapter(sSQL, SqlConn)
+                daPOD.SelectCommand.Parameters.AddWithValue("@reference_no", cbRef.Text)
+                sSQLrec = New DataSet
+                daPOD.Fill(sSQLrec, "POD")
 
                 dt = sSQLrec.Tables("POD")
 
