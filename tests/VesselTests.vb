@@ -1,6 +1,6 @@
 Imports ZenneLin
 
-' Job 9: Manifest Schedule (frmVessel) with its pickers frmSelectVessel and fromPort.
+' Job 9: Manifest Schedule (frmVessel) with its pickers frmSelectVessel, fromPort and PupDupli.
 Public Class VesselTests
     Private Const CS As String = "ZLVS01"
     Private Const AGENT As String = "ZLVSAG"
@@ -71,6 +71,9 @@ Public Class VesselTests
         App.Exec("Insert Into cusrep_edi (reference_no, callsign, processing_indicator, arrival_date) Values ('" & CR & "','" & CS & "','23','" & arrival.ToString("yyyy-MM-dd HH:mm:ss") & "')")
         App.Exec("Insert Into cusrep_det_edi (reference_no, voyage, port_of_discharge, flag_accept) Values ('" & CR & "','V100N','" & POD & "','A'),('" & CR & "','V100N','" & POD & "','N')")
 
+        ' The same vessel's export schedule at that port later the same day.
+        VesselRow(900091, CS, "V101S", arrival.Date.AddHours(21), "22", POD, AGENT, "0105500000101", "")
+
         ' Saving the same schedule again, answered No (update): the voyage changes in place.
         UI.ClearMessages()
         UI.Answer = DialogResult.No
@@ -80,7 +83,11 @@ Public Class VesselTests
                End Sub)
         UI.Answer = DialogResult.Yes
         Assert.Contains("Replace or Update", UI.AllMessages())
-        Assert.Equal("1", Scalar("Select count(*) From vessel_edi Where callsign = '" & CS & "'"))
+        Assert.Equal("1", Scalar("Select count(*) From vessel_edi Where callsign = '" & CS & "' and voyage = 'V101N'"))
+        ' The export schedule keeps its own voyage, vessel and arrival.
+        Dim other = App.Query("Select * From vessel_edi Where seq_no = 900091").Rows(0)
+        Assert.Equal({"V101S", CS & " VESSEL"}, {other("voyage").ToString(), other("vessel").ToString()})
+        Assert.Equal(arrival.Date.AddHours(21), CDate(other("ad_date")))
         Assert.Equal("V100N", Scalar("Select voyage From cusrep_det_edi Where reference_no = '" & CR & "' and flag_accept = 'A'"))
         Assert.Equal("V101N", Scalar("Select voyage From cusrep_det_edi Where reference_no = '" & CR & "' and flag_accept = 'N'"))
         UI.Run(Sub() f.Close())
@@ -135,5 +142,25 @@ Public Class VesselTests
                End Sub)
         Assert.Equal(POD, UI.RunGet(Function() f.txPOD.Text))
         UI.Run(Sub() f.Close())
+    End Sub
+
+    ' PupDupli, the picker of an existing reference, for vessel schedules (VSED): the port box shows the
+    ' port of the reference listed first, then of the one picked.
+    <Fact>
+    Public Sub DuplicatePickerShowsThePortOfThePickedSchedule()
+        Arrange()
+        App.Exec("Delete From cusrep_edi Where callsign = '" & CS & "'")
+        App.Exec("Insert Into cusrep_edi (reference_no, callsign, processing_indicator, port_of_discharge) Values ('ZLVSDP0000001','" & CS & "','23','" & POD & "'),('ZLVSDP0000002','" & CS & "','23','THZVB')")
+        modGParam.sDocPass = "VSED"
+        modGParam.sProcessing = "23"
+        modGParam.sStrPass = "Select reference_no From cusrep_edi Where callsign = '" & CS & "' order by reference_no"
+        UI.Run(Sub()
+                   Dim p As New PupDupli()
+                   p.Show()
+                   Assert.Equal({"ZLVSDP0000001", POD}, {p.cbRef.Text, p.txPOD.Text})
+                   PickFromList(p.cbRef, "ZLVSDP0000002")
+                   Assert.Equal("THZVB", p.txPOD.Text)
+                   p.btCancel.PerformClick()
+               End Sub)
     End Sub
 End Class
