@@ -267,7 +267,7 @@ Public Class SaoperTests
     End Sub
     ' Each form: a line whose operator is replaced takes the new operator's branch; a record whose
     ' arrival date is empty is still saved by Save Edit; a reference whose lines were all deleted
-    ' is still copied.
+    ' is still copied; a record reopened with no arrival date shows why its load stopped.
     <Fact>
     Public Sub OperatorReplacedEditedWithNoArrivalDateAndCopiedWithoutLines()
         Dim arrival As New Date(2031, 5, 9, 10, 0, 0)
@@ -330,6 +330,13 @@ Public Class SaoperTests
             Dim copyRef = Scalar("Select max(reference_no) From mman_edi Where callsign = '" & cs & "'")
             Assert.NotEqual(refNo, copyRef)
             Assert.Equal(copyRef, UI.RunGet(Function() c("txRefNo").Text))
+
+            ' Reopened with Edit while its arrival date is empty: the load stops there and says so.
+            App.Exec("Update mman_edi Set arrival_date = NULL Where reference_no = '" & refNo & "'")
+            OnSelectData(refNo)
+            UI.ClearMessages()
+            UI.Run(Sub() CType(c("btEdit"), Button).PerformClick())
+            Assert.Contains("'Date'", UI.AllMessages())
             UI.Run(Sub() f.Close())
         Next
     End Sub
