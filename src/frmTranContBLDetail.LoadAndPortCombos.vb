@@ -34,7 +34,7 @@ Partial Public Class frmTranContBLDetail
             ' code is read here, before Set_Dropdown rebinds the list.
             strShipID = SetCursorDDL(strsql, "shed", " Where lodgement_code = '" & Replace(txPOL_ex.Text, "'", "''") & "'")
             Set_Dropdown(strsql, "port_lodgement", txPOL_ex, "Show", "lodgement_code")
-            Dim i As Integer = cbShed_ex.FindStringExact(strShipID, If(cbShed_ex.Items.Count > 2, 1, -1))
+            Dim i As Integer = txPOL_ex.FindStringExact(strShipID, If(txPOL_ex.Items.Count > 2, 1, -1))
             If i > 0 Then
                 txPOL_ex.SelectedIndex = i
             End If
@@ -87,11 +87,11 @@ Partial Public Class frmTranContBLDetail
         Else
             strsql = " Select lodgement_code+' | '+lodgement_name  as Show,lodgement_code  from port_lodgement "
             Dim strShipID As String = ""
-            ' This branch reads the bound value rather than the typed text, so it relies on an
-            ' item being selected.
-            strShipID = SetCursorDDL(strsql, "shed", " Where lodgement_code = '" & Replace(txPOD.SelectedValue.ToString, "'", "''") & "'")
+            ' This branch reads the bound value rather than the typed text. Like cbShed_im, it
+            ' falls back to the text when no item is selected.
+            strShipID = SetCursorDDL(strsql, "shed", " Where lodgement_code = '" & Replace(Convert.ToString(If(txPOD.SelectedValue, txPOD.Text)), "'", "''") & "'")
             Set_Dropdown(strsql, "port_lodgement", txPOD, "Show", "lodgement_code")
-            Dim i As Integer = cbShed_im.FindStringExact(strShipID, If(cbShed_im.Items.Count > 2, 1, -1))
+            Dim i As Integer = txPOD.FindStringExact(strShipID, If(txPOD.Items.Count > 2, 1, -1))
             If i > 0 Then
                 txPOD.SelectedIndex = i
             End If
