@@ -514,10 +514,11 @@ Public Class Frm_DOReport
             Conn.CloseConnection(SqlConn)
         Catch ex As Exception
             Conn.CloseConnection(SqlConn)
+            MsgBox(ex.Message)
         End Try
-        ' This block runs even when a query above failed. The Catch only closes the connection, so
-        ' the report is built from whatever rows were added to list, lbl and cont before the
-        ' error, and may be built from empty lists.
+        ' This block runs even when a query above failed. The Catch closes the connection and shows
+        ' the error, so the report is built from whatever rows were added to list, lbl and cont
+        ' before the error, and may be built from empty lists.
         Dim Rpt As New ReportDocument
         Rpt.Load(CurrentReports)
         Rpt.SetDataSource(list)
