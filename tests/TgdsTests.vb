@@ -263,15 +263,23 @@ Public Class TgdsTests
                                 Return frm.txRefno.Text
                             End Function)
         Dim reopened As String = ""
+        Dim ports As String = ""
         Tship.Dialog("frmTranContBLDetail", Sub(f)
                                                 Dim t = Sub(name As String, value As String) Tship.Ctl(Of Control)(f, name).Text = value
                                                 t("txBLNo_im", "ZLTBL4-IN") : t("cbModTran_im", "1") : t("cbVessel_im", "ZLT INBOUND")
-                                                t("txPOD", "ZL01") : t("txPOL_im", "SGQZ2") : t("cbShed_im", "ZL01")
+                                                ' The ports typed, not picked, then their lists opened and left: the typed codes stay.
+                                                t("txPOD", "ZL02") : t("txPOL_ex", "ZL02")
+                                                For Each box In {"txPOD", "txPOL_ex"}
+                                                    Raise(Tship.Ctl(Of ComboBox)(f, box), "DropDown")
+                                                    Raise(Tship.Ctl(Of ComboBox)(f, box), "Leave")
+                                                    ports &= Tship.Ctl(Of ComboBox)(f, box).Text & "|"
+                                                Next
+                                                t("txPOL_im", "SGQZ2") : t("cbShed_im", "ZL01")
                                                 t("txConsignee_im", "O'HARA CONSIGNEE CO") : t("cbCneeCn_im", "TH") : t("txGoods_im", "SILK FABRIC")
                                                 t("txPackage_im", "10") : t("cbPUnit_im", "ZP") : t("txGross_im", "1,250.5") : t("cbGUnit_im", "KGM")
                                                 t("cbOrigin_im", "SG") : t("cbConsignment_im", "TH")
                                                 t("txBLNo_ex", "ZLTBL4-OUT") : t("cbModTran_ex", "1") : t("cbVessel_ex", "ZLT OUTBOUND") : t("txVoy_ex", "V0504")
-                                                t("txPOL_ex", "ZL02") : t("cbShed_ex", "ZL02") : t("txShipper_ex", "ZLT SHIPPER'S PTE") : t("cbShipCn_ex", "SG")
+                                                t("cbShed_ex", "ZL02") : t("txShipper_ex", "ZLT SHIPPER'S PTE") : t("cbShipCn_ex", "SG")
                                                 t("txPackage_ex", "10") : t("cbPUnit_ex", "ZP") : t("txGross_ex", "1250.5") : t("cbGUnit_ex", "KGM")
                                                 t("cbPurchase_ex", "TH") : t("cbDestination_ex", "SG")
                                                 Tship.Ctl(Of Button)(f, "btSave").PerformClick()
@@ -291,10 +299,11 @@ Public Class TgdsTests
         Assert.Equal("Save Data BL Completed | Save Data BL Completed", UI.AllMessages())
         Assert.Equal("O'HARA CONSIGNEE CO|ZLT SHIPPER'S PTE", reopened)
         Dim imRow = App.Query("Select * from tgds_imp_edi Where ReferenceNo = '" & ref & "'").Rows(0)
-        Assert.Equal("D'SOUZA TRADING|ZLTBL4-OUT", imRow("ConsineeName").ToString & "|" & imRow("bl_no_ex").ToString)
+        Assert.Equal("ZL02|ZL02|", ports)
+        Assert.Equal("D'SOUZA TRADING|ZLTBL4-OUT|ZL02", imRow("ConsineeName").ToString & "|" & imRow("bl_no_ex").ToString & "|" & imRow("DischargePort").ToString)
         Assert.Equal(1250.5D, CDec(imRow("GrossWeight")))
         Dim exRow = App.Query("Select * from tgds_exp_edi Where ReferenceNo = '" & ref & "'").Rows(0)
-        Assert.Equal("L'ETOILE PTE|ZLTBL4-IN|" & imRow("Seq").ToString, exRow("ShipperName").ToString & "|" & exRow("bl_no_im").ToString & "|" & exRow("Seq").ToString)
+        Assert.Equal("L'ETOILE PTE|ZLTBL4-IN|" & imRow("Seq").ToString & "|ZL02", exRow("ShipperName").ToString & "|" & exRow("bl_no_im").ToString & "|" & exRow("Seq").ToString & "|" & exRow("LoadPort").ToString)
         UI.Run(Sub() frm.Close())
     End Sub
 End Class
