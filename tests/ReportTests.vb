@@ -417,6 +417,31 @@ Public Class ReportTests
         End Try
     End Sub
 
+    ' A manifest saved without its arrival date can't be shown whole: Preview says why rather than show
+    ' the report as if complete (issue 47).
+    <Fact>
+    Public Sub DOReportOfAManifestWithoutArrivalDateSaysWhy()
+        Const ref = "RPDO00000004"
+        Masters()
+        App.Exec("INSERT INTO hman_edi (reference_no, callsign, voyage) VALUES ('" & ref & "', 'RPCS1', 'V01')")
+        App.Exec("INSERT INTO hman_bl_edi (reference_no, seq_no, bl_no, goods_desc) VALUES ('" & ref & "', 1, '" & ref & "B1', 'GOODS ONE')")
+        Dim frm As Frm_DOReport = Nothing
+        Try
+            UI.ClearMessages()
+            UI.Run(Sub()
+                       sReferenceNo = ref
+                       frm = Global.ZenneLin.My.MyProject.Forms.Frm_DOReport
+                       frm.Show()
+                       frm.rbAll.Checked = True
+                       frm.Button1.PerformClick()
+                   End Sub)
+            Assert.Equal("Conversion from string """" to type 'Date' is not valid.", UI.AllMessages())
+            Assert.Empty(Rows(Of hman_bl_ediRow)(frm, "ZenneLin_hman_bl_ediRow"))
+        Finally
+            UI.Run(Sub() If frm IsNot Nothing Then frm.Close())
+        End Try
+    End Sub
+
     ' ---- Frm_OpenReport and Frm_TranshipReport: containers to open at THLCH ---------------------------
 
     ' Opens the form as its MainMenu item does (shown to COMPANY MCC) and previews all bills.
