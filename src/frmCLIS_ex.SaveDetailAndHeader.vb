@@ -223,7 +223,7 @@ Partial Public Class frmCLIS_ex
                 RackSaved = Conn.Update_Insert_Delete_Data(strRDet, SqlConn)
 
                 If RackSaved = True Then
-                    strsql = "Delete From baplie_rack_det where reference_no = '" & SqlStr(txRefNo.Text) & "' and container_no = '" & SqlStr(txContainerNo.Text) & "'"
+                    strsql = "Delete From baplie_rack_det where reference_no = '" & SqlStr(txRefNo.Text) & "' and container_no = '" & SqlStr(txContainerNo_old.Text) & "'"
                     Conn.Update_Insert_Delete_Data(strsql, SqlConn)
 
                     For i As Integer = 0 To lsSubDet.Items.Count - 1
