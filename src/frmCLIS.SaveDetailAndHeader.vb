@@ -236,7 +236,7 @@ Partial Public Class frmCLIS
 
 
                     If vInterim = True Then
-                        vQueryValue = "Delete From baplie_rack_det where reference_no = '" & txRefNo.Text & "' and container_no = '" & txContainerNo.Text & "'"
+                        vQueryValue = "Delete From baplie_rack_det where reference_no = '" & txRefNo.Text & "' and container_no = '" & txContainerNo_old.Text & "'"
 
                         Conn.Update_Insert_Delete_Data(vQueryValue, SqlConn)
 
