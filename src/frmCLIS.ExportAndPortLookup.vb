@@ -370,9 +370,11 @@ Partial Public Class frmCLIS
                             Next
 
                         Catch ex As Exception
-                            ' A failure on one container shows only its number, and the loop goes
-                            ' on with the next checked item.
+                            ' A failure on one container shows only its number, deletes the partly
+                            ' written file and ends the export, as a failed required field does.
                             MsgBox(ContainerNo)
+                            If File.Exists(FileName) = True Then Kill(FileName)
+                            Exit Sub
                         End Try
                     End If
                 Next
