@@ -345,9 +345,11 @@ Partial Public Class frmCLIS_ex
                             End If
                         Next
                     Catch ex As Exception
-                        ' An error inside one container shows only that container's number, then
-                        ' export continues with the next checked item. The file is kept.
+                        ' An error inside one container shows only that container's number,
+                        ' deletes the partial file and stops, as a missing required value does.
                         MsgBox(sCont_No)
+                        If System.IO.File.Exists(sFile) = True Then Kill(sFile)
+                        Exit Sub
                     End Try
                 End If
             Next
