@@ -425,6 +425,34 @@ Public Class ClisTests
         UI.Run(Sub() x.Close())
     End Sub
 
+    ' A container renamed and saved keeps its racks under the new number only, none under the old one,
+    ' on the import and the export form (issue 47, find 53).
+    <Fact>
+    Public Sub RenamedContainerKeepsItsRacksUnderTheNewNumberOnly()
+        Dim arrival As New Date(2031, 6, 15, 6, 0, 0)
+        Arrange("ZLCL13", 900313, "C313S", arrival, "23")
+        RenameKeepsTheRacks(App.OpenFromMenu(Of frmCLIS)(App.Main.ContainerListToolStripMenuItem1), arrival, "C313S", "ZLCU31301")
+        Dim arrivalEx As New Date(2031, 6, 17, 18, 0, 0)
+        Arrange("ZLCL14", 900314, "C314N", arrivalEx, "22")
+        RenameKeepsTheRacks(App.OpenFromMenu(Of frmCLIS_ex)(App.Main.ContainerListToolStripMenuItem2), arrivalEx, "C314N", "ZLCU31401")
+    End Sub
+
+    Private Sub RenameKeepsTheRacks(ByVal x As Form, ByVal arrival As Date, ByVal voy As String, ByVal cont As String)
+        Dim refNo = SaveHeader(x, arrival, voy)
+        EnterContainer(x, cont & "01", TwoRacks)
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   ClickRow(Lv(x, "lsCLIS"), 1, cont & "01")
+                   Ctl(x, "txContainerNo").Text = cont & "99"
+                   Click(x, "btSave")
+               End Sub)
+        Assert.Contains("Save Detail Success", UI.AllMessages())
+        Assert.Equal(cont & "99", Scalar("Select container_no From baplie_bl_edi Where reference_no = '" & refNo & "'"))
+        Assert.Equal("0", Scalar("Select count(*) From baplie_rack_det Where reference_no = '" & refNo & "' and container_no = '" & cont & "01'"))
+        Assert.Equal("2", Scalar("Select count(*) From baplie_rack_det Where reference_no = '" & refNo & "' and container_no = '" & cont & "99'"))
+        UI.Run(Sub() x.Close())
+    End Sub
+
     ' Export EDI and Export PAT stop at a ticked container missing its weight unit, or on an import its
     ' stowage position, though it is the first (no file yet) and another follows: no BAPLIE.txt.
     <Fact>
