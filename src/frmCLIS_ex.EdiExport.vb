@@ -252,8 +252,8 @@ Partial Public Class frmCLIS_ex
                             SqlConn = Conn.OpenConnection(StrConn)
                             ' The container operator's agent is looked up by its trimmed tax id.
                             ' If there is no match, Rows(0) throws. The Catch below then shows
-                            ' only the container number, and the loop goes on with the next item,
-                            ' so that container gets no line.
+                            ' the container number with the error, deletes the partly written file
+                            ' and ends the export.
                             ds = Conn.SelectDataset("Select * from shipagent Where tax_id = '" & Replace(Trim(CntrOPR), "'", "''") & "'", "shipcnee", SqlConn)
                             dt = ds.Tables("shipcnee")
                             Conn.CloseConnection(SqlConn)

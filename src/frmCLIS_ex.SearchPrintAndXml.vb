@@ -96,8 +96,8 @@ Partial Public Class frmCLIS_ex
         Dim sWHERE As String
         Dim ss As String
 
-        ' Nothing loads unless a row is selected, because the status fields below read subitems 7
-        ' to 10 of the selected row.
+        ' Nothing loads unless a row is selected, because the status fields below read subitems 9
+        ' to 12 of the selected row.
         If lsCLIS.SelectedItems.Count > 0 Then
             SqlConn = Conn.OpenConnection("")
 
