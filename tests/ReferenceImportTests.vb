@@ -256,8 +256,8 @@ Public Class ReferenceImportTests
         App.Exec("insert into RFPKG (G_UNITC, G_UNITN) values ('ZZ', 'KEEP')")
         Dim pkg = Chosen("REFPKG.TXT")
         Dim enc = Text.Encoding.GetEncoding(874)
-        Dim first = File.ReadAllLines(pkg, enc)(0)
-        File.WriteAllLines(pkg, File.ReadAllLines(pkg, enc).Concat({first.Substring(0, 639) & Space(8) & first.Substring(647)}), enc)
+        Dim lines = File.ReadAllLines(pkg, enc)
+        File.WriteAllLines(pkg, lines.Concat({lines(0).Substring(0, 639) & Space(8) & lines(0).Substring(647)}), enc)
         Assert.Contains("Other Error is Not Save", Import(Of Master_PackUnit)(App.Main.PackUnitToolStripMenuItem, "", pkg))
         Assert.Equal({"ZY|KEEP", "ZZ|KEEP"}, Rows("select G_UNITC, G_UNITN from RFPKG order by G_UNITC"))
     End Sub
