@@ -160,9 +160,9 @@ Partial Public Class frmMMAN
                 chkOperator = dr("container_opt_tax_id").ToString
                 chkShipBranch = dr("company_branch").ToString
                 chkOptBranch = dr("container_opt_branch").ToString
-                ' A null arrival_date becomes an empty string, and CDate then throws. The Catch
-                ' below then skips the whole save, including the update.
-                chkArrival = CDate(dr("arrival_date").ToString)
+                ' A null arrival_date leaves chkArrival at its default date, so the new date is
+                ' logged and saved.
+                If Not IsDBNull(dr("arrival_date")) Then chkArrival = CDate(dr("arrival_date").ToString)
             Next
 
             Dim Cmd As String = ""
