@@ -178,9 +178,9 @@ Partial Public Class frmMMAN_ex
                 OldContainerOpt = dr.Item("container_opt_tax_id").ToString
                 OldAgentBranch = dr.Item("company_branch").ToString
                 OldOperatorBranch = dr.Item("container_opt_branch").ToString
-                ' A null arrival_date becomes an empty string, and CDate then throws. The Catch
-                ' reports the error, and nothing is logged or saved after that point.
-                OldArrival = CDate(dr.Item("arrival_date").ToString)
+                ' A null arrival_date leaves OldArrival at its default date, so the new date is
+                ' logged and saved.
+                If Not IsDBNull(dr.Item("arrival_date")) Then OldArrival = CDate(dr.Item("arrival_date").ToString)
             Next
             Cmd = ""
             ' A field is logged only when its stored value is not empty and differs from the
