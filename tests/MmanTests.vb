@@ -283,18 +283,22 @@ Public Class MmanTests
         EnterBL(f, "ZMBL20301", "ZLMU2030101")
 
         ' Edit (the reference picked from the list), Edit H, Save Edit: the XML user changed, stored,
-        ' and the change logged.
+        ' and the change logged; the stored arrival date, emptied after the load, is written again.
         OnSelectData(refNo, arrival)
         UI.ClearMessages()
         UI.Run(Sub()
                    Click(f, "btEdit")
                    Assert.Equal(refNo, Ctl(f, "txRefno").Text)
+               End Sub)
+        App.Exec("Update hman_edi Set arrival_date = NULL Where reference_no = '" & refNo & "'")
+        UI.Run(Sub()
                    Click(f, "btEditH")
                    Ctl(f, "txUserId").Text = "ZLXMLUSER2"
                    Click(f, "btSaveH")
                End Sub)
         Assert.Contains("Save Edit Success", UI.AllMessages())
         Assert.Equal("ZLXMLUSER2", Scalar("Select user_id From hman_edi Where reference_no = '" & refNo & "'"))
+        Assert.Equal(arrival, CDate(Scalar("Select arrival_date From hman_edi Where reference_no = '" & refNo & "'")))
         Assert.Equal("ZLXMLUSER", Scalar("Select OldData From tblLogEditField Where RefNo = '" & refNo & "' and FieldNameEdit = 'XML User Id'"))
 
         ' Copy Ref.: a new reference with the header, the B/L and its container.
@@ -779,7 +783,8 @@ Public Class MmanTests
     End Sub
 
     ' Export side: a header whose arrival date is blank, opened through Edit, shows the error
-    ' instead of leaving the last reference's date on screen without a word (issue 47).
+    ' instead of leaving the last reference's date on screen without a word (issue 47); Edit H /
+    ' Save Edit then saves the header with a date (issue 49).
     <Fact>
     Public Sub ExportMmanHeaderWithBlankDateShowsTheError()
         Dim arrival As New Date(2031, 5, 22, 18, 0, 0)
@@ -793,6 +798,14 @@ Public Class MmanTests
                    Assert.Equal("ZLMS220000001", Ctl(x, "txRefno").Text)
                End Sub)
         Assert.Contains("Date", UI.AllMessages())
+        ' Edit H / Save Edit still saves the header, and its arrival date with it.
+        UI.ClearMessages()
+        UI.Run(Sub()
+                   Click(x, "btEditH")
+                   Click(x, "btSaveH")
+               End Sub)
+        Assert.Contains("Save Edit Success", UI.AllMessages())
+        Assert.NotEqual("", Scalar("Select arrival_date From hman_edi Where reference_no = 'ZLMS220000001'"))
         UI.Run(Sub() x.Close())
     End Sub
 
