@@ -390,11 +390,13 @@ Partial Public Class Companyconfig
             SqlConn = Conn.OpenConnection("")
             sSQL = "select * from profile_applicant "
             iRows = Conn.SelectData(sSQL, "profile_applicant", SqlConn)
+            Dim tr As SqlTransaction = SqlConn.BeginTransaction()
             If iRows > 0 Then
                 ' The profile is replaced rather than updated. All rows are deleted and one row is
-                ' inserted, which keeps the table to a single row.
+                ' inserted in one transaction, which keeps the table to a single row; a refused
+                ' insert keeps the old row.
                 sSQL = "Delete from profile_applicant "
-                rtn = Conn.Update_Insert_Delete_Data(sSQL, SqlConn)
+                rtn = New SqlCommand(sSQL, SqlConn, tr).ExecuteNonQuery() > 0
 
                 sSQL = "Insert INTO profile_applicant(ApplicantTaxno,ApplicantBranch,ApplicantNameEN,ApplicantNameTH,ApplicantAddress,ApplicantDistrict"
                 sSQL &= ",ApplicantSubprovince,ApplicantProvince,ApplicantPostcode,ApplicantCountry,BrokerTaxno,BrokerBranch,BrokerName,tship_xml_file,tgds_xml_file,brokerFlag,cancel_xml_file)"
@@ -407,7 +409,15 @@ Partial Public Class Companyconfig
                 sSQL &= ",'" & SqlQuote(subpro) & "','" & SqlQuote(pro) & "','" & SqlQuote(postcode) & "','" & SqlQuote(country) & "','" & SqlQuote(brotaxno) & "','" & SqlQuote(brobranch) & "','" & SqlQuote(brokername) & "','" & SqlQuote(txTSHIP.Text) & "','" & SqlQuote(txTGDS.Text) & "','" & appflag & "','" & SqlQuote(txCancel.Text) & "')"
             End If
 
-            rtn = Conn.Update_Insert_Delete_Data(sSQL, SqlConn)
+            Try
+                rtn = New SqlCommand(sSQL, SqlConn, tr).ExecuteNonQuery() > 0
+                tr.Commit()
+            Catch ex As SqlException
+                tr.Rollback()
+                Conn.CloseConnection(SqlConn)
+                MsgBox(ex.Message)
+                Exit Sub
+            End Try
             Conn.CloseConnection(SqlConn)
 
             '-----------------------------------------------------------------
