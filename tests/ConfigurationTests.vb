@@ -177,6 +177,15 @@ Public Class ConfigurationTests
             Assert.Equal({"P6\APP\CAT\*.xml", "P6APPCAT"}, Values("select sent_path, xml_user_id_appli from backup_gateway_app where gateway = 'CAT'"))
             Assert.Equal("P6\APP\CAT\*.xml", Values("select sent_path from xml_doc_path_app")(0))
 
+            ' A TSHIP path longer than its column is refused, and the saved profile stays.
+            UI.ClearMessages()
+            UI.Run(Sub()
+                       frm.txTSHIP.Text = "C:\P6\" & String.Join("\", Enumerable.Repeat("P6 LONG FOLDER", 18)) & "\TSHIP95.TXT"
+                       frm.btn_save.PerformClick()
+                   End Sub)
+            Assert.StartsWith("String or binary data would be truncated.", UI.AllMessages())
+            Assert.Equal({"0105500000091", "P6 APPLICANT", "0105500000092", "000001", "1"}, Values("select ApplicantTaxno, ApplicantNameEN, BrokerTaxno, BrokerBranch, brokerFlag from profile_applicant"))
+
             ' Applicant List: two applicants of the broker added, the first deleted.
             UI.ClearMessages()
             UI.OnDialog("FrmBrokerApplicant", Sub(f)
